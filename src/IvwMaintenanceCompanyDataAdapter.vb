@@ -1,0 +1,26 @@
+Option Strict On
+Option Explicit On 
+
+
+''' <summary>
+''' Contract for loading the vwMaintenanceCompany view, whole or by page. It has no keyed
+''' overloads, and Filter is a read-write string.
+''' </summary>
+Public Interface IvwMaintenanceCompanyDataAdapter
+
+    ''' <summary>
+    ''' Takes no arguments, so the count cannot be narrowed by a key passed here.
+    ''' </summary>
+    Function GetRecordCount() As Integer
+
+    Function FillPage(ByVal dataSet As vwMaintenanceCompanyDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+
+    Function Fill(ByVal dataSet As vwMaintenanceCompanyDataSet) As Integer
+
+    Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+
+    Function Fill(ByVal dataSet As DataSet) As Integer
+
+    Property Filter() As String
+
+End Interface

@@ -1,0 +1,31 @@
+Option Strict On
+Option Explicit On 
+
+
+''' <summary>
+''' Contract for loading the vwPurchaseOrderItemByPurchaseOrderItemID view, whole or by page,
+''' keyed by longPurchaseOrderItemID.
+''' </summary>
+Public Interface IvwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
+
+    Function FillPage(ByVal dataSet As vwPurchaseOrderItemByPurchaseOrderItemIDDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+
+    Function Fill(ByVal dataSet As vwPurchaseOrderItemByPurchaseOrderItemIDDataSet) As Integer
+
+    Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+
+    Function Fill(ByVal dataSet As DataSet) As Integer
+
+    ''' <summary>
+    ''' The key is a Long while the count returned is an Integer, so a count is capped at
+    ''' 2,147,483,647.
+    ''' </summary>
+    Function GetRecordCount(ByVal longPurchaseOrderItemID As Long) As Integer
+
+    Function FillPage(ByVal dataSet As vwPurchaseOrderItemByPurchaseOrderItemIDDataSet, ByVal longPurchaseOrderItemID As Long, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+
+    Function Fill(ByVal dataSet As vwPurchaseOrderItemByPurchaseOrderItemIDDataSet, ByVal longPurchaseOrderItemID As Long) As Integer
+
+    Property Filter() As String
+
+End Interface

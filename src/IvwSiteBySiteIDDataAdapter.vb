@@ -1,0 +1,30 @@
+Option Strict On
+Option Explicit On 
+
+
+''' <summary>
+''' Contract for loading the vwSiteBySiteID view, whole or by page, keyed by longSiteID.
+''' </summary>
+Public Interface IvwSiteBySiteIDDataAdapter
+
+    Function FillPage(ByVal dataSet As vwSiteBySiteIDDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+
+    Function Fill(ByVal dataSet As vwSiteBySiteIDDataSet) As Integer
+
+    Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+
+    Function Fill(ByVal dataSet As DataSet) As Integer
+
+    ''' <summary>
+    ''' The key is a Long while the count returned is an Integer, so a count is capped at
+    ''' 2,147,483,647.
+    ''' </summary>
+    Function GetRecordCount(ByVal longSiteID As Long) As Integer
+
+    Function FillPage(ByVal dataSet As vwSiteBySiteIDDataSet, ByVal longSiteID As Long, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer
+
+    Function Fill(ByVal dataSet As vwSiteBySiteIDDataSet, ByVal longSiteID As Long) As Integer
+
+    Property Filter() As String
+
+End Interface
