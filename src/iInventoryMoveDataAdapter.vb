@@ -234,7 +234,7 @@ Public Class iInventoryMoveDataAdapter
                     Me.rowiInventoryMove = currentRow
                     ' Unchanged rows are skipped. Added rows are inserted, deleted rows removed,
                     ' and every other changed row updated.
-                    If (rowiInventoryMove.IsRowChanged) Then
+                    If (Helpers.IsRowChanged(rowiInventoryMove)) Then
                         ReadRowIinventorymove()
                         If (rowiInventoryMove.RowState = DataRowState.Added) Then
                             Me.InsertIinventorymove()

@@ -1167,7 +1167,7 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
        ' slot is used, so calls on that thread share it. Once set, it stays on this instance for
        ' later calls.
        If Transaction Is Nothing Then
-           Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritLibrary.DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+           Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
        End If
 
    End Sub

@@ -169,7 +169,7 @@ Public Class vwCompanyByCompanyNameDataAdapter
     End Property
 
     Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim schema(dataSet.Tables.Count) As Data.DataTable
+        Dim schema(dataSet.Tables.Count) As DataTable
         dataSet.Tables.CopyTo(schema, dataSet.Tables.Count)
         Return schema
     End Function

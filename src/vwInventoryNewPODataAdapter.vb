@@ -86,8 +86,8 @@ Public Class vwInventoryNewPODataAdapter
         "TM1.[InventoryNewPOShipTo]"}
     
     Private dsDefault As DataStore
-    Private resourceManager As ResourceManager
-    Private resourceManagerTables As ResourceManager
+    Private resourceManager As Resources.ResourceManager
+    Private resourceManagerTables As Resources.ResourceManager
     Private connDefault As ReadWriteConnection
     Private cmiInventoryNewPOSelect1 As ReadWriteCommand
     Private iInventoryNewPOSelect1 As IDataReader
@@ -438,7 +438,7 @@ Public Class vwInventoryNewPODataAdapter
     Private Sub Initialize()
         
         resourceManager = deklarit.utils.ResourceManager.Instance
-        resourceManagerTables = New ResourceManager( _
+        resourceManagerTables = New Resources.ResourceManager( _
         "Tables", _
         Assembly.GetExecutingAssembly())
         

@@ -252,7 +252,7 @@ Public Class vwSaleOrderDataReader
 
         ' An explicitly set Transaction takes precedence. Otherwise the transaction stored in
         ' the thread's named data slot is used.
-        If Transaction Is Nothing Then Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(Deklarit.Data.DeklaritTransaction.TransactionSlotName)), Global.System.Data.IDbTransaction)
+        If Transaction Is Nothing Then Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), Global.System.Data.IDbTransaction)
 
 
     End Sub

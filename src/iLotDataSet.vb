@@ -1,0 +1,109 @@
+'''<summary>
+'''Typed DataSet of the iLot business component: one table, iLot, keyed by LotID.
+'''</summary>
+<System.Serializable()> _
+Public Class iLotDataSet
+    Inherits System.Data.DataSet
+
+    Private tableiLot As iLotDataTable
+
+    Public ReadOnly Property iLot() As iLotDataTable
+        Get
+            Return Me.tableiLot
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New()
+        Me.DataSetName = "iLotDataSet"
+        Me.tableiLot = New iLotDataTable()
+        MyBase.Tables.Add(Me.tableiLot)
+    End Sub
+
+    Public Class iLotDataTable
+        Inherits System.Data.DataTable
+        Implements System.Collections.IEnumerable
+
+        Private columnLotID As System.Data.DataColumn
+
+        Private columnLotDescription As System.Data.DataColumn
+
+        Public Sub New()
+            MyBase.New("iLot")
+            Me.columnLotID = New System.Data.DataColumn("LotID", GetType(Long))
+            Me.columnLotID.AutoIncrement = True
+            Me.columnLotID.AutoIncrementSeed = -1
+            Me.columnLotID.AutoIncrementStep = -1
+            Me.columnLotID.AllowDBNull = False
+            Me.columnLotID.Unique = True
+            Me.Columns.Add(Me.columnLotID)
+            Me.columnLotDescription = New System.Data.DataColumn("LotDescription", GetType(String))
+            Me.Columns.Add(Me.columnLotDescription)
+            Me.PrimaryKey = New System.Data.DataColumn() {Me.columnLotID}
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As iLotRow
+            Get
+                Return CType(Me.Rows(index), iLotRow)
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator()
+        End Function
+
+        Public Sub AddiLotRow(row As iLotRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function NewiLotRow() As iLotRow
+            Return CType(Me.NewRow(), iLotRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As System.Data.DataRowBuilder) As System.Data.DataRow
+            Return New iLotRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(iLotRow)
+        End Function
+
+        Friend ReadOnly Property LotIDColumn() As System.Data.DataColumn
+            Get
+                Return Me.columnLotID
+            End Get
+        End Property
+
+    End Class
+
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Public Class iLotRow
+        Inherits System.Data.DataRow
+
+        Private tableiLot As iLotDataTable
+
+        Friend Sub New(rb As System.Data.DataRowBuilder)
+            MyBase.New(rb)
+            Me.tableiLot = CType(Me.Table, iLotDataTable)
+        End Sub
+
+        Public Property LotID() As Long
+            Get
+                Return CType(Me(Me.tableiLot.LotIDColumn), Long)
+            End Get
+            Set(value As Long)
+                Me(Me.tableiLot.LotIDColumn) = value
+            End Set
+        End Property
+
+    End Class
+
+End Class

@@ -1,0 +1,392 @@
+Imports System.Data.Common
+Imports System.Reflection
+Imports System.Threading
+Imports Deklarit.Utils
+Imports Deklarit.Data
+
+''' <summary>
+''' See complete table description : <see cref="vwStatesDataSet"/>
+''' </summary>
+Public Class vwStatesDataAdapter
+    Implements IDataAdapter, IvwStatesDataAdapter
+    Private vwStatesSet As vwStatesDataSet
+    Private daCurrentTransaction As IDbTransaction
+    Private filterCondition As String
+    Private filterString As String
+    Private filterStringCond As String
+    Private orderString As String
+    Private reverseOrderString As String
+    Private orderArray As ArrayList
+
+    Private fillDataParameters As DbParameter()
+
+    Private rowxStates As vwStatesDataSet.xStatesRow
+
+    ''' <summary>
+    ''' Specifies a database transaction to be enrolled in while dealing with the database.
+    ''' </summary>
+    Public Property Transaction() As IDbTransaction
+        Get
+            Return daCurrentTransaction
+        End Get
+        Set(ByVal Value As IDbTransaction)
+            daCurrentTransaction = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Specifies the sort columns and directions for future SELECT statements.
+    ''' </summary>
+    Public Property Order() As ArrayList
+        Get
+            Return orderArray
+        End Get
+        Set(ByVal Value As ArrayList)
+            orderArray = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Makes the ORDER BY clause from the OrderAttribute list, or "" for an empty list.
+    ''' </summary>
+    Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
+        Dim OrderString As String = ""
+        Dim StrComma As String = ""
+        If ListOrder.Count > 0 Then StrComma = " ORDER BY "
+        Dim anOrder As OrderAttribute
+        For Each anOrder In ListOrder
+            If (anOrder.OrderAttributeAscending = AscendingOrder) Then
+                OrderString = OrderString & StrComma & " " & anOrder.OrderAttributeString
+            Else
+                OrderString = OrderString & StrComma & " " & anOrder.OrderAttributeString & " DESC"
+            End If
+            StrComma = ", "
+        Next
+        Return OrderString
+    End Function
+
+    Public Property MissingMappingAction() As MissingMappingAction Implements IDataAdapter.MissingMappingAction
+        Get
+            Return MissingMappingAction.Passthrough
+        End Get
+        Set(ByVal Value As MissingMappingAction)
+        End Set
+    End Property
+
+    Public Property MissingSchemaAction() As MissingSchemaAction Implements IDataAdapter.MissingSchemaAction
+        Get
+            Return MissingSchemaAction.Ignore
+        End Get
+        Set(ByVal Value As MissingSchemaAction)
+        End Set
+    End Property
+
+    Public ReadOnly Property TableMappings() As ITableMappingCollection Implements IDataAdapter.TableMappings
+        Get
+            Return New DataTableMappingCollection
+        End Get
+    End Property
+
+    Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
+        Dim Tb(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(Tb, 0)
+        Return Tb
+    End Function
+
+    Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update
+        ' This adapter only reads.
+        Throw New InvalidOperationException
+    End Function
+
+    Public Overridable Function GetFillParameters() As IDataParameter() Implements IDataAdapter.GetFillParameters
+        If fillDataParameters Is Nothing Then
+            Dim factory As DbProviderFactory = DbProviderFactories.GetFactory("System.Data.SqlClient")
+            Dim paramstrName As DbParameter = factory.CreateParameter
+            paramstrName.ParameterName = "strName"
+            paramstrName.DbType = DbType.String
+            fillDataParameters = New DbParameter() {paramstrName}
+        End If
+        Return fillDataParameters
+    End Function
+
+    Private Sub SetFillParameters(ByVal strName As String)
+        If fillDataParameters Is Nothing Then
+            GetFillParameters()
+            fillDataParameters(0).Value = strName
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Fills the data set with the rows matching the arguments and the filter set beforehand.
+    ''' </summary>
+    Public Overridable Function Fill(ByVal dataSet As vwStatesDataSet, ByVal strName As String) As Integer Implements IvwStatesDataAdapter.Fill
+        Initialize()
+        connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
+        vwStatesSet = dataSet
+        SetFillParameters(strName)
+        AV8strName = strName
+        orderString = GetOrderString(Order, True)
+        reverseOrderString = GetOrderString(Order, False)
+        Try
+            executePrivate(0, -1)
+        Finally
+            Cleanup()
+        End Try
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Fills one page of the rows matching the arguments: maxRows rows after the first startRow.
+    ''' </summary>
+    Public Overridable Function FillPage(ByVal dataSet As vwStatesDataSet, ByVal strName As String, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwStatesDataAdapter.FillPage
+        Initialize()
+        connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
+        vwStatesSet = dataSet
+        SetFillParameters(strName)
+        AV8strName = strName
+        orderString = GetOrderString(Order, True)
+        reverseOrderString = GetOrderString(Order, False)
+        Try
+            executePrivate(startRow, maxRows)
+        Finally
+            Cleanup()
+        End Try
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Counts the rows matching the arguments, for paging with FillPage.
+    ''' </summary>
+    Public Overridable Function GetRecordCount(ByVal strName As String) As Integer Implements IvwStatesDataAdapter.GetRecordCount
+        Dim intTempValue As Integer
+        Try
+            SetFillParameters(strName)
+            intTempValue = GetInternalRecordCount(strName)
+        Finally
+            Cleanup()
+        End Try
+        Return intTempValue
+    End Function
+
+    Private Function GetInternalRecordCount(ByVal strName As String) As Integer
+        connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
+        scmdbuf = "SELECT COUNT(*) FROM [xStates] WHERE ([StateName] like '%' + @strName + '%')  "
+        cmxStatesSelect1 = connDefault.GetCommand(scmdbuf, False)
+        If cmxStatesSelect1.IDbCommand.Parameters.Count = 0 Then
+            cmxStatesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strName", DbType.String, 50))
+        End If
+        lV8strName = StringUtil.PadRight(StringUtil.RTrim(strName), 50, "%")
+        cmxStatesSelect1.SetParameter(0, lV8strName)
+        cmxStatesSelect1.ErrorMask = cmxStatesSelect1.ErrorMask Or ErrorMask.DB
+        xStatesSelect1 = cmxStatesSelect1.FetchData()
+        If xStatesSelect1.IsDBNull(0) Then
+            m_RecordCount = 0
+        Else
+            m_RecordCount = xStatesSelect1.GetInt32(0)
+        End If
+        xStatesSelect1.Close()
+        Return m_RecordCount
+    End Function
+
+    ''' <summary>
+    ''' Fills any data set: a plain one receives a filled typed set through Merge.
+    ''' </summary>
+    Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IvwStatesDataAdapter.Fill
+        vwStatesSet = TryCast(dataSet, vwStatesDataSet)
+        If Not vwStatesSet Is Nothing Then
+            Return Fill(vwStatesSet)
+        Else
+            vwStatesSet = New vwStatesDataSet
+            Fill(vwStatesSet)
+            dataSet.Merge(vwStatesSet)
+        End If
+        Return 0
+    End Function
+
+    Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwStatesDataAdapter.FillPage
+        vwStatesSet = TryCast(dataSet, vwStatesDataSet)
+        If Not vwStatesSet Is Nothing Then
+            Return FillPage(vwStatesSet, startRow, maxRows)
+        Else
+            vwStatesSet = New vwStatesDataSet
+            FillPage(vwStatesSet, startRow, maxRows)
+            dataSet.Merge(vwStatesSet)
+        End If
+        Return 0
+    End Function
+
+    ''' <remarks>
+    ''' It assumes the parameters are already set.
+    ''' </remarks>
+    Public Overridable Function Fill(ByVal dataSet As vwStatesDataSet) As Integer Implements IvwStatesDataAdapter.Fill
+        If Not fillDataParameters Is Nothing Then
+            Fill(dataSet, fillDataParameters(0).Value.ToString())
+        Else
+            Throw New ArgumentException
+        End If
+        Return 0
+    End Function
+
+    ''' <remarks>
+    ''' It assumes the parameters are already set.
+    ''' </remarks>
+    Public Overridable Function FillPage(ByVal dataSet As vwStatesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwStatesDataAdapter.FillPage
+        If Not fillDataParameters Is Nothing Then
+            FillPage(dataSet, fillDataParameters(0).Value.ToString(), startRow, maxRows)
+        Else
+            Throw New ArgumentException
+        End If
+        Return 0
+    End Function
+
+    Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
+        m_WhereString = " WHERE " + filterString + "  (TM1.[StateName] like '%' + @strName + '%')"
+        If maxRows >= 0 Then
+            If startRow = 0 Then
+                scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[StateID], TM1.[StateName] FROM [xStates] TM1" + m_WhereString + "" + orderString + ""
+            Else
+                If m_WhereString.TrimEnd(" "c) = "".TrimEnd(" "c) Then
+                    sWhereSep = " WHERE "
+                Else
+                    sWhereSep = " AND "
+                End If
+                Dim recordCount As Integer = GetInternalRecordCount(AV8strName)
+                m_TopRowCount = IIf((recordCount >= (startRow + maxRows)), maxRows, IIf(recordCount >= startRow, recordCount - startRow, 0))
+                If m_TopRowCount = 0 Then
+                    Exit Sub
+                End If
+                scmdbuf = "SELECT TM1.[StateID], TM1.[StateName] FROM [xStates] TM1 WHERE TM1.[StateID] IN ( SELECT TOP " + maxRows.ToString() + " TM1.[StateID]  FROM [xStates] TM1" + m_WhereString + "" + sWhereSep + "TM1.[StateID] NOT IN ( SELECT TOP " + startRow.ToString() + " TM1.[StateID]  FROM [xStates] TM1" + m_WhereString + "" + orderString + ")" + orderString + ")" + orderString + ""
+            End If
+        Else
+            scmdbuf = "SELECT TM1.[StateID], TM1.[StateName] FROM [xStates] TM1" + m_WhereString + "" + orderString + " "
+        End If
+        cmxStatesSelect2 = connDefault.GetCommand(scmdbuf, False)
+        If cmxStatesSelect2.IDbCommand.Parameters.Count = 0 Then
+            cmxStatesSelect2.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strName", DbType.String, 50))
+        End If
+        lV8strName = StringUtil.PadRight(StringUtil.RTrim(AV8strName), 50, "%")
+        cmxStatesSelect2.SetParameter(0, lV8strName)
+        cmxStatesSelect2.ErrorMask = cmxStatesSelect2.ErrorMask Or ErrorMask.DB
+        xStatesSelect2 = cmxStatesSelect2.FetchData()
+        Dim intCount As Integer = 0
+        Do While cmxStatesSelect2.HasMoreRows AndAlso intCount <> maxRows
+            m_StateID = dsDefault.Db.GetInt64(xStatesSelect2, 0, m__StateIDIsNull)
+            m_StateName = dsDefault.Db.GetString(xStatesSelect2, 1, m__StateNameIsNull)
+
+            rowxStates = vwStatesSet.xStates.NewxStatesRow()
+            rowxStates("StateID") = IIf(m__StateIDIsNull, Convert.DBNull, m_StateID)
+            rowxStates("StateName") = IIf(m__StateNameIsNull, Convert.DBNull, m_StateName)
+            AddRowXstates()
+            intCount = intCount + 1
+            cmxStatesSelect2.HasMoreRows = xStatesSelect2.Read()
+        Loop
+        xStatesSelect2.Close()
+        Cleanup()
+    End Sub
+
+    Protected Sub Cleanup()
+        dsDefault.Dispose()
+    End Sub
+
+    Private Sub AddRowXstates()
+        vwStatesSet.xStates.AddxStatesRow(rowxStates)
+        rowxStates.AcceptChanges()
+    End Sub
+
+    ''' <summary>
+    ''' Specifies a filter condition on this data adapter.
+    ''' </summary>
+    Public Property Filter() As String Implements IvwStatesDataAdapter.Filter
+        Get
+            Return filterCondition
+        End Get
+        Set(ByVal Value As String)
+            filterCondition = Value
+            filterString = QueryHelper.AddFilterString(filterCondition)
+        End Set
+    End Property
+
+    Private Sub Init_order_Xstates()
+        Order = New ArrayList()
+    End Sub
+
+    Private Shared attributeNames() As String = New String() {"TM1.[StateID]", "TM1.[StateName]"}
+
+    ''' <summary>
+    ''' Represents a single attribute's sort direction.
+    ''' </summary>
+    Public Class OrderAttribute
+        Public OrderAttributeName As Attribute
+        Public OrderAttributeAscending As Boolean
+        Public OrderAttributeString As String
+        Public Sub New(ByVal orderAttributeName As Attribute, ByVal orderAttributeAscending As Boolean)
+            Me.OrderAttributeName = orderAttributeName
+            Me.OrderAttributeAscending = orderAttributeAscending
+            Me.OrderAttributeString = attributeNames(OrderAttributeName)
+        End Sub
+        Public Sub New(ByVal orderAttributeName As Attribute)
+            Me.OrderAttributeName = orderAttributeName
+            Me.OrderAttributeAscending = True
+            Me.OrderAttributeString = attributeNames(OrderAttributeName)
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' Enumerates the attributes of the table this Data Adapter is related to.
+    ''' </summary>
+    Public Enum Attribute
+        StateID
+        StateName
+    End Enum
+
+    Public Shared Function GetAttributeName(ByVal attribute As vwStatesDataAdapter.Attribute) As String
+        Return attributeNames(attribute)
+    End Function
+
+    Private Sub Initialize()
+        resourceManager = Deklarit.Utils.ResourceManager.Instance
+        resourceManagerTables = New System.Resources.ResourceManager("Tables", Assembly.GetExecutingAssembly)
+        AV8strName = ""
+        scmdbuf = ""
+        m_WhereString = ""
+        lV8strName = ""
+        m_RecordCount = 0
+        sWhereSep = ""
+        m_TopRowCount = 0
+        m__StateIDIsNull = False
+        m_StateID = 0
+        m__StateNameIsNull = False
+        m_StateName = ""
+        If Transaction Is Nothing Then
+            Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+        End If
+    End Sub
+
+#Region " Private fields "
+    Private m_RecordCount As Integer
+    Private m_TopRowCount As Integer
+    Private m_StateID As Long
+    Private m_StateName As String
+    Private m__StateIDIsNull As Boolean
+    Private m__StateNameIsNull As Boolean
+    Private AV8strName As String
+    Private lV8strName As String
+    Private scmdbuf As String
+    Private m_WhereString As String
+    Private sWhereSep As String
+    Private dsDefault As New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
+    Private resourceManager As System.Resources.ResourceManager
+    Private resourceManagerTables As System.Resources.ResourceManager
+    Private connDefault As ReadWriteConnection
+    Private cmxStatesSelect1 As ReadWriteCommand
+    Private xStatesSelect1 As IDataReader
+    Private cmxStatesSelect2 As ReadWriteCommand
+    Private xStatesSelect2 As IDataReader
+#End Region
+
+    Public Sub New()
+        Init_order_Xstates()
+        orderString = GetOrderString(Order, True)
+        reverseOrderString = GetOrderString(Order, False)
+    End Sub
+End Class
