@@ -184,7 +184,9 @@ CREATE TABLE [xCompanies] (
     [CompanyTypeID] bigint NULL,
     [CompanyIsActive] bit NULL,
     [CompanyName] nvarchar(250) NULL,
-    [CompanyABN] nvarchar(50) NULL
+    [CompanyABN] nvarchar(50) NULL,
+    [CompanyCode] nvarchar(50) NULL,
+    [CompanyShow] bit NULL
 );
 CREATE TABLE [iPurchaseOrder] (
     [PurchaseOrderID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
@@ -205,6 +207,9 @@ CREATE TABLE [iPurchaseOrder] (
 CREATE TABLE [xContacts] (
     [ContactID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [ContactLastName] nvarchar(50) NULL,
+    [ContactCode] nvarchar(50) NULL,
+    [ContactFirstName] nvarchar(50) NULL,
+    [ContactIsActive] bit NULL,
     [SalutationID] bigint NULL,
     [CompanyID] bigint NULL,
     [DepartmentID] bigint NULL
@@ -583,11 +588,13 @@ CREATE TABLE [xContactAttachmentType] (
 );
 CREATE TABLE [xCountries] (
     [CountryID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    [CountryName] nvarchar(50) NULL
+    [CountryName] nvarchar(50) NULL,
+    [CountryCode] nvarchar(50) NULL
 );
 CREATE TABLE [xDefaults] (
     [DefaultID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
-    [DefaultKey] nvarchar(50) NULL
+    [DefaultKey] nvarchar(50) NULL,
+    [DefaultValue] nvarchar(250) NULL
 );
 CREATE TABLE [xDepartment] (
     [DepartmentID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,

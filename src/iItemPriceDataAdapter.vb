@@ -360,7 +360,7 @@ Public Class iItemPriceDataAdapter
     ''' <summary>
     ''' Gets the default select parameters.
     ''' </summary>
-    Public Overridable Function GetFillParameters() As IDataParameter()
+    Public Overridable Function GetFillParameters() As IDataParameter() Implements IDataAdapter.GetFillParameters
         ' The parameters are created once per adapter and kept. Later calls to Fill without a
         ' key use their value as the key.
         If fillDataParameters Is Nothing Then

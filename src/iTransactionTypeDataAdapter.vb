@@ -353,7 +353,7 @@ Public Class iTransactionTypeDataAdapter
         Return recordCount
 
 	End Function
-    Public Overridable Function GetFillParameters() As IDataParameter()
+    Public Overridable Function GetFillParameters() As IDataParameter() Implements System.Data.IDataAdapter.GetFillParameters
         If (fillDataParameters Is Nothing) Then
 
             Dim factory As DbProviderFactory = DbProviderFactories.GetFactory("System.Data.SqlClient")

@@ -1,0 +1,129 @@
+'''<summary>
+'''Typed DataSet of the vwAddress view: one table, xAddresses, without a key.
+'''</summary>
+<System.Serializable()> _
+Public Class vwAddressDataSet
+    Inherits System.Data.DataSet
+
+    Private tablexAddresses As xAddressesDataTable
+
+    Public ReadOnly Property xAddresses() As xAddressesDataTable
+        Get
+            Return Me.tablexAddresses
+        End Get
+    End Property
+
+    Public Sub New()
+        MyBase.New()
+        Me.DataSetName = "vwAddressDataSet"
+        Me.tablexAddresses = New xAddressesDataTable()
+        MyBase.Tables.Add(Me.tablexAddresses)
+    End Sub
+
+    Public Class xAddressesDataTable
+        Inherits System.Data.DataTable
+        Implements System.Collections.IEnumerable
+
+        Private columnAddressID As System.Data.DataColumn
+
+        Private columnAddressTypeName As System.Data.DataColumn
+
+        Private columnAddressLine1 As System.Data.DataColumn
+
+        Private columnAddressLine2 As System.Data.DataColumn
+
+        Private columnSuburbName As System.Data.DataColumn
+
+        Private columnPostcodeNumber As System.Data.DataColumn
+
+        Private columnStateName As System.Data.DataColumn
+
+        Private columnCountryName As System.Data.DataColumn
+
+        Private columnAddressTypeID As System.Data.DataColumn
+
+        Private columnSuburbID As System.Data.DataColumn
+
+        Private columnPostcodeID As System.Data.DataColumn
+
+        Private columnStateID As System.Data.DataColumn
+
+        Private columnCountryID As System.Data.DataColumn
+
+        Public Sub New()
+            MyBase.New("xAddresses")
+            Me.columnAddressID = New System.Data.DataColumn("AddressID", GetType(Long))
+            Me.Columns.Add(Me.columnAddressID)
+            Me.columnAddressTypeName = New System.Data.DataColumn("AddressTypeName", GetType(String))
+            Me.Columns.Add(Me.columnAddressTypeName)
+            Me.columnAddressLine1 = New System.Data.DataColumn("AddressLine1", GetType(String))
+            Me.Columns.Add(Me.columnAddressLine1)
+            Me.columnAddressLine2 = New System.Data.DataColumn("AddressLine2", GetType(String))
+            Me.Columns.Add(Me.columnAddressLine2)
+            Me.columnSuburbName = New System.Data.DataColumn("SuburbName", GetType(String))
+            Me.Columns.Add(Me.columnSuburbName)
+            Me.columnPostcodeNumber = New System.Data.DataColumn("PostcodeNumber", GetType(String))
+            Me.Columns.Add(Me.columnPostcodeNumber)
+            Me.columnStateName = New System.Data.DataColumn("StateName", GetType(String))
+            Me.Columns.Add(Me.columnStateName)
+            Me.columnCountryName = New System.Data.DataColumn("CountryName", GetType(String))
+            Me.Columns.Add(Me.columnCountryName)
+            Me.columnAddressTypeID = New System.Data.DataColumn("AddressTypeID", GetType(Long))
+            Me.Columns.Add(Me.columnAddressTypeID)
+            Me.columnSuburbID = New System.Data.DataColumn("SuburbID", GetType(Long))
+            Me.Columns.Add(Me.columnSuburbID)
+            Me.columnPostcodeID = New System.Data.DataColumn("PostcodeID", GetType(Long))
+            Me.Columns.Add(Me.columnPostcodeID)
+            Me.columnStateID = New System.Data.DataColumn("StateID", GetType(Long))
+            Me.Columns.Add(Me.columnStateID)
+            Me.columnCountryID = New System.Data.DataColumn("CountryID", GetType(Long))
+            Me.Columns.Add(Me.columnCountryID)
+        End Sub
+
+        Public ReadOnly Property Count() As Integer
+            Get
+                Return Me.Rows.Count
+            End Get
+        End Property
+
+        Public Default ReadOnly Property Item(index As Integer) As xAddressesRow
+            Get
+                Return CType(Me.Rows(index), xAddressesRow)
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return Me.Rows.GetEnumerator()
+        End Function
+
+        Public Sub AddxAddressesRow(row As xAddressesRow)
+            Me.Rows.Add(row)
+        End Sub
+
+        Public Function NewxAddressesRow() As xAddressesRow
+            Return CType(Me.NewRow(), xAddressesRow)
+        End Function
+
+        Protected Overrides Function NewRowFromBuilder(builder As System.Data.DataRowBuilder) As System.Data.DataRow
+            Return New xAddressesRow(builder)
+        End Function
+
+        Protected Overrides Function GetRowType() As System.Type
+            Return GetType(xAddressesRow)
+        End Function
+
+    End Class
+
+    '''<summary>
+    '''Represents strongly named DataRow class.
+    '''</summary>
+    Public Class xAddressesRow
+        Inherits System.Data.DataRow
+
+        Friend Sub New(rb As System.Data.DataRowBuilder)
+            MyBase.New(rb)
+        End Sub
+
+    End Class
+
+End Class
