@@ -8,9 +8,11 @@ Imports Deklarit.Data
 ''' </summary>
 Public MustInherit Class TestDatabase
 
+    Protected ReadOnly Factory As New SimpleDataAdapterFactory()
+
     Protected Sub New()
         Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "NordaRex-" & Guid.NewGuid().ToString("N") & ".db")
-        Configuration.Instance.ConnectionString = "Data Source=" & path
+        Factory.IDeklaritConfiguration.ConnectionString = "Data Source=" & path
         Dim store As New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
         store.GetReadWriteConnection(Nothing).GetCommand(IO.File.ReadAllText(IO.Path.Combine(AppContext.BaseDirectory, "NordaRex.sql")), False).ExecuteStmt()
         store.Dispose()
