@@ -47,9 +47,11 @@ Namespace Deklarit.Data
 
         Protected ReadOnly Connection As Connection
         Protected ReadOnly Cmd As IDbCommand
+        Protected ReadOnly Hinted As Boolean
 
         Friend Sub New(connection As Connection, sql As String)
             Me.Connection = connection
+            Hinted = TSql.Hint.IsMatch(sql)
             Cmd = connection.Db.CreateCommand()
             Cmd.CommandText = TSql.ToSqlite(sql)
         End Sub
@@ -122,7 +124,7 @@ Namespace Deklarit.Data
                 Case 787 : ForeignKeyError = mask.HasFlag(ErrorMask.ForeignKeyError)
                 Case 1555, 2067 : DupKey = mask.HasFlag(ErrorMask.DupKey)
             End Select
-            If ex.SqliteErrorCode = 5 OrElse ex.SqliteErrorCode = 6 Then Locked = mask.HasFlag(ErrorMask.Lock) OrElse TSql.Hint.IsMatch(Cmd.CommandText)
+            If ex.SqliteErrorCode = 5 OrElse ex.SqliteErrorCode = 6 Then Locked = mask.HasFlag(ErrorMask.Lock) OrElse Hinted
             Return Locked OrElse DupKey OrElse ForeignKeyError
         End Function
 
