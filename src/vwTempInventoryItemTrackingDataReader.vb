@@ -50,7 +50,7 @@ Public Class vwTempInventoryItemTrackingDataReader
         init_reader()
         m_Closed = FALSE
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        m_WhereString = " WHERE " & filterstring & "  T2.[Quantity] > 0 or T2.[CheckOutQuantity] > 0"
+        m_WhereString = " WHERE " & filterstring & "  (T2.[Quantity] > 0 or T2.[CheckOutQuantity] > 0)"
         ' The inner joins drop staged rows with no tracking or inventory row, while the left joins
         ' keep rows with no lot or pallet and return NULL descriptions.
         scmdbuf = "SELECT TM1.[TempInventoryItemTrackingSelected], T2.[InventoryID], TM1.[TempInventoryItemTrackingID], TM1.[InventoryItemTrackingID], T5.[ItemID], T2.[SerialNumber], T2.[PalletID], T4.[PalletDescription], T2.[LotID], T3.[LotDescription], T2.[DateCode], T2.[Quantity], T2.[CheckOutQuantity] FROM (((([iTempInventoryItemTracking] TM1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID]) LEFT JOIN [iLot] T3 ON T3.[LotID] = T2.[LotID]) LEFT JOIN [iPallet] T4 ON T4.[PalletID] = T2.[PalletID]) INNER JOIN [iInventory] T5 ON T5.[InventoryID] = T2.[InventoryID])" & m_WhereString & " " & orderstring & "  "

@@ -1,0 +1,110 @@
+''' <summary>J2 Categories: iCategory, vwCategory, vwCategoryByName.</summary>
+Public Class J02CategoryTests
+    Inherits TestDatabase
+
+    Private Function SaveCategories(ParamArray names() As String) As iCategoryDataSet
+        Dim ds As New iCategoryDataSet
+        For Each name In names
+            Dim row = ds.iCategory.NewiCategoryRow()
+            row("CategoryDescription") = name
+            ds.iCategory.AddiCategoryRow(row)
+        Next
+        Factory.GetiCategoryDataAdapter().Update(ds)
+        Return ds
+    End Function
+
+    Private Shared Function Names(table As DataTable) As String()
+        Return table.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("CategoryDescription"))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub CategoriesAreSavedReadChangedAndDeleted()
+        Dim saved = SaveCategories("Tools", "Parts", "Tools")
+        Assert.Equal(3L, saved.iCategory(2).CategoryID)
+        Dim categories = Factory.GetiCategoryDataAdapter()
+        Assert.Equal(3, categories.GetRecordCount())
+        Dim all As New iCategoryDataSet
+        categories.Fill(all)
+        Assert.Equal({"Tools", "Parts", "Tools"}, Names(all.iCategory))
+        Dim one As New iCategoryDataSet
+        Assert.True(categories.FillByCategoryID(one, 2))
+        Assert.Equal({"Parts"}, Names(one.iCategory))
+        Dim page As New iCategoryDataSet
+        categories.FillPage(page, 1, 2)
+        Assert.Equal({"Parts", "Tools"}, Names(page.iCategory))
+
+        Assert.Equal(3, ReadAll(New iCategoryDataReader().Open()).Count)
+        Assert.Equal("Parts", CStr(ReadAll(New iCategoryDataReader().OpenByCategoryID(2)).Single()(1)))
+
+        Dim view = Factory.GetvwCategoryDataAdapter()
+        Assert.Equal(3, view.GetRecordCount())
+        CType(view, vwCategoryDataAdapter).Order.Add(New vwCategoryDataAdapter.OrderAttribute(vwCategoryDataAdapter.Attribute.CategoryDescription))
+        Dim viewAll As New vwCategoryDataSet
+        view.Fill(viewAll)
+        Assert.Equal({"Parts", "Tools", "Tools"}, Names(viewAll.iCategory))
+        Dim viewPage As New vwCategoryDataSet
+        view.FillPage(viewPage, 2, 5)
+        Assert.Equal(1, viewPage.iCategory.Count)
+        view.Filter = "TM1.[CategoryDescription] <> 'Tools'"
+        Dim filtered As New vwCategoryDataSet
+        view.Fill(filtered)
+        Assert.Equal({"Parts"}, Names(filtered.iCategory))
+        Dim viewReader As New vwCategoryDataReader()
+        viewReader.Filter = "TM1.[CategoryID] > 1"
+        Assert.Equal(2, ReadAll(viewReader.Open()).Count)
+
+        Dim byName = Factory.GetvwCategoryByNameDataAdapter()
+        Assert.Equal(2, byName.GetRecordCount("Tools"))
+        Dim tools As New vwCategoryByNameDataSet
+        byName.Fill(tools, "Tools")
+        Assert.Equal({1L, 3L}, tools.iCategory.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("CategoryID"))))
+        Dim toolsPage As New vwCategoryByNameDataSet
+        byName.FillPage(toolsPage, "Tools", 1, 1)
+        Assert.Equal(3L, CLng(toolsPage.iCategory.Rows(0)("CategoryID")))
+        Assert.Equal(1, toolsPage.iCategory.Count)
+        Assert.Equal(2L, CLng(ReadAll(New vwCategoryByNameDataReader().Open("Parts")).Single()(0)))
+
+        all.iCategory(0)("CategoryDescription") = "Hand tools"
+        all.iCategory(1).Delete()
+        categories.Update(all)
+        Assert.Equal({"Hand tools", "Tools"}, ReadAll(New iCategoryDataReader().Open()).Select(Function(r) CStr(r(1))))
+    End Sub
+
+    <Fact>
+    Public Sub AMissingCategoryIsNotFound()
+        Assert.Throws(Of iCategoryDataAdapter.iCategoryNotFoundException)(Sub() Factory.GetiCategoryDataAdapter().Fill(New iCategoryDataSet, 1L))
+    End Sub
+
+    <Fact>
+    Public Sub ACategoryChangedByAnotherIsNotOverwritten()
+        SaveCategories("Tools")
+        Dim mine As New iCategoryDataSet, theirs As New iCategoryDataSet
+        Factory.GetiCategoryDataAdapter().Fill(mine, 1L)
+        Factory.GetiCategoryDataAdapter().Fill(theirs, 1L)
+        theirs.iCategory(0)("CategoryDescription") = "Parts"
+        Factory.GetiCategoryDataAdapter().Update(theirs)
+        mine.iCategory(0).Delete()
+        Assert.Throws(Of iCategoryDataAdapter.iCategoryDataChangedException)(Sub() Factory.GetiCategoryDataAdapter().Update(mine))
+        Assert.Single(ReadAll(New iCategoryDataReader().Open()))
+    End Sub
+
+    <Fact>
+    Public Sub ACategoryAnItemUsesIsNotDeleted()
+        Dim categories = SaveCategories("Tools")
+        Dim items As New iItemDataSet
+        Dim item = items.iItem.NewiItemRow()
+        item("ItemNo") = "A1"
+        item("CategoryID") = 1L
+        items.iItem.AddiItemRow(item)
+        Factory.GetiItemDataAdapter().Update(items)
+        categories.iCategory(0).Delete()
+        Assert.Throws(Of iCategoryDataAdapter.iItemInvalidDeleteException)(Sub() Factory.GetiCategoryDataAdapter().Update(categories))
+        Assert.Single(ReadAll(New iCategoryDataReader().Open()))
+    End Sub
+
+    <Fact>
+    Public Sub SavingNoDatasetIsRefused()
+        Assert.Throws(Of ArgumentException)(Sub() Factory.GetiCategoryDataAdapter().Update(Nothing))
+    End Sub
+
+End Class
