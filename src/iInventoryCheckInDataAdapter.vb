@@ -122,14 +122,6 @@ Public Class iInventoryCheckInDataAdapter
 #End Region
 #Region " IiInventoryCheckInDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As iInventoryCheckInDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("InventoryCheckInID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As iInventoryCheckInDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("InventoryCheckInID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As iInventoryCheckInDataSet, ByVal inventoryCheckInID As Long) As Integer Implements IiInventoryCheckInDataAdapter.Fill
 		If FillByInventoryCheckInID(dataSet, inventoryCheckInID) = False Then
 			Throw New iInventoryCheckInNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryCheckIn")))

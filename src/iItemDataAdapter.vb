@@ -122,14 +122,6 @@ Public Class iItemDataAdapter
 #End Region
 #Region " IiItemDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As iItemDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("ItemID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As iItemDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("ItemID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As iItemDataSet, ByVal itemID As Long) As Integer Implements IiItemDataAdapter.Fill
 		If FillByItemID(dataSet, itemID) = False Then
 			Throw New iItemNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iItem")))

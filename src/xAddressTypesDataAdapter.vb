@@ -122,14 +122,6 @@ Public Class xAddressTypesDataAdapter
 #End Region
 #Region " IxAddressTypesDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xAddressTypesDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("AddressTypeID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xAddressTypesDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("AddressTypeID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xAddressTypesDataSet, ByVal addressTypeID As Long) As Integer Implements IxAddressTypesDataAdapter.Fill
 		If FillByAddressTypeID(dataSet, addressTypeID) = False Then
 			Throw New xAddressTypesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xAddressTypes")))

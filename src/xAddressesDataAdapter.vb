@@ -122,14 +122,6 @@ Public Class xAddressesDataAdapter
 #End Region
 #Region " IxAddressesDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xAddressesDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("AddressID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xAddressesDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("AddressID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xAddressesDataSet, ByVal addressID As Long) As Integer Implements IxAddressesDataAdapter.Fill
 		If FillByAddressID(dataSet, addressID) = False Then
 			Throw New xAddressesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xAddresses")))

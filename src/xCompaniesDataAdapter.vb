@@ -122,14 +122,6 @@ Public Class xCompaniesDataAdapter
 #End Region
 #Region " IxCompaniesDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xCompaniesDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("CompanyID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xCompaniesDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("CompanyID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xCompaniesDataSet, ByVal companyID As Long) As Integer Implements IxCompaniesDataAdapter.Fill
 		If FillByCompanyID(dataSet, companyID) = False Then
 			Throw New xCompaniesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xCompanies")))

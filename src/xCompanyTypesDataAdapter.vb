@@ -122,14 +122,6 @@ Public Class xCompanyTypesDataAdapter
 #End Region
 #Region " IxCompanyTypesDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xCompanyTypesDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("CompanyTypeID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xCompanyTypesDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("CompanyTypeID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xCompanyTypesDataSet, ByVal companyTypeID As Long) As Integer Implements IxCompanyTypesDataAdapter.Fill
 		If FillByCompanyTypeID(dataSet, companyTypeID) = False Then
 			Throw New xCompanyTypesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xCompanyTypes")))

@@ -122,14 +122,6 @@ Public Class xConfigurationsDataAdapter
 #End Region
 #Region " IxConfigurationsDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xConfigurationsDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CStr(dataRecord("ConfigurationKey")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xConfigurationsDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CStr(dataRecord("ConfigurationKey")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xConfigurationsDataSet, ByVal configurationKey As String) As Integer Implements IxConfigurationsDataAdapter.Fill
 		If FillByConfigurationKey(dataSet, configurationKey) = False Then
 			Throw New xConfigurationsNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xConfigurations")))

@@ -122,14 +122,6 @@ Public Class xContactAttachmentDataAdapter
 #End Region
 #Region " IxContactAttachmentDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("AttachmentID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("AttachmentID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentDataSet, ByVal attachmentID As Long) As Integer Implements IxContactAttachmentDataAdapter.Fill
 		If FillByAttachmentID(dataSet, attachmentID) = False Then
 			Throw New xContactAttachmentNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xAttachment")))

@@ -122,14 +122,6 @@ Public Class xContactAttachmentTypeDataAdapter
 #End Region
 #Region " IxContactAttachmentTypeDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentTypeDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("AttachmentTypeID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentTypeDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("AttachmentTypeID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentTypeDataSet, ByVal attachmentTypeID As Long) As Integer Implements IxContactAttachmentTypeDataAdapter.Fill
 		If FillByAttachmentTypeID(dataSet, attachmentTypeID) = False Then
 			Throw New xContactAttachmentTypeNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xContactAttachmentType")))

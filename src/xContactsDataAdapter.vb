@@ -122,14 +122,6 @@ Public Class xContactsDataAdapter
 #End Region
 #Region " IxContactsDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xContactsDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("ContactID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xContactsDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("ContactID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xContactsDataSet, ByVal contactID As Long) As Integer Implements IxContactsDataAdapter.Fill
 		If FillByContactID(dataSet, contactID) = False Then
 			Throw New xContactsNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xContacts")))

@@ -122,14 +122,6 @@ Public Class xCountriesDataAdapter
 #End Region
 #Region " IxCountriesDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xCountriesDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("CountryID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xCountriesDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("CountryID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xCountriesDataSet, ByVal countryID As Long) As Integer Implements IxCountriesDataAdapter.Fill
 		If FillByCountryID(dataSet, countryID) = False Then
 			Throw New xCountriesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xCountries")))

@@ -122,14 +122,6 @@ Public Class xDefaultsDataAdapter
 #End Region
 #Region " IxDefaultsDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xDefaultsDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("DefaultID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xDefaultsDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("DefaultID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xDefaultsDataSet, ByVal defaultID As Long) As Integer Implements IxDefaultsDataAdapter.Fill
 		If FillByDefaultID(dataSet, defaultID) = False Then
 			Throw New xDefaultsNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xDefaults")))

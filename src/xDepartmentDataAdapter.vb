@@ -122,14 +122,6 @@ Public Class xDepartmentDataAdapter
 #End Region
 #Region " IxDepartmentDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xDepartmentDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("DepartmentID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xDepartmentDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("DepartmentID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xDepartmentDataSet, ByVal departmentID As Long) As Integer Implements IxDepartmentDataAdapter.Fill
 		If FillByDepartmentID(dataSet, departmentID) = False Then
 			Throw New xDepartmentNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xDepartment")))

@@ -122,14 +122,6 @@ Public Class xErrorLoggingDataAdapter
 #End Region
 #Region " IxErrorLoggingDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xErrorLoggingDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("LogId")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xErrorLoggingDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("LogId")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xErrorLoggingDataSet, ByVal logId As Long) As Integer Implements IxErrorLoggingDataAdapter.Fill
 		If FillByLogId(dataSet, logId) = False Then
 			Throw New xErrorLoggingNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xErrorLogging")))

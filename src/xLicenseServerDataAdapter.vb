@@ -122,14 +122,6 @@ Public Class xLicenseServerDataAdapter
 #End Region
 #Region " IxLicenseServerDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xLicenseServerDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CStr(dataRecord("LicenseServerKey")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xLicenseServerDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CStr(dataRecord("LicenseServerKey")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xLicenseServerDataSet, ByVal licenseServerKey As String) As Integer Implements IxLicenseServerDataAdapter.Fill
 		If FillByLicenseServerKey(dataSet, licenseServerKey) = False Then
 			Throw New xLicenseServerNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xLicenseServer")))

@@ -122,14 +122,6 @@ Public Class xLicensesDataAdapter
 #End Region
 #Region " IxLicensesDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xLicensesDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CStr(dataRecord("LicenseKey")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xLicensesDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CStr(dataRecord("LicenseKey")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xLicensesDataSet, ByVal licenseKey As String) As Integer Implements IxLicensesDataAdapter.Fill
 		If FillByLicenseKey(dataSet, licenseKey) = False Then
 			Throw New xLicensesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xLicenses")))

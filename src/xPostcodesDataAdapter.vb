@@ -122,14 +122,6 @@ Public Class xPostcodesDataAdapter
 #End Region
 #Region " IxPostcodesDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xPostcodesDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("PostcodeID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xPostcodesDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("PostcodeID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xPostcodesDataSet, ByVal postcodeID As Long) As Integer Implements IxPostcodesDataAdapter.Fill
 		If FillByPostcodeID(dataSet, postcodeID) = False Then
 			Throw New xPostcodesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xPostcodes")))

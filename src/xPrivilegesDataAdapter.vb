@@ -122,14 +122,6 @@ Public Class xPrivilegesDataAdapter
 #End Region
 #Region " IxPrivilegesDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xPrivilegesDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("PrivilegeID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xPrivilegesDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("PrivilegeID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xPrivilegesDataSet, ByVal privilegeID As Long) As Integer Implements IxPrivilegesDataAdapter.Fill
 		If FillByPrivilegeID(dataSet, privilegeID) = False Then
 			Throw New xPrivilegesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xPrivileges")))

@@ -122,14 +122,6 @@ Public Class xSalutationDataAdapter
 #End Region
 #Region " IxSalutationDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xSalutationDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("SalutationID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xSalutationDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("SalutationID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xSalutationDataSet, ByVal salutationID As Long) As Integer Implements IxSalutationDataAdapter.Fill
 		If FillBySalutationID(dataSet, salutationID) = False Then
 			Throw New xSalutationNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xSalutation")))

@@ -122,14 +122,6 @@ Public Class xStatesDataAdapter
 #End Region
 #Region " IxStatesDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xStatesDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("StateID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xStatesDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("StateID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xStatesDataSet, ByVal stateID As Long) As Integer Implements IxStatesDataAdapter.Fill
 		If FillByStateID(dataSet, stateID) = False Then
 			Throw New xStatesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xStates")))

@@ -122,14 +122,6 @@ Public Class xStatusDataAdapter
 #End Region
 #Region " IxStatusDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xStatusDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("StatusID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xStatusDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("StatusID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xStatusDataSet, ByVal statusID As Long) As Integer Implements IxStatusDataAdapter.Fill
 		If FillByStatusID(dataSet, statusID) = False Then
 			Throw New xStatusNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xStatus")))

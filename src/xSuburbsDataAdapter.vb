@@ -122,14 +122,6 @@ Public Class xSuburbsDataAdapter
 #End Region
 #Region " IxSuburbsDataAdapter Interface "
 
-	Public Overridable Function Fill(ByVal dataSet As xSuburbsDataSet, ByVal dataRecord As IDataRecord) As Integer
-		Return Fill(dataSet, CLng(dataRecord("SuburbID")))
-	End Function
-
-	Public Overridable Function Fill(ByVal dataSet As xSuburbsDataSet, ByVal dataRecord As DataRow) As Integer
-		Return Fill(dataSet, CLng(dataRecord("SuburbID")))
-	End Function
-
 	Public Overridable Function Fill(ByVal dataSet As xSuburbsDataSet, ByVal suburbID As Long) As Integer Implements IxSuburbsDataAdapter.Fill
 		If FillBySuburbID(dataSet, suburbID) = False Then
 			Throw New xSuburbsNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xSuburbs")))
