@@ -59,14 +59,14 @@ Public Class J08MovementTests
     End Function
 
     ''' <summary>One row saved through its adapter; returns its new key.</summary>
-    Friend Shared Function Save(adapter As Object, ds As DataSet, ParamArray pairs() As Object) As Long
+    Friend Shared Shadows Function Save(adapter As Object, ds As DataSet, ParamArray pairs() As Object) As Long
         Dim row = AddRow(ds.Tables(0), pairs)
         adapter.Update(ds)
         Return CLng(row(0))
     End Function
 
     ''' <summary>Adds a row with the given values (name, value, ...); other columns but keys get a blank value.</summary>
-    Friend Shared Function AddRow(table As DataTable, ParamArray pairs() As Object) As DataRow
+    Friend Shared Shadows Function AddRow(table As DataTable, ParamArray pairs() As Object) As DataRow
         Dim row = table.NewRow()
         For i = 0 To pairs.Length - 2 Step 2
             row(CStr(pairs(i))) = pairs(i + 1)

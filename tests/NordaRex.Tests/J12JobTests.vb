@@ -2,27 +2,11 @@ Public Class J12JobTests
     Inherits TestDatabase
 
     ''' <summary>Adds a row to the table with the given column/value pairs.</summary>
-    Private Shared Function AddRow(ByVal table As DataTable, ByVal ParamArray pairs() As Object) As DataRow
-        Dim row As DataRow = table.NewRow()
-        For i As Integer = 0 To pairs.Length - 1 Step 2
-            row(CStr(pairs(i))) = pairs(i + 1)
-        Next
-        table.Rows.Add(row)
-        Return row
-    End Function
-
     Private Function SaveContact() As Long
         Dim ds As New xContactsDataSet
         Dim row = AddRow(ds.xContacts, "ContactFirstName", "Ann", "ContactLastName", "Lee", "ContactIsActive", True)
         Factory.GetxContactsDataAdapter().Update(ds)
         Return CLng(row("ContactID"))
-    End Function
-
-    Private Function SaveItem(ByVal itemNo As String) As Long
-        Dim ds As New iItemDataSet
-        Dim row = AddRow(ds.iItem, "ItemNo", itemNo, "ItemAltNo", itemNo & "-ALT", "ItemDescription", "Item " & itemNo)
-        Factory.GetiItemDataAdapter().Update(ds)
-        Return CLng(row("ItemID"))
     End Function
 
     Private Shared Function AddJob(ByVal ds As iJobDataSet, ByVal no As String, ByVal contactID As Object) As DataRow

@@ -2,22 +2,6 @@ Public Class J13PickingTests
     Inherits TestDatabase
 
     ''' <summary>Adds a row to the table with the given column/value pairs.</summary>
-    Private Shared Function AddRow(ByVal table As DataTable, ByVal ParamArray pairs() As Object) As DataRow
-        Dim row As DataRow = table.NewRow()
-        For i As Integer = 0 To pairs.Length - 1 Step 2
-            row(CStr(pairs(i))) = pairs(i + 1)
-        Next
-        table.Rows.Add(row)
-        Return row
-    End Function
-
-    Private Function SaveItem(ByVal itemNo As String) As Long
-        Dim ds As New iItemDataSet
-        Dim row = AddRow(ds.iItem, "ItemNo", itemNo, "ItemAltNo", itemNo & "-ALT", "ItemDescription", "Item " & itemNo)
-        Factory.GetiItemDataAdapter().Update(ds)
-        Return CLng(row("ItemID"))
-    End Function
-
     ''' <summary>Saves stock of the item at a new location and a tracked serial of it.</summary>
     Private Function SaveTracking(ByVal itemID As Long, ByVal serial As String) As Long
         Dim sites As New iSiteDataSet

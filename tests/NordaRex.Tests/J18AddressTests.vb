@@ -2,16 +2,6 @@ Public Class J18AddressTests
     Inherits TestDatabase
 
     ''' <summary>Adds one row (column name, value pairs) to the dataset's table, saves it through the adapter and returns its key.</summary>
-    Private Shared Function Save(ByVal adapter As Object, ByVal ds As DataSet, ByVal ParamArray values() As Object) As Long
-        Dim r = ds.Tables(0).NewRow()
-        For i = 0 To values.Length - 1 Step 2
-            r(CStr(values(i))) = values(i + 1)
-        Next
-        ds.Tables(0).Rows.Add(r)
-        adapter.Update(ds)
-        Return CLng(r(0))
-    End Function
-
     ''' <summary>One column of every row, joined by commas.</summary>
     Private Shared Function Col(ByVal ds As DataSet, ByVal name As String) As String
         Return String.Join(",", ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r(name).ToString()))

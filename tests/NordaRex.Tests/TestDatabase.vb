@@ -18,6 +18,30 @@ Public MustInherit Class TestDatabase
         store.Dispose()
     End Sub
 
+    ''' <summary>Adds a row with the given values (name, value, name, value, ...).</summary>
+    Protected Shared Function AddRow(ByVal table As DataTable, ByVal ParamArray pairs() As Object) As DataRow
+        Dim row As DataRow = table.NewRow()
+        For i As Integer = 0 To pairs.Length - 1 Step 2
+            row(CStr(pairs(i))) = pairs(i + 1)
+        Next
+        table.Rows.Add(row)
+        Return row
+    End Function
+
+    ''' <summary>Adds a row to the set's table, saves it through the adapter and gives its key.</summary>
+    Protected Shared Function Save(ByVal adapter As Object, ByVal ds As DataSet, ByVal ParamArray pairs() As Object) As Long
+        Dim row As DataRow = AddRow(ds.Tables(0), pairs)
+        adapter.Update(ds)
+        Return CLng(row(0))
+    End Function
+
+    Protected Function SaveItem(ByVal itemNo As String) As Long
+        Dim ds As New iItemDataSet
+        Dim row = AddRow(ds.iItem, "ItemNo", itemNo, "ItemAltNo", itemNo & "-ALT", "ItemDescription", "Item " & itemNo)
+        Factory.GetiItemDataAdapter().Update(ds)
+        Return CLng(row("ItemID"))
+    End Function
+
     ''' <summary>The rows of a reader, each as its values.</summary>
     Protected Shared Function ReadAll(ByVal reader As IDataReader) As List(Of Object())
         Dim rows As New List(Of Object())
