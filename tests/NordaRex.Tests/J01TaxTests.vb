@@ -69,7 +69,8 @@ Public Class J01TaxTests
     <Fact>
     Public Sub AMissingTaxIsNotFound()
         SaveTaxes(10D)
-        Assert.Throws(Of iTaxDataAdapter.iTaxNotFoundException)(Sub() Factory.GetiTaxDataAdapter().Fill(New iTaxDataSet, 2L))
+        Dim e = Assert.Throws(Of iTaxDataAdapter.iTaxNotFoundException)(Sub() Factory.GetiTaxDataAdapter().Fill(New iTaxDataSet, 2L))
+        Assert.Contains("iTax", e.Message)
     End Sub
 
     <Fact>
