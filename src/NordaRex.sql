@@ -231,9 +231,9 @@ CREATE TABLE [iLocation] (
     [LocationID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [LocationName] nvarchar(250) NULL,
     [SiteID] bigint NULL REFERENCES [iSite] ([SiteID]),
-    [iLocationDescription] varchar(250) NULL,
-    [iLocationIsInactive] bit NULL,
-    [iLocationID] bigint NULL
+    [iLocationDescription] AS ([LocationName]),
+    [iLocationIsInactive] bit NOT NULL DEFAULT 0,
+    [iLocationID] AS ([LocationID])
 );
 CREATE TABLE [iInventory] (
     [InventoryID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
@@ -261,8 +261,8 @@ CREATE TABLE [iInventoryItemTracking] (
     [Quantity] int NULL,
     [CheckOutQuantity] int NULL,
     [InventoryID] bigint NULL REFERENCES [iInventory] ([InventoryID]),
-    [PalletID] bigint NULL REFERENCES [iPallet] ([PalletID]),
-    [LotID] bigint NULL REFERENCES [iLot] ([LotID])
+    [PalletID] bigint NULL,
+    [LotID] bigint NULL
 );
 CREATE TABLE [iInventoryCheckIn] (
     [InventoryCheckInID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,
@@ -351,7 +351,7 @@ CREATE TABLE [iInventoryReceive] (
     [InventoryReceiveNote] nvarchar(500) NULL,
     [InventoryItemTrackingID] bigint NULL REFERENCES [iInventoryItemTracking] ([InventoryItemTrackingID]),
     [ContactID] bigint NULL,
-    [InventoryReceiveQty] int NULL
+    [InventoryReceiveQty] AS ([InventoryReceiveQuantity])
 );
 CREATE TABLE [iInventoryRemove] (
     [InventoryRemoveID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,

@@ -42,10 +42,16 @@ Public Class iAssemblyKitItemDataSet
             Me.columnAssemblyKitItemID.Unique = True
             Me.Columns.Add(Me.columnAssemblyKitItemID)
             Me.columnAssemblyKitID = New System.Data.DataColumn("AssemblyKitID", GetType(Integer))
+            Me.columnAssemblyKitID.AllowDBNull = False
+            Me.columnAssemblyKitID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnAssemblyKitID)
             Me.columnAssemblyKitItemQuantity = New System.Data.DataColumn("AssemblyKitItemQuantity", GetType(Integer))
+            Me.columnAssemblyKitItemQuantity.AllowDBNull = False
+            Me.columnAssemblyKitItemQuantity.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnAssemblyKitItemQuantity)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnAssemblyKitItemID}
         End Sub

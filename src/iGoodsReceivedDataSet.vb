@@ -48,16 +48,26 @@ Public Class iGoodsReceivedDataSet
             Me.columnGoodsReceivedID.Unique = True
             Me.Columns.Add(Me.columnGoodsReceivedID)
             Me.columnGoodsReceivedQty = New System.Data.DataColumn("GoodsReceivedQty", GetType(Integer))
+            Me.columnGoodsReceivedQty.AllowDBNull = False
+            Me.columnGoodsReceivedQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnGoodsReceivedQty)
             Me.columnGoodsReceivedDateTime = New System.Data.DataColumn("GoodsReceivedDateTime", GetType(Date))
+            Me.columnGoodsReceivedDateTime.AllowDBNull = False
+            Me.columnGoodsReceivedDateTime.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnGoodsReceivedDateTime)
             Me.columnGoodsReceivedNote = New System.Data.DataColumn("GoodsReceivedNote", GetType(String))
             Me.Columns.Add(Me.columnGoodsReceivedNote)
             Me.columnPurchaseOrderID = New System.Data.DataColumn("PurchaseOrderID", GetType(Long))
+            Me.columnPurchaseOrderID.AllowDBNull = False
+            Me.columnPurchaseOrderID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPurchaseOrderID)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.columniEmployeeContactContactID = New System.Data.DataColumn("iEmployeeContactContactID", GetType(Long))
+            Me.columniEmployeeContactContactID.AllowDBNull = False
+            Me.columniEmployeeContactContactID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columniEmployeeContactContactID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnGoodsReceivedID}
         End Sub

@@ -46,14 +46,20 @@ Public Class iInventoryCheckInDataSet
             Me.columnInventoryCheckInID.Unique = True
             Me.Columns.Add(Me.columnInventoryCheckInID)
             Me.columnInventoryCheckInDate = New System.Data.DataColumn("InventoryCheckInDate", GetType(Date))
+            Me.columnInventoryCheckInDate.AllowDBNull = False
+            Me.columnInventoryCheckInDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryCheckInDate)
             Me.columnInventoryCheckInUsername = New System.Data.DataColumn("InventoryCheckInUsername", GetType(String))
             Me.Columns.Add(Me.columnInventoryCheckInUsername)
             Me.columnInventoryCheckInQuantity = New System.Data.DataColumn("InventoryCheckInQuantity", GetType(Integer))
+            Me.columnInventoryCheckInQuantity.AllowDBNull = False
+            Me.columnInventoryCheckInQuantity.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryCheckInQuantity)
             Me.columnInventoryCheckInNote = New System.Data.DataColumn("InventoryCheckInNote", GetType(String))
             Me.Columns.Add(Me.columnInventoryCheckInNote)
             Me.columnInventoryItemTrackingID = New System.Data.DataColumn("InventoryItemTrackingID", GetType(Long))
+            Me.columnInventoryItemTrackingID.AllowDBNull = False
+            Me.columnInventoryItemTrackingID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryItemTrackingID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnInventoryCheckInID}
         End Sub

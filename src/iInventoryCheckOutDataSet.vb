@@ -58,10 +58,14 @@ Public Class iInventoryCheckOutDataSet
             Me.columnInventoryCheckOutID.Unique = True
             Me.Columns.Add(Me.columnInventoryCheckOutID)
             Me.columnInventoryCheckOutDate = New System.Data.DataColumn("InventoryCheckOutDate", GetType(Date))
+            Me.columnInventoryCheckOutDate.AllowDBNull = False
+            Me.columnInventoryCheckOutDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryCheckOutDate)
             Me.columnInventoryCheckOutUserName = New System.Data.DataColumn("InventoryCheckOutUserName", GetType(String))
             Me.Columns.Add(Me.columnInventoryCheckOutUserName)
             Me.columnInventoryCheckOutQuantity = New System.Data.DataColumn("InventoryCheckOutQuantity", GetType(Integer))
+            Me.columnInventoryCheckOutQuantity.AllowDBNull = False
+            Me.columnInventoryCheckOutQuantity.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryCheckOutQuantity)
             Me.columnInventoryCheckOutFirstName = New System.Data.DataColumn("InventoryCheckOutFirstName", GetType(String))
             Me.Columns.Add(Me.columnInventoryCheckOutFirstName)
@@ -74,10 +78,14 @@ Public Class iInventoryCheckOutDataSet
             Me.columnInventoryCheckOutJobNo = New System.Data.DataColumn("InventoryCheckOutJobNo", GetType(String))
             Me.Columns.Add(Me.columnInventoryCheckOutJobNo)
             Me.columnInventoryCheckOutDueDate = New System.Data.DataColumn("InventoryCheckOutDueDate", GetType(Date))
+            Me.columnInventoryCheckOutDueDate.AllowDBNull = False
+            Me.columnInventoryCheckOutDueDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryCheckOutDueDate)
             Me.columnInventoryCheckOutNote = New System.Data.DataColumn("InventoryCheckOutNote", GetType(String))
             Me.Columns.Add(Me.columnInventoryCheckOutNote)
             Me.columnInventoryItemTrackingID = New System.Data.DataColumn("InventoryItemTrackingID", GetType(Long))
+            Me.columnInventoryItemTrackingID.AllowDBNull = False
+            Me.columnInventoryItemTrackingID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryItemTrackingID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnInventoryCheckOutID}
         End Sub

@@ -52,20 +52,36 @@ Public Class iInventoryDataSet
             Me.columnInventoryID.Unique = True
             Me.Columns.Add(Me.columnInventoryID)
             Me.columnInventoryInStockQty = New System.Data.DataColumn("InventoryInStockQty", GetType(Integer))
+            Me.columnInventoryInStockQty.AllowDBNull = False
+            Me.columnInventoryInStockQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryInStockQty)
             Me.columnInventoryMinStockQty = New System.Data.DataColumn("InventoryMinStockQty", GetType(Integer))
+            Me.columnInventoryMinStockQty.AllowDBNull = False
+            Me.columnInventoryMinStockQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryMinStockQty)
             Me.columnInventoryMaxStockQty = New System.Data.DataColumn("InventoryMaxStockQty", GetType(Integer))
+            Me.columnInventoryMaxStockQty.AllowDBNull = False
+            Me.columnInventoryMaxStockQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryMaxStockQty)
             Me.columnInventoryReorderStockQty = New System.Data.DataColumn("InventoryReorderStockQty", GetType(Integer))
+            Me.columnInventoryReorderStockQty.AllowDBNull = False
+            Me.columnInventoryReorderStockQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryReorderStockQty)
             Me.columnInventoryPackedQty = New System.Data.DataColumn("InventoryPackedQty", GetType(Integer))
+            Me.columnInventoryPackedQty.AllowDBNull = False
+            Me.columnInventoryPackedQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryPackedQty)
             Me.columnInventoryItemTrackingSelect = New System.Data.DataColumn("InventoryItemTrackingSelect", GetType(Boolean))
+            Me.columnInventoryItemTrackingSelect.AllowDBNull = False
+            Me.columnInventoryItemTrackingSelect.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryItemTrackingSelect)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.columnLocationID = New System.Data.DataColumn("LocationID", GetType(Long))
+            Me.columnLocationID.AllowDBNull = False
+            Me.columnLocationID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnLocationID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnInventoryID}
         End Sub

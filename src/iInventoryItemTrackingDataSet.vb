@@ -54,14 +54,24 @@ Public Class iInventoryItemTrackingDataSet
             Me.columnDateCode = New System.Data.DataColumn("DateCode", GetType(String))
             Me.Columns.Add(Me.columnDateCode)
             Me.columnQuantity = New System.Data.DataColumn("Quantity", GetType(Integer))
+            Me.columnQuantity.AllowDBNull = False
+            Me.columnQuantity.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnQuantity)
             Me.columnCheckOutQuantity = New System.Data.DataColumn("CheckOutQuantity", GetType(Integer))
+            Me.columnCheckOutQuantity.AllowDBNull = False
+            Me.columnCheckOutQuantity.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnCheckOutQuantity)
             Me.columnInventoryID = New System.Data.DataColumn("InventoryID", GetType(Long))
+            Me.columnInventoryID.AllowDBNull = False
+            Me.columnInventoryID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryID)
             Me.columnPalletID = New System.Data.DataColumn("PalletID", GetType(Long))
+            Me.columnPalletID.AllowDBNull = False
+            Me.columnPalletID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPalletID)
             Me.columnLotID = New System.Data.DataColumn("LotID", GetType(Long))
+            Me.columnLotID.AllowDBNull = False
+            Me.columnLotID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnLotID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnInventoryItemTrackingID}
         End Sub

@@ -50,6 +50,8 @@ Public Class iInventoryNewJobDataSet
             Me.columnInventoryNewJobID.Unique = True
             Me.Columns.Add(Me.columnInventoryNewJobID)
             Me.columnInventoryNewJobDate = New System.Data.DataColumn("InventoryNewJobDate", GetType(Date))
+            Me.columnInventoryNewJobDate.AllowDBNull = False
+            Me.columnInventoryNewJobDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryNewJobDate)
             Me.columnInventoryNewJobUserName = New System.Data.DataColumn("InventoryNewJobUserName", GetType(String))
             Me.Columns.Add(Me.columnInventoryNewJobUserName)
@@ -60,8 +62,12 @@ Public Class iInventoryNewJobDataSet
             Me.columnInventoryNewJobLocation = New System.Data.DataColumn("InventoryNewJobLocation", GetType(String))
             Me.Columns.Add(Me.columnInventoryNewJobLocation)
             Me.columnInventoryNewJobStartDate = New System.Data.DataColumn("InventoryNewJobStartDate", GetType(Date))
+            Me.columnInventoryNewJobStartDate.AllowDBNull = False
+            Me.columnInventoryNewJobStartDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryNewJobStartDate)
             Me.columnInventoryNewJobFinishDate = New System.Data.DataColumn("InventoryNewJobFinishDate", GetType(Date))
+            Me.columnInventoryNewJobFinishDate.AllowDBNull = False
+            Me.columnInventoryNewJobFinishDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryNewJobFinishDate)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnInventoryNewJobID}
         End Sub

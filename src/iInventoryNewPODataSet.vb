@@ -48,14 +48,20 @@ Public Class iInventoryNewPODataSet
             Me.columnInventoryNewPOID.Unique = True
             Me.Columns.Add(Me.columnInventoryNewPOID)
             Me.columnInventoryNewPODate = New System.Data.DataColumn("InventoryNewPODate", GetType(Date))
+            Me.columnInventoryNewPODate.AllowDBNull = False
+            Me.columnInventoryNewPODate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryNewPODate)
             Me.columnInventoryNewPOUserName = New System.Data.DataColumn("InventoryNewPOUserName", GetType(String))
             Me.Columns.Add(Me.columnInventoryNewPOUserName)
             Me.columnInventoryNewPONo = New System.Data.DataColumn("InventoryNewPONo", GetType(String))
             Me.Columns.Add(Me.columnInventoryNewPONo)
             Me.columnInventoryNewPODatePlaced = New System.Data.DataColumn("InventoryNewPODatePlaced", GetType(Date))
+            Me.columnInventoryNewPODatePlaced.AllowDBNull = False
+            Me.columnInventoryNewPODatePlaced.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryNewPODatePlaced)
             Me.columnInventoryNewPODateRequired = New System.Data.DataColumn("InventoryNewPODateRequired", GetType(Date))
+            Me.columnInventoryNewPODateRequired.AllowDBNull = False
+            Me.columnInventoryNewPODateRequired.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryNewPODateRequired)
             Me.columnInventoryNewPOShipTo = New System.Data.DataColumn("InventoryNewPOShipTo", GetType(String))
             Me.Columns.Add(Me.columnInventoryNewPOShipTo)

@@ -46,6 +46,8 @@ Public Class iInventoryNewPOItemDataSet
             Me.columnInventoryNewPOItemID.Unique = True
             Me.Columns.Add(Me.columnInventoryNewPOItemID)
             Me.columnInventoryNewPOItemDate = New System.Data.DataColumn("InventoryNewPOItemDate", GetType(Date))
+            Me.columnInventoryNewPOItemDate.AllowDBNull = False
+            Me.columnInventoryNewPOItemDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryNewPOItemDate)
             Me.columnInventoryNewPOItemUserName = New System.Data.DataColumn("InventoryNewPOItemUserName", GetType(String))
             Me.Columns.Add(Me.columnInventoryNewPOItemUserName)
@@ -54,6 +56,8 @@ Public Class iInventoryNewPOItemDataSet
             Me.columnNewPOItemNo = New System.Data.DataColumn("NewPOItemNo", GetType(String))
             Me.Columns.Add(Me.columnNewPOItemNo)
             Me.columnInventoryNewPOItemQty = New System.Data.DataColumn("InventoryNewPOItemQty", GetType(Integer))
+            Me.columnInventoryNewPOItemQty.AllowDBNull = False
+            Me.columnInventoryNewPOItemQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryNewPOItemQty)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnInventoryNewPOItemID}
         End Sub

@@ -56,10 +56,14 @@ Public Class iInventoryRemoveDataSet
             Me.columnInventoryRemoveID.Unique = True
             Me.Columns.Add(Me.columnInventoryRemoveID)
             Me.columnInventoryRemoveDate = New System.Data.DataColumn("InventoryRemoveDate", GetType(Date))
+            Me.columnInventoryRemoveDate.AllowDBNull = False
+            Me.columnInventoryRemoveDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryRemoveDate)
             Me.columnInventoryRemoveUserName = New System.Data.DataColumn("InventoryRemoveUserName", GetType(String))
             Me.Columns.Add(Me.columnInventoryRemoveUserName)
             Me.columnInventoryRemoveQuantity = New System.Data.DataColumn("InventoryRemoveQuantity", GetType(Integer))
+            Me.columnInventoryRemoveQuantity.AllowDBNull = False
+            Me.columnInventoryRemoveQuantity.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryRemoveQuantity)
             Me.columnInventoryRemoveFirstName = New System.Data.DataColumn("InventoryRemoveFirstName", GetType(String))
             Me.Columns.Add(Me.columnInventoryRemoveFirstName)
@@ -74,6 +78,8 @@ Public Class iInventoryRemoveDataSet
             Me.columnInventoryRemoveNote = New System.Data.DataColumn("InventoryRemoveNote", GetType(String))
             Me.Columns.Add(Me.columnInventoryRemoveNote)
             Me.columnInventoryItemTrackingID = New System.Data.DataColumn("InventoryItemTrackingID", GetType(Long))
+            Me.columnInventoryItemTrackingID.AllowDBNull = False
+            Me.columnInventoryItemTrackingID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryItemTrackingID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnInventoryRemoveID}
         End Sub

@@ -48,16 +48,26 @@ Public Class iInventoryStockTakeDataSet
             Me.columnInventoryStockTakeID.Unique = True
             Me.Columns.Add(Me.columnInventoryStockTakeID)
             Me.columnInventoryStockTakeDate = New System.Data.DataColumn("InventoryStockTakeDate", GetType(Date))
+            Me.columnInventoryStockTakeDate.AllowDBNull = False
+            Me.columnInventoryStockTakeDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryStockTakeDate)
             Me.columnInventoryStockTakeUserName = New System.Data.DataColumn("InventoryStockTakeUserName", GetType(String))
             Me.Columns.Add(Me.columnInventoryStockTakeUserName)
             Me.columnInventoryStockTakeInventoryID = New System.Data.DataColumn("InventoryStockTakeInventoryID", GetType(Integer))
+            Me.columnInventoryStockTakeInventoryID.AllowDBNull = False
+            Me.columnInventoryStockTakeInventoryID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryStockTakeInventoryID)
             Me.columnInventoryStockTakePreviousQty = New System.Data.DataColumn("InventoryStockTakePreviousQty", GetType(Integer))
+            Me.columnInventoryStockTakePreviousQty.AllowDBNull = False
+            Me.columnInventoryStockTakePreviousQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryStockTakePreviousQty)
             Me.columnInventoryStockTakeCurrentQty = New System.Data.DataColumn("InventoryStockTakeCurrentQty", GetType(Integer))
+            Me.columnInventoryStockTakeCurrentQty.AllowDBNull = False
+            Me.columnInventoryStockTakeCurrentQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryStockTakeCurrentQty)
             Me.columnInventoryStockTakeDateStamp = New System.Data.DataColumn("InventoryStockTakeDateStamp", GetType(Date))
+            Me.columnInventoryStockTakeDateStamp.AllowDBNull = False
+            Me.columnInventoryStockTakeDateStamp.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryStockTakeDateStamp)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnInventoryStockTakeID}
         End Sub

@@ -58,26 +58,44 @@ Public Class iItemCheckOutDataSet
             Me.columnItemCheckOutID.Unique = True
             Me.Columns.Add(Me.columnItemCheckOutID)
             Me.columnItemCheckOutDateTime = New System.Data.DataColumn("ItemCheckOutDateTime", GetType(Date))
+            Me.columnItemCheckOutDateTime.AllowDBNull = False
+            Me.columnItemCheckOutDateTime.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemCheckOutDateTime)
             Me.columnItemCheckOutNote = New System.Data.DataColumn("ItemCheckOutNote", GetType(String))
             Me.Columns.Add(Me.columnItemCheckOutNote)
             Me.columnItemCheckOutSerialNumber = New System.Data.DataColumn("ItemCheckOutSerialNumber", GetType(String))
             Me.Columns.Add(Me.columnItemCheckOutSerialNumber)
             Me.columnItemCheckOutIsReturned = New System.Data.DataColumn("ItemCheckOutIsReturned", GetType(Boolean))
+            Me.columnItemCheckOutIsReturned.AllowDBNull = False
+            Me.columnItemCheckOutIsReturned.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemCheckOutIsReturned)
             Me.columnItemCheckOutReturnDateTime = New System.Data.DataColumn("ItemCheckOutReturnDateTime", GetType(Date))
+            Me.columnItemCheckOutReturnDateTime.AllowDBNull = False
+            Me.columnItemCheckOutReturnDateTime.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemCheckOutReturnDateTime)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.columnPalletID = New System.Data.DataColumn("PalletID", GetType(Long))
+            Me.columnPalletID.AllowDBNull = False
+            Me.columnPalletID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPalletID)
             Me.columnLotID = New System.Data.DataColumn("LotID", GetType(Long))
+            Me.columnLotID.AllowDBNull = False
+            Me.columnLotID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnLotID)
             Me.columnContactID = New System.Data.DataColumn("ContactID", GetType(Long))
+            Me.columnContactID.AllowDBNull = False
+            Me.columnContactID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnContactID)
             Me.columnJobID = New System.Data.DataColumn("JobID", GetType(Long))
+            Me.columnJobID.AllowDBNull = False
+            Me.columnJobID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnJobID)
             Me.columnLocationID = New System.Data.DataColumn("LocationID", GetType(Long))
+            Me.columnLocationID.AllowDBNull = False
+            Me.columnLocationID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnLocationID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnItemCheckOutID}
         End Sub

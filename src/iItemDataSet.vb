@@ -108,52 +108,86 @@ Public Class iItemDataSet
             Me.columnItemCategoryNo = New System.Data.DataColumn("ItemCategoryNo", GetType(String))
             Me.Columns.Add(Me.columnItemCategoryNo)
             Me.columnItemCheckoutLength = New System.Data.DataColumn("ItemCheckoutLength", GetType(Integer))
+            Me.columnItemCheckoutLength.AllowDBNull = False
+            Me.columnItemCheckoutLength.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemCheckoutLength)
             Me.columnItemManufacturerCompanyName = New System.Data.DataColumn("ItemManufacturerCompanyName", GetType(String))
             Me.Columns.Add(Me.columnItemManufacturerCompanyName)
             Me.columnItemSupplierCompanyName = New System.Data.DataColumn("ItemSupplierCompanyName", GetType(String))
             Me.Columns.Add(Me.columnItemSupplierCompanyName)
             Me.columnItemTrackedBySerialNumber = New System.Data.DataColumn("ItemTrackedBySerialNumber", GetType(Boolean))
+            Me.columnItemTrackedBySerialNumber.AllowDBNull = False
+            Me.columnItemTrackedBySerialNumber.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemTrackedBySerialNumber)
             Me.columnItemTrackedByPallet = New System.Data.DataColumn("ItemTrackedByPallet", GetType(Boolean))
+            Me.columnItemTrackedByPallet.AllowDBNull = False
+            Me.columnItemTrackedByPallet.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemTrackedByPallet)
             Me.columnItemTrackedByLot = New System.Data.DataColumn("ItemTrackedByLot", GetType(Boolean))
+            Me.columnItemTrackedByLot.AllowDBNull = False
+            Me.columnItemTrackedByLot.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemTrackedByLot)
             Me.columnItemTrackedByDateCode = New System.Data.DataColumn("ItemTrackedByDateCode", GetType(Boolean))
+            Me.columnItemTrackedByDateCode.AllowDBNull = False
+            Me.columnItemTrackedByDateCode.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemTrackedByDateCode)
             Me.columnItemUserRequirementByPO = New System.Data.DataColumn("ItemUserRequirementByPO", GetType(Boolean))
+            Me.columnItemUserRequirementByPO.AllowDBNull = False
+            Me.columnItemUserRequirementByPO.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemUserRequirementByPO)
             Me.columnItemUserRequirementBySupplier = New System.Data.DataColumn("ItemUserRequirementBySupplier", GetType(Boolean))
+            Me.columnItemUserRequirementBySupplier.AllowDBNull = False
+            Me.columnItemUserRequirementBySupplier.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemUserRequirementBySupplier)
             Me.columnItemUserRequirementByCustomer = New System.Data.DataColumn("ItemUserRequirementByCustomer", GetType(Boolean))
+            Me.columnItemUserRequirementByCustomer.AllowDBNull = False
+            Me.columnItemUserRequirementByCustomer.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemUserRequirementByCustomer)
             Me.columnItemUnitOfMeasure = New System.Data.DataColumn("ItemUnitOfMeasure", GetType(String))
             Me.Columns.Add(Me.columnItemUnitOfMeasure)
             Me.columnItemDimensionUnit = New System.Data.DataColumn("ItemDimensionUnit", GetType(String))
             Me.Columns.Add(Me.columnItemDimensionUnit)
             Me.columnItemLength = New System.Data.DataColumn("ItemLength", GetType(Decimal))
+            Me.columnItemLength.AllowDBNull = False
+            Me.columnItemLength.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemLength)
             Me.columnItemWidth = New System.Data.DataColumn("ItemWidth", GetType(Decimal))
+            Me.columnItemWidth.AllowDBNull = False
+            Me.columnItemWidth.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemWidth)
             Me.columnItemHeight = New System.Data.DataColumn("ItemHeight", GetType(Decimal))
+            Me.columnItemHeight.AllowDBNull = False
+            Me.columnItemHeight.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemHeight)
             Me.columnItemWeightUnit = New System.Data.DataColumn("ItemWeightUnit", GetType(String))
             Me.Columns.Add(Me.columnItemWeightUnit)
             Me.columnItemWeight = New System.Data.DataColumn("ItemWeight", GetType(Decimal))
+            Me.columnItemWeight.AllowDBNull = False
+            Me.columnItemWeight.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemWeight)
             Me.columnItemNotes = New System.Data.DataColumn("ItemNotes", GetType(String))
             Me.Columns.Add(Me.columnItemNotes)
             Me.columnItemType = New System.Data.DataColumn("ItemType", GetType(String))
             Me.Columns.Add(Me.columnItemType)
             Me.columnItemIsInactive = New System.Data.DataColumn("ItemIsInactive", GetType(Boolean))
+            Me.columnItemIsInactive.AllowDBNull = False
+            Me.columnItemIsInactive.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemIsInactive)
             Me.columnTaxID = New System.Data.DataColumn("TaxID", GetType(Long))
+            Me.columnTaxID.AllowDBNull = False
+            Me.columnTaxID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnTaxID)
             Me.columnCategoryID = New System.Data.DataColumn("CategoryID", GetType(Long))
+            Me.columnCategoryID.AllowDBNull = False
+            Me.columnCategoryID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnCategoryID)
             Me.columniManufacturerCompanyID = New System.Data.DataColumn("iManufacturerCompanyID", GetType(Long))
+            Me.columniManufacturerCompanyID.AllowDBNull = False
+            Me.columniManufacturerCompanyID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columniManufacturerCompanyID)
             Me.columniSupplierCompanyID = New System.Data.DataColumn("iSupplierCompanyID", GetType(Long))
+            Me.columniSupplierCompanyID.AllowDBNull = False
+            Me.columniSupplierCompanyID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columniSupplierCompanyID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnItemID}
         End Sub

@@ -62,8 +62,12 @@ Public Class iJobDataSet
             Me.columnJobNo = New System.Data.DataColumn("JobNo", GetType(String))
             Me.Columns.Add(Me.columnJobNo)
             Me.columnJobStartDate = New System.Data.DataColumn("JobStartDate", GetType(Date))
+            Me.columnJobStartDate.AllowDBNull = False
+            Me.columnJobStartDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnJobStartDate)
             Me.columnJobFinishDate = New System.Data.DataColumn("JobFinishDate", GetType(Date))
+            Me.columnJobFinishDate.AllowDBNull = False
+            Me.columnJobFinishDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnJobFinishDate)
             Me.columnJobDescription = New System.Data.DataColumn("JobDescription", GetType(String))
             Me.Columns.Add(Me.columnJobDescription)
@@ -76,12 +80,20 @@ Public Class iJobDataSet
             Me.columnJobContact = New System.Data.DataColumn("JobContact", GetType(String))
             Me.Columns.Add(Me.columnJobContact)
             Me.columnJobPercentageComplete = New System.Data.DataColumn("JobPercentageComplete", GetType(Integer))
+            Me.columnJobPercentageComplete.AllowDBNull = False
+            Me.columnJobPercentageComplete.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnJobPercentageComplete)
             Me.columnJobIsComplete = New System.Data.DataColumn("JobIsComplete", GetType(Boolean))
+            Me.columnJobIsComplete.AllowDBNull = False
+            Me.columnJobIsComplete.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnJobIsComplete)
             Me.columnJobIsInactive = New System.Data.DataColumn("JobIsInactive", GetType(Boolean))
+            Me.columnJobIsInactive.AllowDBNull = False
+            Me.columnJobIsInactive.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnJobIsInactive)
             Me.columniEmployeeContactContactID = New System.Data.DataColumn("iEmployeeContactContactID", GetType(Long))
+            Me.columniEmployeeContactContactID.AllowDBNull = False
+            Me.columniEmployeeContactContactID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columniEmployeeContactContactID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnJobID}
         End Sub

@@ -42,10 +42,16 @@ Public Class iJobItemDataSet
             Me.columnJobItemID.Unique = True
             Me.Columns.Add(Me.columnJobItemID)
             Me.columnJobItemQty = New System.Data.DataColumn("JobItemQty", GetType(Integer))
+            Me.columnJobItemQty.AllowDBNull = False
+            Me.columnJobItemQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnJobItemQty)
             Me.columnJobID = New System.Data.DataColumn("JobID", GetType(Long))
+            Me.columnJobID.AllowDBNull = False
+            Me.columnJobID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnJobID)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnJobItemID}
         End Sub

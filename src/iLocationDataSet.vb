@@ -42,6 +42,8 @@ Public Class iLocationDataSet
             Me.columnLocationName = New System.Data.DataColumn("LocationName", GetType(String))
             Me.Columns.Add(Me.columnLocationName)
             Me.columnSiteID = New System.Data.DataColumn("SiteID", GetType(Long))
+            Me.columnSiteID.AllowDBNull = False
+            Me.columnSiteID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSiteID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnLocationID}
         End Sub

@@ -44,12 +44,18 @@ Public Class iPickingListDataSet
             Me.columnPickingListID.Unique = True
             Me.Columns.Add(Me.columnPickingListID)
             Me.columnPickingListQty = New System.Data.DataColumn("PickingListQty", GetType(Integer))
+            Me.columnPickingListQty.AllowDBNull = False
+            Me.columnPickingListQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPickingListQty)
             Me.columnPickingListNote = New System.Data.DataColumn("PickingListNote", GetType(String))
             Me.Columns.Add(Me.columnPickingListNote)
             Me.columnPickingSlipID = New System.Data.DataColumn("PickingSlipID", GetType(Long))
+            Me.columnPickingSlipID.AllowDBNull = False
+            Me.columnPickingSlipID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPickingSlipID)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnPickingListID}
         End Sub

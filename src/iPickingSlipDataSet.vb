@@ -48,6 +48,8 @@ Public Class iPickingSlipDataSet
             Me.columnPickingSlipTitle = New System.Data.DataColumn("PickingSlipTitle", GetType(String))
             Me.Columns.Add(Me.columnPickingSlipTitle)
             Me.columnPickingSlipDateTime = New System.Data.DataColumn("PickingSlipDateTime", GetType(Date))
+            Me.columnPickingSlipDateTime.AllowDBNull = False
+            Me.columnPickingSlipDateTime.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPickingSlipDateTime)
             Me.columnPickingSlipNote = New System.Data.DataColumn("PickingSlipNote", GetType(String))
             Me.Columns.Add(Me.columnPickingSlipNote)

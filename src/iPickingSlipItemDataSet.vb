@@ -44,12 +44,18 @@ Public Class iPickingSlipItemDataSet
             Me.columnPickingSlipItemID.Unique = True
             Me.Columns.Add(Me.columnPickingSlipItemID)
             Me.columnPickingSlipItemQty = New System.Data.DataColumn("PickingSlipItemQty", GetType(Integer))
+            Me.columnPickingSlipItemQty.AllowDBNull = False
+            Me.columnPickingSlipItemQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPickingSlipItemQty)
             Me.columnPickingSlipItemNote = New System.Data.DataColumn("PickingSlipItemNote", GetType(String))
             Me.Columns.Add(Me.columnPickingSlipItemNote)
             Me.columnPickingSlipID = New System.Data.DataColumn("PickingSlipID", GetType(Long))
+            Me.columnPickingSlipID.AllowDBNull = False
+            Me.columnPickingSlipID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPickingSlipID)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnPickingSlipItemID}
         End Sub

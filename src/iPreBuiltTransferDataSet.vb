@@ -40,8 +40,12 @@ Public Class iPreBuiltTransferDataSet
             Me.columnPreBuiltTransferID.Unique = True
             Me.Columns.Add(Me.columnPreBuiltTransferID)
             Me.columnPreBuiltQuantity = New System.Data.DataColumn("PreBuiltQuantity", GetType(Integer))
+            Me.columnPreBuiltQuantity.AllowDBNull = False
+            Me.columnPreBuiltQuantity.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPreBuiltQuantity)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnPreBuiltTransferID}
         End Sub

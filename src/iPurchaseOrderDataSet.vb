@@ -64,8 +64,12 @@ Public Class iPurchaseOrderDataSet
             Me.columnPurchaseOrderNo = New System.Data.DataColumn("PurchaseOrderNo", GetType(String))
             Me.Columns.Add(Me.columnPurchaseOrderNo)
             Me.columnPurchaseOrderDatePlaced = New System.Data.DataColumn("PurchaseOrderDatePlaced", GetType(Date))
+            Me.columnPurchaseOrderDatePlaced.AllowDBNull = False
+            Me.columnPurchaseOrderDatePlaced.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPurchaseOrderDatePlaced)
             Me.columnPurchaseOrderDateRequired = New System.Data.DataColumn("PurchaseOrderDateRequired", GetType(Date))
+            Me.columnPurchaseOrderDateRequired.AllowDBNull = False
+            Me.columnPurchaseOrderDateRequired.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPurchaseOrderDateRequired)
             Me.columnPurchaseOrderStatus = New System.Data.DataColumn("PurchaseOrderStatus", GetType(String))
             Me.Columns.Add(Me.columnPurchaseOrderStatus)
@@ -84,8 +88,12 @@ Public Class iPurchaseOrderDataSet
             Me.columnPurchaseOrderNote = New System.Data.DataColumn("PurchaseOrderNote", GetType(String))
             Me.Columns.Add(Me.columnPurchaseOrderNote)
             Me.columnPurchaseOrderIsClosed = New System.Data.DataColumn("PurchaseOrderIsClosed", GetType(Boolean))
+            Me.columnPurchaseOrderIsClosed.AllowDBNull = False
+            Me.columnPurchaseOrderIsClosed.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPurchaseOrderIsClosed)
             Me.columniSupplierCompanyID = New System.Data.DataColumn("iSupplierCompanyID", GetType(Long))
+            Me.columniSupplierCompanyID.AllowDBNull = False
+            Me.columniSupplierCompanyID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columniSupplierCompanyID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnPurchaseOrderID}
         End Sub

@@ -44,12 +44,20 @@ Public Class iPurchaseOrderItemDataSet
             Me.columnPurchaseOrderItemID.Unique = True
             Me.Columns.Add(Me.columnPurchaseOrderItemID)
             Me.columnPurchaseOrderItemQty = New System.Data.DataColumn("PurchaseOrderItemQty", GetType(Integer))
+            Me.columnPurchaseOrderItemQty.AllowDBNull = False
+            Me.columnPurchaseOrderItemQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPurchaseOrderItemQty)
             Me.columnPurchaseOrderItemReceivedQty = New System.Data.DataColumn("PurchaseOrderItemReceivedQty", GetType(Integer))
+            Me.columnPurchaseOrderItemReceivedQty.AllowDBNull = False
+            Me.columnPurchaseOrderItemReceivedQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPurchaseOrderItemReceivedQty)
             Me.columnPurchaseOrderID = New System.Data.DataColumn("PurchaseOrderID", GetType(Long))
+            Me.columnPurchaseOrderID.AllowDBNull = False
+            Me.columnPurchaseOrderID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPurchaseOrderID)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnPurchaseOrderItemID}
         End Sub

@@ -52,16 +52,24 @@ Public Class iSaleOrderDataSet
             Me.columnSaleOrderNo = New System.Data.DataColumn("SaleOrderNo", GetType(String))
             Me.Columns.Add(Me.columnSaleOrderNo)
             Me.columnSaleOrderDate = New System.Data.DataColumn("SaleOrderDate", GetType(Date))
+            Me.columnSaleOrderDate.AllowDBNull = False
+            Me.columnSaleOrderDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSaleOrderDate)
             Me.columnSaleOrderDeliveryNote = New System.Data.DataColumn("SaleOrderDeliveryNote", GetType(String))
             Me.Columns.Add(Me.columnSaleOrderDeliveryNote)
             Me.columnSaleOrderGeneralNote = New System.Data.DataColumn("SaleOrderGeneralNote", GetType(String))
             Me.Columns.Add(Me.columnSaleOrderGeneralNote)
             Me.columnSaleOrderIsClosed = New System.Data.DataColumn("SaleOrderIsClosed", GetType(Boolean))
+            Me.columnSaleOrderIsClosed.AllowDBNull = False
+            Me.columnSaleOrderIsClosed.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSaleOrderIsClosed)
             Me.columnSaleOrderIsInactive = New System.Data.DataColumn("SaleOrderIsInactive", GetType(Boolean))
+            Me.columnSaleOrderIsInactive.AllowDBNull = False
+            Me.columnSaleOrderIsInactive.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSaleOrderIsInactive)
             Me.columniCustomerCompanyID = New System.Data.DataColumn("iCustomerCompanyID", GetType(Long))
+            Me.columniCustomerCompanyID.AllowDBNull = False
+            Me.columniCustomerCompanyID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columniCustomerCompanyID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnSaleOrderID}
         End Sub

@@ -46,14 +46,24 @@ Public Class iSaleOrderItemDataSet
             Me.columnSaleOrderItemID.Unique = True
             Me.Columns.Add(Me.columnSaleOrderItemID)
             Me.columnSaleOrderItemPrice = New System.Data.DataColumn("SaleOrderItemPrice", GetType(Decimal))
+            Me.columnSaleOrderItemPrice.AllowDBNull = False
+            Me.columnSaleOrderItemPrice.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSaleOrderItemPrice)
             Me.columnSaleOrderItemQty = New System.Data.DataColumn("SaleOrderItemQty", GetType(Integer))
+            Me.columnSaleOrderItemQty.AllowDBNull = False
+            Me.columnSaleOrderItemQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSaleOrderItemQty)
             Me.columnSaleOrderItemPickedQty = New System.Data.DataColumn("SaleOrderItemPickedQty", GetType(Integer))
+            Me.columnSaleOrderItemPickedQty.AllowDBNull = False
+            Me.columnSaleOrderItemPickedQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSaleOrderItemPickedQty)
             Me.columnSaleOrderID = New System.Data.DataColumn("SaleOrderID", GetType(Long))
+            Me.columnSaleOrderID.AllowDBNull = False
+            Me.columnSaleOrderID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSaleOrderID)
             Me.columnItemID = New System.Data.DataColumn("ItemID", GetType(Long))
+            Me.columnItemID.AllowDBNull = False
+            Me.columnItemID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnItemID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnSaleOrderItemID}
         End Sub

@@ -44,12 +44,20 @@ Public Class iStockTakeLevelDataSet
             Me.columnStockTakeLevelID.Unique = True
             Me.Columns.Add(Me.columnStockTakeLevelID)
             Me.columnStockTakeLevelPrevious = New System.Data.DataColumn("StockTakeLevelPrevious", GetType(Integer))
+            Me.columnStockTakeLevelPrevious.AllowDBNull = False
+            Me.columnStockTakeLevelPrevious.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnStockTakeLevelPrevious)
             Me.columnStockTakeLevelCurrent = New System.Data.DataColumn("StockTakeLevelCurrent", GetType(Integer))
+            Me.columnStockTakeLevelCurrent.AllowDBNull = False
+            Me.columnStockTakeLevelCurrent.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnStockTakeLevelCurrent)
             Me.columnStockTakeLevelDateStamp = New System.Data.DataColumn("StockTakeLevelDateStamp", GetType(Date))
+            Me.columnStockTakeLevelDateStamp.AllowDBNull = False
+            Me.columnStockTakeLevelDateStamp.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnStockTakeLevelDateStamp)
             Me.columnInventoryID = New System.Data.DataColumn("InventoryID", GetType(Long))
+            Me.columnInventoryID.AllowDBNull = False
+            Me.columnInventoryID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnStockTakeLevelID}
         End Sub

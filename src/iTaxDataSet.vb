@@ -40,6 +40,8 @@ Public Class iTaxDataSet
             Me.columnTaxID.Unique = True
             Me.Columns.Add(Me.columnTaxID)
             Me.columnTaxAmount = New System.Data.DataColumn("TaxAmount", GetType(Decimal))
+            Me.columnTaxAmount.AllowDBNull = False
+            Me.columnTaxAmount.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnTaxAmount)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnTaxID}
         End Sub

@@ -40,8 +40,12 @@ Public Class iTempInventoryDataSet
             Me.columnTempInventoryID.Unique = True
             Me.Columns.Add(Me.columnTempInventoryID)
             Me.columnTempInventorySelected = New System.Data.DataColumn("TempInventorySelected", GetType(Boolean))
+            Me.columnTempInventorySelected.AllowDBNull = False
+            Me.columnTempInventorySelected.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnTempInventorySelected)
             Me.columnInventoryID = New System.Data.DataColumn("InventoryID", GetType(Long))
+            Me.columnInventoryID.AllowDBNull = False
+            Me.columnInventoryID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnTempInventoryID}
         End Sub

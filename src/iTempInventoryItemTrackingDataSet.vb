@@ -40,8 +40,12 @@ Public Class iTempInventoryItemTrackingDataSet
             Me.columnTempInventoryItemTrackingID.Unique = True
             Me.Columns.Add(Me.columnTempInventoryItemTrackingID)
             Me.columnTempInventoryItemTrackingSelected = New System.Data.DataColumn("TempInventoryItemTrackingSelected", GetType(Boolean))
+            Me.columnTempInventoryItemTrackingSelected.AllowDBNull = False
+            Me.columnTempInventoryItemTrackingSelected.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnTempInventoryItemTrackingSelected)
             Me.columnInventoryItemTrackingID = New System.Data.DataColumn("InventoryItemTrackingID", GetType(Long))
+            Me.columnInventoryItemTrackingID.AllowDBNull = False
+            Me.columnInventoryItemTrackingID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryItemTrackingID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnTempInventoryItemTrackingID}
         End Sub

@@ -40,8 +40,12 @@ Public Class iTempItemDataSet
             Me.columnTempItemID.Unique = True
             Me.Columns.Add(Me.columnTempItemID)
             Me.columnQuantitySelected = New System.Data.DataColumn("QuantitySelected", GetType(Integer))
+            Me.columnQuantitySelected.AllowDBNull = False
+            Me.columnQuantitySelected.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnQuantitySelected)
             Me.columnInventoryItemTrackingID = New System.Data.DataColumn("InventoryItemTrackingID", GetType(Long))
+            Me.columnInventoryItemTrackingID.AllowDBNull = False
+            Me.columnInventoryItemTrackingID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryItemTrackingID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnTempItemID}
         End Sub

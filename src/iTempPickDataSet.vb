@@ -42,10 +42,16 @@ Public Class iTempPickDataSet
             Me.columnTempPickID.Unique = True
             Me.Columns.Add(Me.columnTempPickID)
             Me.columnTempPickQty = New System.Data.DataColumn("TempPickQty", GetType(Integer))
+            Me.columnTempPickQty.AllowDBNull = False
+            Me.columnTempPickQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnTempPickQty)
             Me.columnTempBackOrderQty = New System.Data.DataColumn("TempBackOrderQty", GetType(Integer))
+            Me.columnTempBackOrderQty.AllowDBNull = False
+            Me.columnTempBackOrderQty.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnTempBackOrderQty)
             Me.columnInventoryItemTrackingID = New System.Data.DataColumn("InventoryItemTrackingID", GetType(Long))
+            Me.columnInventoryItemTrackingID.AllowDBNull = False
+            Me.columnInventoryItemTrackingID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryItemTrackingID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnTempPickID}
         End Sub

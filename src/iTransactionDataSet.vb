@@ -48,16 +48,26 @@ Public Class iTransactionDataSet
             Me.columniTransactionID.Unique = True
             Me.Columns.Add(Me.columniTransactionID)
             Me.columniTransactionDate = New System.Data.DataColumn("iTransactionDate", GetType(Date))
+            Me.columniTransactionDate.AllowDBNull = False
+            Me.columniTransactionDate.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columniTransactionDate)
             Me.columniTransactionNote = New System.Data.DataColumn("iTransactionNote", GetType(String))
             Me.Columns.Add(Me.columniTransactionNote)
             Me.columniTransactionQuantity = New System.Data.DataColumn("iTransactionQuantity", GetType(Integer))
+            Me.columniTransactionQuantity.AllowDBNull = False
+            Me.columniTransactionQuantity.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columniTransactionQuantity)
             Me.columniTransactionTypeID = New System.Data.DataColumn("iTransactionTypeID", GetType(Long))
+            Me.columniTransactionTypeID.AllowDBNull = False
+            Me.columniTransactionTypeID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columniTransactionTypeID)
             Me.columnContactID = New System.Data.DataColumn("ContactID", GetType(Long))
+            Me.columnContactID.AllowDBNull = False
+            Me.columnContactID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnContactID)
             Me.columnInventoryItemTrackingID = New System.Data.DataColumn("InventoryItemTrackingID", GetType(Long))
+            Me.columnInventoryItemTrackingID.AllowDBNull = False
+            Me.columnInventoryItemTrackingID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnInventoryItemTrackingID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columniTransactionID}
         End Sub

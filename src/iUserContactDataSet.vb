@@ -40,8 +40,12 @@ Public Class iUserContactDataSet
             Me.columnUserContactID.Unique = True
             Me.Columns.Add(Me.columnUserContactID)
             Me.columnUserID = New System.Data.DataColumn("UserID", GetType(Long))
+            Me.columnUserID.AllowDBNull = False
+            Me.columnUserID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnUserID)
             Me.columnContactID = New System.Data.DataColumn("ContactID", GetType(Long))
+            Me.columnContactID.AllowDBNull = False
+            Me.columnContactID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnContactID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnUserContactID}
         End Sub

@@ -56,16 +56,28 @@ Public Class xAddressesDataSet
             Me.columnAddressLine2 = New System.Data.DataColumn("AddressLine2", GetType(String))
             Me.Columns.Add(Me.columnAddressLine2)
             Me.columnAddressTypeID = New System.Data.DataColumn("AddressTypeID", GetType(Long))
+            Me.columnAddressTypeID.AllowDBNull = False
+            Me.columnAddressTypeID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnAddressTypeID)
             Me.columnSuburbID = New System.Data.DataColumn("SuburbID", GetType(Long))
+            Me.columnSuburbID.AllowDBNull = False
+            Me.columnSuburbID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSuburbID)
             Me.columnPostcodeID = New System.Data.DataColumn("PostcodeID", GetType(Long))
+            Me.columnPostcodeID.AllowDBNull = False
+            Me.columnPostcodeID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPostcodeID)
             Me.columnStateID = New System.Data.DataColumn("StateID", GetType(Long))
+            Me.columnStateID.AllowDBNull = False
+            Me.columnStateID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnStateID)
             Me.columnCountryID = New System.Data.DataColumn("CountryID", GetType(Long))
+            Me.columnCountryID.AllowDBNull = False
+            Me.columnCountryID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnCountryID)
             Me.columnCompanyID = New System.Data.DataColumn("CompanyID", GetType(Long))
+            Me.columnCompanyID.AllowDBNull = False
+            Me.columnCompanyID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnCompanyID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnAddressID}
         End Sub

@@ -48,8 +48,12 @@ Public Class xCompaniesDataSet
             Me.columnCompanyID.Unique = True
             Me.Columns.Add(Me.columnCompanyID)
             Me.columnCompanyTypeID = New System.Data.DataColumn("CompanyTypeID", GetType(Long))
+            Me.columnCompanyTypeID.AllowDBNull = False
+            Me.columnCompanyTypeID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnCompanyTypeID)
             Me.columnCompanyIsActive = New System.Data.DataColumn("CompanyIsActive", GetType(Boolean))
+            Me.columnCompanyIsActive.AllowDBNull = False
+            Me.columnCompanyIsActive.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnCompanyIsActive)
             Me.columnCompanyName = New System.Data.DataColumn("CompanyName", GetType(String))
             Me.Columns.Add(Me.columnCompanyName)
@@ -58,6 +62,8 @@ Public Class xCompaniesDataSet
             Me.columnCompanyCode = New System.Data.DataColumn("CompanyCode", GetType(String))
             Me.Columns.Add(Me.columnCompanyCode)
             Me.columnCompanyShow = New System.Data.DataColumn("CompanyShow", GetType(Boolean))
+            Me.columnCompanyShow.AllowDBNull = False
+            Me.columnCompanyShow.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnCompanyShow)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnCompanyID}
         End Sub

@@ -44,8 +44,12 @@ Public Class xContactAttachmentDataSet
             Me.columnAttachmentFileName = New System.Data.DataColumn("AttachmentFileName", GetType(String))
             Me.Columns.Add(Me.columnAttachmentFileName)
             Me.columnAttachmentTypeID = New System.Data.DataColumn("AttachmentTypeID", GetType(Long))
+            Me.columnAttachmentTypeID.AllowDBNull = False
+            Me.columnAttachmentTypeID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnAttachmentTypeID)
             Me.columnContactID = New System.Data.DataColumn("ContactID", GetType(Long))
+            Me.columnContactID.AllowDBNull = False
+            Me.columnContactID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnContactID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnAttachmentID}
         End Sub

@@ -56,12 +56,20 @@ Public Class xContactsDataSet
             Me.columnContactFirstName = New System.Data.DataColumn("ContactFirstName", GetType(String))
             Me.Columns.Add(Me.columnContactFirstName)
             Me.columnContactIsActive = New System.Data.DataColumn("ContactIsActive", GetType(Boolean))
+            Me.columnContactIsActive.AllowDBNull = False
+            Me.columnContactIsActive.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnContactIsActive)
             Me.columnSalutationID = New System.Data.DataColumn("SalutationID", GetType(Long))
+            Me.columnSalutationID.AllowDBNull = False
+            Me.columnSalutationID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnSalutationID)
             Me.columnCompanyID = New System.Data.DataColumn("CompanyID", GetType(Long))
+            Me.columnCompanyID.AllowDBNull = False
+            Me.columnCompanyID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnCompanyID)
             Me.columnDepartmentID = New System.Data.DataColumn("DepartmentID", GetType(Long))
+            Me.columnDepartmentID.AllowDBNull = False
+            Me.columnDepartmentID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnDepartmentID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnContactID}
         End Sub

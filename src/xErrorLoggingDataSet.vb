@@ -38,6 +38,8 @@ Public Class xErrorLoggingDataSet
             Me.columnLogId.Unique = True
             Me.Columns.Add(Me.columnLogId)
             Me.columnUserID = New System.Data.DataColumn("UserID", GetType(Long))
+            Me.columnUserID.AllowDBNull = False
+            Me.columnUserID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnUserID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnLogId}
         End Sub

@@ -50,10 +50,16 @@ Public Class xUsersDataSet
             Me.columnUserPassword = New System.Data.DataColumn("UserPassword", GetType(String))
             Me.Columns.Add(Me.columnUserPassword)
             Me.columnUserIsActive = New System.Data.DataColumn("UserIsActive", GetType(Boolean))
+            Me.columnUserIsActive.AllowDBNull = False
+            Me.columnUserIsActive.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnUserIsActive)
             Me.columnPrivilegeID = New System.Data.DataColumn("PrivilegeID", GetType(Long))
+            Me.columnPrivilegeID.AllowDBNull = False
+            Me.columnPrivilegeID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnPrivilegeID)
             Me.columnContactID = New System.Data.DataColumn("ContactID", GetType(Long))
+            Me.columnContactID.AllowDBNull = False
+            Me.columnContactID.DefaultValue = System.DBNull.Value
             Me.Columns.Add(Me.columnContactID)
             Me.PrimaryKey = New System.Data.DataColumn() {Me.columnUserID}
         End Sub

@@ -1,5 +1,3 @@
-Imports Deklarit.Data
-
 ''' <summary>J4 Sites and locations.</summary>
 Public Class J04SiteTests
     Inherits TestDatabase
@@ -124,17 +122,16 @@ Public Class J04SiteTests
         Assert.Equal(1, locBySite.GetRecordCount(south))
         Assert.Equal(2, ReadAll(New vwLocationBySiteIDDataReader().Open(north)).Count)
 
-        ' vwiLocation reads the active locations by description
-        Exec("UPDATE [iLocation] SET [iLocationID] = [LocationID], [iLocationDescription] = [LocationName] + ' shelf', [iLocationIsInactive] = CASE WHEN [LocationID] = " & dock & " THEN 1 ELSE 0 END")
+        ' vwiLocation reads the active locations, as the iLocation adapter saved them, by part of their name
         Dim vwi As New vwiLocationDataAdapter
         Dim vwiSet As New vwiLocationDataSet
-        vwi.Fill(vwiSet, "shelf")
-        Assert.Equal(2, vwiSet.iLocation.Count)
+        vwi.Fill(vwiSet, "Bay")
+        Assert.Equal({"Bay A", "Bay B"}, vwiSet.iLocation.Rows.Cast(Of DataRow)().Select(Function(r) r("iLocationDescription")))
         vwiSet = New vwiLocationDataSet
-        vwi.FillPage(vwiSet, "shelf", 1, 1)
+        vwi.FillPage(vwiSet, "Bay", 1, 1)
         Assert.Equal(bayB, CLng(vwiSet.iLocation(0)("iLocationID")))
         Assert.Equal(1, vwiSet.iLocation.Count)
-        Assert.Equal(2, vwi.GetRecordCount("shelf"))
+        Assert.Equal(2, vwi.GetRecordCount("Bay"))
         Assert.Equal(2, ReadAll(New vwiLocationDataReader().Open("Bay")).Count)
 
         ' change a site, delete a location, then the locations of a site through the reader
@@ -191,12 +188,6 @@ Public Class J04SiteTests
     <Fact>
     Public Sub NothingDataSetIsRejected()
         Assert.Throws(Of ArgumentException)(Sub() Factory.GetiSiteDataAdapter().Update(Nothing))
-    End Sub
-
-    Private Sub Exec(sql As String)
-        Dim store As New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
-        store.GetReadWriteConnection(Nothing).GetCommand(sql, False).ExecuteStmt()
-        store.Dispose()
     End Sub
 
 End Class

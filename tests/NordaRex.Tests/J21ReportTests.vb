@@ -3,55 +3,44 @@ Imports Deklarit.Data
 Public Class J21ReportTests
     Inherits TestDatabase
 
-    ''' <summary>Sets the named columns of a new typed row, adds it and saves it through the table's adapter; returns its key.</summary>
-    Private Shared Function Save(ByVal adapter As Object, ByVal row As DataRow, ByVal ParamArray values() As Object) As Long
-        For i As Integer = 0 To values.Length - 1 Step 2
-            row(CStr(values(i))) = values(i + 1)
-        Next
-        row.Table.Rows.Add(row)
-        adapter.Update(row.Table.DataSet)
-        Return CLng(row(row.Table.PrimaryKey(0)))
-    End Function
-
     Private Shared Function Column(ByVal table As DataTable, ByVal name As String) As String()
         Return table.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(name))).ToArray()
     End Function
 
     <Fact>
     Public Sub ReportsShowTheSavedStockReceiptsItemsAndOrders()
-        Dim tax = Save(Factory.GetiTaxDataAdapter(), New iTaxDataSet().iTax.NewiTaxRow(), "TaxAmount", 10D)
-        Dim category = Save(Factory.GetiCategoryDataAdapter(), New iCategoryDataSet().iCategory.NewiCategoryRow(), "CategoryDescription", "Hardware")
-        Dim bolt = Save(Factory.GetiItemDataAdapter(), New iItemDataSet().iItem.NewiItemRow(), "ItemNo", "BOLT-1", "ItemAltNo", "B1", "ItemDescription", "Hex bolt", "ItemCategoryNo", "C7", "ItemType", "Part", "ItemIsInactive", False, "TaxID", tax, "CategoryID", category)
-        Dim nut = Save(Factory.GetiItemDataAdapter(), New iItemDataSet().iItem.NewiItemRow(), "ItemNo", "NUT-1", "ItemAltNo", "N1", "ItemDescription", "Hex nut", "ItemCategoryNo", "C7", "ItemType", "Part", "ItemIsInactive", False, "TaxID", tax, "CategoryID", category)
-        Dim savePrice = Function(item As Long, cost As Decimal, effective As Boolean) Save(Factory.GetiItemPriceDataAdapter(), New iItemPriceDataSet().iItemPrice.NewiItemPriceRow(), "ItemPriceEffectiveDate", #1/1/2024#, "ItemCost", cost, "ItemAverageCost", cost, "ItemSalePrice", cost * 2,
+        Dim tax = Save(Factory.GetiTaxDataAdapter(), New iTaxDataSet, "TaxAmount", 10D)
+        Dim category = Save(Factory.GetiCategoryDataAdapter(), New iCategoryDataSet, "CategoryDescription", "Hardware")
+        Dim bolt = Save(Factory.GetiItemDataAdapter(), New iItemDataSet, "ItemNo", "BOLT-1", "ItemAltNo", "B1", "ItemDescription", "Hex bolt", "ItemCategoryNo", "C7", "ItemType", "Part", "ItemIsInactive", False, "TaxID", tax, "CategoryID", category)
+        Dim nut = Save(Factory.GetiItemDataAdapter(), New iItemDataSet, "ItemNo", "NUT-1", "ItemAltNo", "N1", "ItemDescription", "Hex nut", "ItemCategoryNo", "C7", "ItemType", "Part", "ItemIsInactive", False, "TaxID", tax, "CategoryID", category)
+        Dim savePrice = Function(item As Long, cost As Decimal, effective As Boolean) Save(Factory.GetiItemPriceDataAdapter(), New iItemPriceDataSet, "ItemPriceEffectiveDate", #1/1/2024#, "ItemCost", cost, "ItemAverageCost", cost, "ItemSalePrice", cost * 2,
             "ItemSalePriceLevel1", cost, "ItemSalePriceLevel2", cost, "ItemSalePriceLevel3", cost, "ItemSalePriceLevel4", cost, "ItemSalePriceLevel5", cost, "ItemPriceEffective", effective, "ItemID", item)
         savePrice(bolt, 1D, False)
         Dim boltPrice = savePrice(bolt, 1.5D, True)
         savePrice(nut, 0.5D, True)
-        Dim site = Save(Factory.GetiSiteDataAdapter(), New iSiteDataSet().iSite.NewiSiteRow(), "SiteName", "North")
-        Dim bay = Save(Factory.GetiLocationDataAdapter(), New iLocationDataSet().iLocation.NewiLocationRow(), "LocationName", "Bay 1", "SiteID", site)
-        Dim boltStock = Save(Factory.GetiInventoryDataAdapter(), New iInventoryDataSet().iInventory.NewiInventoryRow(), "InventoryInStockQty", 3, "InventoryMinStockQty", 1, "ItemID", bolt, "LocationID", bay)
-        Dim nutStock = Save(Factory.GetiInventoryDataAdapter(), New iInventoryDataSet().iInventory.NewiInventoryRow(), "InventoryInStockQty", 5, "InventoryMinStockQty", 2, "ItemID", nut, "LocationID", bay)
-        Dim lot = Save(Factory.GetiLotDataAdapter(), New iLotDataSet().iLot.NewiLotRow(), "LotDescription", "Lot 7")
-        Dim pallet = Save(Factory.GetiPalletDataAdapter(), New iPalletDataSet().iPallet.NewiPalletRow(), "PalletDescription", "Pallet 9")
-        Dim s1 = Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet().iInventoryItemTracking.NewiInventoryItemTrackingRow(), "SerialNumber", "S1", "Quantity", 3, "CheckOutQuantity", 0, "InventoryID", boltStock, "PalletID", pallet, "LotID", lot)
-        Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet().iInventoryItemTracking.NewiInventoryItemTrackingRow(), "SerialNumber", "S2", "Quantity", 0, "CheckOutQuantity", 0, "InventoryID", boltStock)
-        Dim n1 = Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet().iInventoryItemTracking.NewiInventoryItemTrackingRow(), "DateCode", "2024-01", "Quantity", 5, "CheckOutQuantity", 0, "InventoryID", nutStock)
-        Dim contacts As New xContactsDataSet
-        Dim contact = Save(Factory.GetxContactsDataAdapter(), contacts.xContacts.NewxContactsRow(), "ContactLastName", "Moss")
-        Dim first = Save(Factory.GetiInventoryReceiveDataAdapter(), New iInventoryReceiveDataSet().iInventoryReceive.NewiInventoryReceiveRow(), "InventoryReceiveDate", #1/10/2024#, "InventoryReceiveUserName", "ann", "InventoryReceiveQuantity", 3, "InventoryReceivePONumber", "PO-0", "InventoryReceiveSupplier", "Acme", "InventoryReceiveCustomer", "", "InventoryReceiveNote", "first", "InventoryItemTrackingID", s1)
-        Dim second = Save(Factory.GetiInventoryReceiveDataAdapter(), New iInventoryReceiveDataSet().iInventoryReceive.NewiInventoryReceiveRow(), "InventoryReceiveDate", #2/10/2024#, "InventoryReceiveUserName", "ann", "InventoryReceiveQuantity", 5, "InventoryReceivePONumber", "PO-0", "InventoryReceiveSupplier", "Acme", "InventoryReceiveCustomer", "", "InventoryReceiveNote", "second", "InventoryItemTrackingID", n1)
-        ' No adapter writes iInventoryReceive's ContactID and InventoryReceiveQty, which the receipt report reads.
+        Dim site = Save(Factory.GetiSiteDataAdapter(), New iSiteDataSet, "SiteName", "North")
+        Dim bay = Save(Factory.GetiLocationDataAdapter(), New iLocationDataSet, "LocationName", "Bay 1", "SiteID", site)
+        Dim boltStock = Save(Factory.GetiInventoryDataAdapter(), New iInventoryDataSet, "InventoryInStockQty", 3, "InventoryMinStockQty", 1, "ItemID", bolt, "LocationID", bay)
+        Dim nutStock = Save(Factory.GetiInventoryDataAdapter(), New iInventoryDataSet, "InventoryInStockQty", 5, "InventoryMinStockQty", 2, "ItemID", nut, "LocationID", bay)
+        Dim lot = Save(Factory.GetiLotDataAdapter(), New iLotDataSet, "LotDescription", "Lot 7")
+        Dim pallet = Save(Factory.GetiPalletDataAdapter(), New iPalletDataSet, "PalletDescription", "Pallet 9")
+        Dim s1 = Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet, "SerialNumber", "S1", "Quantity", 3, "CheckOutQuantity", 0, "InventoryID", boltStock, "PalletID", pallet, "LotID", lot)
+        Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet, "SerialNumber", "S2", "Quantity", 0, "CheckOutQuantity", 0, "InventoryID", boltStock)
+        Dim n1 = Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet, "DateCode", "2024-01", "Quantity", 5, "CheckOutQuantity", 0, "InventoryID", nutStock)
+        Dim contact = Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet, "ContactLastName", "Moss")
+        Dim first = Save(Factory.GetiInventoryReceiveDataAdapter(), New iInventoryReceiveDataSet, "InventoryReceiveDate", #1/10/2024#, "InventoryReceiveUserName", "ann", "InventoryReceiveQuantity", 3, "InventoryReceivePONumber", "PO-0", "InventoryReceiveSupplier", "Acme", "InventoryReceiveCustomer", "", "InventoryReceiveNote", "first", "InventoryItemTrackingID", s1)
+        Dim second = Save(Factory.GetiInventoryReceiveDataAdapter(), New iInventoryReceiveDataSet, "InventoryReceiveDate", #2/10/2024#, "InventoryReceiveUserName", "ann", "InventoryReceiveQuantity", 5, "InventoryReceivePONumber", "PO-0", "InventoryReceiveSupplier", "Acme", "InventoryReceiveCustomer", "", "InventoryReceiveNote", "second", "InventoryItemTrackingID", n1)
+        ' No adapter writes iInventoryReceive's ContactID, which the receipt report reads.
         Dim store As New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
-        Dim setContact = store.GetReadWriteConnection(Nothing).GetCommand("UPDATE [iInventoryReceive] SET [ContactID] = @ContactID, [InventoryReceiveQty] = [InventoryReceiveID] * 10", False)
+        Dim setContact = store.GetReadWriteConnection(Nothing).GetCommand("UPDATE [iInventoryReceive] SET [ContactID] = @ContactID", False)
         setContact.IDbCommand.Parameters.Add(store.GetDbParameter("@ContactID", DbType.Int64))
         setContact.SetParameter(0, contact)
         setContact.ExecuteStmt()
         store.Dispose()
-        Dim supplier = Save(Factory.GetxCompaniesDataAdapter(), New xCompaniesDataSet().xCompanies.NewxCompaniesRow(), "CompanyName", "Acme", "CompanyABN", "12 345")
-        Dim order = Save(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataSet().iPurchaseOrder.NewiPurchaseOrderRow(), "PurchaseOrderNo", "PO-1", "PurchaseOrderDatePlaced", #3/1/2024#, "iSupplierCompanyID", supplier)
-        Save(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataSet().iPurchaseOrderItem.NewiPurchaseOrderItemRow(), "PurchaseOrderItemQty", 4, "PurchaseOrderID", order, "ItemID", bolt)
-        Dim nutLine = Save(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataSet().iPurchaseOrderItem.NewiPurchaseOrderItemRow(), "PurchaseOrderItemQty", 6, "PurchaseOrderID", order, "ItemID", nut)
+        Dim supplier = Save(Factory.GetxCompaniesDataAdapter(), New xCompaniesDataSet, "CompanyName", "Acme", "CompanyABN", "12 345")
+        Dim order = Save(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataSet, "PurchaseOrderNo", "PO-1", "PurchaseOrderDatePlaced", #3/1/2024#, "iSupplierCompanyID", supplier)
+        Save(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataSet, "PurchaseOrderItemQty", 4, "PurchaseOrderID", order, "ItemID", bolt)
+        Dim nutLine = Save(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataSet, "PurchaseOrderItemQty", 6, "PurchaseOrderID", order, "ItemID", nut)
 
         ' stock at a location
         Dim inventory As New vwReportInventoryDataSet
@@ -81,7 +70,7 @@ Public Class J21ReportTests
         receipts = New vwReportInventoryReceiveDataSet : receiptAdapter.FillPage(receipts, "", #1/1/2024#, #12/31/2024#, 1, 1)
         Assert.Equal({"NUT-1"}, Column(receipts.iInventoryReceive, "ItemNo"))
         Assert.Equal(2, receiptAdapter.GetRecordCount("oss", #1/1/2024#, #2/10/2024#))
-        Assert.Equal(Of Object)(second * 10, CLng(ReadAll(New vwReportInventoryReceiveDataReader().Open("Moss", #2/1/2024#, #2/28/2024#)).Single()(8)))
+        Assert.Equal(5L, CLng(ReadAll(New vwReportInventoryReceiveDataReader().Open("Moss", #2/1/2024#, #2/28/2024#)).Single()(8)))
 
         ' priced items
         Dim priced As New vwReportItemDataSet

@@ -18,9 +18,12 @@ Public MustInherit Class TestDatabase
         store.Dispose()
     End Sub
 
-    ''' <summary>Adds a row with the given values (name, value, name, value, ...).</summary>
+    ''' <summary>Adds a row with the given values (name, value, name, value, ...); each other column that needs a value gets 0, False or the first date.</summary>
     Protected Shared Function AddRow(ByVal table As DataTable, ByVal ParamArray pairs() As Object) As DataRow
         Dim row As DataRow = table.NewRow()
+        For Each column As DataColumn In table.Columns
+            If Not column.AllowDBNull AndAlso Not column.AutoIncrement AndAlso row.IsNull(column) AndAlso column.DataType.IsValueType Then row(column) = Activator.CreateInstance(column.DataType)
+        Next
         For i As Integer = 0 To pairs.Length - 1 Step 2
             row(CStr(pairs(i))) = pairs(i + 1)
         Next
@@ -35,9 +38,15 @@ Public MustInherit Class TestDatabase
         Return CLng(row(0))
     End Function
 
-    Protected Function SaveItem(ByVal itemNo As String) As Long
+    ''' <summary>Saves an item under a tax and a category of its own (or the given ones) and gives its key.</summary>
+    Protected Function SaveItem(ByVal itemNo As String, ByVal ParamArray pairs() As Object) As Long
         Dim ds As New iItemDataSet
         Dim row = AddRow(ds.iItem, "ItemNo", itemNo, "ItemAltNo", itemNo & "-ALT", "ItemDescription", "Item " & itemNo)
+        If Not pairs.Contains("TaxID") Then row("TaxID") = Save(Factory.GetiTaxDataAdapter(), New iTaxDataSet, "TaxAmount", 10D)
+        If Not pairs.Contains("CategoryID") Then row("CategoryID") = Save(Factory.GetiCategoryDataAdapter(), New iCategoryDataSet, "CategoryDescription", "Category of " & itemNo)
+        For i As Integer = 0 To pairs.Length - 1 Step 2
+            row(CStr(pairs(i))) = pairs(i + 1)
+        Next
         Factory.GetiItemDataAdapter().Update(ds)
         Return CLng(row("ItemID"))
     End Function
