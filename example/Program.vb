@@ -1,7 +1,7 @@
 Imports Deklarit.Data
 
 ''' <summary>
-''' Creates a SQLite database from NordaRex.sql, saves a category, an item, a site, a location and
+''' Creates a SQLite database from NordaRex.sql, saves a tax, a category, an item, a site, a location and
 ''' the item's stock there through the factory's adapters, and prints them back through a view and
 ''' a reader.
 ''' </summary>
@@ -16,6 +16,12 @@ Module Program
         store.GetReadWriteConnection(Nothing).GetCommand(IO.File.ReadAllText(IO.Path.Combine(AppContext.BaseDirectory, "NordaRex.sql")), False).ExecuteStmt()
         store.Dispose()
 
+        Dim taxes As New iTaxDataSet()
+        Dim tax = taxes.iTax.NewiTaxRow()
+        tax("TaxAmount") = 10D
+        taxes.iTax.AddiTaxRow(tax)
+        factory.GetiTaxDataAdapter().Update(taxes)
+
         Dim categories As New iCategoryDataSet()
         Dim category = categories.iCategory.NewiCategoryRow()
         category("CategoryDescription") = "Fasteners"
@@ -26,7 +32,18 @@ Module Program
         Dim item = items.iItem.NewiItemRow()
         item("ItemNo") = "BOLT-10"
         item("ItemDescription") = "Hex bolt M10"
+        item("ItemCheckoutLength") = 0
+        For Each flag As String In {"ItemTrackedBySerialNumber", "ItemTrackedByPallet", "ItemTrackedByLot", "ItemTrackedByDateCode", "ItemUserRequirementByPO", "ItemUserRequirementBySupplier", "ItemUserRequirementByCustomer", "ItemIsInactive"}
+            item(flag) = False
+        Next
+        For Each size As String In {"ItemLength", "ItemWidth", "ItemHeight", "ItemWeight"}
+            item(size) = 0D
+        Next
+        item("TaxID") = tax.TaxID
         item("CategoryID") = category.CategoryID
+        ' no manufacturer or supplier company
+        item("iManufacturerCompanyID") = 0L
+        item("iSupplierCompanyID") = 0L
         items.iItem.AddiItemRow(item)
         factory.GetiItemDataAdapter().Update(items)
 
@@ -49,6 +66,10 @@ Module Program
         level("LocationID") = location.LocationID
         level("InventoryInStockQty") = 40
         level("InventoryMinStockQty") = 10
+        level("InventoryMaxStockQty") = 100
+        level("InventoryReorderStockQty") = 20
+        level("InventoryPackedQty") = 0
+        level("InventoryItemTrackingSelect") = False
         stock.iInventory.AddiInventoryRow(level)
         factory.GetiInventoryDataAdapter().Update(stock)
 

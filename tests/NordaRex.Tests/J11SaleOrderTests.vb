@@ -196,6 +196,17 @@ Public Class J11SaleOrderTests
     End Sub
 
     <Fact>
+    Public Sub SaleOrderLackingItsFlagsIsRefusedWhenAdded()
+        Dim orders As New iSaleOrderDataSet
+        Dim order = orders.iSaleOrder.NewiSaleOrderRow()
+        order("SaleOrderNo") = "SO-1"
+        order("SaleOrderDate") = New Date(2024, 5, 1)
+        order("iCustomerCompanyID") = 1L
+        Assert.Throws(Of NoNullAllowedException)(Sub() orders.iSaleOrder.AddiSaleOrderRow(order))
+        Assert.Equal(0, orders.iSaleOrder.Count)
+    End Sub
+
+    <Fact>
     Public Sub MissingSaleOrderThrowsNotFound()
         Assert.Throws(Of iSaleOrderDataAdapter.iSaleOrderNotFoundException)(Sub() Factory.GetiSaleOrderDataAdapter().Fill(New iSaleOrderDataSet, 99L))
     End Sub
