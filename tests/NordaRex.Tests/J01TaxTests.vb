@@ -89,12 +89,7 @@ Public Class J01TaxTests
     <Fact>
     Public Sub ATaxAnItemUsesIsNotDeleted()
         Dim taxes = SaveTaxes(10D)
-        Dim items As New iItemDataSet
-        Dim item = items.iItem.NewiItemRow()
-        item("ItemNo") = "A1"
-        item("TaxID") = 1L
-        items.iItem.AddiItemRow(item)
-        Factory.GetiItemDataAdapter().Update(items)
+        SaveItem("A1", "TaxID", 1L)
         taxes.iTax(0).Delete()
         Assert.Throws(Of iTaxDataAdapter.iItemInvalidDeleteException)(Sub() Factory.GetiTaxDataAdapter().Update(taxes))
         Assert.Single(ReadAll(New iTaxDataReader().Open()))

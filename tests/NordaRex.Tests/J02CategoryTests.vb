@@ -91,12 +91,7 @@ Public Class J02CategoryTests
     <Fact>
     Public Sub ACategoryAnItemUsesIsNotDeleted()
         Dim categories = SaveCategories("Tools")
-        Dim items As New iItemDataSet
-        Dim item = items.iItem.NewiItemRow()
-        item("ItemNo") = "A1"
-        item("CategoryID") = 1L
-        items.iItem.AddiItemRow(item)
-        Factory.GetiItemDataAdapter().Update(items)
+        SaveItem("A1", "CategoryID", 1L)
         categories.iCategory(0).Delete()
         Assert.Throws(Of iCategoryDataAdapter.iItemInvalidDeleteException)(Sub() Factory.GetiCategoryDataAdapter().Update(categories))
         Assert.Single(ReadAll(New iCategoryDataReader().Open()))

@@ -6,33 +6,13 @@ Public Class J03ItemTests
 
     ''' <summary>A tax (1) and a category (1, "Hardware") for items to name.</summary>
     Private Sub SaveTaxAndCategory()
-        Dim taxes As New iTaxDataSet
-        Dim tax = taxes.iTax.NewiTaxRow()
-        tax("TaxAmount") = 10D
-        taxes.iTax.AddiTaxRow(tax)
-        Factory.GetiTaxDataAdapter().Update(taxes)
-        Dim categories As New iCategoryDataSet
-        Dim category = categories.iCategory.NewiCategoryRow()
-        category("CategoryDescription") = "Hardware"
-        categories.iCategory.AddiCategoryRow(category)
-        Factory.GetiCategoryDataAdapter().Update(categories)
+        Save(Factory.GetiTaxDataAdapter(), New iTaxDataSet, "TaxAmount", 10D)
+        Save(Factory.GetiCategoryDataAdapter(), New iCategoryDataSet, "CategoryDescription", "Hardware")
     End Sub
 
-    Private Function NewItem(items As iItemDataSet, itemNo As String, altNo As String, inactive As Boolean) As iItemDataSet.iItemRow
-        Dim item = items.iItem.NewiItemRow()
-        item("ItemNo") = itemNo
-        item("ItemAltNo") = altNo
-        item("ItemType") = "Part"
-        item("ItemDescription") = itemNo & " steel"
-        item("ItemCategoryNo") = "C" & itemNo
-        item("ItemCheckoutLength") = 7
-        item("ItemIsInactive") = inactive
-        item("TaxID") = 1L
-        item("CategoryID") = 1L
-        item("iSupplierCompanyID") = 5L
-        item("iManufacturerCompanyID") = 6L
-        items.iItem.AddiItemRow(item)
-        Return item
+    Private Function NewItem(items As iItemDataSet, itemNo As String, altNo As String, inactive As Boolean) As DataRow
+        Return AddRow(items.iItem, "ItemNo", itemNo, "ItemAltNo", altNo, "ItemType", "Part", "ItemDescription", itemNo & " steel", "ItemCategoryNo", "C" & itemNo,
+                      "ItemCheckoutLength", 7, "ItemIsInactive", inactive, "TaxID", 1L, "CategoryID", 1L, "iSupplierCompanyID", 5L, "iManufacturerCompanyID", 6L)
     End Function
 
     Private Function SaveItems() As iItemDataSet

@@ -161,11 +161,10 @@ Public Class J05LotTests
     <Fact>
     Public Sub LotStillTrackedCannotBeDeleted()
         Dim id = SaveLots("L-100")(0)
-        Dim tracking As New iInventoryItemTrackingDataSet
-        Dim row = tracking.iInventoryItemTracking.NewiInventoryItemTrackingRow()
-        row.LotID = id
-        tracking.iInventoryItemTracking.Rows.Add(row)
-        Factory.GetiInventoryItemTrackingDataAdapter().Update(tracking)
+        Dim siteID = Save(Factory.GetiSiteDataAdapter(), New iSiteDataSet, "SiteName", "North")
+        Dim locationID = Save(Factory.GetiLocationDataAdapter(), New iLocationDataSet, "SiteID", siteID)
+        Dim inventoryID = Save(Factory.GetiInventoryDataAdapter(), New iInventoryDataSet, "ItemID", SaveItem("A1"), "LocationID", locationID)
+        Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet, "InventoryID", inventoryID, "LotID", id)
         Dim adapter = Factory.GetiLotDataAdapter()
         Dim ds As New iLotDataSet
         adapter.Fill(ds, id)

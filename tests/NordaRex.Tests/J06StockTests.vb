@@ -6,23 +6,9 @@ Public Class J06StockTests
 
     ''' <summary>A category, two items, a site with two locations.</summary>
     Private Sub SaveDependencies()
-        Dim categories As New iCategoryDataSet
-        Dim category = categories.iCategory.NewiCategoryRow()
-        category("CategoryDescription") = "Hardware"
-        categories.iCategory.Rows.Add(category)
-        Factory.GetiCategoryDataAdapter().Update(categories)
-        Dim items As New iItemDataSet
-        For Each itemNo As String In {"BOLT-1", "NUT-2"}
-            Dim item = items.iItem.NewiItemRow()
-            item("ItemNo") = itemNo
-            item("ItemDescription") = itemNo & " steel"
-            item("ItemType") = "Part"
-            item("ItemIsInactive") = False
-            item("CategoryID") = category.CategoryID
-            items.iItem.Rows.Add(item)
-        Next
-        Factory.GetiItemDataAdapter().Update(items)
-        bolt = items.iItem(0).ItemID : nut = items.iItem(1).ItemID
+        Dim categoryID = Save(Factory.GetiCategoryDataAdapter(), New iCategoryDataSet, "CategoryDescription", "Hardware")
+        bolt = SaveItem("BOLT-1", "ItemDescription", "BOLT-1 steel", "ItemType", "Part", "CategoryID", categoryID)
+        nut = SaveItem("NUT-2", "ItemDescription", "NUT-2 steel", "ItemType", "Part", "CategoryID", categoryID)
         Dim sites As New iSiteDataSet
         sites.iSite.AddiSiteRow("North")
         Factory.GetiSiteDataAdapter().Update(sites)
@@ -202,11 +188,7 @@ Public Class J06StockTests
         Dim adapter = Factory.GetiInventoryDataAdapter()
         adapter.Update(stock)
         Dim id = row.InventoryID
-        Dim tracking As New iInventoryItemTrackingDataSet
-        Dim trackingRow = tracking.iInventoryItemTracking.NewiInventoryItemTrackingRow()
-        trackingRow.InventoryID = id
-        tracking.iInventoryItemTracking.Rows.Add(trackingRow)
-        Factory.GetiInventoryItemTrackingDataAdapter().Update(tracking)
+        Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet, "InventoryID", id)
         stock = New iInventoryDataSet
         adapter.Fill(stock, id)
         stock.iInventory(0).Delete()
