@@ -262,7 +262,9 @@ CREATE TABLE [iInventoryItemTracking] (
     [CheckOutQuantity] int NULL,
     [InventoryID] bigint NULL REFERENCES [iInventory] ([InventoryID]),
     [PalletID] bigint NULL,
-    [LotID] bigint NULL
+    [LotID] bigint NULL,
+    [PalletIDReference] AS (NULLIF([PalletID], 0)) PERSISTED REFERENCES [iPallet] ([PalletID]),
+    [LotIDReference] AS (NULLIF([LotID], 0)) PERSISTED REFERENCES [iLot] ([LotID])
 );
 CREATE TABLE [iInventoryCheckIn] (
     [InventoryCheckInID] bigint IDENTITY(1,1) NOT NULL PRIMARY KEY,

@@ -140,6 +140,7 @@ Namespace Deklarit.Data
             sql = Hint.Replace(sql, " ")
             sql = Regex.Replace(sql, "\bSCOPE_IDENTITY\s*\(\s*\)", "last_insert_rowid()", RegexOptions.IgnoreCase)
             sql = Regex.Replace(sql, "(?<='\s*)\+|\+(?=\s*')", "||")
+            sql = Regex.Replace(sql, "\bPERSISTED\b", "STORED", RegexOptions.IgnoreCase)
             sql = Regex.Replace(sql, "\b(?:bigint|int)\s+IDENTITY\s*\(\s*\d+\s*,\s*\d+\s*\)(?:\s+NOT\s+NULL)?\s+PRIMARY\s+KEY", "INTEGER PRIMARY KEY", RegexOptions.IgnoreCase)
             Dim m = Top.Match(sql)
             Do While m.Success
