@@ -6,56 +6,18 @@ Public Class J07TrackingTests
 
     ''' <summary>An item stocked at a site's location, two lots and two pallets.</summary>
     Private Sub SaveDependencies()
-        Dim items As New iItemDataSet
-        Dim item = items.iItem.NewiItemRow()
-        item("ItemNo") = "PUMP-7"
-        items.iItem.Rows.Add(item)
-        Factory.GetiItemDataAdapter().Update(items)
-        Dim sites As New iSiteDataSet
-        sites.iSite.AddiSiteRow("North")
-        Factory.GetiSiteDataAdapter().Update(sites)
-        siteID = sites.iSite(0).SiteID
-        Dim locations As New iLocationDataSet
-        Dim location = locations.iLocation.NewiLocationRow()
-        location.SiteID = siteID
-        locations.iLocation.Rows.Add(location)
-        Factory.GetiLocationDataAdapter().Update(locations)
-        locationID = location.LocationID
-        Dim stock As New iInventoryDataSet
-        Dim inventory = stock.iInventory.NewiInventoryRow()
-        inventory.ItemID = item.ItemID
-        inventory.LocationID = locationID
-        inventory("InventoryItemTrackingSelect") = True
-        stock.iInventory.Rows.Add(inventory)
-        Factory.GetiInventoryDataAdapter().Update(stock)
-        inventoryID = inventory.InventoryID
-        Dim lots As New iLotDataSet
-        Dim pallets As New iPalletDataSet
-        For Each n As String In {"1", "2"}
-            Dim lot = lots.iLot.NewiLotRow()
-            lot("LotDescription") = "LOT-" & n
-            lots.iLot.Rows.Add(lot)
-            Dim pallet = pallets.iPallet.NewiPalletRow()
-            pallet("PalletDescription") = "PAL-" & n
-            pallets.iPallet.Rows.Add(pallet)
-        Next
-        Factory.GetiLotDataAdapter().Update(lots)
-        Factory.GetiPalletDataAdapter().Update(pallets)
-        lot1 = lots.iLot(0).LotID : lot2 = lots.iLot(1).LotID
-        pallet1 = pallets.iPallet(0).PalletID : pallet2 = pallets.iPallet(1).PalletID
+        Dim itemID = SaveItem("PUMP-7")
+        siteID = Save(Factory.GetiSiteDataAdapter(), New iSiteDataSet, "SiteName", "North")
+        locationID = Save(Factory.GetiLocationDataAdapter(), New iLocationDataSet, "SiteID", siteID)
+        inventoryID = Save(Factory.GetiInventoryDataAdapter(), New iInventoryDataSet, "ItemID", itemID, "LocationID", locationID, "InventoryItemTrackingSelect", True)
+        lot1 = Save(Factory.GetiLotDataAdapter(), New iLotDataSet, "LotDescription", "LOT-1")
+        lot2 = Save(Factory.GetiLotDataAdapter(), New iLotDataSet, "LotDescription", "LOT-2")
+        pallet1 = Save(Factory.GetiPalletDataAdapter(), New iPalletDataSet, "PalletDescription", "PAL-1")
+        pallet2 = Save(Factory.GetiPalletDataAdapter(), New iPalletDataSet, "PalletDescription", "PAL-2")
     End Sub
 
     Private Function NewTracking(ds As iInventoryItemTrackingDataSet, serial As String, dateCode As String, quantity As Integer, palletID As Long, lotID As Long) As iInventoryItemTrackingDataSet.iInventoryItemTrackingRow
-        Dim row = ds.iInventoryItemTracking.NewiInventoryItemTrackingRow()
-        row("SerialNumber") = serial
-        row("DateCode") = dateCode
-        row("Quantity") = quantity
-        row("CheckOutQuantity") = 0
-        row.InventoryID = inventoryID
-        row.PalletID = palletID
-        row.LotID = lotID
-        ds.iInventoryItemTracking.Rows.Add(row)
-        Return row
+        Return CType(AddRow(ds.iInventoryItemTracking, "SerialNumber", serial, "DateCode", dateCode, "Quantity", quantity, "InventoryID", inventoryID, "PalletID", palletID, "LotID", lotID), iInventoryItemTrackingDataSet.iInventoryItemTrackingRow)
     End Function
 
     Private Shared Function IDs(table As DataTable) As Long()
@@ -247,7 +209,16 @@ Public Class J07TrackingTests
         Assert.Equal(2, adapter.GetRecordCount())
         Assert.Equal(1, New iInventoryItemTrackingDataReader().DeleteByPalletID(pallet2))
         Assert.Equal(1, New iInventoryItemTrackingDataReader().DeleteByLotID(lot2))
-        Assert.Equal(0, New iInventoryItemTrackingDataReader().DeleteByInventoryID(inventoryID))
+        ' no pallet, no lot (0): saved, checked out and saved again
+        Dim loose As New iInventoryItemTrackingDataSet
+        Dim r4 = NewTracking(loose, "SN-004", "2024-03", 1, 0, 0)
+        adapter.Update(loose)
+        r4("Quantity") = 0
+        r4("CheckOutQuantity") = 1
+        adapter.Update(loose)
+        Dim read = ReadAll(New iInventoryItemTrackingDataReader().OpenByInventoryItemTrackingID(r4.InventoryItemTrackingID)).Single()
+        Assert.Equal({1L, 0L, 0L}, {CLng(read(4)), CLng(read(6)), CLng(read(7))})
+        Assert.Equal(1, New iInventoryItemTrackingDataReader().DeleteByInventoryID(inventoryID))
         its = New iItemTrackingDataSet
         itemAdapter.Fill(its, i1)
         its.iItemTracking(0).IsInInventory = False

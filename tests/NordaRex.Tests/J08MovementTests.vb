@@ -12,7 +12,7 @@ Public Class J08MovementTests
         Walk(Factory.GetiInventoryCheckOutDataAdapter(), New iInventoryCheckOutDataReader(), Function() New iInventoryCheckOutDataSet(), "InventoryCheckOutID", "InventoryCheckOutJobNo", {"O1", "O2", "O3"}, {"InventoryItemTrackingID", stock.Tracking})
         Dim contact = Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet(), "ContactLastName", "Smith")
         Walk(Factory.GetiItemCheckOutDataAdapter(), New iItemCheckOutDataReader(), Function() New iItemCheckOutDataSet(), "ItemCheckOutID", "ItemCheckOutSerialNumber", {"S1", "S2", "S3"},
-             {"ItemID", stock.Item, "LocationID", stock.Location, "ContactID", contact, "JobID", Save(Factory.GetiJobDataAdapter(), New iJobDataSet(), "JobNo", "JB-1"),
+             {"ItemID", stock.Item, "LocationID", stock.Location, "ContactID", contact, "JobID", Save(Factory.GetiJobDataAdapter(), New iJobDataSet(), "JobNo", "JB-1", "iEmployeeContactContactID", contact),
              "PalletID", Save(Factory.GetiPalletDataAdapter(), New iPalletDataSet(), "PalletDescription", "P"), "LotID", Save(Factory.GetiLotDataAdapter(), New iLotDataSet(), "LotDescription", "L")})
     End Sub
 
@@ -37,10 +37,11 @@ Public Class J08MovementTests
     <Fact>
     Public Sub InsertNamingAMissingRowThrowsForeignKeyNotFound()
         Dim stock = NewStock(Factory)
+        Dim contact = Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet(), "ContactLastName", "Smith")
         Assert.Throws(Of iInventoryReceiveDataAdapter.iInventoryItemTrackingForeignKeyNotFoundException)(Sub() Save(Factory.GetiInventoryReceiveDataAdapter(), New iInventoryReceiveDataSet(), "InventoryItemTrackingID", 99L))
         ' Every other parent exists, so the check reaches the last one, the location.
         Assert.Throws(Of iItemCheckOutDataAdapter.iLocationForeignKeyNotFoundException)(Sub() Save(Factory.GetiItemCheckOutDataAdapter(), New iItemCheckOutDataSet(), "ItemID", stock.Item, "LocationID", 99L,
-            "ContactID", Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet(), "ContactLastName", "Smith"), "JobID", Save(Factory.GetiJobDataAdapter(), New iJobDataSet(), "JobNo", "JB-1"),
+            "ContactID", contact, "JobID", Save(Factory.GetiJobDataAdapter(), New iJobDataSet(), "JobNo", "JB-1", "iEmployeeContactContactID", contact),
             "PalletID", Save(Factory.GetiPalletDataAdapter(), New iPalletDataSet(), "PalletDescription", "P"), "LotID", Save(Factory.GetiLotDataAdapter(), New iLotDataSet(), "LotDescription", "L")))
     End Sub
 
@@ -49,11 +50,12 @@ Public Class J08MovementTests
         Assert.Throws(Of ArgumentException)(Sub() Factory.GetiInventoryCheckOutDataAdapter().Update(Nothing))
     End Sub
 
-    ''' <summary>A site, location, item, stock level and tracking row, each saved through its own adapter.</summary>
+    ''' <summary>A site, location, item (with its tax and category), stock level and tracking row, each saved through its own adapter.</summary>
     Friend Shared Function NewStock(factory As SimpleDataAdapterFactory) As (Item As Long, Location As Long, Inventory As Long, Tracking As Long)
         Dim site = Save(factory.GetiSiteDataAdapter(), New iSiteDataSet(), "SiteName", "Main")
         Dim location = Save(factory.GetiLocationDataAdapter(), New iLocationDataSet(), "LocationName", "A1", "SiteID", site)
-        Dim item = Save(factory.GetiItemDataAdapter(), New iItemDataSet(), "ItemNo", "W-1")
+        Dim item = Save(factory.GetiItemDataAdapter(), New iItemDataSet(), "ItemNo", "W-1", "TaxID", Save(factory.GetiTaxDataAdapter(), New iTaxDataSet(), "TaxAmount", 10D),
+                        "CategoryID", Save(factory.GetiCategoryDataAdapter(), New iCategoryDataSet(), "CategoryDescription", "C"))
         Dim inventory = Save(factory.GetiInventoryDataAdapter(), New iInventoryDataSet(), "ItemID", item, "LocationID", location, "InventoryInStockQty", 5)
         Return (item, location, inventory, Save(factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet(), "InventoryID", inventory, "Quantity", 5))
     End Function
