@@ -1,7 +1,6 @@
 Public Class J17ContactTests
     Inherits TestDatabase
 
-    ''' <summary>Adds one row (column name, value pairs) to the dataset's table, saves it through the adapter and returns its key.</summary>
     ''' <summary>One column of every row, joined by commas.</summary>
     Private Shared Function Col(ByVal ds As DataSet, ByVal name As String) As String
         Return String.Join(",", ds.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r(name).ToString()))
@@ -39,8 +38,9 @@ Public Class J17ContactTests
         Dim annFileSet As New xContactAttachmentDataSet
         Dim annFile = Save(Factory.GetxContactAttachmentDataAdapter(), annFileSet, "AttachmentFileName", "ann.png", "AttachmentTypeID", photo, "ContactID", ann)
         Dim bobFile = Save(Factory.GetxContactAttachmentDataAdapter(), New xContactAttachmentDataSet, "AttachmentFileName", "bob.doc", "AttachmentTypeID", cv, "ContactID", bob)
-        Dim user1 = Save(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "UserName", "ann", "UserIsActive", True, "ContactID", ann)
-        Dim user2 = Save(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "UserName", "bob", "UserIsActive", True, "ContactID", bob)
+        Dim clerk = Save(Factory.GetxPrivilegesDataAdapter(), New xPrivilegesDataSet, "PrivilegeDescription", "Clerk")
+        Dim user1 = Save(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "UserName", "ann", "UserIsActive", True, "ContactID", ann, "PrivilegeID", clerk)
+        Dim user2 = Save(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "UserName", "bob", "UserIsActive", True, "ContactID", bob, "PrivilegeID", clerk)
         Dim uc1Set As New iUserContactDataSet
         Dim uc1 = Save(Factory.GetiUserContactDataAdapter(), uc1Set, "UserID", user1)
         Dim uc2 = Save(Factory.GetiUserContactDataAdapter(), New iUserContactDataSet, "UserID", user2)
@@ -237,10 +237,10 @@ Public Class J17ContactTests
         adapter.Update(mine)
     End Sub
 
-    ''' <summary>Saves a contact that one row of another table refers to, then deletes the contact.</summary>
-    Private Sub DeleteReferencedContact(ByVal referrer As Object, ByVal referrerSet As DataSet, ByVal column As String)
+    ''' <summary>Saves a contact that one row of another table refers to (with the row's other values), then deletes the contact.</summary>
+    Private Sub DeleteReferencedContact(ByVal referrer As Object, ByVal referrerSet As DataSet, ByVal column As String, ByVal ParamArray others() As Object)
         Dim contact As New xContactsDataSet
-        Save(referrer, referrerSet, column, SaveContact(contact, "C1", "Ann", "Lee", 0, 0, 0))
+        Save(referrer, referrerSet, New Object() {column, SaveContact(contact, "C1", "Ann", "Lee", 0, 0, 0)}.Concat(others).ToArray())
         contact.xContacts(0).Delete()
         Factory.GetxContactsDataAdapter().Update(contact)
     End Sub
@@ -267,8 +267,9 @@ Public Class J17ContactTests
         Save(Factory.GetxContactAttachmentTypeDataAdapter(), fileTypes, "AttachmentTypeDescription", "Photo")
         Save(Factory.GetxDepartmentDataAdapter(), departments, "DepartmentName", "Sales")
         Save(Factory.GetxSalutationDataAdapter(), salutations, "SalutationName", "Ms")
-        Dim user1 = Save(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "UserName", "ann", "ContactID", contactID)
-        Dim user2 = Save(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "UserName", "bob", "ContactID", contactID)
+        Dim clerk = Save(Factory.GetxPrivilegesDataAdapter(), New xPrivilegesDataSet, "PrivilegeDescription", "Clerk")
+        Dim user1 = Save(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "UserName", "ann", "ContactID", contactID, "PrivilegeID", clerk)
+        Dim user2 = Save(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "UserName", "bob", "ContactID", contactID, "PrivilegeID", clerk)
         Save(Factory.GetiUserContactDataAdapter(), links, "UserID", user1)
         Assert.Throws(Of xCompanyTypesDataAdapter.xCompanyTypesDataChangedException)(Sub() ChangeAfterAnother(Factory.GetxCompanyTypesDataAdapter(), types, "CompanyTypeName", "Client"))
         Assert.Throws(Of xCompaniesDataAdapter.xCompaniesDataChangedException)(Sub() ChangeAfterAnother(Factory.GetxCompaniesDataAdapter(), companies, "CompanyName", "Acme Ltd"))
@@ -287,18 +288,23 @@ Public Class J17ContactTests
     Public Sub DeletingACompanyOrContactThatOthersStillUseThrowsInvalidDelete()
         Dim typeID = Save(Factory.GetxCompanyTypesDataAdapter(), New xCompanyTypesDataSet, "CompanyTypeName", "Customer")
         Dim supplier As New xCompaniesDataSet, customer As New xCompaniesDataSet
-        Save(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataSet, "PurchaseOrderNo", "PO1", "iSupplierCompanyID", SaveCompany(supplier, typeID, "Best", "BE2"))
+        Dim order = Save(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataSet, "PurchaseOrderNo", "PO1", "iSupplierCompanyID", SaveCompany(supplier, typeID, "Best", "BE2"))
         Save(Factory.GetiSaleOrderDataAdapter(), New iSaleOrderDataSet, "SaleOrderNo", "SO1", "iCustomerCompanyID", SaveCompany(customer, typeID, "Acme", "AC1"))
         supplier.xCompanies(0).Delete()
         Assert.Throws(Of xCompaniesDataAdapter.iPurchaseOrderInvalidDeleteException)(Sub() Factory.GetxCompaniesDataAdapter().Update(supplier))
         customer.xCompanies(0).Delete()
         Assert.Throws(Of xCompaniesDataAdapter.iSaleOrderInvalidDeleteException)(Sub() Factory.GetxCompaniesDataAdapter().Update(customer))
         Assert.Equal(2, Factory.GetxCompaniesDataAdapter().GetRecordCount())
-        Assert.Throws(Of xContactsDataAdapter.iGoodsReceivedInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetiGoodsReceivedDataAdapter(), New iGoodsReceivedDataSet, "iEmployeeContactContactID"))
-        Assert.Throws(Of xContactsDataAdapter.iJobInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetiJobDataAdapter(), New iJobDataSet, "iEmployeeContactContactID"))
-        Assert.Throws(Of xContactsDataAdapter.iItemCheckOutInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetiItemCheckOutDataAdapter(), New iItemCheckOutDataSet, "ContactID"))
-        Assert.Throws(Of xContactsDataAdapter.iTransactionInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetiTransactionDataAdapter(), New iTransactionDataSet, "ContactID"))
-        Assert.Throws(Of xContactsDataAdapter.xUsersInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "ContactID"))
+        Dim item = SaveItem("W1"), jobs As New iJobDataSet
+        Dim location = Save(Factory.GetiLocationDataAdapter(), New iLocationDataSet, "LocationName", "A1", "SiteID", Save(Factory.GetiSiteDataAdapter(), New iSiteDataSet, "SiteName", "Main"))
+        Dim inventory = Save(Factory.GetiInventoryDataAdapter(), New iInventoryDataSet, "ItemID", item, "LocationID", location)
+        Assert.Throws(Of xContactsDataAdapter.iGoodsReceivedInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetiGoodsReceivedDataAdapter(), New iGoodsReceivedDataSet, "iEmployeeContactContactID", "PurchaseOrderID", order, "ItemID", item))
+        Assert.Throws(Of xContactsDataAdapter.iJobInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetiJobDataAdapter(), jobs, "iEmployeeContactContactID"))
+        Assert.Throws(Of xContactsDataAdapter.iItemCheckOutInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetiItemCheckOutDataAdapter(), New iItemCheckOutDataSet, "ContactID", "ItemID", item, "LocationID", location, "JobID", jobs.iJob(0).JobID,
+            "PalletID", Save(Factory.GetiPalletDataAdapter(), New iPalletDataSet, "PalletDescription", "P"), "LotID", Save(Factory.GetiLotDataAdapter(), New iLotDataSet, "LotDescription", "L")))
+        Assert.Throws(Of xContactsDataAdapter.iTransactionInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetiTransactionDataAdapter(), New iTransactionDataSet, "ContactID",
+            "iTransactionTypeID", Save(Factory.GetiTransactionTypeDataAdapter(), New iTransactionTypeDataSet, "iTransactionTypeNo", "T1", "iTransactionTypeDescription", "Move"), "InventoryItemTrackingID", Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet, "InventoryID", inventory)))
+        Assert.Throws(Of xContactsDataAdapter.xUsersInvalidDeleteException)(Sub() DeleteReferencedContact(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "ContactID", "PrivilegeID", Save(Factory.GetxPrivilegesDataAdapter(), New xPrivilegesDataSet, "PrivilegeDescription", "Clerk")))
         Assert.Equal(5, Factory.GetxContactsDataAdapter().GetRecordCount())
     End Sub
 

@@ -1,34 +1,16 @@
 Public Class J19UserTests
     Inherits TestDatabase
 
-    ''' <summary>Adds a row to a typed table, setting the named columns to the values that follow them.</summary>
-    Private Shared Function AddRow(Of TRow As DataRow)(ByVal row As TRow, ByVal ParamArray values() As Object) As TRow
-        For i As Integer = 0 To values.Length - 1 Step 2
-            row(CStr(values(i))) = values(i + 1)
-        Next
-        row.Table.Rows.Add(row)
-        Return row
-    End Function
-
     Private Function SaveUser(ByVal name As String, ByVal privilegeID As Long, ByVal contactID As Long, ByVal active As Boolean) As Long
-        Dim users As New xUsersDataSet
-        Dim user = AddRow(users.xUsers.NewxUsersRow(), "UserName", name, "UserPassword", "pw", "UserIsActive", active, "PrivilegeID", privilegeID, "ContactID", contactID)
-        Factory.GetxUsersDataAdapter().Update(users)
-        Return user.UserID
+        Return Save(Factory.GetxUsersDataAdapter(), New xUsersDataSet, "UserName", name, "UserPassword", "pw", "UserIsActive", active, "PrivilegeID", privilegeID, "ContactID", contactID)
     End Function
 
     Private Function SavePrivilege(ByVal description As String) As Long
-        Dim privileges As New xPrivilegesDataSet
-        Dim privilege = AddRow(privileges.xPrivileges.NewxPrivilegesRow(), "PrivilegeDescription", description)
-        Factory.GetxPrivilegesDataAdapter().Update(privileges)
-        Return privilege.PrivilegeID
+        Return Save(Factory.GetxPrivilegesDataAdapter(), New xPrivilegesDataSet, "PrivilegeDescription", description)
     End Function
 
     Private Function SaveContact() As Long
-        Dim contacts As New xContactsDataSet
-        Dim contact = AddRow(contacts.xContacts.NewxContactsRow(), "ContactLastName", "Moss", "ContactIsActive", True)
-        Factory.GetxContactsDataAdapter().Update(contacts)
-        Return contact.ContactID
+        Return Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet, "ContactLastName", "Moss", "ContactIsActive", True)
     End Function
 
     <Fact>
@@ -105,8 +87,8 @@ Public Class J19UserTests
 
         ' licences and the licence server: kept and read only
         Dim licenses As New xLicensesDataSet
-        AddRow(licenses.xLicenses.NewxLicensesRow(), "LicenseKey", "SEATS", "LicenseValue", "5")
-        AddRow(licenses.xLicenses.NewxLicensesRow(), "LicenseKey", "SITE", "LicenseValue", "North")
+        AddRow(licenses.xLicenses, "LicenseKey", "SEATS", "LicenseValue", "5")
+        AddRow(licenses.xLicenses, "LicenseKey", "SITE", "LicenseValue", "North")
         Factory.GetxLicensesDataAdapter().Update(licenses)
         licenses = New xLicensesDataSet : Factory.GetxLicensesDataAdapter().Fill(licenses, "SITE")
         Assert.Equal(Of Object)("North", licenses.xLicenses(0)("LicenseValue"))
@@ -120,8 +102,8 @@ Public Class J19UserTests
         Assert.Equal(Of Object)("SITE", vwLicenses.xLicenses.Rows.Cast(Of DataRow).Single()("LicenseKey"))
         Assert.Equal(2, Factory.GetvwLicensesDataAdapter().GetRecordCount("S", ""))
         Dim servers As New xLicenseServerDataSet
-        AddRow(servers.xLicenseServer.NewxLicenseServerRow(), "LicenseServerKey", "HOST-A")
-        AddRow(servers.xLicenseServer.NewxLicenseServerRow(), "LicenseServerKey", "HOST-B")
+        AddRow(servers.xLicenseServer, "LicenseServerKey", "HOST-A")
+        AddRow(servers.xLicenseServer, "LicenseServerKey", "HOST-B")
         Factory.GetxLicenseServerDataAdapter().Update(servers)
         servers = New xLicenseServerDataSet
         Assert.True(Factory.GetxLicenseServerDataAdapter().FillByLicenseServerKey(servers, "HOST-B"))
@@ -131,8 +113,8 @@ Public Class J19UserTests
 
         ' configurations, defaults, status and error log
         Dim configurations As New xConfigurationsDataSet
-        AddRow(configurations.xConfigurations.NewxConfigurationsRow(), "ConfigurationKey", "Printer", "ConfigurationValue", "Laser", "ConfigurationPC", "PC1")
-        AddRow(configurations.xConfigurations.NewxConfigurationsRow(), "ConfigurationKey", "Scanner", "ConfigurationValue", "Wedge", "ConfigurationPC", "PC2")
+        AddRow(configurations.xConfigurations, "ConfigurationKey", "Printer", "ConfigurationValue", "Laser", "ConfigurationPC", "PC1")
+        AddRow(configurations.xConfigurations, "ConfigurationKey", "Scanner", "ConfigurationValue", "Wedge", "ConfigurationPC", "PC2")
         Factory.GetxConfigurationsDataAdapter().Update(configurations)
         configurations = New xConfigurationsDataSet : Factory.GetxConfigurationsDataAdapter().Fill(configurations, "Scanner")
         Assert.Equal(Of Object)("PC2", configurations.xConfigurations(0)("ConfigurationPC"))
@@ -147,8 +129,8 @@ Public Class J19UserTests
         Assert.Equal(2, Factory.GetvwConfigurationsDataAdapter().GetRecordCount("", "", "PC"))
 
         Dim defaults As New xDefaultsDataSet
-        Dim tax = AddRow(defaults.xDefaults.NewxDefaultsRow(), "DefaultKey", "Tax", "DefaultValue", "10")
-        AddRow(defaults.xDefaults.NewxDefaultsRow(), "DefaultKey", "Site", "DefaultValue", "North")
+        Dim tax = CType(AddRow(defaults.xDefaults, "DefaultKey", "Tax", "DefaultValue", "10"), xDefaultsDataSet.xDefaultsRow)
+        AddRow(defaults.xDefaults, "DefaultKey", "Site", "DefaultValue", "North")
         Factory.GetxDefaultsDataAdapter().Update(defaults)
         Dim defaultsRead As New xDefaultsDataSet
         Factory.GetxDefaultsDataAdapter().Fill(defaultsRead, tax.DefaultID)
@@ -164,8 +146,8 @@ Public Class J19UserTests
         Assert.Equal(2, Factory.GetvwDefaultsDataAdapter().GetRecordCount(""))
 
         Dim statuses As New xStatusDataSet
-        AddRow(statuses.xStatus.NewxStatusRow(), "StatusDescription", "Open")
-        Dim closed = AddRow(statuses.xStatus.NewxStatusRow(), "StatusDescription", "Closed")
+        AddRow(statuses.xStatus, "StatusDescription", "Open")
+        Dim closed = CType(AddRow(statuses.xStatus, "StatusDescription", "Closed"), xStatusDataSet.xStatusRow)
         Factory.GetxStatusDataAdapter().Update(statuses)
         Dim statusRead As New xStatusDataSet
         Assert.True(Factory.GetxStatusDataAdapter().FillByStatusID(statusRead, closed.StatusID))
@@ -181,8 +163,8 @@ Public Class J19UserTests
         Assert.Equal(2, Factory.GetvwStatusDataAdapter().GetRecordCount("O"))
 
         Dim log As New xErrorLoggingDataSet
-        AddRow(log.xErrorLogging.NewxErrorLoggingRow(), "UserID", anna)
-        AddRow(log.xErrorLogging.NewxErrorLoggingRow(), "UserID", anna)
+        AddRow(log.xErrorLogging, "UserID", anna)
+        AddRow(log.xErrorLogging, "UserID", anna)
         Factory.GetxErrorLoggingDataAdapter().Update(log)
         Dim logRead As New xErrorLoggingDataSet
         Factory.GetxErrorLoggingDataAdapter().FillByUserID(logRead, anna)
@@ -241,7 +223,7 @@ Public Class J19UserTests
         Dim privilege = SavePrivilege("Clerk")
         Dim user = SaveUser("anna", privilege, SaveContact(), True)
         Dim log As New xErrorLoggingDataSet
-        AddRow(log.xErrorLogging.NewxErrorLoggingRow(), "UserID", user)
+        AddRow(log.xErrorLogging, "UserID", user)
         Factory.GetxErrorLoggingDataAdapter().Update(log)
         Dim users As New xUsersDataSet
         Factory.GetxUsersDataAdapter().Fill(users, user)
@@ -257,10 +239,10 @@ Public Class J19UserTests
     <Fact>
     Public Sub AUserOrLogEntryNamingNoRowIsNotSaved()
         Dim users As New xUsersDataSet
-        AddRow(users.xUsers.NewxUsersRow(), "UserName", "anna", "PrivilegeID", 99L, "ContactID", SaveContact())
+        AddRow(users.xUsers, "UserName", "anna", "PrivilegeID", 99L, "ContactID", SaveContact())
         Assert.Throws(Of xUsersDataAdapter.xPrivilegesForeignKeyNotFoundException)(Sub() Factory.GetxUsersDataAdapter().Update(users))
         Dim log As New xErrorLoggingDataSet
-        AddRow(log.xErrorLogging.NewxErrorLoggingRow(), "UserID", 99L)
+        AddRow(log.xErrorLogging, "UserID", 99L)
         Assert.Throws(Of xErrorLoggingDataAdapter.xUsersForeignKeyNotFoundException)(Sub() Factory.GetxErrorLoggingDataAdapter().Update(log))
         Assert.Equal(0, Factory.GetxUsersDataAdapter().GetRecordCount())
         Assert.Equal(0, Factory.GetxErrorLoggingDataAdapter().GetRecordCount())
