@@ -3,9 +3,9 @@ Public Class J10PurchaseOrderTests
 
     <Fact>
     Public Sub PurchaseOrdersAndGoodsReceivedAreSavedReadChangedAndDeleted()
-        Dim item = J08MovementTests.NewStock(Factory).Item
-        Dim supplier = J08MovementTests.Save(Factory.GetxCompaniesDataAdapter(), New xCompaniesDataSet(), "CompanyName", "Acme")
-        Dim employee = J08MovementTests.Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet(), "ContactLastName", "Smith")
+        Dim item = SaveItem("W-1")
+        Dim supplier = Save(Factory.GetxCompaniesDataAdapter(), New xCompaniesDataSet(), "CompanyName", "Acme")
+        Dim employee = Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet(), "ContactLastName", "Smith")
         J08MovementTests.Walk(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataReader(), Function() New iPurchaseOrderDataSet(), "PurchaseOrderID", "PurchaseOrderNo", {"PO-1", "PO-2", "PO-3"}, {"iSupplierCompanyID", supplier},
             Sub(po1, po2)
                 View(Factory.GetvwPurchaseOrderDataAdapter(), New vwPurchaseOrderDataReader(), Function() New vwPurchaseOrderDataSet(), 2, "PO", False)
@@ -37,7 +37,7 @@ Public Class J10PurchaseOrderTests
     <Fact>
     Public Sub UpdateOfARowChangedByAnotherThrowsDataChanged()
         Dim adapter = Factory.GetiInventoryNewPOItemDataAdapter()
-        Dim id = CInt(J08MovementTests.Save(adapter, New iInventoryNewPOItemDataSet(), "NewPONo", "NP-1"))
+        Dim id = CInt(Save(adapter, New iInventoryNewPOItemDataSet(), "NewPONo", "NP-1"))
         Dim mine As New iInventoryNewPOItemDataSet(), theirs As New iInventoryNewPOItemDataSet()
         adapter.Fill(mine, id)
         adapter.Fill(theirs, id)
@@ -49,12 +49,12 @@ Public Class J10PurchaseOrderTests
 
     <Fact>
     Public Sub DeleteOfAnOrderStillReferencedThrowsInvalidDelete()
-        Dim item = J08MovementTests.NewStock(Factory).Item
+        Dim item = SaveItem("W-1")
         Dim orders = Factory.GetiPurchaseOrderDataAdapter()
-        Dim po = J08MovementTests.Save(orders, New iPurchaseOrderDataSet(), "PurchaseOrderNo", "PO-1", "iSupplierCompanyID", J08MovementTests.Save(Factory.GetxCompaniesDataAdapter(), New xCompaniesDataSet(), "CompanyName", "Acme"))
-        J08MovementTests.Save(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataSet(), "PurchaseOrderID", po, "ItemID", item)
+        Dim po = Save(orders, New iPurchaseOrderDataSet(), "PurchaseOrderNo", "PO-1", "iSupplierCompanyID", Save(Factory.GetxCompaniesDataAdapter(), New xCompaniesDataSet(), "CompanyName", "Acme"))
+        Save(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataSet(), "PurchaseOrderID", po, "ItemID", item)
         Dim received = New iGoodsReceivedDataSet()
-        J08MovementTests.Save(Factory.GetiGoodsReceivedDataAdapter(), received, "PurchaseOrderID", po, "ItemID", item, "iEmployeeContactContactID", J08MovementTests.Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet(), "ContactLastName", "Smith"))
+        Save(Factory.GetiGoodsReceivedDataAdapter(), received, "PurchaseOrderID", po, "ItemID", item, "iEmployeeContactContactID", Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet(), "ContactLastName", "Smith"))
         Dim ds As New iPurchaseOrderDataSet()
         orders.Fill(ds, po)
         ds.iPurchaseOrder(0).Delete()
@@ -66,12 +66,12 @@ Public Class J10PurchaseOrderTests
 
     <Fact>
     Public Sub InsertNamingAMissingRowThrowsForeignKeyNotFound()
-        Dim item = J08MovementTests.NewStock(Factory).Item
-        Dim po = J08MovementTests.Save(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataSet(), "PurchaseOrderNo", "PO-1", "iSupplierCompanyID", J08MovementTests.Save(Factory.GetxCompaniesDataAdapter(), New xCompaniesDataSet(), "CompanyName", "Acme"))
-        Assert.Throws(Of iPurchaseOrderDataAdapter.xCompaniesForeignKeyNotFoundException)(Sub() J08MovementTests.Save(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataSet(), "iSupplierCompanyID", 99L))
-        Assert.Throws(Of iPurchaseOrderItemDataAdapter.iItemForeignKeyNotFoundException)(Sub() J08MovementTests.Save(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataSet(), "PurchaseOrderID", po, "ItemID", 99L))
+        Dim item = SaveItem("W-1")
+        Dim po = Save(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataSet(), "PurchaseOrderNo", "PO-1", "iSupplierCompanyID", Save(Factory.GetxCompaniesDataAdapter(), New xCompaniesDataSet(), "CompanyName", "Acme"))
+        Assert.Throws(Of iPurchaseOrderDataAdapter.xCompaniesForeignKeyNotFoundException)(Sub() Save(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataSet(), "iSupplierCompanyID", 99L))
+        Assert.Throws(Of iPurchaseOrderItemDataAdapter.iItemForeignKeyNotFoundException)(Sub() Save(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataSet(), "PurchaseOrderID", po, "ItemID", 99L))
         ' The order and the item exist, so the check reaches the last parent, the employee.
-        Assert.Throws(Of iGoodsReceivedDataAdapter.xContactsForeignKeyNotFoundException)(Sub() J08MovementTests.Save(Factory.GetiGoodsReceivedDataAdapter(), New iGoodsReceivedDataSet(), "PurchaseOrderID", po, "ItemID", item, "iEmployeeContactContactID", 99L))
+        Assert.Throws(Of iGoodsReceivedDataAdapter.xContactsForeignKeyNotFoundException)(Sub() Save(Factory.GetiGoodsReceivedDataAdapter(), New iGoodsReceivedDataSet(), "PurchaseOrderID", po, "ItemID", item, "iEmployeeContactContactID", 99L))
     End Sub
 
     <Fact>

@@ -307,11 +307,14 @@ Public Class J12JobTests
     <Fact>
     Public Sub JobStillReferencedCannotBeDeleted()
         Dim withItem = SaveJob("J-1"), withCheckOut = SaveJob("J-2")
+        Dim item = SaveItem("A1")
         Dim lines As New iJobItemDataSet
-        AddJobItem(lines, withItem, SaveItem("A1"), 1)
+        AddJobItem(lines, withItem, item, 1)
         Factory.GetiJobItemDataAdapter().Update(lines)
         Dim checkOuts As New iItemCheckOutDataSet
-        AddRow(checkOuts.iItemCheckOut, "ItemCheckOutDateTime", New Date(2024, 5, 1), "ItemCheckOutIsReturned", False, "JobID", withCheckOut)
+        AddRow(checkOuts.iItemCheckOut, "ItemCheckOutDateTime", New Date(2024, 5, 1), "ItemCheckOutIsReturned", False, "JobID", withCheckOut, "ItemID", item, "ContactID", SaveContact(),
+               "LocationID", Save(Factory.GetiLocationDataAdapter(), New iLocationDataSet, "LocationName", "Bay 1", "SiteID", Save(Factory.GetiSiteDataAdapter(), New iSiteDataSet, "SiteName", "North")),
+               "PalletID", Save(Factory.GetiPalletDataAdapter(), New iPalletDataSet, "PalletDescription", "P"), "LotID", Save(Factory.GetiLotDataAdapter(), New iLotDataSet, "LotDescription", "L"))
         Factory.GetiItemCheckOutDataAdapter().Update(checkOuts)
 
         Dim jobs As New iJobDataSet

@@ -1,28 +1,11 @@
 Public Class J15StagingTests
     Inherits TestDatabase
 
-    ''' <summary>Saves an item, its stock row and one tracked lot of it; returns the stock and tracking keys.</summary>
+    ''' <summary>Saves an item, a site and location, its stock row there and one tracked lot of it; returns the stock and tracking keys.</summary>
     Private Function SaveStock(ByVal itemNo As String, ByVal qty As Integer) As Long()
-        Dim items As New iItemDataSet
-        Dim item = items.iItem.NewiItemRow()
-        item("ItemNo") = itemNo
-        items.iItem.AddiItemRow(item)
-        Factory.GetiItemDataAdapter().Update(items)
-        Dim stock As New iInventoryDataSet
-        Dim inv = stock.iInventory.NewiInventoryRow()
-        inv.ItemID = item.ItemID
-        inv("InventoryInStockQty") = qty
-        stock.iInventory.AddiInventoryRow(inv)
-        Factory.GetiInventoryDataAdapter().Update(stock)
-        Dim tracking As New iInventoryItemTrackingDataSet
-        Dim t = tracking.iInventoryItemTracking.NewiInventoryItemTrackingRow()
-        t.InventoryID = inv.InventoryID
-        t("SerialNumber") = "SN-" & itemNo
-        t("Quantity") = qty
-        t("CheckOutQuantity") = 1
-        tracking.iInventoryItemTracking.AddiInventoryItemTrackingRow(t)
-        Factory.GetiInventoryItemTrackingDataAdapter().Update(tracking)
-        Return {inv.InventoryID, t.InventoryItemTrackingID}
+        Dim location = Save(Factory.GetiLocationDataAdapter(), New iLocationDataSet, "LocationName", "Bay " & itemNo, "SiteID", Save(Factory.GetiSiteDataAdapter(), New iSiteDataSet, "SiteName", "Site " & itemNo))
+        Dim inventoryID = Save(Factory.GetiInventoryDataAdapter(), New iInventoryDataSet, "ItemID", SaveItem(itemNo), "LocationID", location, "InventoryInStockQty", qty)
+        Return {inventoryID, Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet, "InventoryID", inventoryID, "SerialNumber", "SN-" & itemNo, "Quantity", qty, "CheckOutQuantity", 1)}
     End Function
 
     Private Function StageInventory(ByVal inventoryID As Long, ByVal selected As Boolean) As iTempInventoryDataSet

@@ -11,19 +11,12 @@ Public Class J16TransactionLogTests
         Return ds
     End Function
 
-    ''' <summary>Saves a contact and a tracked stock row; returns their keys.</summary>
+    ''' <summary>Saves a contact and a tracked stock row (of an item in a location of a site of its own); returns their keys.</summary>
     Private Function SaveContactAndTracking(ByVal name As String) As Long()
-        Dim contacts As New xContactsDataSet
-        Dim c = contacts.xContacts.NewxContactsRow()
-        c("ContactFirstName") = name
-        contacts.xContacts.AddxContactsRow(c)
-        Factory.GetxContactsDataAdapter().Update(contacts)
-        Dim tracking As New iInventoryItemTrackingDataSet
-        Dim t = tracking.iInventoryItemTracking.NewiInventoryItemTrackingRow()
-        t("SerialNumber") = "SN-" & name
-        tracking.iInventoryItemTracking.AddiInventoryItemTrackingRow(t)
-        Factory.GetiInventoryItemTrackingDataAdapter().Update(tracking)
-        Return {c.ContactID, t.InventoryItemTrackingID}
+        Dim location = Save(Factory.GetiLocationDataAdapter(), New iLocationDataSet, "LocationName", "Bay " & name, "SiteID", Save(Factory.GetiSiteDataAdapter(), New iSiteDataSet, "SiteName", "Site " & name))
+        Dim inventoryID = Save(Factory.GetiInventoryDataAdapter(), New iInventoryDataSet, "ItemID", SaveItem("W-" & name), "LocationID", location)
+        Return {Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet, "ContactFirstName", name),
+                Save(Factory.GetiInventoryItemTrackingDataAdapter(), New iInventoryItemTrackingDataSet, "InventoryID", inventoryID, "SerialNumber", "SN-" & name)}
     End Function
 
     Private Function Log(ByVal typeID As Long, ByVal contactID As Long, ByVal trackingID As Long, ByVal qty As Integer) As iTransactionDataSet
