@@ -40,15 +40,11 @@ Public MustInherit Class TestDatabase
 
     ''' <summary>Saves an item under a tax and a category of its own (or the given ones) and gives its key.</summary>
     Protected Function SaveItem(ByVal itemNo As String, ByVal ParamArray pairs() As Object) As Long
-        Dim ds As New iItemDataSet
-        Dim row = AddRow(ds.iItem, "ItemNo", itemNo, "ItemAltNo", itemNo & "-ALT", "ItemDescription", "Item " & itemNo)
-        If Not pairs.Contains("TaxID") Then row("TaxID") = Save(Factory.GetiTaxDataAdapter(), New iTaxDataSet, "TaxAmount", 10D)
-        If Not pairs.Contains("CategoryID") Then row("CategoryID") = Save(Factory.GetiCategoryDataAdapter(), New iCategoryDataSet, "CategoryDescription", "Category of " & itemNo)
-        For i As Integer = 0 To pairs.Length - 1 Step 2
-            row(CStr(pairs(i))) = pairs(i + 1)
-        Next
-        Factory.GetiItemDataAdapter().Update(ds)
-        Return CLng(row("ItemID"))
+        Dim values As New List(Of Object) From {"ItemNo", itemNo, "ItemAltNo", itemNo & "-ALT", "ItemDescription", "Item " & itemNo}
+        If Not pairs.Contains("TaxID") Then values.AddRange({"TaxID", Save(Factory.GetiTaxDataAdapter(), New iTaxDataSet, "TaxAmount", 10D)})
+        If Not pairs.Contains("CategoryID") Then values.AddRange({"CategoryID", Save(Factory.GetiCategoryDataAdapter(), New iCategoryDataSet, "CategoryDescription", "Category of " & itemNo)})
+        values.AddRange(pairs)
+        Return Save(Factory.GetiItemDataAdapter(), New iItemDataSet, values.ToArray())
     End Function
 
     ''' <summary>The rows of a reader, each as its values.</summary>
