@@ -17,6 +17,7 @@ Implements IvwItemLowStockDataAdapter
 	' private members that implement IDataAdapter and RecordCount
 	Private vwItemLowStockSet As vwItemLowStockDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -124,6 +125,7 @@ Implements IvwItemLowStockDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -260,8 +262,8 @@ Implements IvwItemLowStockDataAdapter
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
 		Dim dataTables As System.Data.DataTable()
 
-		ReDim dataTables(dataSet.Tables.Count)
-		dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+		ReDim dataTables(dataSet.Tables.Count - 1)
+		dataSet.Tables.CopyTo(dataTables, 0)
 		Return dataTables
 	End Function
 
@@ -310,13 +312,12 @@ Implements IvwItemLowStockDataAdapter
 		If fillDataParameters Is Nothing Then
 			' setup parameter objects
 			GetFillParameters()
-
-			fillDataParameters(0).Value = strItemNo
-			fillDataParameters(1).Value = strItemDesc
-			fillDataParameters(2).Value = strItemCategory
-			fillDataParameters(3).Value = strItemType
-
 		End If
+
+		fillDataParameters(0).Value = strItemNo
+		fillDataParameters(1).Value = strItemDesc
+		fillDataParameters(2).Value = strItemCategory
+		fillDataParameters(3).Value = strItemType
 
 		Return
 	End Sub
@@ -346,6 +347,7 @@ Implements IvwItemLowStockDataAdapter
 
 		reverseOrderString = GetOrderString(Order, False)
 
+		Dim rowsBefore As Integer = dataSet.iInventory.Rows.Count
 		Try
 			' execute command object, no paging
 			executePrivate(0, -1)
@@ -353,8 +355,7 @@ Implements IvwItemLowStockDataAdapter
 			Cleanup()
 		End Try
 
-		' This always returns 0, not the number of rows loaded; GetRecordCount gives the count.
-		Return 0
+		Return dataSet.iInventory.Rows.Count - rowsBefore
 	End Function
 
 	' Fill by Parameters, with paging 
@@ -414,10 +415,9 @@ Implements IvwItemLowStockDataAdapter
 
 		' Each LIKE wraps its filter in '%', which gives a substring match. A NULL item number,
 		' description, category or type never matches, so such rows are never counted. These
-		' conditions mirror executePrivate, but they omit the Filter string and alias iInventory
-		' as T1.
-		Dim stmWhereString As String = " WHERE (T2.[ItemNo] like '%' + @strItemNo + '%') AND (T2.[ItemDescription] like '%' + @strItemDesc + '%') AND (T3.[CategoryDescription] like '%' + @strItemCategory + '%') AND (T2.[ItemType] like '%' + @strItemType + '%') AND (T1.[InventoryInStockQty] <= T1.[InventoryMinStockQty]) AND (T1.[InventoryMinStockQty] <> T1.[InventoryMaxStockQty]) AND (T2.[ItemIsInactive] = 0)"
-		scmdbuf = "SELECT COUNT(*) " + "FROM (([iInventory] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID]) INNER JOIN [iCategory] T3 ON T3.[CategoryID] = T2.[CategoryID])" + stmWhereString + "  "
+		' conditions, the Filter string and the TM1 alias mirror executePrivate.
+		Dim stmWhereString As String = " WHERE " + filterString + "  (T2.[ItemNo] like '%' + @strItemNo + '%') AND (T2.[ItemDescription] like '%' + @strItemDesc + '%') AND (T3.[CategoryDescription] like '%' + @strItemCategory + '%') AND (T2.[ItemType] like '%' + @strItemType + '%') AND (TM1.[InventoryInStockQty] <= TM1.[InventoryMinStockQty]) AND (TM1.[InventoryMinStockQty] <> TM1.[InventoryMaxStockQty]) AND (T2.[ItemIsInactive] = 0)"
+		scmdbuf = "SELECT COUNT(*) " + "FROM (([iInventory] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iCategory] T3 ON T3.[CategoryID] = T2.[CategoryID])" + stmWhereString + "  "
 
 		cmiInventorySelect1 = connDefault.GetCommand(scmdbuf, False)
 
@@ -467,23 +467,22 @@ Implements IvwItemLowStockDataAdapter
 
 	' Fill method (IDataAdapter interface implementation)
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwItemLowStockDataAdapter.Fill
-		' Assigning to the typed field casts implicitly, so a DataSet that is not a
-		' vwItemLowStockDataSet raises InvalidCastException here. The filter values come from an
-		' earlier parameterised fill.
-		vwItemLowStockSet = dataSet
+		' A DataSet that is not a vwItemLowStockDataSet is filled through a new typed set, which is
+		' then merged into it. The filter values come from an earlier parameterised fill.
+		vwItemLowStockSet = TryCast(dataSet, vwItemLowStockDataSet)
 		If Not vwItemLowStockSet Is Nothing Then
 			Return Fill(vwItemLowStockSet)
 		Else
 			vwItemLowStockSet = New vwItemLowStockDataSet()
 			Fill(vwItemLowStockSet)
 			dataSet.Merge(vwItemLowStockSet)
-			Return 0
+			Return vwItemLowStockSet.iInventory.Rows.Count
 		End If
 	End Function
 
 	' FillPage method (IvwItemLowStockDataAdapter interface implementation)
 	Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwItemLowStockDataAdapter.FillPage
-		vwItemLowStockSet = dataSet
+		vwItemLowStockSet = TryCast(dataSet, vwItemLowStockDataSet)
 		If Not vwItemLowStockSet Is Nothing Then
 			Return FillPage(vwItemLowStockSet, startRow, maxRows)
 		Else
@@ -500,7 +499,7 @@ Implements IvwItemLowStockDataAdapter
 		' when none exist yet. A parameter whose Value was never set makes ToString throw
 		' NullReferenceException.
 		If Not (fillDataParameters Is Nothing) Then
-			Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), fillDataParameters(3).Value.ToString())
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), fillDataParameters(3).Value.ToString())
 		Else
 			Throw New System.ArgumentException()
 		End If
@@ -791,11 +790,11 @@ Implements IvwItemLowStockDataAdapter
 		m_CategoryDescription = ""
 
 
-		If (Transaction Is Nothing) Then
+		If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
 			' Without an explicit transaction, the one stored in the thread's named slot is used,
-			' and an empty slot leaves Transaction as Nothing. Once set, it is kept for later
-			' calls, since this only runs while Transaction is Nothing.
+			' and an empty slot leaves Transaction as Nothing. It is read again on each call.
 			Transaction = Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 		End If
 
 
