@@ -13,6 +13,7 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
 #Region "Private Members"
     Private vwAssemblyKitItemByAssemblyKitIDItemIDSet As vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -84,6 +85,7 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -194,9 +196,9 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements IDataAdapter.FillSchema
 
         Dim rowCount As Integer = dataSet.Tables.Count
-        Dim returnTable As System.Data.DataTable() = New System.Data.DataTable(rowCount) {}
+        Dim returnTable As System.Data.DataTable() = New System.Data.DataTable(rowCount - 1) {}
 
-        dataSet.Tables.CopyTo(returnTable, rowCount)
+        dataSet.Tables.CopyTo(returnTable, 0)
         Return returnTable
 
     End Function
@@ -264,14 +266,14 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
         ' construction take effect here.
         Me.orderString = vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter.GetOrderString(Order, True)
         Me.reverseOrderString = vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter.GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iAssemblyKitItem.Rows.Count
         Try
             Call executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
 
-        ' Returns 0 whatever the number of rows loaded. Use GetRecordCount to get a count.
-        Return 0
+        Return dataSet.iAssemblyKitItem.Rows.Count - rowsBefore
 
     End Function
 
@@ -326,11 +328,9 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
 
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-        ' The count applies only the key conditions, not Filter, and it queries the table
-        ' without the TM1 alias.
-        Dim whereString As String = " WHERE " + "([ItemID] = @longItemID) AND (" + "[AssemblyKitID] = @longAssemblyKitID" + ")"
+        Dim whereString As String = " WHERE " + filterString + "  " + "([ItemID] = @longItemID) AND (" + "[AssemblyKitID] = @longAssemblyKitID" + ")"
 
-        scmdbuf = "SELECT COUNT(*) FROM [iAssemblyKitItem]" + whereString + "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iAssemblyKitItem] TM1" + whereString + "  "
         cmiAssemblyKitItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         ' Parameters are added only when the command has none, so a command that already
         ' carries them is not given a second set. Their values are then set by position.
@@ -370,7 +370,7 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
             genericDataSet = New vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
             Fill(genericDataSet)
             dataSet.Merge(genericDataSet)
-            Return 0
+            Return genericDataSet.iAssemblyKitItem.Rows.Count
         End If
 
     End Function
@@ -397,7 +397,7 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
         ' by an earlier keyed Fill, FillPage or GetRecordCount. It throws ArgumentException
         ' when no such call has created them.
         If Not (Me.fillDataParameters Is Nothing) Then
-            Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString), Long.Parse(Me.fillDataParameters(1).Value.ToString))
+            Return Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString), Long.Parse(Me.fillDataParameters(1).Value.ToString))
         Else
             Throw New ArgumentException
         End If
@@ -577,10 +577,11 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
         m_AssemblyKitID = 0
 
         'Get current thread transaction: used when caller code has not set the Transaction
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             ' When no transaction was assigned, the one stored in the thread's named data slot
             ' is used, so calls on the same thread can share it.
             Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
 
     End Sub
@@ -598,6 +599,7 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataReader
 
 #Region "Private Members"
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -638,6 +640,7 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataReader
 #Region "Initialization"
 
     Private Sub init_reader()
+        If Not (dsDefault Is Nothing) Then Dispose()
         Initialize()
         orderString = vwAssemblyKitItemByAssemblyKitIDItemIDDataReader.GetOrderString(Order, True)
         reverseOrderString = vwAssemblyKitItemByAssemblyKitIDItemIDDataReader.GetOrderString(Order, False)
@@ -663,6 +666,7 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 #End Region
@@ -712,10 +716,10 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataReader
             Try
                 ' Each step sits in a Finally, so the connection is closed and the store
                 ' disposed even if an earlier step throws.
-                iAssemblyKitItemSelect3.Close()
+                If Not (iAssemblyKitItemSelect3 Is Nothing) Then iAssemblyKitItemSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If Not (connDefault Is Nothing) Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -839,7 +843,7 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataReader
 #Region "Cleanup"
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not (dsDefault Is Nothing) Then dsDefault.Dispose()
     End Sub
 
 #End Region
@@ -860,8 +864,9 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataReader
         m_WhereString = ""
 
         'Get current thread transaction: used when caller code has not set the Transaction
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
 
     End Sub
