@@ -12,6 +12,7 @@ Public Class eaAssetAttachmentDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -23,6 +24,7 @@ Public Class eaAssetAttachmentDataReader
     Private cmeaAssetAttachmentDelete3 As ReadWriteCommand
 
     Private Sub init_reader()
+        If connDefault IsNot Nothing Then Dispose()
         Initialize()
         dsDefault = New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
         m_Disposed = False
@@ -40,6 +42,7 @@ Public Class eaAssetAttachmentDataReader
 
         Set
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -133,7 +136,7 @@ Public Class eaAssetAttachmentDataReader
                 ' The connection is closed and the DataStore disposed even if closing the
                 ' reader throws.
                 Try
-                    connDefault.Close
+                    If connDefault IsNot Nothing Then connDefault.Close
                 Finally
                     Cleanup
                 End Try
@@ -149,7 +152,7 @@ Public Class eaAssetAttachmentDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose
+        If dsDefault IsNot Nothing Then dsDefault.Dispose
     End Sub
 
     Private Sub Initialize()
@@ -157,8 +160,10 @@ Public Class eaAssetAttachmentDataReader
         m_Closed = False
         scmdbuf = ""
         ' An explicitly set Transaction takes precedence. Only when it is empty is the
-        ' transaction stored in the thread's named data slot joined. Once taken from the slot,
-        ' it stays in the property for later calls on this instance.
-        If Transaction Is Nothing Then Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+        ' transaction stored in the thread's named data slot joined, read again on each call.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
+        End If
     End Sub
 End Class
