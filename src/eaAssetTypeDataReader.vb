@@ -15,6 +15,7 @@ Public Class eaAssetTypeDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -26,6 +27,7 @@ Public Class eaAssetTypeDataReader
     Private cmeaAssetTypeDelete3 As ReadWriteCommand
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         ' Initialize must run before the connection is fetched so that a transaction found on the
         ' thread is already in place.
         Initialize()
@@ -43,6 +45,7 @@ Public Class eaAssetTypeDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -137,7 +140,7 @@ Public Class eaAssetTypeDataReader
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -150,7 +153,7 @@ Public Class eaAssetTypeDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
@@ -159,10 +162,11 @@ Public Class eaAssetTypeDataReader
 
         scmdbuf = ""
 
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             ' When no transaction was set, this joins whatever transaction is stored in the
             ' thread's named slot, so reads and deletes take part in it.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
 
