@@ -12,6 +12,7 @@ Public Class eaDiscrepancyDataReader
 
     'User can set this to use a specific transaction for the reads
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private m_TransactionFromSlot As Boolean
 
     Private scmdbuf As String
     Private m_Disposed As Boolean
@@ -26,6 +27,7 @@ Public Class eaDiscrepancyDataReader
     Private cmeaDiscrepancyDelete3 As Deklarit.Data.ReadWriteCommand
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", _
                                                 Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -45,6 +47,7 @@ Public Class eaDiscrepancyDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            m_TransactionFromSlot = False
         End Set
     End Property
 
@@ -246,9 +249,9 @@ Public Class eaDiscrepancyDataReader
                 ' The nested Finally blocks close the connection and dispose the DataStore even
                 ' when closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
-                    Cleanup()
+                    If Not dsDefault Is Nothing Then Cleanup()
                 End Try
             End Try
         End If
@@ -271,11 +274,12 @@ Public Class eaDiscrepancyDataReader
         m_Closed = False
         scmdbuf = ""
 
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse m_TransactionFromSlot) Then
             ' A transaction set through the Transaction property wins. Otherwise the one stored in
-            ' this thread's named slot is picked up, and it stays on this instance for later
-            ' calls.
-            Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            ' this thread's named slot is picked up, and it is read again on each later
+            ' call.
+            daCurrentTransaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            m_TransactionFromSlot = True
         End If
     End Sub
 End Class
