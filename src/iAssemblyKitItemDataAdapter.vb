@@ -4,6 +4,7 @@ Imports System.Data.Common
 Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKitItemDataAdapter
     Private iAssemblyKitItemSet As iAssemblyKitItemDataSet
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
     Private rowiAssemblyKitItem As iAssemblyKitItemDataSet.iAssemblyKitItemRow
     Private fillDataParameters As DbParameter() 'Parameters for Fill method
     ''' <summary>
@@ -49,6 +50,7 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -87,8 +89,8 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim ret(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(ret, dataSet.Tables.Count)
+        Dim ret(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(ret, 0)
         Return ret
     End Function
     #End Region
@@ -103,6 +105,7 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As iAssemblyKitItemDataSet, ByVal assemblyKitItemID As Long) As Integer Implements IiAssemblyKitItemDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iAssemblyKitItem.Rows.Count
         If Not FillByAssemblyKitItemID(dataSet, assemblyKitItemID) Then
             ' Unlike FillByAssemblyKitItemID, this overload treats a missing row as an error.
             Throw New iAssemblyKitItemNotFoundException( _
@@ -112,7 +115,7 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
                  ) _
             )
         End If
-        Return 0
+        Return dataSet.iAssemblyKitItem.Rows.Count - rowsBefore
     End Function
     #End Region
 
@@ -121,8 +124,9 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
         ' Once GetFillParameters has created the parameter array, Fill loads by that key.
         ' Parameter 0 must then hold an integer value: Long.Parse throws otherwise, and a missing
         ' row raises the not-found exception.
+        Dim rowsBefore As Integer = dataSet.iAssemblyKitItem.Rows.Count
         If Not (fillDataParameters Is Nothing) Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Try
                 InitializeMembers()
@@ -135,7 +139,7 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
                 Cleanup()
             End Try
         End If
-        Return 0
+        Return dataSet.iAssemblyKitItem.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillByAssemblyKitItemID(ByVal dataSet As iAssemblyKitItemDataSet, ByVal assemblyKitItemID As Long) As Boolean Implements IiAssemblyKitItemDataAdapter.FillByAssemblyKitItemID
@@ -235,7 +239,7 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
             iAssemblyKitItemSet = New iAssemblyKitItemDataSet()
             Fill(iAssemblyKitItemSet)
             dataSet.Merge(iAssemblyKitItemSet)
-            Return 0
+            Return iAssemblyKitItemSet.iAssemblyKitItem.Rows.Count
         End If
     End Function
     #End Region
@@ -293,8 +297,9 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
 
 
     Public Overridable Overloads Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiAssemblyKitItemDataAdapter.Update
+        Dim typedSet As iAssemblyKitItemDataSet = CType(dataSet, iAssemblyKitItemDataSet)
         InitializeMembers()
-        iAssemblyKitItemSet = CType(dataSet, iAssemblyKitItemDataSet)
+        iAssemblyKitItemSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         If Not iAssemblyKitItemSet Is Nothing Then
             Try
@@ -320,8 +325,8 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
                 Next
                 ' Changes are accepted only after every changed row was written. Any exception
                 ' rolls back the whole batch and leaves the row states untouched for a retry.
-                dataSet.AcceptChanges()
                 connDefault.Commit()
+                dataSet.AcceptChanges()
             Catch ex As Exception
                 connDefault.Rollback()
                 ' The transaction is rolled back before the exception reaches the caller. The
@@ -333,6 +338,7 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
         Else
             ' Also reached when the DataSet is not an iAssemblyKitItemDataSet, because CType on a
             ' reference type throws instead of yielding Nothing.
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
 
@@ -494,9 +500,12 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
         rmIassemblykititem4 = cmIassemblykititem4.FetchData()
         If Not (cmIassemblykititem4.ForeignKeyError OrElse cmIassemblykititem4.DupKey) Then
             ' SCOPE_IDENTITY returns a decimal, so it is read as decimal and narrowed; for example
-            ' 1234D becomes 1234L. The reader is closed only on this path.
+            ' 1234D becomes 1234L.
             rowiAssemblyKitItem.AssemblyKitItemID = Convert.ToInt64(rmIassemblykititem4.GetDecimal(0))
-            rmIassemblykititem4.Close()
+        End If
+        rmIassemblykititem4.Close()
+        If cmIassemblykititem4.DupKey Then
+            Throw New ConstraintException(String.Format(Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iAssemblyKitItem")))
         End If
         If cmIassemblykititem4.ForeignKeyError Then
             CheckIntegrityErrorsIassemblykititem()
@@ -933,8 +942,9 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
         m_WhereString = ""
         ' When no transaction was assigned, the one stored in the thread's named data slot is
         ' used, so the adapter joins work already begun on this thread.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub 'Initialize
