@@ -5,13 +5,14 @@ Imports System.Runtime.InteropServices
 Imports System.Threading
 
 ''' <summary>
-''' Each Open, OpenBy or Delete call builds its own data store and connection, which Dispose
-''' releases.
+''' Each Open, OpenBy or Delete call builds its own data store and connection, which the next
+''' such call or Dispose releases.
 ''' </summary>
 Public Class iAssemblyKitItemDataReader
   Implements System.IDisposable
   
   Private daCurrentTransaction As System.Data.IDbTransaction
+  Private daTransactionFromSlot As Boolean
   
   Private scmdbuf As String
   Private m_Disposed As Boolean
@@ -29,6 +30,12 @@ Public Class iAssemblyKitItemDataReader
   
   Private Sub init_reader()
     
+    If dsDefault IsNot Nothing Then
+      Dispose()
+      connDefault = Nothing
+      iAssemblyKitItemSelect6 = Nothing
+    End If
+    
     Initialize()
     
     ' The data store uses the same thread slot name that Initialize reads, so both share the
@@ -45,6 +52,7 @@ Public Class iAssemblyKitItemDataReader
     End Get
     Set(ByVal Value As System.Data.IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
   
@@ -129,7 +137,7 @@ Public Class iAssemblyKitItemDataReader
         ' The nested Finally blocks make the connection close and the data store dispose even if
         ' closing the reader throws.
         Try
-          connDefault.Close()
+          If connDefault IsNot Nothing Then connDefault.Close()
         Finally
           Cleanup()
         End Try
@@ -142,7 +150,7 @@ Public Class iAssemblyKitItemDataReader
   End Sub
   
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If dsDefault IsNot Nothing Then dsDefault.Dispose()
   End Sub
   
   Private Sub Initialize()
@@ -154,8 +162,10 @@ Public Class iAssemblyKitItemDataReader
     
     ' A transaction set through the Transaction property wins; the thread slot is read only when
     ' none was set.
-    If [Transaction] Is Nothing Then _
-    [Transaction] = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+    If [Transaction] Is Nothing OrElse daTransactionFromSlot Then
+      [Transaction] = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+      daTransactionFromSlot = True
+    End If
   End Sub 'Initialize
   
 End Class 'iAssemblyKitItemDataReader
