@@ -14,6 +14,7 @@ Public Class iCategoryDataAdapter
 
     Private iCategorySet As NordaRex.iCategoryDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private rowiCategory As NordaRex.iCategoryDataSet.iCategoryRow
 
@@ -66,6 +67,7 @@ Public Class iCategoryDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -106,9 +108,9 @@ Public Class iCategoryDataAdapter
             ByVal dataSet As DataSet, _
             ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
 
-        Dim dataTables(dataSet.Tables.Count) As DataTable
+        Dim dataTables(dataSet.Tables.Count - 1) As DataTable
 
-        dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+        dataSet.Tables.CopyTo(dataTables, 0)
 
         Return dataTables
 
@@ -135,8 +137,8 @@ Public Class iCategoryDataAdapter
             ByVal dataSet As NordaRex.iCategoryDataSet, _
             ByVal categoryID As Int64) As Integer Implements IiCategoryDataAdapter.Fill
 
-        ' Turns a missing row into iCategoryNotFoundException. On success the return value is
-        ' always 0.
+        ' Turns a missing row into iCategoryNotFoundException.
+        Dim rowsBefore As Integer = dataSet.iCategory.Rows.Count
         If Not FillByCategoryID(dataSet, categoryID) Then
             Throw New iCategoryNotFoundException(String. _
                     Format( _
@@ -147,7 +149,7 @@ Public Class iCategoryDataAdapter
                    )
         End If
 
-        Return 0
+        Return dataSet.iCategory.Rows.Count - rowsBefore
 
     End Function
 
@@ -155,8 +157,9 @@ Public Class iCategoryDataAdapter
 
         ' Once GetFillParameters has been called, every Fill of a set becomes a single-key fill.
         ' The parameter's Value must then be set and parse as Int64.
+        Dim rowsBefore As Integer = dataSet.iCategory.Rows.Count
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
         Else
 
             Try
@@ -178,7 +181,7 @@ Public Class iCategoryDataAdapter
             End Try
         End If
 
-        Return 0
+        Return dataSet.iCategory.Rows.Count - rowsBefore
 
     End Function
 
@@ -215,7 +218,7 @@ Public Class iCategoryDataAdapter
 
     Public Overridable Overloads Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiCategoryDataAdapter.Fill
 
-        iCategorySet = CType(dataSet, NordaRex.iCategoryDataSet)
+        iCategorySet = TryCast(dataSet, NordaRex.iCategoryDataSet)
 
         If Not iCategorySet Is Nothing Then
             Return Fill(iCategorySet)
@@ -229,7 +232,7 @@ Public Class iCategoryDataAdapter
         dataSet.Merge(iCategorySet)
 
 
-        Return 0
+        Return iCategorySet.iCategory.Rows.Count
 
     End Function
 
@@ -318,11 +321,12 @@ Public Class iCategoryDataAdapter
     Public Overridable Overloads Function Update( _
             ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiCategoryDataAdapter.Update
 
-        InitializeMembers()
-
         ' A data set of another type fails this cast. Only Nothing reaches the ArgumentException
         ' below.
-        iCategorySet = CType(dataSet, NordaRex.iCategoryDataSet)
+        Dim typedSet As NordaRex.iCategoryDataSet = CType(dataSet, NordaRex.iCategoryDataSet)
+        InitializeMembers()
+
+        iCategorySet = typedSet
 
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
@@ -349,10 +353,10 @@ Public Class iCategoryDataAdapter
                     End If
                 Next
 
+                connDefault.Commit()
                 ' AcceptChanges is reached only after every row succeeded. An exception before it
                 ' leaves row states as they were for a retry.
                 dataSet.AcceptChanges()
-                connDefault.Commit()
 
             Catch ex As Exception
                 connDefault.Rollback()
@@ -362,6 +366,7 @@ Public Class iCategoryDataAdapter
             End Try
 
         Else
+            Cleanup()
             Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
         End If
 
@@ -932,11 +937,11 @@ Public Class iCategoryDataAdapter
 
         m_WhereString = ""
 
-        If (Me.Transaction Is Nothing) Then
+        If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
             ' With no transaction assigned, the one stored in the thread's named data slot is
-            ' used, so the adapter joins a transaction started earlier on the same thread. Once
-            ' set, it stays for later calls.
+            ' used, so the adapter joins a transaction started earlier on the same thread.
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
 
 
