@@ -8,6 +8,7 @@ Public Class iCategoryDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
 
     ' Data Access Members for table iCategory
@@ -23,6 +24,7 @@ Public Class iCategoryDataReader
     End Sub
 
     Private Sub init_reader()
+        If Not (dsDefault Is Nothing) Then Dispose()
         Initialize()
         dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
         m_Disposed = False
@@ -35,6 +37,7 @@ Public Class iCategoryDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -78,7 +81,7 @@ Public Class iCategoryDataReader
 				' The nested Finally blocks close the connection and dispose the data store even
 				' when closing the reader throws.
 				Try
-					connDefault.Close()
+					If Not (connDefault Is Nothing) Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -91,7 +94,7 @@ Public Class iCategoryDataReader
 	End Sub
 
     Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If Not (dsDefault Is Nothing) Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize() ' Default Property initialisation
@@ -100,6 +103,9 @@ Public Class iCategoryDataReader
 		scmdbuf = ""
 		' Picks up the transaction stored in the thread's named slot only when none was set
 		' through Transaction, so an explicit transaction takes precedence.
-		If Transaction Is Nothing Then Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
+			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
+		End If
 	End Sub
 End Class
