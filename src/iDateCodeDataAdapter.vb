@@ -17,6 +17,7 @@ Public Class iDateCodeDataAdapter
 	Implements IDataAdapter, IiDateCodeDataAdapter
 	Private iDateCodeSet As iDateCodeDataSet
   Private daCurrentTransaction As System.Data.IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Private rowiDateCode As iDateCodeDataSet.iDateCodeRow
   Private fillDataParameters() As System.Data.Common.DbParameter
 	''' <summary>
@@ -62,6 +63,7 @@ Public Class iDateCodeDataAdapter
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
           daCurrentTransaction = Value
+          daTransactionFromSlot = False
 		End Set
 	End Property
 	Public Property MissingMappingAction() As MissingMappingAction Implements IDataAdapter.MissingMappingAction
@@ -107,22 +109,22 @@ Public Class iDateCodeDataAdapter
     ''' Loads the row with the given id and throws iDateCodeNotFoundException when there is none.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As iDateCodeDataset, ByVal dateCodeID As Long) As Integer Implements IiDateCodeDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iDateCode.Rows.Count
         If FillByDateCodeID(dataSet, dateCodeID) = False Then
             ' Reached when no row has the requested id.
             Throw New iDateCodeNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iDateCode")))
         End If
-        ' Returns 0 rather than a row count.
-        Return 0
+        Return dataSet.iDateCode.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Overloads Function Fill(ByVal dataSet As iDateCodeDataset) As Integer Implements IiDateCodeDataAdapter.Fill
         ' Once GetFillParameters has been called, Fill loads by the first parameter's value, which
         ' must then hold a value that parses as a Long.
         If fillDataParameters IsNot Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
-            Return 0
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         End If
 
+        Dim rowsBefore As Integer = dataSet.iDateCode.Rows.Count
         Try
             InitializeMembers()
             connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -132,7 +134,7 @@ Public Class iDateCodeDataAdapter
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iDateCode.Rows.Count - rowsBefore
 	End Function
 
     ''' <summary>
@@ -159,14 +161,14 @@ Public Class iDateCodeDataAdapter
   End Function
 
 	Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IiDateCodeDataAdapter.Fill
-        iDateCodeSet = CType(dataSet, iDateCodeDataset)
+        iDateCodeSet = TryCast(dataSet, iDateCodeDataset)
 		If Not iDateCodeSet Is Nothing Then
 			Return Fill(iDateCodeSet)
 		Else
 			iDateCodeSet = New iDateCodeDataSet
 			Fill(iDateCodeSet)
 			dataSet.Merge(iDateCodeSet)
-			Return 0
+			Return iDateCodeSet.iDateCode.Rows.Count
 		End If
     End Function
   ''' <summary>
@@ -226,8 +228,9 @@ Public Class iDateCodeDataAdapter
     ''' failure rolls back all of them.
     ''' </summary>
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiDateCodeDataAdapter.Update
+		Dim typedSet As iDateCodeDataset = CType(dataSet, iDateCodeDataset)
 		InitializeMembers()
-        iDateCodeSet = CType(dataSet, iDateCodeDataset)
+        iDateCodeSet = typedSet
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         If (Not iDateCodeSet Is Nothing) Then
             Try
@@ -248,10 +251,10 @@ Public Class iDateCodeDataAdapter
                         End If
                     End If
                 Next
+                connDefault.Commit()
                 ' AcceptChanges marks saved rows Unchanged and drops deleted rows from the
                 ' dataset.
                 dataSet.AcceptChanges()
-                connDefault.Commit()
             Catch ex As Exception
                 connDefault.Rollback()
 	            Throw ex
@@ -260,6 +263,7 @@ Public Class iDateCodeDataAdapter
             End Try
         Else
             ' Reached when no dataset is passed.
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -446,7 +450,11 @@ Public Class iDateCodeDataAdapter
 				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString74 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[DateCodeID] ) AS DK_PAGENUM   FROM [iDateCode] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString & " AND " & (startRow + maxRows).ToString
 			End If
 		Else
-			scmdbuf = "SELECT " & m_SelectString74 & " FROM [iDateCode] TM1 WITH (NOLOCK)" & m_WhereString & " ORDER BY TM1.[DateCodeID] "
+			If (startRow = 0) Then
+				scmdbuf = "SELECT " & m_SelectString74 & " FROM [iDateCode] TM1 WITH (NOLOCK)" & m_WhereString & " ORDER BY TM1.[DateCodeID] "
+			Else
+				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString74 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[DateCodeID] ) AS DK_PAGENUM   FROM [iDateCode] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM > " & startRow.ToString & " ORDER BY DK_PAGENUM"
+			End If
 		End If
 		cmiDateCodeSelect4 = connDefault.GetCommand(scmdbuf, False)
         iDateCodeSelect4 = cmiDateCodeSelect4.FetchData
@@ -574,7 +582,10 @@ Public Class iDateCodeDataAdapter
         m_WhereString = ""
         ' When no transaction was set, the one stored in the thread's named data slot is joined,
         ' if any.
-        If (Transaction Is Nothing) Then Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
+            Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
+        End If
     End Sub
 
 
