@@ -12,6 +12,7 @@ Public Class iDateCodeDataReader
 
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private scmdbuf As String 
 
@@ -26,6 +27,10 @@ Public Class iDateCodeDataReader
 
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then
+            Dispose()
+            connDefault = Nothing
+        End If
         Initialize()
 
         dsDefault = New DataStore( _
@@ -48,6 +53,7 @@ Public Class iDateCodeDataReader
     End Get
     Set(ByVal Value As System.Data.IDbTransaction)
         Me.daCurrentTransaction = Value
+        Me.daTransactionFromSlot = False
     End Set
     End Property
 
@@ -131,7 +137,9 @@ Public Class iDateCodeDataReader
                 Try
                     ' This runs even if closing the reader throws, and Cleanup runs even if
                     ' closing the connection throws, so the data store is always disposed.
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then
+                        connDefault.Close()
+                    End If
                 Finally
                     Cleanup()
                 End Try
@@ -146,7 +154,9 @@ Public Class iDateCodeDataReader
     End Sub
 
     Protected Sub Cleanup() 
-        Me.dsDefault.Dispose()
+        If Me.dsDefault IsNot Nothing Then
+            Me.dsDefault.Dispose()
+        End If
 
     End Sub
 
@@ -156,10 +166,11 @@ Public Class iDateCodeDataReader
 
         scmdbuf = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' A transaction set through the Transaction property wins. Only when none is set is
             ' the one stored in the thread's named slot used, and that may also be Nothing.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub
