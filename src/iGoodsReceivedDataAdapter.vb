@@ -19,6 +19,7 @@ Public Class iGoodsReceivedDataAdapter
 
     Private iGoodsReceivedSet As iGoodsReceivedDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private Sub InitializeMembers()
         ' This set is replaced by the caller's dataSet right after, so it only matters for calls
         ' that never assign one.
@@ -35,6 +36,7 @@ Public Class iGoodsReceivedDataAdapter
         End Get
         Set(ByVal Transaction As IDbTransaction)
             daCurrentTransaction = Transaction
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -134,8 +136,8 @@ Public Class iGoodsReceivedDataAdapter
 
 	Public Overloads Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
 		
-        Dim arrayOfDataTable(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(arrayOfDataTable, dataSet.Tables.Count)
+        Dim arrayOfDataTable(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(arrayOfDataTable, 0)
         Return arrayOfDataTable
 		
 	End Function
@@ -157,25 +159,26 @@ Public Class iGoodsReceivedDataAdapter
 		
         ' A missing record raises a not-found error here, whereas FillByGoodsReceivedID only
         ' returns False.
+        Dim rowsBefore As Integer = dataSet.iGoodsReceived.Rows.Count
         If (Not FillByGoodsReceivedID(dataSet, goodsReceivedID)) Then
             Throw New iGoodsReceivedNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iGoodsReceived")))
         End If
         
-        Return 0
+        Return dataSet.iGoodsReceived.Rows.Count - rowsBefore
 		
 	End Function 'Fill
 
 
     Public Overloads Overridable Function Fill(ByVal dataSet As iGoodsReceivedDataSet) As Integer Implements IiGoodsReceivedDataAdapter.Fill
 
-        ' Once GetFillParameters has been called, this overload loads only the single record whose
-        ' id is in parameter 0. It throws not-found when no such record exists.
-        If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+        ' Once GetFillParameters has been called and parameter 0's Value set, this overload loads
+        ' only the single record whose id is in it. It throws not-found when no such record exists.
+        If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
 
 
-            Return 0
         End If
+        Dim rowsBefore As Integer = dataSet.iGoodsReceived.Rows.Count
         Try
             InitializeMembers()
 
@@ -190,7 +193,7 @@ Public Class iGoodsReceivedDataAdapter
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iGoodsReceived.Rows.Count - rowsBefore
     End Function 'Fill
 
     ''' <summary>
@@ -471,7 +474,7 @@ Public Class iGoodsReceivedDataAdapter
     Public Overloads Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiGoodsReceivedDataAdapter.Fill
 
 
-        iGoodsReceivedSet = CType(dataSet, iGoodsReceivedDataSet)
+        iGoodsReceivedSet = TryCast(dataSet, iGoodsReceivedDataSet)
 
         If iGoodsReceivedSet IsNot Nothing Then
 
@@ -482,7 +485,7 @@ Public Class iGoodsReceivedDataAdapter
         iGoodsReceivedSet = New iGoodsReceivedDataSet()
         Fill(iGoodsReceivedSet)
         dataSet.Merge(iGoodsReceivedSet)
-        Return 0
+        Return iGoodsReceivedSet.iGoodsReceived.Rows.Count
 
     End Function
 
@@ -565,8 +568,9 @@ Public Class iGoodsReceivedDataAdapter
     End Function
 
 	Public Overloads Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiGoodsReceivedDataAdapter.Update
+		Dim typedSet As iGoodsReceivedDataSet = CType(dataSet, iGoodsReceivedDataSet)
 		InitializeMembers()
-		iGoodsReceivedSet = CType(dataSet, iGoodsReceivedDataSet)
+		iGoodsReceivedSet = typedSet
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		If Not iGoodsReceivedSet Is Nothing Then
 			Try
@@ -592,10 +596,10 @@ Public Class iGoodsReceivedDataAdapter
                         End If
                     End If
 				Next
-				' Changes are accepted before the commit. If the commit itself fails, the rollback
-				' below runs, but the set already shows no pending changes.
-				dataSet.AcceptChanges()
+				' Changes are accepted only after the commit. If the commit itself fails, the
+				' rollback below runs and the set still shows its pending changes.
 				connDefault.Commit()
+				dataSet.AcceptChanges()
 			Catch e As Exception
 				connDefault.Rollback()
 				Throw e
@@ -603,6 +607,7 @@ Public Class iGoodsReceivedDataAdapter
 				Cleanup()
 			End Try
 		Else
+			Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
 		Return 0
@@ -828,7 +833,10 @@ Public Class iGoodsReceivedDataAdapter
             ' SCOPE_IDENTITY() comes back as a decimal, so it is converted to the Int64 key and
             ' written to the row. The new row then carries its database id.
             rowiGoodsReceived.GoodsReceivedID = Convert.ToInt64(iGoodsReceivedInsert.GetDecimal(0))
-            iGoodsReceivedInsert.Close()
+        End If
+        iGoodsReceivedInsert.Close()
+        If cmiGoodsReceivedInsert.DupKey Then
+            Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iGoodsReceived")))
         End If
         ' CheckIntegrityErrorsIgoodsreceived always throws, so the Updated event and EndLevel
         ' below run only when no foreign-key error was reported.
@@ -1363,8 +1371,9 @@ Public Class iGoodsReceivedDataAdapter
 
         ' When no transaction was set, the one stored in the thread's named data slot is used. The
         ' DataStore is built with the same slot name, so commands join it.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
 
     End Sub
