@@ -13,6 +13,7 @@ Public Class iInventoryCheckInDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -26,6 +27,10 @@ Public Class iInventoryCheckInDataReader
     End Sub
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then
+            Dispose()
+            connDefault = Nothing
+        End If
         Initialize()
         dsDefault = New DataStore(New Deklarit.Data.SqlServer2005Handler, _
                         "System.Data.SqlClient", _
@@ -46,6 +51,7 @@ Public Class iInventoryCheckInDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -161,9 +167,10 @@ Public Class iInventoryCheckInDataReader
         scmdbuf = ""
         ' An explicitly set transaction is kept. Only an empty one is filled from the thread slot,
         ' which lets the delete join a transaction already open on the thread.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)),  _
                                 System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub
