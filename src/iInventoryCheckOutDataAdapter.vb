@@ -47,8 +47,8 @@ Public Class iInventoryCheckOutDataAdapter
   End Property
 
   Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-    Dim arr(dataSet.Tables.Count) As DataTable
-    dataSet.Tables.CopyTo(arr, dataSet.Tables.Count)
+    Dim arr(dataSet.Tables.Count - 1) As DataTable
+    dataSet.Tables.CopyTo(arr, 0)
 
     Return arr
   End Function
@@ -63,15 +63,16 @@ Public Class iInventoryCheckOutDataAdapter
   End Function
 
   Public Overridable Function Fill(ByVal dataSet As iInventoryCheckOutDataSet, ByVal inventoryCheckOutID As Long) As Integer Implements IiInventoryCheckOutDataAdapter.Fill
-    ' A missing key is reported by exception, not by the return value. When the record is found,
-    ' the return value is 0.
+    ' A missing key is reported by exception, not by the return value.
+    Dim rowsBefore As Integer = dataSet.iInventoryCheckOut.Rows.Count
     If( Not FillByInventoryCheckOutID( dataSet, inventoryCheckOutID ) ) Then Throw new iInventoryCheckOutNotFoundException( String.Format( System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString( "inex" ), resourceManagerTables.GetString( "iInventoryCheckOut" ) ) )
-    Return 0
+    Return dataSet.iInventoryCheckOut.Rows.Count - rowsBefore
   End Function
 
   Public Overridable Function Fill(ByVal dataSet As iInventoryCheckOutDataSet) As Integer Implements IiInventoryCheckOutDataAdapter.Fill
     ' Once GetFillParameters has been called, this loads the single record whose key is in the
     ' first parameter's Value. That Value must be set and must parse as a Long.
+    Dim rowsBefore As Integer = dataSet.iInventoryCheckOut.Rows.Count
     If (fillDataParameters Is Nothing) Then
     Try
       InitializeMembers()
@@ -88,9 +89,9 @@ Public Class iInventoryCheckOutDataAdapter
       Cleanup()
     End Try
   Else
-    Fill(dataSet, long.Parse(fillDataParameters(0).Value.ToString))
+    Return Fill(dataSet, long.Parse(fillDataParameters(0).Value.ToString))
   End If
-    Return 0
+    Return dataSet.iInventoryCheckOut.Rows.Count - rowsBefore
   End Function
 
   Public Overridable Function FillByInventoryCheckOutID(ByVal dataSet As iInventoryCheckOutDataSet, ByVal inventoryCheckOutID As Long ) As Boolean Implements IiInventoryCheckOutDataAdapter.FillByInventoryCheckOutID
@@ -192,7 +193,7 @@ Public Class iInventoryCheckOutDataAdapter
 
   Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IiInventoryCheckOutDataAdapter.Fill
     ' A typed check-out set is filled directly.
-    iInventoryCheckOutSet = CType(dataSet, iInventoryCheckOutDataSet)
+    iInventoryCheckOutSet = TryCast(dataSet, iInventoryCheckOutDataSet)
     If (Not iInventoryCheckOutSet Is Nothing) Then
       Return Fill(iInventoryCheckOutSet)
     Else
@@ -201,7 +202,7 @@ Public Class iInventoryCheckOutDataAdapter
       Fill(iInventoryCheckOutSet)
 
       dataSet.Merge(iInventoryCheckOutSet)
-      Return 0
+      Return iInventoryCheckOutSet.iInventoryCheckOut.Rows.Count
     End If
   End Function
 
@@ -268,8 +269,9 @@ Public Class iInventoryCheckOutDataAdapter
   ''' back and is rethrown.
   ''' </summary>
   Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiInventoryCheckOutDataAdapter.Update
+    Dim typedSet As iInventoryCheckOutDataSet = CType(dataSet, iInventoryCheckOutDataSet)
     InitializeMembers()
-    iInventoryCheckOutSet = CType(dataSet, iInventoryCheckOutDataSet)
+    iInventoryCheckOutSet = typedSet
     connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
     If (Not iInventoryCheckOutSet Is Nothing) Then
@@ -300,9 +302,9 @@ Public Class iInventoryCheckOutDataAdapter
 
           End If
         Next row
+        connDefault.Commit()
         ' Changes are accepted only after every row has been written without an exception.
         dataSet.AcceptChanges()
-        connDefault.Commit()
       Catch allExceptions As Exception
         connDefault.Rollback()
         Throw allExceptions
@@ -310,6 +312,7 @@ Public Class iInventoryCheckOutDataAdapter
         Cleanup()
       End Try
     Else
+      Cleanup()
       Throw New ArgumentException(resourceManager.GetString("nulldset"))
     End If
     Return 0
@@ -560,7 +563,10 @@ Public Class iInventoryCheckOutDataAdapter
       ' SCOPE_IDENTITY comes back as a decimal. For example, 42.0 becomes 42 and is written back
       ' as the row key.
       rowiInventoryCheckOut.InventoryCheckOutID = Convert.ToInt64( drInsert.GetDecimal(0) )
-      drInsert.Close()
+    End If
+    drInsert.Close()
+    If (cmdInsert.DupKey()) Then
+      Throw New System.Data.ConstraintException(String.Format(System.Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iInventoryCheckOut")))
     End If
     If (cmdInsert.ForeignKeyError()) Then
       CheckIntegrityErrorsIinventorycheckout()
@@ -1076,6 +1082,7 @@ Public Class iInventoryCheckOutDataAdapter
   ''' stored in the thread slot.
   ''' </summary>
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
 
   Public Property Transaction() As IDbTransaction
     Get
@@ -1083,6 +1090,7 @@ Public Class iInventoryCheckOutDataAdapter
     End Get
     Set(ByVal value As IDbTransaction)
       daCurrentTransaction = value
+      daTransactionFromSlot = False
     End Set
   End Property
 
@@ -1168,7 +1176,10 @@ Public Class iInventoryCheckOutDataAdapter
 
     ' A transaction left on the current thread's named slot is picked up when none was set
     ' explicitly.
-    If Transaction Is Nothing Then Me.Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
+        Me.Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        Me.daTransactionFromSlot = True
+    End If
   End Sub
 
   Protected Sub Cleanup()
