@@ -8,6 +8,7 @@ Imports Deklarit.Data
 Public Class iInventoryCheckOutDataReader
     Implements IDisposable
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Dim m_Disposed As Boolean
     Dim m_Closed As Boolean
@@ -18,6 +19,7 @@ Public Class iInventoryCheckOutDataReader
     Dim cmiInventoryCheckOutDelete2 As ReadWriteCommand
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         dsDefault = New DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 
@@ -31,6 +33,7 @@ Public Class iInventoryCheckOutDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -117,9 +120,9 @@ Public Class iInventoryCheckOutDataReader
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
-                    Cleanup()
+                    If Not dsDefault Is Nothing Then Cleanup()
                 End Try
             End Try
         End If
@@ -139,10 +142,11 @@ Public Class iInventoryCheckOutDataReader
         m_Closed = False
         scmdbuf = ""
         ' A Transaction set by the caller wins. Only when none is set is the thread's slot read,
-        ' and the value found there stays set for later calls on this object.
-        If Transaction Is Nothing Then
+        ' again on each call.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             'Pick up any current transaction from the ThreadData slot.
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
