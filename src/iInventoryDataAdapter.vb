@@ -22,6 +22,7 @@ Public Class iInventoryDataAdapter
 
 	Private iInventorySet As iInventoryDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 
     Private rowiInventory As iInventoryDataSet.iInventoryRow
@@ -60,6 +61,7 @@ Public Class iInventoryDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -146,12 +148,13 @@ Public Class iInventoryDataAdapter
     ''' <returns>The number of rows successfully added to or refreshed in the iInventoryDataSet</returns>    
     Public Overridable Function Fill(ByVal dataSet As iInventoryDataSet, ByVal inventoryID As Long) As Int32 Implements IiInventoryDataAdapter.Fill
         ' Try to fill by primary key.
+        Dim rowsBefore As Integer = dataSet.iInventory.Rows.Count
         If Not FillByInventoryID(dataSet, inventoryID) Then
             ' A missing key is an error here, while FillByInventoryID reports it by returning
             ' False.
             Throw New iInventoryNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventory")))
         End If
-        Return NoErrors
+        Return dataSet.iInventory.Rows.Count - rowsBefore
     End Function
     
     ''' <summary>
@@ -166,9 +169,9 @@ Public Class iInventoryDataAdapter
         ' the whole table. The parameter's Value must be set to a number, since Long.Parse rejects
         ' anything else.
         If Not (Me.fillDataParameters Is Nothing) Then
-            Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString))
-            Return NoErrors
+            Return Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString))
         End If
+        Dim rowsBefore As Integer = dataSet.iInventory.Rows.Count
         Try
             Me.InitializeMembers()
             Me.connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -178,7 +181,7 @@ Public Class iInventoryDataAdapter
         Finally
             Me.Cleanup()
         End Try
-        Return NoErrors
+        Return dataSet.iInventory.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -398,7 +401,7 @@ Public Class iInventoryDataAdapter
             ' Merge matches incoming rows to existing ones by primary key where the caller's table
             ' has one.
             dataSet.Merge(iInventorySet)
-            Return NoErrors
+            Return iInventorySet.iInventory.Rows.Count
         End If
     End Function
 
@@ -481,7 +484,12 @@ Public Class iInventoryDataAdapter
 		InitializeMembers()
 		' DirectCast throws InvalidCastException for a DataSet of another type. Nothing passes
 		' through and reaches the ArgumentException below.
-		iInventorySet = DirectCast(dataSet, iInventoryDataSet)
+		Try
+			iInventorySet = DirectCast(dataSet, iInventoryDataSet)
+		Catch
+			Cleanup()
+			Throw
+		End Try
 		Dim rowiInventory As iInventoryDataSet.iInventoryRow
 		Dim exp As Exception
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -510,10 +518,10 @@ Public Class iInventoryDataAdapter
 						End If
 					End If				
 				Next
+				connDefault.Commit()
 				' Row states are accepted only after every row has been written, so an exception
 				' in any row leaves them unaccepted.
 				dataSet.AcceptChanges()
-				connDefault.Commit()
 				
 			Catch exp
 				' Any failure, including one thrown by an event handler, rolls back every row
@@ -526,6 +534,7 @@ Public Class iInventoryDataAdapter
 				
 			End Try			 
 		Else
+			Cleanup()
 			throw new ArgumentException(resourceManager.GetString("nulldset"))
         
 		End If
@@ -758,7 +767,11 @@ Public Class iInventoryDataAdapter
 		    ' The new key is written back into the DataSet row so the caller sees it after the
 		    ' save. Example: an identity of 1042 arrives as decimal 1042 and is stored as 1042L.
 		    rowiInventory.InventoryID = Convert.ToInt64(returnValue.GetDecimal(0))
-		    returnValue.Close()
+		End If
+		returnValue.Close()
+		
+		If cmi.DupKey Then
+			Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iInventory")))
 		End If
 		
 		If cmi.ForeignKeyError Then
@@ -1307,10 +1320,11 @@ Public Class iInventoryDataAdapter
 		IsModified = 0
 		m_WhereString = ""
 		
-		' The transaction in the thread slot is used only when none was set. Once taken, it stays
-		' in daCurrentTransaction for later calls on this instance.
-		If Transaction Is Nothing Then
+		' The transaction in the thread slot is used only when none was set. It is read again on
+		' each call.
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = DirectCast(Thread.GetData(Thread.GetNamedDataSlot(DeKlaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If					
 	End Sub
 	
