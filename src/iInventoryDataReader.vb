@@ -12,6 +12,7 @@ Imports Deklarit.Data
 Public Class iInventoryDataReader
     Implements IDisposable
     Private daCurrentTransaction As IDbTransaction
+    Private m_TransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -27,6 +28,7 @@ Public Class iInventoryDataReader
     End Sub
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         ' Every Open and Delete call builds a new DataStore and clears m_Disposed, so one instance
         ' can be opened again after Close.
@@ -43,6 +45,7 @@ Public Class iInventoryDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            m_TransactionFromSlot = False
         End Set
     End Property
 
@@ -182,7 +185,9 @@ Public Class iInventoryDataReader
                 ' The nested Finally blocks close the connection and dispose the DataStore even
                 ' when closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then
+                        connDefault.Close()
+                    End If
                 Finally
                     Cleanup()
                 End Try
@@ -200,7 +205,9 @@ Public Class iInventoryDataReader
     ' Performs necessary cleanup
     Protected Sub Cleanup()
         'clean up
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then
+            dsDefault.Dispose()
+        End If
     End Sub
 
     ' Initialisation 
@@ -210,8 +217,9 @@ Public Class iInventoryDataReader
         scmdbuf = ""
         ' The thread's named data slot is read only when no transaction was set through the
         ' property, so an explicit Transaction always takes precedence over the ambient one.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_TransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            m_TransactionFromSlot = True
         End If
     End Sub
 End Class
