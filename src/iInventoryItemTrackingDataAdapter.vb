@@ -10,6 +10,7 @@ Public Class iInventoryItemTrackingDataAdapter
     Implements System.Data.IDataAdapter, IiInventoryItemTrackingDataAdapter
     Private iInventoryItemTrackingSet As iInventoryItemTrackingDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private rowiInventoryItemTracking As iInventoryItemTrackingDataSet.iInventoryItemTrackingRow
     Private fillDataParameters() As System.Data.Common.DbParameter ' holds data parameters fetch SELECT statement at Fill() - used to support standard Fill(DataSet) method
     ''' <summary>
@@ -91,6 +92,7 @@ Public Class iInventoryItemTrackingDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			daCurrentTransaction = value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -127,9 +129,9 @@ Public Class iInventoryItemTrackingDataAdapter
 	End Property
 
 	Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As System.Data.SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-		Dim schemaTables As DataTable() = New DataTable(dataSet.Tables.Count) {}
+		Dim schemaTables As DataTable() = New DataTable(dataSet.Tables.Count - 1) {}
 
-		dataSet.Tables.CopyTo(schemaTables, dataSet.Tables.Count)
+		dataSet.Tables.CopyTo(schemaTables, 0)
 
 		Return schemaTables
 	End Function
@@ -149,15 +151,15 @@ Public Class iInventoryItemTrackingDataAdapter
 	End Function
 
 	''' <summary>
-	''' Throws iInventoryItemTrackingNotFoundException when no row has this key. The return value is
-	''' always 0, not a row count.
+	''' Throws iInventoryItemTrackingNotFoundException when no row has this key.
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As iInventoryItemTrackingDataSet, ByVal inventoryItemTrackingID As Long) As Integer Implements IiInventoryItemTrackingDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
         If Not Me.FillByInventoryItemTrackingID(dataSet, inventoryItemTrackingID) Then
             Throw New iInventoryItemTrackingNotFoundException(String.Format(CultureInfo.InvariantCulture, _
                             resourceManager.GetString("inex"), New Object() {resourceManagerTables.GetString("iInventoryItemTracking")}))
         End If
-        Return 0
+        Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -167,9 +169,10 @@ Public Class iInventoryItemTrackingDataAdapter
     Public Overridable Function Fill(ByVal dataSet As iInventoryItemTrackingDataSet) As Integer Implements IiInventoryItemTrackingDataAdapter.Fill
         ' Parameter 0's Value must hold the key. Nothing makes ToString throw, and non-numeric
         ' text makes Long.Parse throw.
+        Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
         If Not (fillDataParameters Is Nothing) Then
             ' Use parameters fetched at GetFillParameters as part of WHERE clause 
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         Else
             Try
                 InitializeMembers()
@@ -184,7 +187,7 @@ Public Class iInventoryItemTrackingDataAdapter
             End Try
         End If
 
-        Return 0 ' Number of records returned - can be modified
+        Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -446,9 +449,9 @@ Public Class iInventoryItemTrackingDataAdapter
     ' Deprecated - Standard Framework Fill(DataSet) method for Table Adapters - uses Parameters to filter records
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiInventoryItemTrackingDataAdapter.Fill
 
-        ' The argument is converted to the typed set, so a DataSet of any other type raises
-        ' InvalidCastException here.
-        Me.iInventoryItemTrackingSet = dataSet
+        ' A typed set is filled directly. A DataSet of any other type gives Nothing here and is
+        ' filled through the merge below.
+        Me.iInventoryItemTrackingSet = TryCast(dataSet, iInventoryItemTrackingDataSet)
 
         If Not Me.iInventoryItemTrackingSet Is Nothing Then
             ' Normal filling based on Parameters
@@ -460,7 +463,7 @@ Public Class iInventoryItemTrackingDataAdapter
 
             dataSet.Merge(Me.iInventoryItemTrackingSet)
 
-            Return 0
+            Return iInventoryItemTrackingSet.iInventoryItemTracking.Rows.Count
         End If
     End Function
     ''' <summary>
@@ -542,10 +545,11 @@ Public Class iInventoryItemTrackingDataAdapter
     ''' </summary>
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiInventoryItemTrackingDataAdapter.Update
 
-        InitializeMembers()
         ' The argument is converted to the typed set, so a DataSet of any other type raises
         ' InvalidCastException here.
-        iInventoryItemTrackingSet = dataSet
+        Dim typedSet As iInventoryItemTrackingDataSet = dataSet
+        InitializeMembers()
+        iInventoryItemTrackingSet = typedSet
         connDefault = Me.dsDefault.GetReadWriteConnection(Transaction)
 
         If Not iInventoryItemTrackingSet Is Nothing Then
@@ -568,10 +572,10 @@ Public Class iInventoryItemTrackingDataAdapter
                         End If
                     End If
                 Next
+                connDefault.Commit()
                 ' Accepting turns Added and Modified rows to Unchanged and drops Deleted rows, so
                 ' a second Update of the same set sends nothing.
                 dataSet.AcceptChanges()
-                connDefault.Commit()
             Catch e As Exception
                 connDefault.Rollback()
                 Throw e
@@ -581,6 +585,7 @@ Public Class iInventoryItemTrackingDataAdapter
 
         Else
             ' A Nothing data set is rejected with the nulldset message.
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
 
@@ -802,12 +807,15 @@ Public Class iInventoryItemTrackingDataAdapter
             ' converted to the Int64 key, for example 1042D becomes 1042L, and written back into
             ' the row so Updated handlers see the new key.
             rowiInventoryItemTracking.InventoryItemTrackingID = Convert.ToInt64(iI1.GetDecimal(0))
-            iI1.Close()
         End If
+        iI1.Close()
         If cmiI1.ForeignKeyError Then
             ' Turns the database's foreign key failure into the exception that names the missing
             ' parent. This call always throws.
             CheckIntegrityErrorsIinventoryitemtracking()
+        End If
+        If cmiI1.DupKey Then
+            Throw New System.Data.ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iInventoryItemTracking")))
         End If
         OniInventoryItemTrackingUpdated(New iInventoryItemTrackingEventArgs(rowiInventoryItemTracking, System.Data.StatementType.Insert))
 
@@ -1073,9 +1081,13 @@ Public Class iInventoryItemTrackingDataAdapter
                     " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString() + " AND " + (startRow + maxRows).ToString()
             End If
         Else
-            scmdbuf = "SELECT " + m_SelectString92 + _
-                      " FROM [iInventoryItemTracking] TM1 WITH (NOLOCK)" + m_WhereString + _
-                            " ORDER BY TM1.[InventoryItemTrackingID] "
+            If startRow = 0 Then
+                scmdbuf = "SELECT " + m_SelectString92 + _
+                          " FROM [iInventoryItemTracking] TM1 WITH (NOLOCK)" + m_WhereString + _
+                                " ORDER BY TM1.[InventoryItemTrackingID] "
+            Else
+                scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString92 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[InventoryItemTrackingID] ) AS DK_PAGENUM   FROM [iInventoryItemTracking] TM1 WITH (NOLOCK) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM > " + startRow.ToString() + " ORDER BY DK_PAGENUM"
+            End If
         End If
 
         ' TM1.[InventoryID] = @InventoryID
@@ -1109,9 +1121,13 @@ Public Class iInventoryItemTrackingDataAdapter
                     " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString() + " AND " + (startRow + maxRows).ToString()
             End If
         Else
-            scmdbuf = "SELECT " + m_SelectString92 + _
-                      " FROM [iInventoryItemTracking] TM1 WITH (NOLOCK)" + m_WhereString + _
-                            " ORDER BY TM1.[InventoryItemTrackingID] "
+            If startRow = 0 Then
+                scmdbuf = "SELECT " + m_SelectString92 + _
+                          " FROM [iInventoryItemTracking] TM1 WITH (NOLOCK)" + m_WhereString + _
+                                " ORDER BY TM1.[InventoryItemTrackingID] "
+            Else
+                scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString92 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[InventoryItemTrackingID] ) AS DK_PAGENUM   FROM [iInventoryItemTracking] TM1 WITH (NOLOCK) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM > " + startRow.ToString() + " ORDER BY DK_PAGENUM"
+            End If
         End If
 
         ' TM1.[PalletID] = @PalletID
@@ -1144,9 +1160,13 @@ Public Class iInventoryItemTrackingDataAdapter
                     " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString() + " AND " + (startRow + maxRows).ToString()
             End If
         Else
-            scmdbuf = "SELECT " + m_SelectString92 + _
-                      " FROM [iInventoryItemTracking] TM1 WITH (NOLOCK)" + m_WhereString + _
-                            " ORDER BY TM1.[InventoryItemTrackingID] "
+            If startRow = 0 Then
+                scmdbuf = "SELECT " + m_SelectString92 + _
+                          " FROM [iInventoryItemTracking] TM1 WITH (NOLOCK)" + m_WhereString + _
+                                " ORDER BY TM1.[InventoryItemTrackingID] "
+            Else
+                scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString92 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[InventoryItemTrackingID] ) AS DK_PAGENUM   FROM [iInventoryItemTracking] TM1 WITH (NOLOCK) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM > " + startRow.ToString() + " ORDER BY DK_PAGENUM"
+            End If
         End If
 
         ' TM1.[LotID] = @LotID
@@ -1398,9 +1418,10 @@ Public Class iInventoryItemTrackingDataAdapter
 
         ' A transaction assigned to Transaction takes precedence. Otherwise the one stored in the
         ' thread's named data slot is used, so work on a thread that holds a transaction there
-        ' joins it. Once taken, it stays in the field for later calls on this adapter.
-        If Transaction Is Nothing Then
+        ' joins it.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub
