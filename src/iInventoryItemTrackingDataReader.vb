@@ -11,6 +11,7 @@ Public Class iInventoryItemTrackingDataReader
     Implements System.IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -29,6 +30,7 @@ Public Class iInventoryItemTrackingDataReader
     End Sub
 
 Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
         ' Every Open or Delete call passes through here and resets both flags, so an instance that
@@ -46,6 +48,7 @@ Private Sub init_reader()
         End Get
         Set(ByVal aTransaction As IDbTransaction)
             daCurrentTransaction = aTransaction
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -165,7 +168,7 @@ Private Sub init_reader()
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -179,7 +182,7 @@ Private Sub init_reader()
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
@@ -187,10 +190,11 @@ Private Sub init_reader()
         m_Closed = False
         scmdbuf = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' When no transaction was set on this instance, any transaction stored in the thread's
             ' named data slot is picked up, so reads and deletes on this thread run inside it.
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 
