@@ -20,6 +20,7 @@ Public Class iInventoryMoveDataAdapter
 
     Private iInventoryMoveSet As iInventoryMoveDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
 #Region "Generated Declarations"
     Private rowiInventoryMove As iInventoryMoveDataSet.iInventoryMoveRow
@@ -40,6 +41,7 @@ Public Class iInventoryMoveDataAdapter
         End Get
         Set(ByVal value As IDbTransaction)
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -89,8 +91,8 @@ Public Class iInventoryMoveDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim tables As DataTable() = New DataTable(dataSet.Tables.Count) {}
-        dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+        Dim tables As DataTable() = New DataTable(dataSet.Tables.Count - 1) {}
+        dataSet.Tables.CopyTo(tables, 0)
 
         Return tables
     End Function
@@ -104,13 +106,13 @@ Public Class iInventoryMoveDataAdapter
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As iInventoryMoveDataSet, ByVal inventoryMoveID As Int64) As Integer Implements IiInventoryMoveDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iInventoryMove.Rows.Count
         If FillByInventoryMoveID(dataSet, inventoryMoveID) Then
         Else
-            ' Raised when no row has the requested key. The return value is 0 whether or not rows
-            ' were loaded, so it can't be used as a count.
+            ' Raised when no row has the requested key.
             Throw New iInventoryMoveNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryMove")))
         End If
-        Return 0
+        Return dataSet.iInventoryMove.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As iInventoryMoveDataSet) As Integer Implements IiInventoryMoveDataAdapter.Fill
@@ -120,6 +122,7 @@ Public Class iInventoryMoveDataAdapter
         If Not fillDataParameters Is Nothing Then
             Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
         End If
+        Dim rowsBefore As Integer = dataSet.iInventoryMove.Rows.Count
         Try
             Me.InitializeMembers()
             Me.connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -130,7 +133,7 @@ Public Class iInventoryMoveDataAdapter
             Cleanup()
         End Try
 
-        Return 0
+        Return dataSet.iInventoryMove.Rows.Count - rowsBefore
     End Function
 
 
@@ -161,13 +164,13 @@ Public Class iInventoryMoveDataAdapter
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiInventoryMoveDataAdapter.Fill
         Me.iInventoryMoveSet = TryCast(dataSet, iInventoryMoveDataSet)
         If Not (iInventoryMoveSet Is Nothing) Then
-            Me.Fill(iInventoryMoveSet)
+            Return Me.Fill(iInventoryMoveSet)
         Else
             iInventoryMoveSet = New iInventoryMoveDataSet()
             Me.Fill(iInventoryMoveSet)
             dataSet.Merge(iInventoryMoveSet)
         End If
-        Return 0
+        Return iInventoryMoveSet.iInventoryMove.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As iInventoryMoveDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiInventoryMoveDataAdapter.FillPage
@@ -220,8 +223,9 @@ Public Class iInventoryMoveDataAdapter
     End Function
 
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiInventoryMoveDataAdapter.Update
+        Dim typedSet As iInventoryMoveDataSet = CType(dataSet, iInventoryMoveDataSet)
         Me.InitializeMembers()
-        Me.iInventoryMoveSet = CType(dataSet, iInventoryMoveDataSet)
+        Me.iInventoryMoveSet = typedSet
         Me.connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         If Not (Me.iInventoryMoveSet Is Nothing) Then
@@ -247,8 +251,8 @@ Public Class iInventoryMoveDataAdapter
                         End If
                     End If
                 Next currentRow
-                dataSet.AcceptChanges()
                 Me.connDefault.Commit()
+                dataSet.AcceptChanges()
             Catch sqlE As Exception
                 Me.connDefault.Rollback()
                 Throw sqlE
@@ -256,6 +260,7 @@ Public Class iInventoryMoveDataAdapter
                 Me.Cleanup()
             End Try
         Else
+            Me.Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -819,10 +824,10 @@ Public Class iInventoryMoveDataAdapter
         _Condition = False
         IsModified = 0
         m_WhereString = ""
-        ' With no transaction set, the one stored in the thread's named data slot is used. Once
-        ' set, it stays for later calls on this instance.
-        If (Transaction Is Nothing) Then
+        ' With no transaction set, the one stored in the thread's named data slot is used.
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub
