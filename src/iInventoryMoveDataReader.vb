@@ -4,6 +4,7 @@ Public Class iInventoryMoveDataReader
   Implements IDisposable
 
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
 
   Private scmdbuf As String
 
@@ -17,6 +18,7 @@ Public Class iInventoryMoveDataReader
 
   ' Initialize reader 
   Private Sub init_reader()
+    If Not dsDefault Is Nothing Then Dispose()
     Initialize()
     dsDefault = New DataStore(New Deklarit.Data.SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
     m_Disposed = False
@@ -30,6 +32,7 @@ Public Class iInventoryMoveDataReader
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
 
@@ -100,7 +103,7 @@ Public Class iInventoryMoveDataReader
         Try
           ' Reached even if closing the reader throws, and the nested Finally still runs Cleanup
           ' if this throws.
-          connDefault.Close()
+          If Not connDefault Is Nothing Then connDefault.Close()
 
         Finally
           ' Clean up objects 
@@ -115,17 +118,18 @@ Public Class iInventoryMoveDataReader
   End Sub
 
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If Not dsDefault Is Nothing Then dsDefault.Dispose()
   End Sub
 
   Private Sub Initialize()
     m_Disposed = False
     m_Closed = False
     scmdbuf = ""
-    If Transaction Is Nothing Then
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
       ' With no transaction set, this joins the one stored in the thread's named data slot, so the
       ' reader runs inside any transaction already open on this thread.
       Transaction = DirectCast(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      daTransactionFromSlot = True
     End If
   End Sub
 End Class
