@@ -24,6 +24,7 @@ Public Class iInventoryNewItemDataAdapter
 
   Private iInventoryNewItemSet As iInventoryNewItemDataSet
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Private rowiInventoryNewItem As iInventoryNewItemDataSet.iInventoryNewItemRow
   Private fillDataParameters As DbParameter()
   ''' <summary>
@@ -85,6 +86,7 @@ Public Class iInventoryNewItemDataAdapter
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
 
@@ -117,8 +119,8 @@ Public Class iInventoryNewItemDataAdapter
   End Property
 
   Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-    FillSchema = New DataTable(dataSet.Tables.Count) {}
-    dataSet.Tables.CopyTo(FillSchema, dataSet.Tables.Count)
+    FillSchema = New DataTable(dataSet.Tables.Count - 1) {}
+    dataSet.Tables.CopyTo(FillSchema, 0)
     Return FillSchema
   End Function
 
@@ -137,11 +139,12 @@ Public Class iInventoryNewItemDataAdapter
   Public Overridable Overloads Function Fill(ByVal dataSet As iInventoryNewItemDataSet, ByVal inventoryNewItemID As Int64) As Integer Implements IiInventoryNewItemDataAdapter.Fill
 
     ' Unlike FillByInventoryNewItemID, a missing key raises a not-found exception here instead
-    ' of returning False. The return value is always 0, not a row count.
+    ' of returning False.
+    Dim rowsBefore As Integer = dataSet.iInventoryNewItem.Rows.Count
     If Not (Me.FillByInventoryNewItemID(dataSet, inventoryNewItemID)) Then
       Throw New iInventoryNewItemNotFoundException(String.Format(CultureInfo.InvariantCulture, m_resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryNewItem")))
     End If
-    Return 0
+    Return dataSet.iInventoryNewItem.Rows.Count - rowsBefore
 
   End Function
 
@@ -150,8 +153,9 @@ Public Class iInventoryNewItemDataAdapter
     ' Once GetFillParameters has been called, Fill loads only the row whose ID is in that
     ' parameter. Its Value must be set and must parse as Int64; a missing value throws before
     ' any query runs.
+    Dim rowsBefore As Integer = dataSet.iInventoryNewItem.Rows.Count
     If Not (fillDataParameters Is Nothing) Then
-     Me.Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
+     Return Me.Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
     Else
       Try
 
@@ -165,7 +169,7 @@ Public Class iInventoryNewItemDataAdapter
         Me.Cleanup()
       End Try
     End If
-    Return 0
+    Return dataSet.iInventoryNewItem.Rows.Count - rowsBefore
 
   End Function
 
@@ -199,14 +203,14 @@ Public Class iInventoryNewItemDataAdapter
 
   Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiInventoryNewItemDataAdapter.Fill
 
-    Me.iInventoryNewItemSet = CType(dataSet, iInventoryNewItemDataSet)
+    Me.iInventoryNewItemSet = TryCast(dataSet, iInventoryNewItemDataSet)
     If Not (Me.iInventoryNewItemSet Is Nothing) Then
       Return Me.Fill(Me.iInventoryNewItemSet)
     Else
       Me.iInventoryNewItemSet = New iInventoryNewItemDataSet()
       Me.Fill(Me.iInventoryNewItemSet)
       dataSet.Merge(Me.iInventoryNewItemSet)
-      Return 0
+      Return iInventoryNewItemSet.iInventoryNewItem.Rows.Count
     End If
 
   End Function
@@ -273,10 +277,11 @@ Public Class iInventoryNewItemDataAdapter
   Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiInventoryNewItemDataAdapter.Update
 
     Dim detailRow As iInventoryNewItemDataSet.iInventoryNewItemRow
-    Me.InitializeMembers()
     ' CType throws InvalidCastException for a DataSet of another type. Only Nothing reaches the
     ' ArgumentException below.
-    Me.iInventoryNewItemSet = CType(dataSet, iInventoryNewItemDataSet)
+    Dim typedSet As iInventoryNewItemDataSet = CType(dataSet, iInventoryNewItemDataSet)
+    Me.InitializeMembers()
+    Me.iInventoryNewItemSet = typedSet
     connDefault = CType(dsDefault.GetReadWriteConnection(Me.daCurrentTransaction), ReadWriteConnection)
     If Not (Me.iInventoryNewItemSet Is Nothing) Then
       Try
@@ -308,10 +313,10 @@ Public Class iInventoryNewItemDataAdapter
 
         Next detailRow
 
+        connDefault.Commit()
         ' Accepting changes clears the Added, Modified and Deleted states, so a second Update on
         ' the same dataset sends nothing.
         dataSet.AcceptChanges()
-        connDefault.Commit()
 
       Catch except As Exception
         connDefault.Rollback()
@@ -320,6 +325,7 @@ Public Class iInventoryNewItemDataAdapter
         Me.Cleanup()
       End Try
     Else
+      Me.Cleanup()
       Throw New System.ArgumentException(m_resourceManager.GetString("nulldset"))
     End If
     Return 0
@@ -743,8 +749,9 @@ Public Class iInventoryNewItemDataAdapter
     m_WhereString = ""
     ' An adapter with no transaction set joins the one stored in the thread's named data slot,
     ' if any.
-    If ((Me.Transaction Is Nothing)) Then
+    If ((Me.Transaction Is Nothing) OrElse Me.daTransactionFromSlot) Then
       Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      Me.daTransactionFromSlot = True
     End If
   End Sub
 
