@@ -10,6 +10,7 @@ Public Class iInventoryNewItemDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -23,6 +24,9 @@ Public Class iInventoryNewItemDataReader
 
     End Sub
     Private Sub init_reader()
+        If Not (dsDefault Is Nothing) Then Dispose()
+        connDefault = Nothing
+        iInventoryNewItemSelect5 = Nothing
         Initialize()
         dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
         m_Disposed = False
@@ -35,6 +39,7 @@ Public Class iInventoryNewItemDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     ''' <summary>
@@ -88,7 +93,7 @@ Public Class iInventoryNewItemDataReader
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If Not (connDefault Is Nothing) Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -99,7 +104,7 @@ Public Class iInventoryNewItemDataReader
         Me.Dispose()
     End Sub
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not (dsDefault Is Nothing) Then dsDefault.Dispose()
     End Sub
     Private Sub Initialize()
         m_Disposed = False
@@ -107,8 +112,9 @@ Public Class iInventoryNewItemDataReader
         scmdbuf = ""
         ' A Transaction set on this object wins. Otherwise the one stored in the thread's named
         ' slot is joined. Set it before Open, since Open reads it.
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class
