@@ -20,6 +20,7 @@ Public Class iInventoryNewJobDataAdapter
 	Private iInventoryNewJobSet As iInventoryNewJobDataSet
 
 	Private daCurrentTransaction As System.Data.IDbTransaction 'DB default transaction
+	Private daTransactionFromSlot As Boolean
 
 	Private rowiInventoryNewJob As iInventoryNewJobDataSet.iInventoryNewJobRow
 
@@ -44,6 +45,7 @@ Public Class iInventoryNewJobDataAdapter
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -89,9 +91,9 @@ Public Class iInventoryNewJobDataAdapter
 			As System.Data.DataTable() _
 			Implements System.Data.IDataAdapter.FillSchema
 
-		Dim _DataTable() As System.Data.DataTable = New System.Data.DataTable(dataSet.Tables.Count) {}
+		Dim _DataTable() As System.Data.DataTable = New System.Data.DataTable(dataSet.Tables.Count - 1) {}
 
-		dataSet.Tables.CopyTo(_DataTable, dataSet.Tables.Count)
+		dataSet.Tables.CopyTo(_DataTable, 0)
 		Return _DataTable
 	End Function
 
@@ -109,10 +111,11 @@ Public Class iInventoryNewJobDataAdapter
 
 	Public Overridable Overloads Function Fill(ByVal dataSet As iInventoryNewJobDataSet, ByVal inventoryNewJobID As Int64) As Integer Implements IiInventoryNewJobDataAdapter.Fill
 		' When no row has the key, this throws instead of returning False.
+		Dim rowsBefore As Integer = dataSet.iInventoryNewJob.Rows.Count
 		If Not FillByInventoryNewJobID(dataSet, inventoryNewJobID) Then
 			Throw New iInventoryNewJobNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryNewJob")))
 		End If
-		Return 0
+		Return dataSet.iInventoryNewJob.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Overloads Function Fill(ByVal dataSet As iInventoryNewJobDataSet) As Integer Implements IiInventoryNewJobDataAdapter.Fill
@@ -121,6 +124,7 @@ Public Class iInventoryNewJobDataAdapter
 		If Not fillDataParameters Is Nothing Then
 			Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
 		End If
+		Dim rowsBefore As Integer = dataSet.iInventoryNewJob.Rows.Count
 		Try
 			InitializeMembers()
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -131,7 +135,7 @@ Public Class iInventoryNewJobDataAdapter
 		Finally
 			Cleanup()
 		End Try
-		Return 0
+		Return dataSet.iInventoryNewJob.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Overloads Function FillByInventoryNewJobID(ByVal dataSet As iInventoryNewJobDataSet, ByVal inventoryNewJobID As Int64) As Boolean Implements IiInventoryNewJobDataAdapter.FillByInventoryNewJobID
@@ -168,7 +172,7 @@ Public Class iInventoryNewJobDataAdapter
 		Fill(iInventoryNewJobSet)
 
 		dataSet.Merge(iInventoryNewJobSet)
-		Return 0
+		Return iInventoryNewJobSet.iInventoryNewJob.Rows.Count
 	End Function
 #End Region
 
@@ -247,8 +251,9 @@ Public Class iInventoryNewJobDataAdapter
 
 
 	Public Overridable Overloads Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, NordaRex.IiInventoryNewJobDataAdapter.Update
+		Dim typedSet As iInventoryNewJobDataSet = CType(dataSet, iInventoryNewJobDataSet)
 		InitializeMembers()
-		iInventoryNewJobSet = CType(dataSet, iInventoryNewJobDataSet)
+		iInventoryNewJobSet = typedSet
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		If Not iInventoryNewJobSet Is Nothing Then
 			Try
@@ -270,9 +275,9 @@ Public Class iInventoryNewJobDataAdapter
 						End If
 					End If
 				Next
+				connDefault.Commit()
 				' Reached only after every changed row was written without error.
 				dataSet.AcceptChanges()
-				connDefault.Commit()
 			Catch ex As Exception
 				connDefault.Rollback()
 				Throw ex
@@ -281,6 +286,7 @@ Public Class iInventoryNewJobDataAdapter
 			End Try
 		Else
 			' Reached when the dataset argument is Nothing.
+			Cleanup()
 			Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
 		End If
 		Return 0
@@ -554,7 +560,11 @@ Public Class iInventoryNewJobDataAdapter
 				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString127 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[InventoryNewJobID] ) AS DK_PAGENUM   FROM [iInventoryNewJob] TM1 WITH (NOLOCK) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString + " AND " + (startRow + maxRows).ToString
 			End If
 		Else
-			scmdbuf = "SELECT " + m_SelectString127 + " FROM [iInventoryNewJob] TM1 WITH (NOLOCK)" + m_WhereString + " ORDER BY TM1.[InventoryNewJobID] "
+			If (startRow = 0) Then
+				scmdbuf = "SELECT " + m_SelectString127 + " FROM [iInventoryNewJob] TM1 WITH (NOLOCK)" + m_WhereString + " ORDER BY TM1.[InventoryNewJobID] "
+			Else
+				scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString127 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[InventoryNewJobID] ) AS DK_PAGENUM   FROM [iInventoryNewJob] TM1 WITH (NOLOCK) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM > " + startRow.ToString + " ORDER BY DK_PAGENUM"
+			End If
 		End If
 		CmiInventoryNewJobSelect4 = connDefault.GetCommand(scmdbuf, False)
 		IInventoryNewJobSelect4 = CmiInventoryNewJobSelect4.FetchData()
@@ -818,8 +828,9 @@ Public Class iInventoryNewJobDataAdapter
 		m_WhereString = ""
 		' When no transaction was assigned, the one stored in the thread's named data slot is
 		' used. Commands then join any transaction the caller opened on the same thread.
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 
