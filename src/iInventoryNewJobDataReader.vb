@@ -20,6 +20,7 @@ Public Class iInventoryNewJobDataReader
 Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction    'Current Transaction		
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String                 'SQL Statement Buffer
 
     Private m_Disposed As Boolean
@@ -41,6 +42,7 @@ Implements IDisposable
 
     ' post construction initializations 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
 
         dsDefault = New DataStore(New Deklarit.Data.SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -60,6 +62,7 @@ Implements IDisposable
 
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -113,7 +116,7 @@ If cmiInventoryNewJobSelect5.IDbCommand.Parameters.Count = 0 Then cmiInventoryNe
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -127,7 +130,7 @@ If cmiInventoryNewJobSelect5.IDbCommand.Parameters.Count = 0 Then cmiInventoryNe
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
     ''' <summary>
@@ -138,10 +141,11 @@ If cmiInventoryNewJobSelect5.IDbCommand.Parameters.Count = 0 Then cmiInventoryNe
         m_Closed = False
         scmdbuf = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' With no transaction set, pick up the one the thread keeps in the named slot, so
             ' the reader joins a running transaction.
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
 
