@@ -33,6 +33,7 @@ Public Class iInventoryNewJobItemDataAdapter
 
 	' The current transaction value
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	#End Region ' Declaration of other fields and properties.
 
@@ -113,10 +114,11 @@ Public Class iInventoryNewJobItemDataAdapter
 		m_WhereString = ""
 
 		' This is needed to be able to participate in a transaction.
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' When no transaction has been set, the one stored in the thread's named data slot
 			' is picked up, so this adapter joins work already in progress on the same thread.
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 
@@ -146,6 +148,7 @@ Public Class iInventoryNewJobItemDataAdapter
 
 		Set(ByVal value As IDbTransaction)
 			daCurrentTransaction = value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -210,9 +213,9 @@ Public Class iInventoryNewJobItemDataAdapter
 	End Property
 
 	Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-		Dim dataTables As DataTable() = New DataTable(dataSet.Tables.Count) {}
+		Dim dataTables As DataTable() = New DataTable(dataSet.Tables.Count - 1) {}
 
-		dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+		dataSet.Tables.CopyTo(dataTables, 0)
 
 		' do no action yet.
 		Return dataTables
@@ -231,10 +234,10 @@ Public Class iInventoryNewJobItemDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As iInventoryNewJobItemDataSet, ByVal inventoryNewJobItemID As Long) As Integer _
 				Implements IiInventoryNewJobItemDataAdapter.Fill
-		' A missing ID is reported by throwing NotFound, never by the return value, which is
-		' always 0.
+		' A missing ID is reported by throwing NotFound, never by the return value.
+		Dim rowsBefore As Integer = dataSet.iInventoryNewJobItem.Rows.Count
 		If FillByInventoryNewJobItemID(dataSet, inventoryNewJobItemID) Then
-			Return 0
+			Return dataSet.iInventoryNewJobItem.Rows.Count - rowsBefore
 		Else
 			Throw New iInventoryNewJobItemNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryNewJobItem")))
 		End If
@@ -244,8 +247,9 @@ Public Class iInventoryNewJobItemDataAdapter
 				Implements IiInventoryNewJobItemDataAdapter.Fill
 		' Once GetFillParameters has been called, Fill loads the single record whose ID is in
 		' the parameter's Value. That Value must be set, because ToString on Nothing throws.
+		Dim rowsBefore As Integer = dataSet.iInventoryNewJobItem.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
 		Else
 			Try
 				' Cleanup, members initialization.
@@ -267,7 +271,7 @@ Public Class iInventoryNewJobItemDataAdapter
 			End Try
 		End If
 
-		Return 0
+		Return dataSet.iInventoryNewJobItem.Rows.Count - rowsBefore
 	End Function
 
 	'*************************************************************************************
@@ -322,7 +326,7 @@ Public Class iInventoryNewJobItemDataAdapter
 			dataSet.Merge(iInventoryNewJobItemSet)
 		End If
 
-		Return 0
+		Return iInventoryNewJobItemSet.iInventoryNewJobItem.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As iInventoryNewJobItemDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer _
@@ -396,12 +400,13 @@ Public Class iInventoryNewJobItemDataAdapter
 
 	Public Overridable Function Update(ByVal dataSet As DataSet) As Integer _
 				Implements IDataAdapter.Update, IiInventoryNewJobItemDataAdapter.Update
+		' A DataSet that is not this typed set makes CType throw InvalidCastException; only
+		' Nothing reaches the ArgumentException below.
+		Dim typedSet As iInventoryNewJobItemDataSet = CType(dataSet, iInventoryNewJobItemDataSet)
 		' Cleanup, members initialization.
 		InitializeMembers()
 
-		' A DataSet that is not this typed set makes CType throw InvalidCastException; only
-		' Nothing reaches the ArgumentException below.
-		iInventoryNewJobItemSet = CType(dataSet, iInventoryNewJobItemDataSet)
+		iInventoryNewJobItemSet = typedSet
 
 		' Read Write Connection.
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -431,11 +436,11 @@ Public Class iInventoryNewJobItemDataAdapter
 					End If
 				Next rowiInventoryNewJobItem
 
+				connDefault.Commit()
+
 				' AcceptChanges runs only after every row has succeeded. An exception inside
 				' the loop skips it, so row states stay as they were for a retry.
 				dataSet.AcceptChanges()
-
-				connDefault.Commit()
 			Catch ex As Exception
 				' Any failure undoes every row written in this call, not only the failing one.
 				connDefault.Rollback()
@@ -444,6 +449,7 @@ Public Class iInventoryNewJobItemDataAdapter
 				Cleanup()
 			End Try
 		Else
+			Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
 
