@@ -11,6 +11,7 @@ Public Class iInventoryNewJobItemDataReader
 
     ' private fields
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
 
 
@@ -24,6 +25,11 @@ Public Class iInventoryNewJobItemDataReader
 
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing AndAlso Not m_Disposed Then
+            Dispose()
+            iInventoryNewJobItemSelect5 = Nothing
+            connDefault = Nothing
+        End If
         Initialize()
 
 
@@ -39,6 +45,7 @@ Public Class iInventoryNewJobItemDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -119,7 +126,7 @@ Public Class iInventoryNewJobItemDataReader
                 ' These nested Finally blocks close the connection and dispose the data store even
                 ' if closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
 
                 Finally
                     Cleanup()
@@ -134,7 +141,7 @@ Public Class iInventoryNewJobItemDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
@@ -143,10 +150,11 @@ Public Class iInventoryNewJobItemDataReader
         scmdbuf = ""
 
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' A transaction set through the Transaction property takes precedence. Only when none
             ' is set is the one stored in the thread's named slot joined.
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
 
 
