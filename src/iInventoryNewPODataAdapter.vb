@@ -31,12 +31,14 @@ Public Class iInventoryNewPODataAdapter
 
    #Region "Transactions"
     <NonSerialized()> Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Public Property Transaction() As IDbTransaction
         Get
             Return daCurrentTransaction
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     #End Region
@@ -170,8 +172,8 @@ Public Class iInventoryNewPODataAdapter
     '''  Not implemented: drag a DeklaritTable from the server project to this field to enable automatic mapping
     ''' </summary>
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim OutParameter(dataSet.Tables.Count) As System.Data.DataTable
-        dataSet.Tables.CopyTo(OutParameter, dataSet.Tables.Count)
+        Dim OutParameter(dataSet.Tables.Count - 1) As System.Data.DataTable
+        dataSet.Tables.CopyTo(OutParameter, 0)
         Return OutParameter
     End Function
 
@@ -187,19 +189,21 @@ Public Class iInventoryNewPODataAdapter
     End Function
 
     Public Overridable Overloads Function Fill(ByVal dataSet As iInventoryNewPODataSet, ByVal inventoryNewPOID As System.Int64) As Integer Implements IiInventoryNewPODataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iInventoryNewPO.Rows.Count
         If Not FillByInventoryNewPOID(dataSet, inventoryNewPOID) Then
             Throw New iInventoryNewPONotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryNewPO")))
         End If
 
-        Return 0
+        Return dataSet.iInventoryNewPO.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Overloads Function Fill(ByVal dataSet As iInventoryNewPODataSet) As Integer Implements IiInventoryNewPODataAdapter.Fill
         ' Once GetFillParameters has been called, this overload loads the single record whose
         ' key was set on that parameter. The value is parsed from its string form, so it must
         ' be a whole number within Int64 range.
+        Dim rowsBefore As Integer = dataSet.iInventoryNewPO.Rows.Count
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Try
                 InitializeMembers()
@@ -216,7 +220,7 @@ Public Class iInventoryNewPODataAdapter
             End Try
         End If
 
-        Return 0
+        Return dataSet.iInventoryNewPO.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillByInventoryNewPOID(ByVal dataSet As iInventoryNewPODataSet, ByVal inventoryNewPOID As System.Int64) As Boolean Implements IiInventoryNewPODataAdapter.FillByInventoryNewPOID
@@ -261,7 +265,7 @@ Public Class iInventoryNewPODataAdapter
         iInventoryNewPOSet = New iInventoryNewPODataSet()
         Fill(iInventoryNewPOSet)
         dataSet.Merge(iInventoryNewPOSet)
-        Return 0
+        Return iInventoryNewPOSet.iInventoryNewPO.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As iInventoryNewPODataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiInventoryNewPODataAdapter.FillPage
@@ -344,9 +348,10 @@ Public Class iInventoryNewPODataAdapter
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiInventoryNewPODataAdapter.Update
         Dim OutUpdate As Integer
 
+        Dim typedSet As iInventoryNewPODataSet = dataSet
         InitializeMembers()
 
-        iInventoryNewPOSet = dataSet
+        iInventoryNewPOSet = typedSet
 
         ' Set Transaction
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -380,9 +385,9 @@ Public Class iInventoryNewPODataAdapter
                 ' Reached only if every changed row was written. On any failure the data set
                 ' keeps its pending changes, so the caller can correct them and call Update
                 ' again.
-                dataSet.AcceptChanges()
-
                 connDefault.Commit()
+
+                dataSet.AcceptChanges()
             Catch exception As Exception
                 ' A failure on any row undoes the writes of all earlier rows in this call.
                 connDefault.Rollback()
@@ -392,6 +397,7 @@ Public Class iInventoryNewPODataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return OutUpdate
@@ -511,10 +517,10 @@ Public Class iInventoryNewPODataAdapter
         m_WhereString = ""
 
         ' With no transaction set, the one stored in the thread's named data slot is used, so
-        ' calls on that thread join it. Once taken, it stays set for later calls on this
-        ' instance.
-        If Transaction Is Nothing Then
+        ' calls on that thread join it.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub
