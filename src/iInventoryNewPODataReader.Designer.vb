@@ -7,6 +7,7 @@ Imports Deklarit.Data
 Public Class iInventoryNewPODataReader
 	Implements IDisposable
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Dim scmdbuf As String
 	Private m_Disposed As Boolean
 	Private m_Closed As Boolean
@@ -15,6 +16,7 @@ Public Class iInventoryNewPODataReader
 	Private cmiInventoryNewPOSelect5 As ReadWriteCommand
 	Private iInventoryNewPOSelect5 As IDataReader
 	Private Sub init_reader()
+		If Not (dsDefault Is Nothing) Then Dispose()
 		Call Initialize()
 		dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 		m_Disposed = false
@@ -26,6 +28,7 @@ Public Class iInventoryNewPODataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	Public Function Open() As IDataReader
@@ -57,7 +60,7 @@ Public Class iInventoryNewPODataReader
 				End If
 			Finally
 				Try
-					connDefault.Close()
+					If Not (connDefault Is Nothing) Then connDefault.Close()
 				Finally
 					Call Cleanup()
 				End Try
@@ -69,14 +72,15 @@ Public Class iInventoryNewPODataReader
 	End Sub
 #End Region
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If Not (dsDefault Is Nothing) Then dsDefault.Dispose()
 	End Sub
 	Private Sub Initialize()
 		m_Disposed = false
 		m_Closed = false
 		scmdbuf = ""
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 		End If
 	End Sub
 End Class
