@@ -5,6 +5,7 @@ Public Class iInventoryNewPOItemDataReader
 	Implements System.IDisposable
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private scmdbuf As String
 	Private m_Disposed As Boolean
 	Private m_Closed As Boolean
@@ -19,6 +20,7 @@ Public Class iInventoryNewPOItemDataReader
 	End Sub
 
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing AndAlso Not m_Disposed Then Dispose()
 		Initialize()
 		dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", NordaRex.Configuration.ConnectionString, NordaRex.DeklaritTransaction.TransactionSlotName)
 		m_Disposed = False
@@ -31,6 +33,7 @@ Public Class iInventoryNewPOItemDataReader
 		End Get
 		Set(Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -81,7 +84,7 @@ Public Class iInventoryNewPOItemDataReader
 				' The nested Finally blocks close the connection and dispose the store even if
 				' closing the reader throws.
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -98,7 +101,7 @@ Public Class iInventoryNewPOItemDataReader
 
 	' IDisposable
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize()
@@ -108,8 +111,9 @@ Public Class iInventoryNewPOItemDataReader
 
 		' A transaction set by the caller wins. Otherwise this uses the one stored in the thread's
 		' named slot, and it must run before the connection is obtained.
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 
