@@ -8,6 +8,7 @@ Public Class iInventoryReceiveDataAdapter
     Implements System.Data.IDataAdapter, IiInventoryReceiveDataAdapter
     Private iInventoryReceiveSet As iInventoryReceiveDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private rowiInventoryReceive As iInventoryReceiveDataSet.iInventoryReceiveRow
     Private fillDataParameters() As DbParameter
 
@@ -30,6 +31,7 @@ Public Class iInventoryReceiveDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -89,14 +91,14 @@ Public Class iInventoryReceiveDataAdapter
     End Function
 
     ''' <summary>
-    ''' Throws iInventoryReceiveNotFoundException when no record has the key. The return value
-    ''' is always 0, not a row count.
+    ''' Throws iInventoryReceiveNotFoundException when no record has the key.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As iInventoryReceiveDataSet, ByVal inventoryReceiveID As Long) As Integer Implements IiInventoryReceiveDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iInventoryReceive.Rows.Count
         If Not FillByInventoryReceiveID(dataSet, inventoryReceiveID) Then
             Throw New iInventoryReceiveDataAdapter.iInventoryReceiveNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryReceive")))
         End If
-        Return 0
+        Return dataSet.iInventoryReceive.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -105,8 +107,9 @@ Public Class iInventoryReceiveDataAdapter
     ''' every row.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As iInventoryReceiveDataSet) As Integer Implements IiInventoryReceiveDataAdapter.Fill
-        If Not fillDataParameters Is Nothing Then
-            Me.Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+        Dim rowsBefore As Integer = dataSet.iInventoryReceive.Rows.Count
+        If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing AndAlso Not Convert.IsDBNull(fillDataParameters(0).Value) Then
+            Return Me.Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         Else
             Try
                 Me.InitializeMembers()
@@ -119,7 +122,7 @@ Public Class iInventoryReceiveDataAdapter
                 Me.Cleanup()
             End Try
         End If
-        Return 0
+        Return dataSet.iInventoryReceive.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -231,7 +234,7 @@ Public Class iInventoryReceiveDataAdapter
             iInventoryReceiveSet = New iInventoryReceiveDataSet
             Me.Fill(iInventoryReceiveSet)
             dataSet.Merge(iInventoryReceiveSet)
-            Return 0
+            Return iInventoryReceiveSet.iInventoryReceive.Rows.Count
         End If
     End Function
 
@@ -319,8 +322,8 @@ Public Class iInventoryReceiveDataAdapter
                         End If
                     End If
                 Next
-                dataSet.AcceptChanges()
                 connDefault.Commit()
+                dataSet.AcceptChanges()
             Catch ex As Exception
                 connDefault.Rollback()
                 Throw ex
@@ -330,6 +333,7 @@ Public Class iInventoryReceiveDataAdapter
         Else
             ' Unlike Fill(DataSet), this accepts only an iInventoryReceiveDataSet; any other
             ' dataset, or Nothing, is rejected here.
+            Me.Cleanup()
             Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -514,10 +518,13 @@ Public Class iInventoryReceiveDataAdapter
             ' is converted to Int64 and written back to the row, so the caller sees the new
             ' key once Update returns.
             rowiInventoryReceive.InventoryReceiveID = Convert.ToInt64(iInventoryReceive.GetDecimal(0))
-            iInventoryReceive.Close()
         End If
+        iInventoryReceive.Close()
         If cmiInventoryReceive.ForeignKeyError Then
             Me.CheckIntegrityErrorsIinventoryreceive()
+        End If
+        If cmiInventoryReceive.DupKey Then
+            Throw New System.Data.ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iInventoryReceive")))
         End If
         Me.OniInventoryReceiveUpdated(New iInventoryReceiveDataAdapter.iInventoryReceiveEventArgs(rowiInventoryReceive, StatementType.Insert))
         Me.EndLevelIinventoryreceive()
@@ -819,10 +826,10 @@ Public Class iInventoryReceiveDataAdapter
         IsModified = 0
         m_WhereString = ""
         ' A transaction set explicitly is kept. Otherwise the one stored in the thread's named
-        ' data slot is used, so calls on the same thread join it. Once set, it stays set for
-        ' later calls on this instance.
-        If Me.Transaction Is Nothing Then
+        ' data slot is used, so calls on the same thread join it.
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
     ''' <summary>
