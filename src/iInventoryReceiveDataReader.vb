@@ -14,6 +14,7 @@ Implements IDisposable
 
 
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
 
 
   ' temporary buffer to hold SQL statements
@@ -35,6 +36,11 @@ Implements IDisposable
   ' setup the object 
   Private Sub init_reader()
 
+    ' Release what an earlier call on this object left open before replacing it.
+    If Not dsDefault Is Nothing AndAlso Not connDefault Is Nothing Then
+      Dispose()
+    End If
+
     ' Initialize clears m_Closed, and the next lines set it again, so the order here matters.
     Initialize()
 
@@ -52,6 +58,7 @@ Implements IDisposable
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property 'Transaction
 
@@ -187,7 +194,7 @@ Implements IDisposable
         End If
       Finally
         Try
-          connDefault.Close()
+          If Not connDefault Is Nothing Then connDefault.Close()
         Finally
           Cleanup()
         End Try
@@ -205,7 +212,7 @@ Implements IDisposable
   ' cleanup our mess
   Protected Sub Cleanup()
 
-    dsDefault.Dispose()
+    If Not dsDefault Is Nothing Then dsDefault.Dispose()
 
   End Sub
 
@@ -218,11 +225,11 @@ Implements IDisposable
     ' initialize buffered commands
     scmdbuf = ""
 
-    If Transaction Is Nothing Then
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
       ' The transaction stored in the thread's named slot is picked up only when none was set, so
-      ' an explicitly set Transaction wins. Once taken, it stays in the field for later calls on
-      ' this object.
+      ' an explicitly set Transaction wins.
       Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      daTransactionFromSlot = True
     End If
 
   End Sub
