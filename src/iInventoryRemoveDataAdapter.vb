@@ -25,6 +25,7 @@ Public Class iInventoryRemoveDataAdapter
 
     Private iInventoryRemoveSet As iInventoryRemoveDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private rowiInventoryRemove As iInventoryRemoveDataSet.iInventoryRemoveRow
     Private fillDataParameters As DbParameter()
 
@@ -103,6 +104,7 @@ Public Class iInventoryRemoveDataAdapter
 
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -139,8 +141,8 @@ Public Class iInventoryRemoveDataAdapter
 #Region "Public Methods"
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim adapterTables(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(adapterTables, dataSet.Tables.Count)
+        Dim adapterTables(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(adapterTables, 0)
 
         Return adapterTables
     End Function
@@ -156,14 +158,14 @@ Public Class iInventoryRemoveDataAdapter
     End Function
 
     ''' <summary>
-    ''' Throws iInventoryRemoveNotFoundException when no record has the id. It returns 0 on
-    ''' success, not a row count.
+    ''' Throws iInventoryRemoveNotFoundException when no record has the id.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As iInventoryRemoveDataSet, ByVal inventoryRemoveID As Long) As Integer Implements IiInventoryRemoveDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iInventoryRemove.Rows.Count
         If Not FillByInventoryRemoveID(dataSet, inventoryRemoveID) Then
             Throw New iInventoryRemoveNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryRemove")))
         End If
-        Return 0
+        Return dataSet.iInventoryRemove.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As iInventoryRemoveDataSet) As Integer Implements IiInventoryRemoveDataAdapter.Fill
@@ -171,10 +173,10 @@ Public Class iInventoryRemoveDataAdapter
         ' id is in the first parameter's Value, which must hold integer text. Otherwise it
         ' loads every record.
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
-            Return 0
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         End If
 
+        Dim rowsBefore As Integer = dataSet.iInventoryRemove.Rows.Count
         Try
             ' FillIinventoryremove
 
@@ -186,7 +188,7 @@ Public Class iInventoryRemoveDataAdapter
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iInventoryRemove.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -298,14 +300,14 @@ Public Class iInventoryRemoveDataAdapter
 
 
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill
-        iInventoryRemoveSet = CType(dataSet, iInventoryRemoveDataSet)
+        iInventoryRemoveSet = TryCast(dataSet, iInventoryRemoveDataSet)
         If Not iInventoryRemoveSet Is Nothing Then
             Return Fill(iInventoryRemoveSet)
         Else
             iInventoryRemoveSet = New iInventoryRemoveDataSet()
             Fill(iInventoryRemoveSet)
             dataSet.Merge(iInventoryRemoveSet)
-            Return 0
+            Return iInventoryRemoveSet.iInventoryRemove.Rows.Count
         End If
     End Function
 
@@ -382,9 +384,10 @@ Public Class iInventoryRemoveDataAdapter
     ''' </summary>
     Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update
 
+        Dim typedSet As iInventoryRemoveDataSet = CType(dataSet, iInventoryRemoveDataSet)
         InitializeMembers()
 
-        iInventoryRemoveSet = CType(dataSet, iInventoryRemoveDataSet)
+        iInventoryRemoveSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         If Not iInventoryRemoveSet Is Nothing Then
@@ -412,9 +415,9 @@ Public Class iInventoryRemoveDataAdapter
                     End If
                 Next
 
-                dataSet.AcceptChanges()
-
                 connDefault.Commit()
+
+                dataSet.AcceptChanges()
 
             Catch e As Exception
                 connDefault.Rollback()
@@ -424,6 +427,7 @@ Public Class iInventoryRemoveDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -631,7 +635,10 @@ Public Class iInventoryRemoveDataAdapter
             ' Long. The new id is written back into the row so the Updated event and the
             ' caller see it.
             rowiInventoryRemove.InventoryRemoveID = Convert.ToInt64(Dr0.GetDecimal(0))
-            Dr0.Close()
+        End If
+        Dr0.Close()
+        If Cmi0.DupKey Then
+            Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iInventoryRemove")))
         End If
         If Cmi0.ForeignKeyError Then
             CheckIntegrityErrorsIinventoryremove()
@@ -750,7 +757,11 @@ Public Class iInventoryRemoveDataAdapter
                 scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString112 + ", ROW_NUMBER() OVER " + " (" + " ORDER BY TM1.[InventoryRemoveID] ) AS DK_PAGENUM  " + " FROM [iInventoryRemove] TM1 WITH (NOLOCK) " + m_WhereString + " ) AS DK_PAGE" + " WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString() + " AND " + (startRow + maxRows).ToString()
             End If
         Else
-            scmdbuf = "SELECT " + m_SelectString112 + " FROM [iInventoryRemove] TM1 WITH (NOLOCK)" + m_WhereString + " ORDER BY TM1.[InventoryRemoveID] "
+            If startRow = 0 Then
+                scmdbuf = "SELECT " + m_SelectString112 + " FROM [iInventoryRemove] TM1 WITH (NOLOCK)" + m_WhereString + " ORDER BY TM1.[InventoryRemoveID] "
+            Else
+                scmdbuf = " SELECT * FROM ( SELECT  " + m_SelectString112 + ", ROW_NUMBER() OVER  (  ORDER BY TM1.[InventoryRemoveID] ) AS DK_PAGENUM   FROM [iInventoryRemove] TM1 WITH (NOLOCK) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM > " + startRow.ToString() + " ORDER BY DK_PAGENUM"
+            End If
         End If
         cmiInventoryRemoveSelect5 = connDefault.GetCommand(scmdbuf, False)
         If cmiInventoryRemoveSelect5.IDbCommand.Parameters.Count = 0 Then
@@ -1099,8 +1110,9 @@ Public Class iInventoryRemoveDataAdapter
 
         ' When no transaction is set, the one stored in the thread's named data slot is used,
         ' so the adapter joins a transaction started elsewhere on the same thread.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
 
