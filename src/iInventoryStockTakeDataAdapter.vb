@@ -19,6 +19,7 @@ Public Class iInventoryStockTakeDataAdapter
     Implements IDataAdapter, IiInventoryStockTakeDataAdapter
     Dim iInventoryStockTakeSet As iInventoryStockTakeDataSet
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
     Dim rowiInventoryStockTake As iInventoryStockTakeDataSet.iInventoryStockTakeRow
     Dim fillDataParameters As DbParameter()
     Dim iInventoryStockTakeSelect1 As IDataReader
@@ -157,6 +158,7 @@ Public Class iInventoryStockTakeDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -196,8 +198,8 @@ Public Class iInventoryStockTakeDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim ret(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(ret, dataSet.Tables.Count)
+        Dim ret(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(ret, 0)
         Return ret
     End Function
 
@@ -214,22 +216,24 @@ Public Class iInventoryStockTakeDataAdapter
     End Function
 
     ''' <summary>
-    ''' Throws NotFound when no row has the key. Returns 0 whatever was loaded.
+    ''' Throws NotFound when no row has the key.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As iInventoryStockTakeDataSet, ByVal inventoryStockTakeID As Int64) As Integer Implements IiInventoryStockTakeDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iInventoryStockTake.Rows.Count
         If Not FillByInventoryStockTakeID(dataSet, inventoryStockTakeID) Then
             Throw New iInventoryStockTakeNotFoundException( _
                 String.Format(CultureInfo.InvariantCulture, _
                     resourceManager.GetString("inex"), _
                     resourceManagerTables.GetString("iInventoryStockTake")))
         End If
-        Return 0
+        Return dataSet.iInventoryStockTake.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As iInventoryStockTakeDataSet) As Integer Implements IiInventoryStockTakeDataAdapter.Fill
         ' After GetFillParameters has been called, the first parameter's Value is the key. It is
         ' parsed from its text, so the caller must set Value to an integer first, or ToString or
         ' Parse throws.
+        Dim rowsBefore As Integer = dataSet.iInventoryStockTake.Rows.Count
         If Not (fillDataParameters Is Nothing) Then
             Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
         Else
@@ -244,7 +248,7 @@ Public Class iInventoryStockTakeDataAdapter
                 Cleanup()
             End Try
         End If
-        Return 0
+        Return dataSet.iInventoryStockTake.Rows.Count - rowsBefore
     End Function
 
 
@@ -284,7 +288,7 @@ Public Class iInventoryStockTakeDataAdapter
             iInventoryStockTakeSet = New iInventoryStockTakeDataSet
             Fill(iInventoryStockTakeSet)
             dataSet.Merge(iInventoryStockTakeSet)
-            Return 0
+            Return iInventoryStockTakeSet.iInventoryStockTake.Rows.Count
         End If
     End Function
 
@@ -353,8 +357,9 @@ Public Class iInventoryStockTakeDataAdapter
     ''' including one from an event handler, rolls back every row written so far.
     ''' </summary>
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiInventoryStockTakeDataAdapter.Update
+        Dim typedSet As iInventoryStockTakeDataSet = CType(dataSet, iInventoryStockTakeDataSet)
         InitializeMembers()
-        iInventoryStockTakeSet = CType(dataSet, iInventoryStockTakeDataSet)
+        iInventoryStockTakeSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         If iInventoryStockTakeSet Is Nothing = False Then
@@ -379,8 +384,8 @@ Public Class iInventoryStockTakeDataAdapter
                     End If
                 Next
 
-                dataSet.AcceptChanges()
                 connDefault.Commit()
+                dataSet.AcceptChanges()
             Catch ex As Exception
                 connDefault.Rollback()
                 Throw ex
@@ -388,6 +393,7 @@ Public Class iInventoryStockTakeDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw (New ArgumentException(resourceManager.GetString("nulldset")))
         End If
         Return 0
@@ -768,10 +774,10 @@ Public Class iInventoryStockTakeDataAdapter
         _Condition = False
         IsModified = 0
         m_WhereString = ""
-        ' Uses the transaction in the thread slot only when none was assigned. Once taken, it
-        ' stays on this adapter for later calls.
-        If Transaction Is Nothing Then
+        ' Uses the transaction in the thread slot only when none was assigned.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 
