@@ -14,6 +14,7 @@ Public Class iInventoryStockTakeDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -24,6 +25,9 @@ Public Class iInventoryStockTakeDataReader
     Private iInventoryStockTakeSelect5 As IDataReader
 
     Private Sub init_reader()
+        If Not (dsDefault Is Nothing) Then
+            Dispose()
+        End If
         Initialize()
 
         dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -39,6 +43,7 @@ Public Class iInventoryStockTakeDataReader
         End Get
         Set(ByVal value As IDbTransaction)
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -107,7 +112,9 @@ Public Class iInventoryStockTakeDataReader
                 ' The nested Finally blocks close the connection and dispose the DataStore even
                 ' when closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If Not (connDefault Is Nothing) Then
+                        connDefault.Close()
+                    End If
                 Finally
                     Cleanup()
                 End Try
@@ -120,7 +127,9 @@ Public Class iInventoryStockTakeDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not (dsDefault Is Nothing) Then
+            dsDefault.Dispose()
+        End If
     End Sub
 
     Private Sub Initialize()
@@ -129,10 +138,11 @@ Public Class iInventoryStockTakeDataReader
 
         scmdbuf = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' With no transaction set, this takes one from the thread's DeKlarit transaction slot,
             ' so reads on that thread join the ambient transaction.
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
