@@ -23,6 +23,7 @@ Public Class iItemCheckOutDataAdapter
     ''' </summary>
     Dim iItemCheckOutSet As iItemCheckOutDataSet
     Dim daCurrentTransaction As IDbTransaction 
+    Dim daTransactionFromSlot As Boolean
 	''' <summary>
 	''' Current row shared by the scan, load and save steps. Each step reads from and writes to
 	''' whatever row this field holds at the time.
@@ -55,6 +56,7 @@ Public Class iItemCheckOutDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 #Region "IDataAdapter Members"
@@ -91,8 +93,8 @@ Public Class iItemCheckOutDataAdapter
 		End Get
 	End Property
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-		Dim dataTables(dataSet.Tables.Count) As DataTable
-		dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+		Dim dataTables(dataSet.Tables.Count - 1) As DataTable
+		dataSet.Tables.CopyTo(dataTables, 0)
 		Return dataTables
 	End Function
 
@@ -105,22 +107,23 @@ Public Class iItemCheckOutDataAdapter
 		Return Fill(dataSet, CLng(dataRecord("ItemCheckOutID")))
 	End Function
 	''' <summary>
-	''' Throws iItemCheckOutNotFoundException when no row has this ID. Otherwise it returns 0 and
-	''' does not report the number of rows loaded.
+	''' Throws iItemCheckOutNotFoundException when no row has this ID.
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As iItemCheckOutDataSet, ByVal itemCheckOutID As Long) As Integer Implements IiItemCheckOutDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.iItemCheckOut.Rows.Count
 		If (Not FillByItemCheckOutID(dataSet, itemCheckOutID)) Then
 			Throw New  iItemCheckOutNotFoundException(string.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iItemCheckOut")))
 		End If
-		Return 0
+		Return dataSet.iItemCheckOut.Rows.Count - rowsBefore
 	End Function	
 	
     Public Overridable Function Fill(ByVal dataSet As iItemCheckOutDataSet) As Integer Implements IiItemCheckOutDataAdapter.Fill
-		If (Not fillDataParameters Is Nothing) Then
-			' When GetFillParameters has been called, the first parameter's value is used as the
+		Dim rowsBefore As Integer = dataSet.iItemCheckOut.Rows.Count
+		If (Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing) Then
+			' When GetFillParameters has been called and its value set, that value is used as the
 			' ItemCheckOutID and exactly that row is loaded, so a missing row throws through the
 			' overload above.
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
 		Else
 			Try
 				InitializeMembers()
@@ -136,7 +139,7 @@ Public Class iItemCheckOutDataAdapter
 			End Try
 		End If
 
-		Return 0
+		Return dataSet.iItemCheckOut.Rows.Count - rowsBefore
 	End Function	
 
 	Public Overridable Function FillByItemCheckOutID(ByVal dataSet As iItemCheckOutDataSet, ByVal itemCheckOutID As Long) As Boolean Implements IiItemCheckOutDataAdapter.FillByItemCheckOutID
@@ -526,7 +529,7 @@ Public Class iItemCheckOutDataAdapter
 	''' <returns></returns>
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IiItemCheckOutDataAdapter.Fill
 		' NOTES: Here we need to downcast the dataSet
-		iItemCheckOutSet = CType(dataSet, iItemCheckOutDataSet)
+		iItemCheckOutSet = TryCast(dataSet, iItemCheckOutDataSet)
 		' NOTES: The called method actually checks for 
 		' Nothing (null) and does the right thing.
 		If (Not iItemCheckOutSet Is Nothing) Then
@@ -538,7 +541,7 @@ Public Class iItemCheckOutDataAdapter
 			' between a dataset that is sent in or returned.
 			' NOTES: Fill the main dataset
 			dataSet.Merge(iItemCheckOutSet)
-			Return 0
+			Return iItemCheckOutSet.iItemCheckOut.Rows.Count
 		End If
 	End Function
 #End Region
@@ -596,10 +599,11 @@ Public Class iItemCheckOutDataAdapter
 
 #Region "IDataAdapter Version"
 	Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiItemCheckOutDataAdapter.Update
+        ' CType throws InvalidCastException when the data set is not an iItemCheckOutDataSet. A
+        ' null argument is the only way to reach the ArgumentException branch.
+        Dim typedSet As iItemCheckOutDataSet = CType(dataSet, iItemCheckOutDataSet)
         InitializeMembers()
-		' CType throws InvalidCastException when the data set is not an iItemCheckOutDataSet. A
-		' null argument is the only way to reach the ArgumentException branch.
-		iItemCheckOutSet = CType(dataSet, iItemCheckOutDataSet)
+		iItemCheckOutSet = typedSet
 		' NOTES: The called method actually checks for 
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
@@ -631,10 +635,10 @@ Public Class iItemCheckOutDataAdapter
 						End If
 					End If
 				Next
+				connDefault.Commit()
 				' AcceptChanges clears the row states, so calling Update again with the same data
 				' set writes nothing.
 				dataSet.AcceptChanges()
-				connDefault.Commit()
 			Catch e as Exception
 				connDefault.Rollback()
 				Throw e
@@ -642,6 +646,7 @@ Public Class iItemCheckOutDataAdapter
 				Cleanup()
 			End Try
 		Else
+			Cleanup()
 			Throw New  System.ArgumentException(resourceManager.GetString("nulldset"))
 		End If
 		Return 0
@@ -922,7 +927,10 @@ Public Class iItemCheckOutDataAdapter
 		' foreign-key nor a duplicate-key error.
 		If (Not cmiItemCheckOutInsert.ForeignKeyError AndAlso Not cmiItemCheckOutInsert.DupKey) Then
 			rowiItemCheckOut.ItemCheckOutID = Convert.ToInt64(iItemCheckOutInsert.GetDecimal(0))
-			iItemCheckOutInsert.Close()
+		End If
+		iItemCheckOutInsert.Close()
+		If (cmiItemCheckOutInsert.DupKey) Then
+			Throw New ConstraintException(string.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iItemCheckOut")))
 		End If
 		' CheckIntegrityErrorsIitemcheckout always throws, so after a foreign-key error the
 		' Updated event below is never raised and the transaction in Update is rolled back.
@@ -1505,9 +1513,11 @@ Public Class iItemCheckOutDataAdapter
         IsModified = 0
         m_WhereString = ""
         ' When no transaction was assigned, the one stored in this thread's named data slot is
-        ' used. That lets the adapter join a transaction opened on the same thread. Once assigned,
-        ' it stays in place for later calls on this instance.
-        If (Transaction Is Nothing) Then Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+        ' used. That lets the adapter join a transaction opened on the same thread.
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
+            Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
+        End If
     End Sub
 
 #Region "Object Members"
