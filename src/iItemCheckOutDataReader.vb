@@ -1,14 +1,16 @@
 ''' <summary>
-''' Reads and deletes iItemCheckOut rows. Every public call starts with init_reader, which builds a
-''' new data store and replaces the connection, command and reader fields. Dispose therefore reaches
-''' only the last reader opened, so keep one open reader per instance.
+''' Reads and deletes iItemCheckOut rows. Every public call starts with init_reader, which releases
+''' the reader, connection and data store of the call before, then builds a new data store, so an
+''' instance holds at most one open reader.
 ''' </summary>
 Public Class iItemCheckOutDataReader
 	Implements IDisposable
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private scmdbuf As String
 
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		' Initialize runs first so the transaction is picked up before the data store and
 		' connection are made. It also clears m_Disposed, so the instance can be used again after
 		' Close.
@@ -27,6 +29,7 @@ Public Class iItemCheckOutDataReader
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	Private dsDefault As Deklarit.Data.DataStore
@@ -324,9 +327,9 @@ Public Class iItemCheckOutDataReader
 				' Nested Finally blocks make the connection close and Cleanup run even if closing
 				' the reader or the connection throws.
 				Try
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
-					Cleanup()
+					If Not dsDefault Is Nothing Then Cleanup()
 				End Try
 			End Try
 		End If
@@ -346,11 +349,11 @@ Public Class iItemCheckOutDataReader
 		m_Disposed = False
 		m_Closed = False
 		scmdbuf = ""
-		If Transaction Is Nothing Then
-			' The thread's named data slot is read only while no transaction is set. Once taken,
-			' the transaction stays in the property, so later calls on this instance keep using it
-			' even if the slot changes.
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
+			' The thread's named data slot is read only while no transaction is set explicitly, and
+			' again on each call.
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 
