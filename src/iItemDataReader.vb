@@ -4,6 +4,7 @@ Public Class iItemDataReader
   Implements IDisposable
 
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Private scmdbuf As String
   Private m_Disposed, m_Closed As Boolean
   Private dsDefault As DataStore
@@ -21,6 +22,9 @@ Public Class iItemDataReader
   ''' flags, so each call starts from a fresh state.
   ''' </summary>
   Private Sub init_reader()
+
+    ' Release the reader, connection and DataStore left by an earlier call on this instance.
+    If dsDefault IsNot Nothing Then Dispose()
 
     Initialize()
 
@@ -45,6 +49,7 @@ Public Class iItemDataReader
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
 
@@ -576,7 +581,7 @@ Public Class iItemDataReader
       Finally
 
         Try
-          connDefault.Close()
+          If connDefault IsNot Nothing Then connDefault.Close()
         Finally
           Cleanup()
         End Try
@@ -599,7 +604,7 @@ Public Class iItemDataReader
 
 
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If dsDefault IsNot Nothing Then dsDefault.Dispose()
   End Sub
 
 
@@ -613,10 +618,12 @@ Public Class iItemDataReader
     ' named data slot is picked up, so readers created on the same thread join a shared
     ' transaction without being handed it. The slot is read here only, at the start of each
     ' call, so a transaction placed there later is not seen until the next call.
-    If Me.Transaction Is Nothing Then _
+    If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
       Me.Transaction = Thread.GetData( _
                          Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName) _
                        )
+      Me.daTransactionFromSlot = True
+    End If
 
   End Sub
 
