@@ -70,6 +70,7 @@ Public Class iItemPriceDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -107,8 +108,8 @@ Public Class iItemPriceDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim _DataTableAry(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(_DataTableAry, dataSet.Tables.Count)
+        Dim _DataTableAry(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(_DataTableAry, 0)
         Return _DataTableAry
     End Function
 
@@ -132,10 +133,10 @@ Public Class iItemPriceDataAdapter
     ''' Fill an existing iItemPriceDataSet with the values from a data record identified by ItemPriceID
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As iItemPriceDataSet, ByVal itemPriceID As Long) As Integer Implements IiItemPriceDataAdapter.Fill
-        ' Returns 0 only when a row was loaded; a missing key is reported by exception, never
-        ' by the return value.
+        ' A missing key is reported by exception, never by the return value.
+        Dim rowsBefore As Integer = dataSet.iItemPrice.Rows.Count
         If FillByItemPriceID(dataSet, itemPriceID) Then
-            Return 0
+            Return dataSet.iItemPrice.Rows.Count - rowsBefore
         Else
             Throw New iItemPriceNotFoundException(CType(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iItemPrice")), String))
         End If
@@ -146,10 +147,11 @@ Public Class iItemPriceDataAdapter
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As iItemPriceDataSet) As Integer Implements IiItemPriceDataAdapter.Fill
 
-        ' Once GetFillParameters has been called, this overload loads the single record keyed
-        ' by the first parameter's value instead of the whole table.
-        If Not (fillDataParameters Is Nothing) Then
-            Fill(dataSet, CType(Long.Parse(fillDataParameters(0).Value.ToString), Long))
+        Dim rowsBefore As Integer = dataSet.iItemPrice.Rows.Count
+        ' Once GetFillParameters has been called and its value set, this overload loads the single
+        ' record keyed by the first parameter's value instead of the whole table.
+        If Not (fillDataParameters Is Nothing OrElse fillDataParameters(0).Value Is Nothing) Then
+            Return Fill(dataSet, CType(Long.Parse(fillDataParameters(0).Value.ToString), Long))
         Else
             Try
 
@@ -168,7 +170,7 @@ Public Class iItemPriceDataAdapter
                 Cleanup()
             End Try
         End If
-        Return 0
+        Return dataSet.iItemPrice.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -301,7 +303,7 @@ Public Class iItemPriceDataAdapter
             iItemPriceSet = New iItemPriceDataSet()
             Fill(iItemPriceSet)
             dataSet.Merge(iItemPriceSet)
-            Return 0
+            Return iItemPriceSet.iItemPrice.Rows.Count
         End If
     End Function
 
@@ -386,11 +388,12 @@ fillDataParameters = New DbParameter() {_ItemPriceIDParameter}
             ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, _
             IiItemPriceDataAdapter.Update
 
+        Dim _typedSet As iItemPriceDataSet = CType(dataSet, iItemPriceDataSet)
         InitializeMembers()
 
         ' CType leaves a Nothing argument as Nothing, which the check below turns into
-        ' ArgumentException. A DataSet of another type fails the cast here.
-        iItemPriceSet = CType(dataSet, iItemPriceDataSet)
+        ' ArgumentException. A DataSet of another type fails the cast above.
+        iItemPriceSet = _typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         If Not Me.iItemPriceSet Is Nothing Then
@@ -417,11 +420,11 @@ fillDataParameters = New DbParameter() {_ItemPriceIDParameter}
 
                     End If
                 Next
+                Me.connDefault.Commit()
                 ' AcceptChanges removes rows in Deleted state and marks the rest Unchanged, so
                 ' the dataset matches what the transaction wrote. New rows keep the identity
                 ' values assigned during insert.
                 dataSet.AcceptChanges()
-                Me.connDefault.Commit()
             Catch _Exception As Exception
                 Me.connDefault.Rollback()
                 Throw _Exception
@@ -429,6 +432,7 @@ fillDataParameters = New DbParameter() {_ItemPriceIDParameter}
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -651,10 +655,13 @@ AddRowIitemprice()
             ' SCOPE_IDENTITY() returns a numeric value, so it is read as Decimal and narrowed
             ' to Long. The new key is written into the row before AcceptChanges runs.
             rowiItemPrice.ItemPriceID = CLng(_iItemPriceinsertRdr.GetDecimal(0))
-            _iItemPriceinsertRdr.Close()
         End If
+        _iItemPriceinsertRdr.Close()
         If _cmiItemPriceInsert86.ForeignKeyError Then
             CheckIntegrityErrorsIitemprice()
+        End If
+        If _cmiItemPriceInsert86.DupKey Then
+            Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iItemPrice")))
         End If
         ' iItemPriceUpdated is raised after the statement, with the row already carrying its
         ' new key.
@@ -974,6 +981,7 @@ AddRowIitemprice()
     ''' a time.
     ''' </summary>
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private rowiItemPrice As iItemPriceDataSet.iItemPriceRow
     Private fillDataParameters() As DbParameter
 
@@ -1275,8 +1283,9 @@ m_WhereString = ""
 
         ' An explicitly set Transaction wins. Otherwise the one stored in the thread's named
         ' data slot is used, which may be Nothing.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 End Sub
 #End Region
