@@ -11,6 +11,7 @@ Public Class iItemPriceDataReader
 	Implements IDisposable
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private scmdbuf As String
 	Private m_Disposed As Boolean
 	Private m_Closed As Boolean
@@ -22,6 +23,7 @@ Public Class iItemPriceDataReader
 	Dim cmiItemPriceDelete2 As ReadWriteCommand
 
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		Initialize()
 		dsDefault = New DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 		m_Disposed = False
@@ -33,6 +35,7 @@ Public Class iItemPriceDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -105,9 +108,13 @@ Public Class iItemPriceDataReader
 				End If
 			Finally
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then
+						connDefault.Close()
+					End If
 				Finally
-					Cleanup()
+					If dsDefault IsNot Nothing Then
+						Cleanup()
+					End If
 				End Try
 			End Try
 		End If
@@ -125,10 +132,11 @@ Public Class iItemPriceDataReader
 		m_Disposed = False
 		m_Closed = False
 		scmdbuf = ""
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' Only when no transaction was set explicitly, the ambient one is taken from the
             ' thread's named data slot, so reads and deletes join it.
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
 		End If
 	End Sub
 
