@@ -44,8 +44,8 @@ Public Class iItemTrackingDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim dtable(dataSet.Tables.Count) As System.Data.DataTable
-        dataSet.Tables.CopyTo(dtable, dataSet.Tables.Count)
+        Dim dtable(dataSet.Tables.Count - 1) As System.Data.DataTable
+        dataSet.Tables.CopyTo(dtable, 0)
         Return dtable
     End Function
 
@@ -60,17 +60,19 @@ Public Class iItemTrackingDataAdapter
     Public Overridable Overloads Function Fill(ByVal dataSet As iItemTrackingDataSet, ByVal itemTrackingID As Long) As Integer Implements IiItemTrackingDataAdapter.Fill
         ' A missing record is an error here, unlike the FillBy methods, which load nothing and
         ' return 0.
+        Dim rowsBefore As Integer = dataSet.iItemTracking.Rows.Count
         If Not Me.FillByItemTrackingID(dataSet, itemTrackingID) Then
 			Throw New iItemTrackingNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iItemTracking")))
 		End If
-		Return 0
+		Return dataSet.iItemTracking.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Overloads Function Fill(ByVal dataSet As iItemTrackingDataSet) As Integer Implements IiItemTrackingDataAdapter.Fill
         ' Once GetFillParameters has been called, this loads only the record whose ItemTrackingID
         ' is in that parameter's Value. A Value of Nothing, or text that is not a Long, throws.
+        Dim rowsBefore As Integer = dataSet.iItemTracking.Rows.Count
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Try
                 InitializeMembers()
@@ -86,7 +88,7 @@ Public Class iItemTrackingDataAdapter
                 Cleanup()
             End Try
         End If
-		Return 0
+		Return dataSet.iItemTracking.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillByItemTrackingID(ByVal dataSet As iItemTrackingDataSet, ByVal itemTrackingID As Long) As Boolean Implements IiItemTrackingDataAdapter.FillByItemTrackingID
@@ -301,7 +303,7 @@ Public Class iItemTrackingDataAdapter
             iItemTrackingSet = New iItemTrackingDataSet
             Fill(iItemTrackingSet)
             dataSet.Merge(Me.iItemTrackingSet)
-            Return 0
+            Return iItemTrackingSet.iItemTracking.Rows.Count
         End If
     End Function
 
@@ -356,10 +358,11 @@ Public Class iItemTrackingDataAdapter
     End Function
 
     Public Overridable Overloads Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiItemTrackingDataAdapter.Update
-        InitializeMembers()
 		' A null data set ends in the ArgumentException below. Any other DataSet type fails this
 		' cast.
-		Me.iItemTrackingSet = CType(dataSet, iItemTrackingDataSet)
+		Dim typedSet As iItemTrackingDataSet = CType(dataSet, iItemTrackingDataSet)
+        InitializeMembers()
+		Me.iItemTrackingSet = typedSet
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		If Not iItemTrackingSet Is Nothing Then
 			Try
@@ -388,8 +391,8 @@ Public Class iItemTrackingDataAdapter
 
 				' This is reached only after every row was written. On any exception it is
 				' skipped, so the rows keep their states and the same data set can be sent again.
-				dataSet.AcceptChanges()
 				connDefault.Commit()
+				dataSet.AcceptChanges()
 			Catch ex As System.Exception
 				connDefault.Rollback()
 				Throw ex
@@ -397,6 +400,7 @@ Public Class iItemTrackingDataAdapter
 				Cleanup()
 			End Try
 		Else
+			Cleanup()
 			Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
 		End If
 		Return 0
@@ -409,6 +413,7 @@ Public Class iItemTrackingDataAdapter
         End Get
         Set(ByVal value As System.Data.IDbTransaction)
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
 #End Region
@@ -596,7 +601,10 @@ Public Class iItemTrackingDataAdapter
 			' Long and written back so the row carries the key the server generated. It reports
 			' the identity made in this scope, not one made by a trigger.
 			rowiItemTracking.ItemTrackingID = Convert.ToInt64(dr109_iItemTracking.GetDecimal(0))
-			dr109_iItemTracking.Close()
+		End If
+		dr109_iItemTracking.Close()
+		If dsm109_iItemTracking.DupKey Then
+			Throw New ConstraintException(String.Format(System.Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iItemTracking")))
 		End If
 		If dsm109_iItemTracking.ForeignKeyError Then
 			' This always throws, naming the first missing parent or raising the generic exception
@@ -935,6 +943,7 @@ Public Class iItemTrackingDataAdapter
 #Region "Initialization"
     Private iItemTrackingSet As iItemTrackingDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 	Private fillDataParameters As System.Data.Common.DbParameter()
 
 
@@ -1056,11 +1065,11 @@ Public Class iItemTrackingDataAdapter
         m_WhereString = ""
 
 		' appending transaction check for the UOW scenario
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			' When no transaction is set, one stored in the thread's named slot is picked up, so
-			' an enclosing unit of work on the same thread takes part in it. Once set, the
-			' transaction stays for later calls on this instance.
+			' an enclosing unit of work on the same thread takes part in it.
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
     End Sub
 #End Region
