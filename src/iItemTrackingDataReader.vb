@@ -20,8 +20,13 @@ Public Class iItemTrackingDataReader
     Private cmiItemTrackingDelete3 As ReadWriteCommand
     Private cmiItemTrackingDelete4 As ReadWriteCommand
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private Sub init_reader()
+        If Me.dsDefault IsNot Nothing Then
+            Me.Dispose()
+            Me.connDefault = Nothing
+        End If
         ' Initialize must run before GetReadWriteConnection so that an ambient transaction is
         ' already in Transaction when the connection is requested.
         Me.Initialize()
@@ -42,6 +47,7 @@ Public Class iItemTrackingDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -145,7 +151,7 @@ Public Class iItemTrackingDataReader
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Me.Cleanup()
                 End Try
@@ -159,17 +165,18 @@ Public Class iItemTrackingDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
     Private Sub Initialize()
         Me.m_Disposed = False
         Me.m_Closed = False
         Me.scmdbuf = ""
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             ' The transaction comes from the thread's named data slot, so only work stored in that
             ' slot on the same thread is joined. On another thread the slot is empty and the
             ' command runs without a transaction.
             Me.Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 
