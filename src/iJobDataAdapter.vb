@@ -20,6 +20,7 @@ Partial Public Class iJobDataAdapter
 	''' </summary>
 	Private iJobSet As iJobDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private rowiJob As iJobDataSet.iJobRow
 	Private fillDataParameters() As DbParameter
 	''' <summary>
@@ -46,6 +47,7 @@ Partial Public Class iJobDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -109,23 +111,25 @@ Partial Public Class iJobDataAdapter
 	End Function
 
 	''' <summary>
-	''' Returns 0 rather than a row count. Throws iJobNotFoundException when no job has this ID.
+	''' Throws iJobNotFoundException when no job has this ID.
 	''' </summary>
 	Public Overridable Function Fill( _
 		ByVal dataSet As iJobDataSet, ByVal jobID As Int64 _
 	) As Integer Implements IiJobDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.iJob.Rows.Count
 		Dim result = FillByJobID(dataSet, jobID)
 		If result = False Then
 			Throw New iJobNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iJob")))
 		End If
-		Return 0
+		Return dataSet.iJob.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As iJobDataSet) As Integer Implements IiJobDataAdapter.Fill
 		' After GetFillParameters, the JobID parameter's Value selects a single job. Without it,
 		' all jobs load, since startRow 0 and maxRows -1 mean no limit.
-		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+		Dim rowsBefore As Integer = dataSet.iJob.Rows.Count
+		If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
 		Else
 			Try
 				InitializeMembers()
@@ -137,7 +141,7 @@ Partial Public Class iJobDataAdapter
 				Cleanup()
 			End Try
 		End If
-		Return 0
+		Return dataSet.iJob.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByJobID( _
@@ -251,7 +255,7 @@ Partial Public Class iJobDataAdapter
 				iJobSet = New iJobDataSet
 				Fill(iJobSet)
 			dataSet.Merge(iJobSet)
-			Return 0
+			Return iJobSet.iJob.Rows.Count
 		End If
 	End Function
 
@@ -316,10 +320,11 @@ Partial Public Class iJobDataAdapter
 	''' the first exception rolls everything back and is rethrown. Returns 0, not a row count.
 	''' </summary>
 	Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiJobDataAdapter.Update
-			InitializeMembers()
 			' A DataSet of another type fails this cast with InvalidCastException. Only Nothing
 			' reaches the ArgumentException below.
-			iJobSet = CType(dataSet, iJobDataSet)
+			Dim typedSet As iJobDataSet = CType(dataSet, iJobDataSet)
+			InitializeMembers()
+			iJobSet = typedSet
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
 			If Not iJobSet Is Nothing Then
@@ -346,10 +351,10 @@ Partial Public Class iJobDataAdapter
 				End If
 			Next lRowiJob
 
+			connDefault.Commit()
+
 			' AcceptChanges runs only after every row was written without an exception.
 			dataSet.AcceptChanges()
-
-			connDefault.Commit()
 
 				Catch e As Exception
 					connDefault.Rollback()
@@ -358,6 +363,7 @@ Partial Public Class iJobDataAdapter
 					Cleanup()
 				End Try
 			Else
+				Cleanup()
 				Throw New ArgumentException(resourceManager.GetString("nulldset"))
 			End If
 
@@ -565,7 +571,10 @@ Private Sub ReadRowIjob()
 		' row is expected.
 		If Not (sqlCmd.ForeignKeyError OrElse sqlCmd.DupKey) Then
 			rowiJob.JobID = Convert.ToInt64(iJob4.GetDecimal(0))
-			iJob4.Close()
+		End If
+		iJob4.Close()
+		If sqlCmd.DupKey Then
+			Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iJob")))
 		End If
 		' A foreign key failure is turned into an exception that names the missing contact table.
 		If sqlCmd.ForeignKeyError Then
@@ -916,8 +925,9 @@ Private Sub ReadRowIjob()
 		m_WhereString = ""
 		' When no transaction was assigned, one stored in this thread's named data slot is picked
 		' up and passed to GetReadWriteConnection.
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 				Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+				daTransactionFromSlot = True
 		End If
 	End Sub
 
