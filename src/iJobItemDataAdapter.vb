@@ -17,6 +17,7 @@ Public Class iJobItemDataAdapter
 
 	Private iJobItemSet As iJobItemDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private rowiJobItem As iJobItemDataSet.iJobItemRow
 	Private fillDataParameters() As DbParameter
    
@@ -78,6 +79,7 @@ Public Class iJobItemDataAdapter
 		End Get
 		Set(value As System.Data.IDbTransaction)
 			daCurrentTransaction = value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -108,7 +110,7 @@ Public Class iJobItemDataAdapter
 	End Property
     
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-		Dim dataTables(dataSet.Tables.Count) As System.Data.DataTable
+		Dim dataTables(dataSet.Tables.Count - 1) As System.Data.DataTable
 		dataSet.Tables.CopyTo(dataTables, 0)
 		Return dataTables
 	End Function
@@ -124,18 +126,21 @@ Public Class iJobItemDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As iJobItemDataSet, ByVal jobItemID As System.Int64) As Integer Implements IiJobItemDataAdapter.Fill
 		' A missing key is an error here, unlike FillByJobItemID, which returns False.
+		Dim rowsBefore As Integer = dataSet.iJobItem.Rows.Count
 		If FillByJobItemID(dataSet, jobItemID) = False Then
 			Throw New iJobItemNotFoundException(String.Format(CultureInfo.InvariantCulture,resourceManager.GetString("inex"),resourceManagerTables.GetString("iJobItem")))
 		Else
-			Return 0
+			Return dataSet.iJobItem.Rows.Count - rowsBefore
 		End If
 	End Function
 	
 	Public Overridable Function Fill(ByVal dataSet As iJobItemDataSet) As Integer Implements IiJobItemDataAdapter.Fill
-		' Once GetFillParameters has been called, this overload loads only the row whose JobItemID
-		' is the first parameter's Value. It throws iJobItemNotFoundException if no row matches.
-		If fillDataParameters IsNot Nothing Then
-			Fill(dataSet, System.Int64.Parse(fillDataParameters(0).Value.ToString()))
+		Dim rowsBefore As Integer = dataSet.iJobItem.Rows.Count
+		' Once GetFillParameters has been called and its Value set, this overload loads only the row
+		' whose JobItemID is the first parameter's Value. It throws iJobItemNotFoundException if no row
+		' matches.
+		If fillDataParameters IsNot Nothing AndAlso fillDataParameters(0).Value IsNot Nothing Then
+			Return Fill(dataSet, System.Int64.Parse(fillDataParameters(0).Value.ToString()))
 		Else
 			Try    
 				InitializeMembers()
@@ -148,7 +153,7 @@ Public Class iJobItemDataAdapter
 				Cleanup()
 			End Try
 		End If
-		Return 0
+		Return dataSet.iJobItem.Rows.Count - rowsBefore
 	End Function
 	
 	Public Overridable Function FillByJobItemID(ByVal dataSet As iJobItemDataSet, ByVal jobItemID As System.Int64) As Boolean Implements IiJobItemDataAdapter.FillByJobItemID
@@ -301,14 +306,14 @@ Public Class iJobItemDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements IiJobItemDataAdapter.Fill, System.Data.IDataAdapter.Fill
-		iJobItemSet = CType(dataSet, iJobItemDataSet)
+		iJobItemSet = TryCast(dataSet, iJobItemDataSet)
 		If iJobItemSet IsNot Nothing Then
 			Return Fill(iJobItemSet)
 		Else
 			iJobItemSet = New iJobItemDataSet
 			Fill(iJobItemSet)
 			dataSet.Merge(iJobItemSet)
-			Return 0
+			Return iJobItemSet.iJobItem.Rows.Count
 		End If
 	End Function
 	
@@ -364,8 +369,9 @@ Public Class iJobItemDataAdapter
 	
 	'The Update method must be used to save any changes in the Container.
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements IiJobItemDataAdapter.Update, System.Data.IDataAdapter.Update
+		Dim typedSet As iJobItemDataSet = CType(dataSet, iJobItemDataSet)
 		InitializeMembers()
-		iJobItemSet = CType(dataSet, iJobItemDataSet)
+		iJobItemSet = typedSet
 		connDefault=dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		If Not iJobItemSet Is Nothing Then
 			Try
@@ -388,8 +394,8 @@ Public Class iJobItemDataAdapter
 						End If
 					End If
 				Next 
-				dataSet.AcceptChanges()
 				connDefault.Commit()
+				dataSet.AcceptChanges()
 			Catch e As Exception
 				connDefault.Rollback()
 				Throw e
@@ -397,6 +403,7 @@ Public Class iJobItemDataAdapter
 				Cleanup()
 			End Try
 		Else
+			Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
 		Return 0
@@ -548,10 +555,13 @@ Public Class iJobItemDataAdapter
 			' SCOPE_IDENTITY() returns a numeric value, so it is read as Decimal and narrowed to
 			' the Int64 key, which is written back into the row.
 			rowiJobItem.JobItemID = Convert.ToInt64(iJobItemInsert0.GetDecimal(0))
-			iJobItemInsert0.Close()
 		End If
+		iJobItemInsert0.Close()
 		If cmiJobItemInsert0.ForeignKeyError Then
 			Me.CheckIntegrityErrorsIjobitem()
+		End If
+		If cmiJobItemInsert0.DupKey Then
+			Throw New System.Data.ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iJobItem")))
 		End If
 
 		Me.OniJobItemUpdated(New iJobItemEventArgs(rowiJobItem, System.Data.StatementType.Insert))
@@ -854,8 +864,9 @@ Public Class iJobItemDataAdapter
 		m_WhereString = ""
 		' With no transaction assigned, the one stored in the thread's named data slot is taken,
 		' so calls on that thread share it.
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction=Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 		End If
 	End Sub
 
