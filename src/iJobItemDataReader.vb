@@ -10,6 +10,7 @@ Public Class iJobItemDataReader
 
     'Hold the current transaction 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     ''' <summary>
     ''' Set this before calling any Open or Delete method so the work runs inside that
     ''' transaction. Each call reads it when it takes its connection.
@@ -20,6 +21,7 @@ Public Class iJobItemDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -46,6 +48,9 @@ Public Class iJobItemDataReader
 
     'Private Sub to initialize all necessary Deklarit classes for Read 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then
+            Dispose()
+        End If
         Initialize()
         dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
         m_Disposed = False
@@ -159,7 +164,9 @@ Public Class iJobItemDataReader
                 ' The nested Finally blocks still close the connection and run Cleanup when
                 ' closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then
+                        connDefault.Close()
+                    End If
                 Finally
                     Cleanup()
                 End Try
@@ -175,7 +182,9 @@ Public Class iJobItemDataReader
 
     ' Function to Clean up Deklarit classes 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then
+            dsDefault.Dispose()
+        End If
     End Sub
 
     ' Private sub to initialise class properties. 
@@ -183,11 +192,12 @@ Public Class iJobItemDataReader
         m_Disposed = False
         m_Closed = False
         scmdbuf = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' When no transaction was assigned, the one stored in the thread's named data slot
             ' is picked up. This lets calls on the same thread join a shared transaction
             ' without passing it in.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class
