@@ -18,6 +18,7 @@ Partial Public Class iKitItemsDataAdapter
 	#Region "Private members"
 	Private iKitItemsSet As iKitItemsDataSet
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private rowiKitItems As iKitItemsDataSet.iKitItemsRow
 	''' <summary>
 	''' This stays Nothing until GetFillParameters is called. Once it is set, Fill(dataSet)
@@ -59,6 +60,7 @@ Partial Public Class iKitItemsDataAdapter
 		End Get
 		Set
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	#End Region
@@ -92,8 +94,8 @@ Partial Public Class iKitItemsDataAdapter
 	End Property
 
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-		Dim arr(dataSet.Tables.Count) As System.Data.DataTable
-		dataSet.Tables.CopyTo(arr, dataSet.Tables.Count)
+		Dim arr(dataSet.Tables.Count - 1) As System.Data.DataTable
+		dataSet.Tables.CopyTo(arr, 0)
 		Return arr
 	End Function
 
@@ -109,20 +111,22 @@ Partial Public Class iKitItemsDataAdapter
 
 	Public Overridable Function Fill( ByVal dataSet As iKitItemsDataSet, ByVal kitItemID As Long ) As Integer Implements IiKitItemsDataAdapter.Fill
 
-		' A missing row throws instead of returning. A found row returns 0, not a row count.
+		' A missing row throws instead of returning.
+		Dim rowsBefore As Integer = dataSet.iKitItems.Rows.Count
 		If FillByKitItemID(dataSet, kitItemID) = False Then Throw New iKitItemsNotFoundException(String.Format(Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"),resourceManagerTables.GetString("iKitItems")))
-		Return 0
+		Return dataSet.iKitItems.Rows.Count - rowsBefore
 
 	End Function
 
 
 	Public Overridable Function Fill(ByVal dataSet As iKitItemsDataSet) As Integer Implements IiKitItemsDataAdapter.Fill
 
+		Dim rowsBefore As Integer = dataSet.iKitItems.Rows.Count
 		If Not (Me.fillDataParameters Is Nothing) Then
 			' Once GetFillParameters has been called, Fill loads a single row by that
 			' parameter's Value instead of every row. Value must hold something Long.Parse
 			' accepts.
-			Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString))
+			Return Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				InitializeMembers()
@@ -137,7 +141,7 @@ Partial Public Class iKitItemsDataAdapter
 			End Try
 		End If
 
-		Return 0
+		Return dataSet.iKitItems.Rows.Count - rowsBefore
 
 	End Function
 
@@ -237,12 +241,12 @@ Partial Public Class iKitItemsDataAdapter
 
 	Public Overridable Function Fill( ByVal dataSet As System.Data.DataSet ) As Integer Implements System.Data.IDataAdapter.Fill, IiKitItemsDataAdapter.Fill
 
-		iKitItemsSet = dataSet
+		iKitItemsSet = TryCast(dataSet, iKitItemsDataSet)
 		If iKitItemsSet Is Nothing Then
 			iKitItemsSet = New iKitItemsDataSet()
 			Fill(iKitItemsSet)
 			dataSet.Merge(iKitItemsSet)
-			Return 0
+			Return iKitItemsSet.iKitItems.Rows.Count
 		End If
 		Return Fill(iKitItemsSet)
 
@@ -312,10 +316,11 @@ Partial Public Class iKitItemsDataAdapter
 
 	Public Overridable Function Update( ByVal dataSet As System.Data.DataSet ) As Integer Implements System.Data.IDataAdapter.Update, IiKitItemsDataAdapter.Update
 
+		' dataSet is converted to iKitItemsDataSet on assignment.
+		Dim typedSet As iKitItemsDataSet = dataSet
 		InitializeMembers()
 
-		' dataSet is converted to iKitItemsDataSet on assignment.
-		iKitItemsSet = dataSet
+		iKitItemsSet = typedSet
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
 		If Not iKitItemsSet Is Nothing Then
@@ -341,8 +346,8 @@ Partial Public Class iKitItemsDataAdapter
 						End If
 					End If
 				Next
-				dataSet.AcceptChanges ()
 				connDefault.Commit()
+				dataSet.AcceptChanges ()
 
 			Catch exception As System.Exception
 				' Any failure on any row undoes all rows written in this call, so a batch is
@@ -355,6 +360,7 @@ Partial Public Class iKitItemsDataAdapter
 
 		Else
 			' Passing Nothing throws ArgumentException before any transaction is begun.
+			Cleanup()
 			Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
 		End If
 		Return 0
@@ -494,13 +500,16 @@ Partial Public Class iKitItemsDataAdapter
 			' narrowed to Int64. The generated key is written back to the row. The reader is
 			' read only when neither error flag is set.
 			rowiKitItems.KitItemID = Convert.ToInt64(drLastKey.GetDecimal(0))
-			drLastKey.Close()
 		End If
+		drLastKey.Close()
 		If cdInsert.ForeignKeyError Then
 			' A foreign key failure is checked against iItem. A missing item raises
 			' iItemForeignKeyNotFoundException; otherwise the general exception at the end of
 			' the check is raised. Either way, the save stops.
 			CheckIntegrityErrorsIkititems()
+		End If
+		If cdInsert.DupKey Then
+			Throw New System.Data.ConstraintException(String.Format(Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iKitItems")))
 		End If
 		' Raised after the statement has run but before Commit. An exception from a handler
 		' still rolls back every row in the batch.
@@ -862,10 +871,11 @@ Partial Public Class iKitItemsDataAdapter
 		IsModified = 0
 		m_WhereString = ""
 
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' When no transaction was set explicitly, the transaction stored in the thread's named
 			' data slot is used. A Transaction set by the caller takes precedence.
 			Transaction = DirectCast(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 
