@@ -18,6 +18,7 @@ Public Class iKitItemsDataReader
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
+    Private m_TransactionFromSlot As Boolean
 
     Private dsDefault As DataStore
     Private connDefault As ReadWriteConnection
@@ -29,6 +30,7 @@ Public Class iKitItemsDataReader
     End Sub
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
 
 
@@ -55,6 +57,7 @@ Public Class iKitItemsDataReader
         End Get
         Set(ByVal value As IDbTransaction)
             daCurrentTransaction = value
+            m_TransactionFromSlot = False
         End Set
     End Property
 
@@ -185,7 +188,7 @@ Public Class iKitItemsDataReader
                 ' The nested Finally blocks close the connection and dispose the data store even
                 ' if closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -199,7 +202,7 @@ Public Class iKitItemsDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
@@ -207,11 +210,12 @@ Public Class iKitItemsDataReader
         m_Closed = False
         scmdbuf = ""
 
-        If Transaction Is Nothing Then
-            ' When no transaction was set, this picks up the one stored in the thread's named data
+        If Transaction Is Nothing OrElse m_TransactionFromSlot Then
+            ' When no transaction was set, this picks up the one currently stored in the thread's named data
             ' slot, so a call on a thread already inside a transaction joins it instead of running
             ' on its own.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            m_TransactionFromSlot = True
         End If
     End Sub
 
