@@ -387,7 +387,7 @@ Public Class iKitItemsDataSet
             type.Attributes.Add(attribute1)
             Dim attribute2 as System.Xml.Schema.XmlSchemaAttribute = New System.Xml.Schema.XmlSchemaAttribute()
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = "InvoiceDataTable"
+            attribute2.FixedValue = "iKitItemsDataTable"
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Return type
