@@ -20,6 +20,7 @@ Public Class iLocationDataAdapter
    'common member variables
    Private iLocationSet As iLocationDataSet
    Private daCurrentTransaction As IDbTransaction
+   Private daTransactionFromSlot As Boolean
    Private dsDefault As DataStore
    Private resourceManager As System.Resources.ResourceManager
    Private resourceManagerTables As System.Resources.ResourceManager
@@ -62,6 +63,7 @@ Public Class iLocationDataAdapter
       End Get
       Set(ByVal Value As IDbTransaction)
          daCurrentTransaction = Value
+         daTransactionFromSlot = False
       End Set
    End Property
 
@@ -99,8 +101,8 @@ Public Class iLocationDataAdapter
    End Property
    Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
 
-      Dim dtReturn2(dataSet.Tables.Count) As DataTable
-      dataSet.Tables.CopyTo(dtReturn2, dataSet.Tables.Count)
+      Dim dtReturn2(dataSet.Tables.Count - 1) As DataTable
+      dataSet.Tables.CopyTo(dtReturn2, 0)
       Return dtReturn2
 
    End Function 'FillSchema
@@ -122,20 +124,22 @@ Public Class iLocationDataAdapter
    Public Overridable Overloads Function Fill(ByVal dataSet As iLocationDataSet, ByVal locationID As Long) As Integer Implements IiLocationDataAdapter.Fill
 
       ' Unlike FillByLocationID, which returns False, a missing location is an exception here.
+      Dim rowsBefore As Integer = dataSet.iLocation.Rows.Count
       If Not FillByLocationID(dataSet, locationID) Then
          Throw New iLocationNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iLocation")))
       End If
-      Return 0
+      Return dataSet.iLocation.Rows.Count - rowsBefore
 
    End Function 'Fill
 
    Public Overridable Overloads Function Fill(ByVal dataSet As iLocationDataSet) As Integer Implements IiLocationDataAdapter.Fill
 
+      Dim rowsBefore As Integer = dataSet.iLocation.Rows.Count
       If Not fillDataParameters Is Nothing Then
 
          ' After GetFillParameters, Fill loads the single location in the parameter's Value.
          ' That Value must be set to text Long.Parse accepts, or Long.Parse throws.
-         Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+         Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
       Else
 
          Try
@@ -153,7 +157,7 @@ Public Class iLocationDataAdapter
          End Try
       End If
 
-      Return 0
+      Return dataSet.iLocation.Rows.Count - rowsBefore
 
    End Function 'Fill
 
@@ -279,7 +283,7 @@ Public Class iLocationDataAdapter
       iLocationSet = New iLocationDataSet()
       Fill(iLocationSet)
       dataSet.Merge(iLocationSet)
-      Return 0
+      Return iLocationSet.iLocation.Rows.Count
    End Function 'Fill
 
    Public Overridable Function FillPage(ByVal dataSet As iLocationDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiLocationDataAdapter.FillPage
@@ -381,10 +385,10 @@ Public Class iLocationDataAdapter
 
             Next childRow
 
+            connDefault.Commit()
             ' Row states are cleared and deleted rows removed, so repeating Update does not
             ' resend the same changes.
             dataSet.AcceptChanges()
-            connDefault.Commit()
          Catch e As System.Exception
             connDefault.Rollback()
             Throw e
@@ -392,6 +396,7 @@ Public Class iLocationDataAdapter
             Me.Cleanup()
          End Try
       Else
+         Me.Cleanup()
          Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
       End If
       Return 0
@@ -543,7 +548,11 @@ Public Class iLocationDataAdapter
       ' stored in LocationID.
       If Not iLocationCmd.ForeignKeyError AndAlso Not iLocationCmd.DupKey Then
          rowiLocation.LocationID = Convert.ToInt64(iLocationReader.GetDecimal(0))
-         iLocationReader.Close()
+      End If
+      iLocationReader.Close()
+
+      If iLocationCmd.DupKey Then
+         Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iLocation")))
       End If
 
       If iLocationCmd.ForeignKeyError Then
@@ -901,8 +910,9 @@ Public Class iLocationDataAdapter
 
       ' With no transaction assigned, the adapter takes the one stored in the thread's named
       ' slot. Work on the same thread then joins that transaction.
-      If Transaction Is Nothing Then
+      If Transaction Is Nothing OrElse daTransactionFromSlot Then
          Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+         daTransactionFromSlot = True
       End If
 
    End Sub
