@@ -16,12 +16,14 @@ Public class iLocationDataReader
 
 
   Private daCurrentTransaction As IDbTransaction
+  Private m_TransactionFromSlot As Boolean
   Private scmdbuf As String
   Private m_Disposed As Boolean
   Private m_Closed As Boolean
   
 
   Private Sub init_reader()
+    If dsDefault IsNot Nothing Then Dispose()
     Initialize()
     dsDefault = New DataStore(new SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString,  DeklaritTransaction.TransactionSlotName)
     
@@ -46,6 +48,7 @@ Public class iLocationDataReader
     End Get
     Set(Value As IDbTransaction)
       daCurrentTransaction = Value
+      m_TransactionFromSlot = False
     End Set
   End Property
 	
@@ -159,7 +162,7 @@ Public class iLocationDataReader
         ' The nested Finally disposes the DataStore even if closing the reader or the connection
         ' throws.
         Try
-        	connDefault.Close()
+        	If connDefault IsNot Nothing Then connDefault.Close()
         Finally
          Cleanup()
         End Try
@@ -172,7 +175,7 @@ Public class iLocationDataReader
   End Sub
 
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If dsDefault IsNot Nothing Then dsDefault.Dispose()
   End Sub
 
   Private Sub Initialize()
@@ -185,7 +188,10 @@ Public class iLocationDataReader
     scmdbuf = ""
     ' An explicitly set Transaction takes precedence; the thread's named slot is read only when
     ' none has been set.
-    If Me.Transaction Is Nothing Then Me.Transaction = DirectCast(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+    If Me.Transaction Is Nothing OrElse m_TransactionFromSlot Then
+      Me.Transaction = DirectCast(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      m_TransactionFromSlot = True
+    End If
 
   End Sub
 
