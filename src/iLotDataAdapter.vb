@@ -24,6 +24,7 @@ Public Class iLotDataAdapter
 	Private iLotSet As iLotDataSet
 
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private rowiLot As iLotDataSet.iLotRow
 
 	Private fillDataParameters() As System.Data.Common.DbParameter
@@ -73,6 +74,7 @@ Public Class iLotDataAdapter
       End Get
       Set(ByVal Value As System.Data.IDbTransaction)
         daCurrentTransaction = Value
+        daTransactionFromSlot = False
       End Set
     End Property
 
@@ -120,8 +122,8 @@ Public Class iLotDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-      Dim tables(dataSet.Tables.Count) As DataTable
-      dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+      Dim tables(dataSet.Tables.Count - 1) As DataTable
+      dataSet.Tables.CopyTo(tables, 0)
       Return tables
     End Function
 
@@ -134,19 +136,21 @@ Public Class iLotDataAdapter
     End Function
 
 	Public Overridable Overloads Function Fill(ByVal dataSet As iLotDataSet, ByVal lotID As Int64) As Integer Implements IiLotDataAdapter.Fill
+	  Dim rowsBefore As Integer = dataSet.iLot.Rows.Count
 	  If Not (Me.FillByLotID(dataSet, lotID)) Then
 		Throw New iLotNotFoundException(String.Format(CultureInfo.InvariantCulture, _
 		  resourceManager.GetString("inex"), _
 		  resourceManagerTables.GetString("iLot")))
 	  End If
 
-	  ' Returns 0 when the lot exists; a missing lot throws iLotNotFoundException.
-	  Return 0
+	  ' A missing lot throws iLotNotFoundException.
+	  Return dataSet.iLot.Rows.Count - rowsBefore
 	End Function
 
       Public Overridable Overloads Function Fill(ByVal dataSet As iLotDataSet) As Integer Implements IiLotDataAdapter.Fill
         ' Once GetFillParameters has been called, Fill loads only the lot whose ID is in that
         ' parameter; its value must then be set to a number.
+        Dim rowsBefore As Integer = dataSet.iLot.Rows.Count
         If Me.fillDataParameters Is Nothing Then
 
 
@@ -161,10 +165,9 @@ Public Class iLotDataAdapter
             Cleanup()
           End Try
         Else
-          Me.Fill(dataSet, Int64.Parse(Me.fillDataParameters(0).[Value].ToString()))
+          Return Me.Fill(dataSet, Int64.Parse(Me.fillDataParameters(0).[Value].ToString()))
         End If
-        ' Returns 0 whatever the number of rows loaded.
-        Return Nothing
+        Return dataSet.iLot.Rows.Count - rowsBefore
       End Function
 
       Public Overridable Overloads Function FillByLotID(ByVal dataSet As iLotDataSet, ByVal lotID As Int64) As Boolean Implements IiLotDataAdapter.FillByLotID
@@ -209,14 +212,14 @@ Public Class iLotDataAdapter
     ''' </code>
     ''' </example>
     Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiLotDataAdapter.Fill
-      Me.iLotSet = CType(dataSet, iLotDataSet)
+      Me.iLotSet = TryCast(dataSet, iLotDataSet)
       If (Not (Me.iLotSet) Is Nothing) Then
         Return Me.Fill(Me.iLotSet)
       Else
         Me.iLotSet = New iLotDataSet()
         Me.Fill(Me.iLotSet)
         dataSet.Merge(Me.iLotSet)
-        Return Nothing
+        Return iLotSet.iLot.Rows.Count
       End If
     End Function
 
@@ -306,8 +309,9 @@ Public Class iLotDataAdapter
 
     Public Overridable Overloads Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiLotDataAdapter.Update
 
+      Dim typedSet As iLotDataSet = CType(dataSet, iLotDataSet)
       InitializeMembers()
-      Me.iLotSet = CType(dataSet, iLotDataSet)
+      Me.iLotSet = typedSet
       connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
       If Not (Me.iLotSet Is Nothing) Then
@@ -339,8 +343,8 @@ Public Class iLotDataAdapter
 
           Next currentRow
 
-          dataSet.AcceptChanges()
           connDefault.Commit()
+          dataSet.AcceptChanges()
         Catch e As Exception
         connDefault.Rollback()
           Throw e
@@ -351,6 +355,7 @@ Public Class iLotDataAdapter
 
         End Try
       Else
+        Cleanup()
         Throw New ArgumentException(resourceManager.GetString("nulldset"))
       End If
       Return 0
@@ -808,8 +813,9 @@ Public Class iLotDataAdapter
 
       ' With no transaction set, the one stored in the thread's named data slot is used, so
       ' adapters on the same thread take part in the same transaction.
-      If Transaction Is Nothing Then
+      If Transaction Is Nothing OrElse daTransactionFromSlot Then
         Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+        daTransactionFromSlot = True
       End If
 
     End Sub
