@@ -12,6 +12,7 @@ Public Class iPalletDataAdapter
   Implements IiPalletDataAdapter
   Dim iPalletSet As iPalletDataSet
   Dim daCurrentTransaction As IDbTransaction
+  Dim daTransactionFromSlot As Boolean
   Dim rowiPallet As iPalletDataSet.iPalletRow
   Private fillDataParameters As Data.Common.DbParameter()
   Private ReadOnly m_SelectString72 As String = "TM1.[PalletID], TM1.[PalletDescription]"
@@ -46,6 +47,7 @@ Public Class iPalletDataAdapter
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
   Public Property MissingMappingAction() As Data.MissingMappingAction Implements Data.IDataAdapter.MissingMappingAction
@@ -69,8 +71,8 @@ Public Class iPalletDataAdapter
     End Get
   End Property
   Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements Data.IDataAdapter.FillSchema
-    Dim resultTable(dataSet.Tables.Count) As DataTable
-    dataSet.Tables.CopyTo(resultTable, dataSet.Tables.Count)
+    Dim resultTable(dataSet.Tables.Count - 1) As DataTable
+    dataSet.Tables.CopyTo(resultTable, 0)
     Return resultTable
   End Function
   Public Overridable Overloads Function Fill(ByVal dataSet As iPalletDataSet, ByVal dataRecord As IDataRecord) As Integer
@@ -80,19 +82,21 @@ Public Class iPalletDataAdapter
     Return fill(dataSet, CType(dataRecord("PalletID"), Int64))
   End Function
   Public Overridable Overloads Function Fill(ByVal dataSet As iPalletDataSet, ByVal palletID As Int64) As Integer Implements IiPalletDataAdapter.Fill
+    Dim rowsBefore As Integer = dataSet.iPallet.Rows.Count
     If Not fillByPalletID(dataSet, palletID) Then
       ' Throws instead of returning False; callers that only need to test for existence should
       ' use FillByPalletID.
       Throw new iPalletNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iPallet")))
     End If
-    Return 0
+    Return dataSet.iPallet.Rows.Count - rowsBefore
   End Function
   Public Overridable Overloads Function Fill(ByVal dataSet As iPalletDataSet) As Integer Implements IiPalletDataAdapter.Fill
+    Dim rowsBefore As Integer = dataSet.iPallet.Rows.Count
     If Not fillDataParameters Is Nothing Then
       ' Used only after GetFillParameters has created the parameter array. Its value must be set
       ' to something whose text parses as Int64; Nothing throws here and DBNull gives a
       ' FormatException.
-      fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
+      Return fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
     Else
       Try
         InitializeMembers()
@@ -105,7 +109,7 @@ Public Class iPalletDataAdapter
         cleanup()
       End Try
     End If
-    Return 0
+    Return dataSet.iPallet.Rows.Count - rowsBefore
   End Function
   Public Overridable Function FillByPalletID(ByVal dataSet As iPalletDataSet, ByVal palletID As Int64) As Boolean Implements IiPalletDataAdapter.FillByPalletID
     InitializeMembers()
@@ -137,7 +141,7 @@ Public Class iPalletDataAdapter
       iPalletSet = new iPalletDataSet
       fill(iPalletSet)
       dataSet.Merge(iPalletSet)
-      Return 0
+      Return iPalletSet.iPallet.Rows.Count
     End If
   End Function
   Public Overridable Function FillPage(ByVal dataSet As iPalletDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiPalletDataAdapter.FillPage
@@ -189,10 +193,11 @@ Public Class iPalletDataAdapter
     Return fillDataParameters
   End Function
   Public Overridable Overloads Function Update(ByVal dataSet As DataSet) As Integer Implements Data.IDataAdapter.Update, IiPalletDataAdapter.Update
-    InitializeMembers()
     ' CType throws InvalidCastException for a DataSet of another type, so the Nothing check
     ' below only catches a missing argument.
-    iPalletSet = CType(dataSet, iPalletDataSet)
+    Dim typedSet As iPalletDataSet = CType(dataSet, iPalletDataSet)
+    InitializeMembers()
+    iPalletSet = typedSet
     connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
     If Not iPalletSet Is Nothing Then
       Try
@@ -216,8 +221,8 @@ Public Class iPalletDataAdapter
             End If
           End If
         Next
-        dataSet.AcceptChanges()
         connDefault.Commit()
+        dataSet.AcceptChanges()
       Catch exception As Exception
         connDefault.Rollback()
         Throw exception
@@ -225,6 +230,7 @@ Public Class iPalletDataAdapter
         Cleanup()
       End Try
     Else
+      Cleanup()
       Throw New ArgumentException(resourceManager.GetString("nulldset"))
     End If
     Return 0
@@ -572,8 +578,9 @@ Public Class iPalletDataAdapter
     m_WhereString = ""
     ' Without an explicit Transaction, the adapter joins the one stored in the thread's named
     ' data slot, so work started elsewhere on the same thread shares it.
-    If (Me.Transaction Is Nothing) Then
+    If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
       Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      Me.daTransactionFromSlot = True
     End If
   End Sub
   ''' <summary>
