@@ -6,6 +6,7 @@ Public Class iPalletDataReader
 
 #Region " Instance members "
         Private daCurrentTransaction As IDbTransaction
+        Private daTransactionFromSlot As Boolean
         Private scmdbuf As String
         Private m_Disposed As Boolean
         Private m_Closed As Boolean
@@ -27,6 +28,9 @@ Public Class iPalletDataReader
 
 #Region " Methods and Functions "
         Private Sub init_reader()
+            If Not dsDefault Is Nothing AndAlso Not m_Disposed Then
+                Me.Dispose()
+            End If
             Initialize()
 
             dsDefault = New DataStore(New SqlServer2005Handler, _
@@ -45,6 +49,7 @@ Public Class iPalletDataReader
             End Get
             Set(ByVal Value As IDbTransaction)
                 daCurrentTransaction = Value
+                daTransactionFromSlot = False
             End Set
         End Property
 
@@ -113,7 +118,9 @@ Public Class iPalletDataReader
                     End If
                 Finally
                     Try
-                        connDefault.Close()
+                        If Not connDefault Is Nothing Then
+                            connDefault.Close()
+                        End If
                     Finally
                         Me.Cleanup()
                     End Try
@@ -126,18 +133,21 @@ Public Class iPalletDataReader
         End Sub
 
         Protected Sub Cleanup()
-            dsDefault.Dispose()
+            If Not dsDefault Is Nothing Then
+                dsDefault.Dispose()
+            End If
         End Sub
 
         Private Sub Initialize()
             m_Disposed = False
             m_Closed = False
             scmdbuf = ""
-            If [Transaction] Is Nothing Then
+            If [Transaction] Is Nothing OrElse daTransactionFromSlot Then
                 ' When no transaction was set on this object, it joins the one stored in the
                 ' current thread's named data slot, so a transaction set by the caller always
                 ' takes precedence.
                 [Transaction] = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+                daTransactionFromSlot = True
             End If
         End Sub
 #End Region
