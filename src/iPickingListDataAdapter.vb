@@ -16,6 +16,7 @@ Public Class iPickingListDataAdapter
 
  Private iPickingListSet As iPickingListDataSet
  Private daCurrentTransaction As System.Data.IDbTransaction
+ Private daTransactionFromSlot As Boolean
  Private rowiPickingList As iPickingListDataSet.iPickingListRow
  Private fillDataParameters() As System.Data.Common.DbParameter
  ''' <summary>
@@ -51,6 +52,7 @@ Public Class iPickingListDataAdapter
    End Get
    Set(ByVal Value As System.Data.IDbTransaction)
      daCurrentTransaction = Value
+     daTransactionFromSlot = False
    End Set
  End Property
 
@@ -101,8 +103,8 @@ Public Class iPickingListDataAdapter
  ''' <returns>The array of DataTables</returns>
  Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
 
-   Dim dataTables(dataSet.Tables.Count) As System.Data.DataTable
-   dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+   Dim dataTables(dataSet.Tables.Count - 1) As System.Data.DataTable
+   dataSet.Tables.CopyTo(dataTables, 0)
    Return dataTables
  End Function
 
@@ -134,12 +136,13 @@ Public Class iPickingListDataAdapter
  Public Overridable Overloads Function Fill(ByVal dataSet As iPickingListDataSet, ByVal pickingListID As Long) As Integer Implements IiPickingListDataAdapter.Fill
 
    ' Loads one picking list by id and throws iPickingListNotFoundException when it does not
-   ' exist. The return value is always 0.
+   ' exist.
+   Dim rowsBefore As Integer = dataSet.iPickingList.Rows.Count
    If Not FillByPickingListID(dataSet, pickingListID) Then
      Throw New iPickingListNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iPickingList")))
    End If
 
-   Return 0
+   Return dataSet.iPickingList.Rows.Count - rowsBefore
  End Function
 
  ''' <summary>
@@ -149,10 +152,11 @@ Public Class iPickingListDataAdapter
  ''' <param name="dataSet">The DataSet</param>
  Public Overridable Overloads Function Fill(ByVal dataSet As iPickingListDataSet) As Integer Implements IiPickingListDataAdapter.Fill
 
+   Dim rowsBefore As Integer = dataSet.iPickingList.Rows.Count
    If Not fillDataParameters Is Nothing Then
      ' This path runs after GetFillParameters has been called. The first parameter's Value must
      ' then be set to text that parses as an Int64, or this call throws.
-     Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+     Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
    Else
      Try
        InitializeMembers()
@@ -165,7 +169,7 @@ Public Class iPickingListDataAdapter
        Cleanup()
      End Try
    End If
-   Return 0
+   Return dataSet.iPickingList.Rows.Count - rowsBefore
  End Function
 
 
@@ -407,7 +411,7 @@ Public Class iPickingListDataAdapter
  ''' </summary>
  ''' <param name="dataSet">The DataSet</param>
  Public Overridable Overloads Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiPickingListDataAdapter.Fill
-   iPickingListSet = CType(dataSet, iPickingListDataSet)
+   iPickingListSet = TryCast(dataSet, iPickingListDataSet)
 
    If Not iPickingListSet Is Nothing Then
      Return Fill(iPickingListSet)
@@ -415,7 +419,7 @@ Public Class iPickingListDataAdapter
      iPickingListSet = New iPickingListDataSet()
      Fill(iPickingListSet)
      dataSet.Merge(iPickingListSet)
-     Return 0
+     Return iPickingListSet.iPickingList.Rows.Count
    End If
  End Function
 
@@ -499,8 +503,9 @@ Public Class iPickingListDataAdapter
  ''' </example>
  ''' <param name="dataSet">The DataSet with the changes to be saved</param>   
  Public Overridable Overloads Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiPickingListDataAdapter.Update
+   Dim typedSet As iPickingListDataSet = CType(dataSet, iPickingListDataSet)
    InitializeMembers()
-   iPickingListSet = CType(dataSet, iPickingListDataSet)
+   iPickingListSet = typedSet
    connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
    If Not iPickingListSet Is Nothing Then
@@ -528,10 +533,10 @@ Public Class iPickingListDataAdapter
          End If
 
        Next
+       connDefault.Commit()
        ' AcceptChanges removes deleted rows and marks the rest Unchanged. Calling Update again
        ' therefore writes nothing.
        dataSet.AcceptChanges()
-       connDefault.Commit()
 
      Catch e As Exception
        connDefault.Rollback()
@@ -540,6 +545,7 @@ Public Class iPickingListDataAdapter
        Cleanup()
      End Try
    Else
+     Cleanup()
      Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
    End If
    Return 0
@@ -718,13 +724,16 @@ Public Class iPickingListDataAdapter
      ' conversion to Int64. The new key is written into the row before the Updated event is
      ' raised.
      rowiPickingList.PickingListID = Convert.ToInt64(data.GetDecimal(0))
-     data.Close()
    End If
+   data.Close()
 
    ' This check runs only after the insert reported a foreign key error. It turns that error into
    ' an exception naming the missing parent.
    If cmdInsert.ForeignKeyError Then
      CheckIntegrityErrorsIpickinglist()
+   End If
+   If cmdInsert.DupKey Then
+     Throw New System.Data.ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iPickingList")))
    End If
    OniPickingListUpdated(New iPickingListEventArgs(rowiPickingList, StatementType.Insert))
    EndLevelIpickinglist()
@@ -855,8 +864,12 @@ Public Class iPickingListDataAdapter
          & "  FROM [iPickingList] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString & " AND " & (startRow + maxRows).ToString
      End If
    Else
-     scmdbuf = "SELECT " & m_SelectString80 & " FROM [iPickingList] TM1 WITH (NOLOCK)" & m_WhereString _
-       & " ORDER BY TM1.[PickingListID] "
+     If startRow = 0 Then
+       scmdbuf = "SELECT " & m_SelectString80 & " FROM [iPickingList] TM1 WITH (NOLOCK)" & m_WhereString _
+         & " ORDER BY TM1.[PickingListID] "
+     Else
+       scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString80 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[PickingListID] ) AS DK_PAGENUM   FROM [iPickingList] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM > " & startRow.ToString & " ORDER BY DK_PAGENUM"
+     End If
    End If
    cmiPickingListSelect6 = connDefault.GetCommand(scmdbuf, False)
    If cmiPickingListSelect6.IDbCommand.Parameters.Count = 0 Then
@@ -888,8 +901,12 @@ Public Class iPickingListDataAdapter
          & "  FROM [iPickingList] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString & " AND " & (startRow + maxRows).ToString
      End If
    Else
-     scmdbuf = "SELECT " & m_SelectString80 & " FROM [iPickingList] TM1 WITH (NOLOCK)" & m_WhereString _
-       & " ORDER BY TM1.[PickingListID] "
+     If startRow = 0 Then
+       scmdbuf = "SELECT " & m_SelectString80 & " FROM [iPickingList] TM1 WITH (NOLOCK)" & m_WhereString _
+         & " ORDER BY TM1.[PickingListID] "
+     Else
+       scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString80 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[PickingListID] ) AS DK_PAGENUM   FROM [iPickingList] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM > " & startRow.ToString & " ORDER BY DK_PAGENUM"
+     End If
    End If
    cmiPickingListSelect6 = connDefault.GetCommand(scmdbuf, False)
    If cmiPickingListSelect6.IDbCommand.Parameters.Count = 0 Then
@@ -1266,8 +1283,9 @@ Public Class iPickingListDataAdapter
    m_WhereString = ""
    ' When no transaction was assigned, the one stored in the thread's named data slot is used, if
    ' any. Loads and saves then join a transaction begun elsewhere on the same thread.
-   If Transaction Is Nothing Then
+   If Transaction Is Nothing OrElse daTransactionFromSlot Then
      Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+     daTransactionFromSlot = True
    End If
  End Sub
 
