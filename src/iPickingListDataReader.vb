@@ -6,6 +6,7 @@ Public Class iPickingListDataReader
 	Implements IDisposable
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private scmdbuf As String
     Private m_Disposed As Boolean
@@ -25,6 +26,7 @@ Public Class iPickingListDataReader
     End Sub
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
 
 		dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler, _
@@ -45,6 +47,7 @@ Public Class iPickingListDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -183,7 +186,7 @@ ByVal itemID As Long _
                 ' Nested Finally blocks close the connection and dispose the DataStore even if
                 ' closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -199,7 +202,7 @@ ByVal itemID As Long _
 	End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
 
     End Sub
 
@@ -210,7 +213,10 @@ ByVal itemID As Long _
 
         ' With no transaction set, the one stored in the thread's named slot is used, so calls on
         ' the same thread join that transaction.
-        If Transaction Is Nothing Then Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot([DeklaritTransaction].TransactionSlotName)), System.Data.IDbTransaction)
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot([DeklaritTransaction].TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
+        End If
 
     End Sub
 
