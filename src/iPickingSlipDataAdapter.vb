@@ -29,6 +29,7 @@ Public Class iPickingSlipDataAdapter
 
     Private iPickingSlipSet As iPickingSlipDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private rowiPickingSlip As iPickingSlipDataSet.iPickingSlipRow
     Private fillDataParameters() As DbParameter
 
@@ -79,6 +80,7 @@ Public Class iPickingSlipDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -147,21 +149,22 @@ Public Class iPickingSlipDataAdapter
     ''' Throws iPickingSlipNotFoundException when no slip has the given ID.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As iPickingSlipDataSet, ByVal pickingSlipID As Long) As Integer Implements IiPickingSlipDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iPickingSlip.Rows.Count
         If Not FillByPickingSlipID(dataSet, pickingSlipID) Then
             Throw New iPickingSlipNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iPickingSlip")))
         End If
 
-        ' The return value is always 0, not the number of rows loaded.
-        Return 0
+        Return dataSet.iPickingSlip.Rows.Count - rowsBefore
     End Function
 #End Region
 
 #Region " Fill "
     Public Overridable Function Fill(ByVal dataSet As iPickingSlipDataSet) As Integer Implements IiPickingSlipDataAdapter.Fill
-        ' Once GetFillParameters has created the parameter list, this overload loads only the slip
-        ' whose ID is in the first parameter rather than all slips.
-        If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+        ' Once GetFillParameters has created the parameter list and its value is set, this overload
+        ' loads only the slip whose ID is in the first parameter rather than all slips.
+        Dim rowsBefore As Integer = dataSet.iPickingSlip.Rows.Count
+        If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         Else
             Try
                 InitializeMembers()
@@ -174,7 +177,7 @@ Public Class iPickingSlipDataAdapter
             End Try
         End If
 
-        Return 0
+        Return dataSet.iPickingSlip.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillByPickingSlipID(ByVal dataSet As iPickingSlipDataSet, ByVal pickingSlipID As Long) As Boolean Implements IiPickingSlipDataAdapter.FillByPickingSlipID
@@ -215,7 +218,7 @@ Public Class iPickingSlipDataAdapter
             Fill(iPickingSlipSet)
             dataSet.Merge(iPickingSlipSet)
 
-            Return 0
+            Return iPickingSlipSet.iPickingSlip.Rows.Count
         End If
     End Function
 
@@ -297,12 +300,13 @@ Public Class iPickingSlipDataAdapter
     ''' connection.
     ''' </summary>
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiPickingSlipDataAdapter.Update
+        ' A null dataSet leads to the ArgumentException below. A DataSet of another type fails
+        ' here at the cast.
+        Dim typedSet As iPickingSlipDataSet = CType(dataSet, iPickingSlipDataSet)
         InitializeMembers()
 
 
-        ' A null dataSet leads to the ArgumentException below. A DataSet of another type fails
-        ' here at the cast.
-        iPickingSlipSet = CType(dataSet, iPickingSlipDataSet)
+        iPickingSlipSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         If Not iPickingSlipSet Is Nothing Then
@@ -330,11 +334,11 @@ Public Class iPickingSlipDataAdapter
                     End If
                 Next
 
+                connDefault.Commit()
+
                 ' Reached only after every changed row has been written, so the client rows become
                 ' Unchanged only when no row failed.
                 dataSet.AcceptChanges()
-
-                connDefault.Commit()
             Catch ex As Exception
                 ' A failure on any row undoes all rows written earlier in this call, since they
                 ' share one transaction.
@@ -344,6 +348,7 @@ Public Class iPickingSlipDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
         End If
 
@@ -665,7 +670,11 @@ Public Class iPickingSlipDataAdapter
                 scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString79 & ", ROW_NUMBER() OVER " & " ( " & " ORDER BY TM1.[PickingSlipID] ) AS DK_PAGENUM " & "  FROM [iPickingSlip] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString + " AND " & (startRow + maxRows).ToString
             End If
         Else
-            scmdbuf = "SELECT " & m_SelectString79 & " FROM [iPickingSlip] TM1 WITH (NOLOCK)" & m_WhereString & " ORDER BY TM1.[PickingSlipID] "
+            If startRow = 0 Then
+                scmdbuf = "SELECT " & m_SelectString79 & " FROM [iPickingSlip] TM1 WITH (NOLOCK)" & m_WhereString & " ORDER BY TM1.[PickingSlipID] "
+            Else
+                scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString79 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[PickingSlipID] ) AS DK_PAGENUM   FROM [iPickingSlip] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM > " & startRow.ToString & " ORDER BY DK_PAGENUM"
+            End If
         End If
 
         cmiPickingSlipSelect4 = connDefault.GetCommand(scmdbuf, False)
@@ -830,8 +839,9 @@ Public Class iPickingSlipDataAdapter
         m_WhereString = ""
         ' If no transaction was assigned, the one stored in the named thread data slot is used, so
         ' this adapter can join a transaction opened elsewhere on the same thread.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
