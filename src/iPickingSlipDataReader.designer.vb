@@ -14,6 +14,7 @@ Partial Public Class iPickingSlipDataReader
 #Region " Private members "
 
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private scmdbuf As String
 
 	Private m_Disposed As Boolean
@@ -31,6 +32,7 @@ Partial Public Class iPickingSlipDataReader
 
 
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		Initialize()
 		dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 		m_Disposed = false
@@ -45,6 +47,7 @@ Partial Public Class iPickingSlipDataReader
     Public Property Transaction As System.Data.IDbTransaction
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
         Get
             Return daCurrentTransaction
@@ -101,7 +104,7 @@ Partial Public Class iPickingSlipDataReader
 				End If
 			Finally
 				Try
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -120,15 +123,16 @@ Partial Public Class iPickingSlipDataReader
 #Region " Private methods "
 
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If Not dsDefault Is Nothing Then dsDefault.Dispose()
 	End Sub 
 
 	Private Sub Initialize()
 		m_Disposed = false
 		m_Closed = false
 		scmdbuf = ""
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 		End If
 	End sub 
 
