@@ -14,6 +14,7 @@ Public Class iPickingSlipItemDataAdapter
 	#Region " Private Declarations "
 	Private iPickingSlipItemSet As iPickingSlipItemDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private rowiPickingSlipItem As iPickingSlipItemDataSet.iPickingSlipItemRow
 	''' <summary>
 	''' Remains Nothing until GetFillParameters creates it. Once set, Fill(dataSet) loads by that
@@ -88,6 +89,7 @@ Public Class iPickingSlipItemDataAdapter
 		End Get
 		Set
 			daCurrentTransaction = value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	#End Region
@@ -121,8 +123,8 @@ Public Class iPickingSlipItemDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim tables(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+        Dim tables(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(tables, 0)
         Return tables
     End Function
     
@@ -152,13 +154,14 @@ Public Class iPickingSlipItemDataAdapter
 	''' <returns>An Integer indicating the number of affected records.</returns>
     Public Overridable Function Fill(ByVal dataSet As iPickingSlipItemDataSet, ByVal pickingSlipItemID As Int64) As Int32 Implements IiPickingSlipItemDataAdapter.Fill
 		
-        ' A missing row is reported by the exception, so the 0 returned below carries no count.
+        ' A missing row is reported by the exception.
+        Dim rowsBefore As Integer = dataSet.iPickingSlipItem.Rows.Count
         If Not FillByPickingSlipItemID(dataSet, pickingSlipItemID) Then
             Throw New iPickingSlipItemNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, _
                                                                       resourceManager.GetString("inex"), _
                                                                       resourceManagerTables.GetString("iPickingSlipItem")))
         End If
-        Return 0
+        Return dataSet.iPickingSlipItem.Rows.Count - rowsBefore
         
     End Function
 	
@@ -174,6 +177,7 @@ Public Class iPickingSlipItemDataAdapter
 		If Not fillDataParameters Is Nothing Then
 			Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
 		End If
+        Dim rowsBefore As Integer = dataSet.iPickingSlipItem.Rows.Count
         try
 			InitializeMembers()
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -185,7 +189,7 @@ Public Class iPickingSlipItemDataAdapter
 		Finally
 			Cleanup()
 		End Try
-		Return 0
+		Return dataSet.iPickingSlipItem.Rows.Count - rowsBefore
     End Function
 	
 	''' <summary>
@@ -380,7 +384,7 @@ Public Class iPickingSlipItemDataAdapter
             iPickingSlipItemSet = New iPickingSlipItemDataSet()
 			Fill(iPickingSlipItemSet)
             dataSet.Merge(iPickingSlipItemSet)
-            Return 0
+            Return iPickingSlipItemSet.iPickingSlipItem.Rows.Count
                       
         End If
 
@@ -459,10 +463,11 @@ Public Class iPickingSlipItemDataAdapter
 	''' <returns>An Integer indicating the number of affected records.</returns>
     Public Overridable Function Update(ByVal dataSet As DataSet) As Int32 Implements IDataAdapter.Update, IiPickingSlipItemDataAdapter.Update
 		
+		' Requires an iPickingSlipItemDataSet. Nothing passes through to the ArgumentException
+		' below.
+		Dim typedSet As iPickingSlipItemDataSet = dataSet
 		InitializeMembers()
-        ' Requires an iPickingSlipItemDataSet. Nothing passes through to the ArgumentException
-        ' below.
-        iPickingSlipItemSet = dataSet
+        iPickingSlipItemSet = typedSet
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		If Not iPickingSlipItemSet Is Nothing Then
 			Try
@@ -490,10 +495,10 @@ Public Class iPickingSlipItemDataAdapter
 					
 				Next
 				
+				connDefault.Commit()
 				' AcceptChanges clears the Added, Modified and Deleted states, so a second Update
 				' call sends nothing. It runs only if every row succeeded.
 				dataSet.AcceptChanges()
-				connDefault.Commit()
 			Catch Ex As Exception
 				connDefault.Rollback()
 				Throw Ex
@@ -501,6 +506,7 @@ Public Class iPickingSlipItemDataAdapter
 				Cleanup()
 			End Try
 		Else
+			Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
         Return 0
@@ -662,8 +668,8 @@ Public Class iPickingSlipItemDataAdapter
 				' SCOPE_IDENTITY() returns numeric(38,0), which the reader exposes as Decimal,
 				' hence the conversion to Int64. The new key is written back into the added row.
 				rowiPickingSlipItem.PickingSlipItemID = Convert.ToInt64(readerIns.GetDecimal(0))
-				readerIns.Close()
 			End If
+			readerIns.Close()
 			If cmdSelectIns.ForeignKeyError Then
 				CheckIntegrityErrorsIpickingslipitem()
 			End If
@@ -1029,8 +1035,9 @@ Public Class iPickingSlipItemDataAdapter
 		' A transaction set through the Transaction property wins. Otherwise the one stored in the
 		' thread's named data slot is used, so the adapter joins a transaction started earlier on
 		' the same thread.
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
     
