@@ -9,14 +9,14 @@ Imports Deklarit.Data
 Imports Deklarit.Chrono
 
 ''' <summary>
-''' Reads and deletes picking slip lines. Each Open or Delete call replaces the stored reader
-''' and connection, so one instance tracks only its latest call, and Dispose closes only that
-''' one.
+''' Reads and deletes picking slip lines. Each Open or Delete call first releases the stored reader
+''' and connection, so one instance tracks only its latest call, which Dispose closes.
 ''' </summary>
 Public Class iPickingSlipItemDataReader
     Implements System.IDisposable
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private scmdbuf As String
 
@@ -35,6 +35,7 @@ Public Class iPickingSlipItemDataReader
     Public Sub New()
     End Sub
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         ' A new data store is built on every Open or Delete call. Because of this, another
         ' Open after Close works and resets the flags.
@@ -50,6 +51,7 @@ Public Class iPickingSlipItemDataReader
         End Get
         Set(ByVal value As IDbTransaction)
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
     Public Function Open() As System.Data.IDataReader
@@ -142,9 +144,9 @@ Public Class iPickingSlipItemDataReader
 
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
-                    Cleanup()
+                    If dsDefault IsNot Nothing Then Cleanup()
                 End Try
             End Try
         End If
@@ -170,9 +172,10 @@ Public Class iPickingSlipItemDataReader
 
         ' An transaction set explicitly wins. The one stored in the thread's named slot is
         ' used only when none has been set.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Transaction = _
             CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class
