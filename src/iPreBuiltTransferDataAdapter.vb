@@ -279,19 +279,21 @@ Public Class iPreBuiltTransferDataAdapter
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As iPreBuiltTransferDataSet, ByVal preBuiltTransferID As Int64) As Integer Implements IiPreBuiltTransferDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iPreBuiltTransfer.Rows.Count
         If Not Me.FillByPreBuiltTransferID(dataSet, preBuiltTransferID) Then
             ' When no row has the key, this throws instead of returning an empty set.
             Throw New iPreBuiltTransferNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iPreBuiltTransfer")))
         End If
-        Return 0
+        Return dataSet.iPreBuiltTransfer.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As iPreBuiltTransferDataSet) As Integer Implements IiPreBuiltTransferDataAdapter.Fill
 
         ' Once GetFillParameters has been called, Fill loads by the first parameter's key. Its
         ' Value must be set and must parse as Int64, otherwise this line throws.
+        Dim rowsBefore As Integer = dataSet.iPreBuiltTransfer.Rows.Count
         If fillDataParameters IsNot Nothing Then
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Try
                 InitializeMembers()
@@ -307,7 +309,7 @@ Public Class iPreBuiltTransferDataAdapter
                 Me.Cleanup()
             End Try
         End If
-        Return 0
+        Return dataSet.iPreBuiltTransfer.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillByPreBuiltTransferID(ByVal dataSet As iPreBuiltTransferDataSet, ByVal preBuiltTransferID As Int64) As Boolean Implements IiPreBuiltTransferDataAdapter.FillByPreBuiltTransferID
@@ -400,7 +402,7 @@ Public Class iPreBuiltTransferDataAdapter
 
             Fill(Me.iPreBuiltTransferSet)
             dataSet.Merge(Me.iPreBuiltTransferSet)
-            Return 0
+            Return iPreBuiltTransferSet.iPreBuiltTransfer.Rows.Count
         End If
     End Function
     Public Overridable Function FillPage(ByVal dataSet As iPreBuiltTransferDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiPreBuiltTransferDataAdapter.FillPage
@@ -453,8 +455,9 @@ Public Class iPreBuiltTransferDataAdapter
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiPreBuiltTransferDataAdapter.Update
         Dim iI_iPreBuiltTransferRow As iPreBuiltTransferDataSet.iPreBuiltTransferRow
         Dim iEnum As IEnumerator = Nothing
+        Dim typedSet As iPreBuiltTransferDataSet = CType(dataSet, iPreBuiltTransferDataSet)
         InitializeMembers()
-        iPreBuiltTransferSet = CType(dataSet, iPreBuiltTransferDataSet)
+        iPreBuiltTransferSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         If Not iPreBuiltTransferSet Is Nothing Then
             Try
@@ -490,10 +493,10 @@ Public Class iPreBuiltTransferDataAdapter
                         CType(iEnum, IDisposable).Dispose()
                     End If
                 End Try
+                connDefault.Commit()
                 ' Changes are accepted only after every row succeeded, so the saved rows
                 ' become Unchanged and are not written again by the next Update.
                 dataSet.AcceptChanges()
-                connDefault.Commit()
             Catch e As Exception
                 connDefault.Rollback()
                 Throw e
@@ -503,6 +506,7 @@ Public Class iPreBuiltTransferDataAdapter
         Else
             ' Only Nothing reaches this branch. A DataSet of another type already fails in the
             ' CType above.
+            Me.Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -681,10 +685,13 @@ Public Class iPreBuiltTransferDataAdapter
             ' The generated key is written back into the row, so after AcceptChanges the
             ' dataset holds the same key as the table.
             rowiPreBuiltTransfer.PreBuiltTransferID = Convert.ToInt64(iInsertPrimaryKey.GetDecimal(0))
-            iInsertPrimaryKey.Close()
         End If
+        iInsertPrimaryKey.Close()
         If cmiInsertPrimaryKey.ForeignKeyError Then
             CheckIntegrityErrorsIprebuilttransfer()
+        End If
+        If cmiInsertPrimaryKey.DupKey Then
+            Throw New System.Data.ConstraintException(String.Format(System.Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iPreBuiltTransfer")))
         End If
         OniPreBuiltTransferUpdated(New iPreBuiltTransferEventArgs(rowiPreBuiltTransfer, System.Data.StatementType.Insert))
         EndLevelIprebuilttransfer()
