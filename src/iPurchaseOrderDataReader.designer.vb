@@ -5,6 +5,7 @@ Public Class iPurchaseOrderDataReader
 
 #Region "Initialization"
   Private daCurrentTransaction As System.Data.IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Private scmdbuf As String
   Private m_Disposed As Boolean
   Private m_Closed As Boolean
@@ -19,6 +20,7 @@ Public Class iPurchaseOrderDataReader
   End Sub
 
   Private Sub init_reader()
+    If Not dsDefault Is Nothing Then Dispose()
     Initialize()
     '/* Initialize dsDefault */
     dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -32,6 +34,7 @@ Public Class iPurchaseOrderDataReader
     End Get
     Set(ByVal Value As System.Data.IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
 #End Region
@@ -134,7 +137,7 @@ Public Class iPurchaseOrderDataReader
         End If
       Finally
         Try
-          connDefault.Close()
+          If Not connDefault Is Nothing Then connDefault.Close()
         Finally
           Cleanup()
         End Try
@@ -150,7 +153,7 @@ Public Class iPurchaseOrderDataReader
 
 #Region "Cleanup"
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If Not dsDefault Is Nothing Then dsDefault.Dispose()
   End Sub
 #End Region
 
@@ -158,8 +161,9 @@ Public Class iPurchaseOrderDataReader
     m_Disposed = False
     m_Closed = False
     scmdbuf = ""
-    If Transaction Is Nothing Then
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
       Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      daTransactionFromSlot = True
     End If
   End Sub
 End Class
