@@ -13,6 +13,7 @@ Public Class iPurchaseOrderItemDataReader
 
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
+    Private m_AmbientTransaction As Boolean
 
     Private dsDefault As DataStore
     Private connDefault As ReadWriteConnection
@@ -31,6 +32,8 @@ Public Class iPurchaseOrderItemDataReader
     ''' closes a reader only after an Open method has run.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
+        connDefault = Nothing
         Initialize()
 
         dsDefault = New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -45,6 +48,7 @@ Public Class iPurchaseOrderItemDataReader
         End Get
 
         Set(ByVal Value As IDbTransaction)
+            m_AmbientTransaction = False
             daCurrentTransaction = Value
         End Set
     End Property
@@ -210,7 +214,7 @@ Public Class iPurchaseOrderItemDataReader
                 ' The nested Finally blocks still close the connection and dispose the DataStore
                 ' when closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -226,7 +230,7 @@ Public Class iPurchaseOrderItemDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
@@ -235,8 +239,9 @@ Public Class iPurchaseOrderItemDataReader
         scmdbuf = ""
         ' When the caller set no transaction, the one stored in the thread's named DeKlarit slot
         ' is used, so reads and deletes join the caller's open transaction.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse m_AmbientTransaction Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            m_AmbientTransaction = True
         End If
     End Sub
 
