@@ -9,6 +9,7 @@ Public Class iSaleOrderDataAdapter
     Private iSaleOrderSet As iSaleOrderDataSet
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private rowiSaleOrder As iSaleOrderDataSet.iSaleOrderRow
 
@@ -42,6 +43,7 @@ Public Class iSaleOrderDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -105,12 +107,13 @@ Public Class iSaleOrderDataAdapter
 
     Public Overridable Function Fill(ByVal dataSet As iSaleOrderDataSet, ByVal saleOrderID As Int64) As Integer Implements IiSaleOrderDataAdapter.Fill
         ' try to load data
+        Dim rowsBefore As Integer = dataSet.iSaleOrder.Rows.Count
         If FillBySaleOrderID(dataSet, saleOrderID) Then
         Else
             ' throw exception
             Throw New iSaleOrderNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iSaleOrder")))
         End If
-        Return 0
+        Return dataSet.iSaleOrder.Rows.Count - rowsBefore
     End Function
 
 
@@ -118,6 +121,7 @@ Public Class iSaleOrderDataAdapter
         ' Once GetFillParameters has been called, Fill loads the single order whose SaleOrderID is
         ' held in that parameter. The caller must set its Value first, because a missing value
         ' makes ToString or Int64.Parse fail.
+        Dim rowsBefore As Integer = dataSet.iSaleOrder.Rows.Count
         If fillDataParameters Is Nothing Then
             Try
                 InitializeMembers()
@@ -131,10 +135,10 @@ Public Class iSaleOrderDataAdapter
             End Try
 
         Else
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
 
         End If
-        Return 0
+        Return dataSet.iSaleOrder.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -254,16 +258,16 @@ Public Class iSaleOrderDataAdapter
 
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IiSaleOrderDataAdapter.Fill
 
-        ' CType throws for a DataSet that is not an iSaleOrderDataSet, so a typed set is filled
-        ' directly.
-        iSaleOrderSet = CType(dataSet, iSaleOrderDataSet)
+        ' TryCast gives Nothing for a DataSet that is not an iSaleOrderDataSet, so only a typed set
+        ' is filled directly.
+        iSaleOrderSet = TryCast(dataSet, iSaleOrderDataSet)
         If Not (iSaleOrderSet Is Nothing) Then
             Return Fill(iSaleOrderSet)
         Else
             iSaleOrderSet = New iSaleOrderDataSet
             Me.Fill(iSaleOrderSet)
             dataSet.Merge(iSaleOrderSet)
-            Return 0
+            Return iSaleOrderSet.iSaleOrder.Rows.Count
         End If
 
 
@@ -343,8 +347,9 @@ Public Class iSaleOrderDataAdapter
 
 #Region "Update"
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiSaleOrderDataAdapter.Update
+        Dim typedSet As iSaleOrderDataSet = CType(dataSet, iSaleOrderDataSet)
         InitializeMembers()
-        iSaleOrderSet = CType(dataSet, iSaleOrderDataSet)
+        iSaleOrderSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         Dim rowView As iSaleOrderDataSet.iSaleOrderRow
@@ -380,8 +385,8 @@ Public Class iSaleOrderDataAdapter
 
                 ' Row states are accepted only after every row has been written without error, so
                 ' a failed update leaves the dataset's pending changes in place.
-                dataSet.AcceptChanges()
                 connDefault.Commit()
+                dataSet.AcceptChanges()
 
             Catch ex As Exception
                 connDefault.Rollback()
@@ -391,6 +396,7 @@ Public Class iSaleOrderDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -610,9 +616,12 @@ Public Class iSaleOrderDataAdapter
             ' The new key is written back into the dataset row. When a key error was flagged, the
             ' reader is not read.
             rowiSaleOrder.SaleOrderID = Convert.ToInt64(reader.GetDecimal(0))
-            reader.Close()
         End If
+        reader.Close()
 
+        If cmd.DupKey Then
+            Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iSaleOrder")))
+        End If
         If cmd.ForeignKeyError Then
             CheckIntegrityErrorsIsaleorder()
         End If
@@ -1256,10 +1265,10 @@ Public Class iSaleOrderDataAdapter
 
 
         ' When no transaction has been set, this joins the transaction that DeKlarit keeps in the
-        ' named thread data slot. Once set, the field keeps that value for later calls on this
-        ' instance.
-        If Transaction Is Nothing Then
+        ' named thread data slot.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub
