@@ -13,6 +13,7 @@ Public Class iSaleOrderDataReader
 
 	'local transaction
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	Private scmdbuf As String
 	Private m_Disposed As Boolean
@@ -28,6 +29,7 @@ Public Class iSaleOrderDataReader
 	End Sub
 
 	Private Sub init_reader()
+		 If Not dsDefault Is Nothing Then Dispose()
 		 Initialize()
 
 		 dsDefault = New DataStore(New SqlServer2005Handler, _
@@ -47,6 +49,7 @@ Public Class iSaleOrderDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -125,7 +128,7 @@ Public Class iSaleOrderDataReader
 				' Nested Finally blocks dispose the data store even when closing the reader or the
 				' connection throws.
 				Try
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -138,17 +141,18 @@ Public Class iSaleOrderDataReader
 	End Sub
 
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If Not dsDefault Is Nothing Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize()
 		m_Disposed = False
 		m_Closed = False
 		scmdbuf = ""
-		If (Transaction Is Nothing) Then
+		If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
 			' Uses the transaction stored in the thread's named data slot only when none was set
 			' through Transaction, so a caller-assigned transaction always wins.
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 
