@@ -19,6 +19,7 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 
 	' ** Current transaction (if any) - used for batch operations.
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	' ** Holds values of iSaleOrderItem columns.
 	Private rowiSaleOrderItem As iSaleOrderItemDataSet.iSaleOrderItemRow
@@ -133,6 +134,7 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -167,11 +169,11 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 	End Property
 
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-		' ** Create array of new DT Array - with room for current tables + 1
-		Dim tables As System.Data.DataTable() = New System.Data.DataTable(dataSet.Tables.Count) {}
+		' ** Create array of new DT Array - with room for current tables
+		Dim tables As System.Data.DataTable() = New System.Data.DataTable(dataSet.Tables.Count - 1) {}
 
 		' ** Copy current tables into new array
-		dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+		dataSet.Tables.CopyTo(tables, 0)
 
 		' ** Return new table array, leaving original inplace (if table exists in original,
 		' ** only reference if used, NOT a copy)
@@ -190,17 +192,19 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 
 	Public Overridable Overloads Function Fill(ByVal dataSet As iSaleOrderItemDataSet, ByVal saleOrderItemID As Long) As Integer Implements IiSaleOrderItemDataAdapter.Fill
 
+		Dim rowsBefore As Integer = dataSet.iSaleOrderItem.Rows.Count
 		If Not FillBySaleOrderItemID(dataSet, saleOrderItemID) Then
 			Throw New iSaleOrderItemNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iSaleOrderItem")))
 		End If
 
-		Return 0
+		Return dataSet.iSaleOrderItem.Rows.Count - rowsBefore
 
 	End Function
 
 	Public Overridable Overloads Function Fill(ByVal dataSet As iSaleOrderItemDataSet) As Integer Implements IiSaleOrderItemDataAdapter.Fill
 		' ** DataSet may have OUT values with WHERE clause of UK set!
-		If fillDataParameters Is Nothing Then
+		Dim rowsBefore As Integer = dataSet.iSaleOrderItem.Rows.Count
+		If fillDataParameters Is Nothing OrElse fillDataParameters(0).Value Is Nothing Then
 			Try
 				InitializeMembers()
 
@@ -221,10 +225,10 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 			End Try
 		Else
 			' ** Use where clause parameters set
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		End If
 
-		Return 0
+		Return dataSet.iSaleOrderItem.Rows.Count - rowsBefore
 
 	End Function
 
@@ -446,7 +450,7 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 			' ** Merge iSaleOrderItemSet INTO passed in DataSet
 			dataSet.Merge(iSaleOrderItemSet)
 
-			Return 0
+			Return iSaleOrderItemSet.iSaleOrderItem.Rows.Count
 		End If
 
 	End Function
@@ -519,10 +523,11 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 	End Function
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiSaleOrderItemDataAdapter.Update
 
-		InitializeMembers()
 		' DirectCast throws InvalidCastException for any DataSet that is not an
 		' iSaleOrderItemDataSet, so only Nothing reaches the ArgumentException below.
-		iSaleOrderItemSet = DirectCast(dataSet, iSaleOrderItemDataSet)
+		Dim typedSet As iSaleOrderItemDataSet = DirectCast(dataSet, iSaleOrderItemDataSet)
+		InitializeMembers()
+		iSaleOrderItemSet = typedSet
 
 		' ** Set connection object ...
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -560,9 +565,9 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 					End If
 				Next
 
-				dataSet.AcceptChanges()
 				' ** Commit the Transaction
 				connDefault.Commit()
+				dataSet.AcceptChanges()
 
 			Catch exc As Exception
 				connDefault.Rollback()
@@ -571,6 +576,7 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 				Cleanup()
 			End Try
 		Else
+			Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
 
@@ -850,8 +856,12 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 			' in the DataSet. The reader is only read when the INSERT raised no foreign key or
 			' duplicate key error.
 			rowiSaleOrderItem.SaleOrderItemID = CLng(iSaleOrderItemDataReader.GetDecimal(0))
+		End If
 
-			iSaleOrderItemDataReader.Close()
+		iSaleOrderItemDataReader.Close()
+
+		If iSaleOrderItemInsert.DupKey Then
+			Throw New ConstraintException(String.Format(System.Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iSaleOrderItem")))
 		End If
 
 		' ** If foreign key violation on any FK key(s)
@@ -1393,7 +1403,7 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 
 		' Runs at the start of every public call. When no transaction has been set through
 		' Transaction, the one in the thread's named data slot is taken, so the adapter joins a
-		' transaction begun higher up on the same thread. Once set, it is kept for later calls.
+		' transaction begun higher up on the same thread.
 		resourceManager = Deklarit.Utils.ResourceManager.Instance
 		resourceManagerTables = New System.Resources.ResourceManager("Tables", System.Reflection.Assembly.GetExecutingAssembly())
 
@@ -1417,11 +1427,12 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 		m_WhereString = ""
 
 		' ** can a CurrentTransaction be assigned ?
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 
 			' ** Reference to either a parent-level standard or Web User transaction (if any) ...
 			Transaction = DirectCast(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
 
+			daTransactionFromSlot = True
 		End If
 
 	End Sub
