@@ -21,6 +21,7 @@ Public Class iSiteDataAdapter
 	''' serve two calls at the same time.
 	''' </summary>
 	Dim daCurrentTransaction As IDbTransaction
+	Dim daTransactionFromSlot As Boolean
 	Dim rowiSite As iSiteDataSet.iSiteRow
 	Dim fillDataParameters() As DbParameter
 	ReadOnly m_SelectString116 As String = "TM1.[SiteID], TM1.[SiteName]"
@@ -70,6 +71,7 @@ Public Class iSiteDataAdapter
 		End Get
 		Set
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -119,17 +121,19 @@ Public Class iSiteDataAdapter
 	End Function
 
 	Public Overridable Overloads Function Fill(ByVal dataSet As iSiteDataSet, ByVal siteID As Long) As Integer Implements IiSiteDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.iSite.Rows.Count
 		If Not FillBySiteID(dataSet, siteID) Then
 			Throw New iSiteNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iSite")))
 		End If
-		Return 0
+		Return dataSet.iSite.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Overloads Function Fill(ByVal dataSet As iSiteDataSet) As Integer Implements IiSiteDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iSite.Rows.Count
         If fillDataParameters IsNot Nothing Then
             ' This path runs once GetFillParameters has been called. The caller must have set the
             ' SiteID value, and a missing site raises iSiteNotFoundException.
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         Else
             Try
                 InitializeMembers()
@@ -142,7 +146,7 @@ Public Class iSiteDataAdapter
                 Cleanup()
             End Try
         End If
-        Return 0
+        Return dataSet.iSite.Rows.Count - rowsBefore
     End Function
 
 
@@ -175,7 +179,7 @@ Public Class iSiteDataAdapter
 			iSiteSet = New iSiteDataSet
 			Fill(iSiteSet)
 			dataSet.Merge(iSiteSet)
-			Return 0
+			Return iSiteSet.iSite.Rows.Count
         End If
     End Function
 
@@ -240,8 +244,9 @@ Public Class iSiteDataAdapter
 
 
 	Public Overridable Overloads Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiSiteDataAdapter.Update
+		Dim typedSet As iSiteDataSet = CType(dataSet, iSiteDataSet)
 		InitializeMembers()
-		iSiteSet = CType(dataSet, iSiteDataSet)
+		iSiteSet = typedSet
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
 		If iSiteSet IsNot Nothing Then
@@ -272,9 +277,9 @@ Public Class iSiteDataAdapter
 
 				' Every row is written in one transaction. Any exception, including one from an
 				' event handler, rolls back all rows written so far and is rethrown.
-				dataSet.AcceptChanges()
-
 				connDefault.Commit()
+
+				dataSet.AcceptChanges()
 			Catch ex As Exception
 				connDefault.Rollback()
                 Throw ex
@@ -284,6 +289,7 @@ Public Class iSiteDataAdapter
         Else
             ' Only a Nothing dataSet reaches here; a DataSet of another type fails the CType above
             ' with InvalidCastException.
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -669,10 +675,11 @@ Public Class iSiteDataAdapter
 
 		' Get Transaction from thread's named data slot if 
 		' it is not available through regular DataAdapter mechanism
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' The thread's named data slot is used only when no transaction was set through the
 			' Transaction property.
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 
     End Sub
