@@ -21,6 +21,7 @@ Public Class iSiteDataReader
 
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
+    Private m_SlotTransaction As Boolean
 
     '----------- BEGIN DECLARED QUERIES --------------
 
@@ -31,6 +32,7 @@ Public Class iSiteDataReader
     Private iSiteSelect5 As IDataReader
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
 
         dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString(), DeklaritTransaction.TransactionSlotName)
@@ -48,6 +50,7 @@ Public Class iSiteDataReader
         Set(ByVal value As System.Data.IDbTransaction)
 
             daCurrentTransaction = value
+            m_SlotTransaction = False
         End Set
 
     End Property
@@ -116,7 +119,7 @@ Public Class iSiteDataReader
                 ' The connection is closed and the data store disposed even if closing the reader
                 ' throws.
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -132,7 +135,7 @@ Public Class iSiteDataReader
 
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
     End Sub
 
@@ -147,8 +150,9 @@ Public Class iSiteDataReader
 
         ' A transaction set explicitly wins; only when none is set is the thread's named slot
         ' consulted.
-        If (Me.Transaction Is Nothing) Then
+        If (Me.Transaction Is Nothing OrElse m_SlotTransaction) Then
             Me.Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            m_SlotTransaction = True
         End If
     End Sub
 
