@@ -21,6 +21,7 @@ Public Class iStockTakeLevelDataAdapter
 
 Private iStockTakeLevelSet As iStockTakeLevelDataSet
    Private daCurrentTransaction As System.Data.IDbTransaction
+   Private daTransactionFromSlot As Boolean
    ''' <summary>
    ''' During loads this is a detached row that each scan fills and that is then added to the
    ''' table. During Update it is the row being saved.
@@ -100,6 +101,7 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
        End Get
        Set(ByVal value As System.Data.IDbTransaction)
            daCurrentTransaction = value
+           daTransactionFromSlot = False
        End Set
    End Property
 
@@ -137,8 +139,8 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
        End Get
    End Property
    Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-       Dim dataArray(dataSet.Tables.Count) As DataTable
-       dataSet.Tables.CopyTo(dataArray, dataSet.Tables.Count)
+       Dim dataArray(dataSet.Tables.Count - 1) As DataTable
+       dataSet.Tables.CopyTo(dataArray, 0)
        Return dataArray
    End Function
 #End Region
@@ -160,19 +162,19 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
 
 #Region "Single Record Fill"
    ''' <summary>
-   ''' Throws iStockTakeLevelNotFoundException when no row has the ID. On success it returns 0, not
-   ''' a row count.
+   ''' Throws iStockTakeLevelNotFoundException when no row has the ID.
    ''' </summary>
    Overridable Function Fill(ByVal dataSet As iStockTakeLevelDataSet, ByVal stockTakeLevelID As Long) As Integer Implements IiStockTakeLevelDataAdapter.Fill
 
 
+       Dim rowsBefore As Integer = dataSet.iStockTakeLevel.Rows.Count
        If Not (FillByStockTakeLevelID(dataSet, stockTakeLevelID)) Then
 
            Throw New iStockTakeLevelNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iStockTakeLevel")))
 
        End If
 
-       Return 0
+       Return dataSet.iStockTakeLevel.Rows.Count - rowsBefore
 
    End Function
 
@@ -182,11 +184,12 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
    ''' parameter. Otherwise it loads the whole table.
    ''' </summary>
    Overridable Function Fill(ByVal dataSet As iStockTakeLevelDataSet) As Integer Implements IiStockTakeLevelDataAdapter.Fill
+       Dim rowsBefore As Integer = dataSet.iStockTakeLevel.Rows.Count
        If Not (fillDataParameters Is Nothing) Then
 
            ' A parameter whose Value is still Nothing fails here, because ToString is called on
            ' it.
-           Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+           Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 
        Else
            'defensivo
@@ -206,7 +209,7 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
                Cleanup()
            End Try
        End If
-       Return 0
+       Return dataSet.iStockTakeLevel.Rows.Count - rowsBefore
    End Function
    ''' <summary>
    ''' The new row only carries the key into the scan's parameter. When a match is found, this same
@@ -333,7 +336,7 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
    End Function
 #Region "Plain ADO.NET Fill"
    Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer
-       iStockTakeLevelSet = CType(dataSet, iStockTakeLevelDataSet)
+       iStockTakeLevelSet = TryCast(dataSet, iStockTakeLevelDataSet)
        If Not (iStockTakeLevelSet Is Nothing) Then
 
            Return Fill(iStockTakeLevelSet)
@@ -343,7 +346,7 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
 
            Fill(iStockTakeLevelSet)
            dataSet.Merge(iStockTakeLevelSet)
-           Return 0
+           Return iStockTakeLevelSet.iStockTakeLevel.Rows.Count
        End If
 
    End Function
@@ -446,16 +449,17 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
 #Region "Update"
    ''' <summary>
    ''' Saves every added, modified or deleted row in one transaction. Any exception rolls back all
-   ''' statements and is rethrown. AcceptChanges runs before Commit, so on success the rows show as
+   ''' statements and is rethrown. AcceptChanges runs after Commit, so on success the rows show as
    ''' unchanged.
    ''' </summary>
    Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer
 
 
 
+       Dim typedSet As iStockTakeLevelDataSet = CType(dataSet, iStockTakeLevelDataSet)
        InitializeMembers()
 
-       iStockTakeLevelSet = CType(dataSet, iStockTakeLevelDataSet)
+       iStockTakeLevelSet = typedSet
 
 
        connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -493,9 +497,9 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
 
                Next
 
-               dataSet.AcceptChanges()
-
                connDefault.Commit()
+
+               dataSet.AcceptChanges()
            Catch e As Exception
                connDefault.Rollback()
                Throw e
@@ -503,6 +507,7 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
                Cleanup()
            End Try
        Else
+           Cleanup()
            Throw New ArgumentException(resourceManager.GetString("nulldset"))
        End If
 
@@ -738,8 +743,12 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
 
            rowiStockTakeLevel.StockTakeLevelID = Convert.ToInt64(r.GetDecimal(0))
 
-           r.Close()
+       End If
 
+       r.Close()
+
+       If (cmd122.DupKey) Then
+           Throw New System.Data.ConstraintException(String.Format(System.Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iStockTakeLevel")))
        End If
 
        ' Converts the reported error into a specific exception about the missing inventory item.
@@ -1164,10 +1173,10 @@ Private iStockTakeLevelSet As iStockTakeLevelDataSet
 
 
        ' When no transaction has been set, the one stored in the thread's named DeKlarit data
-       ' slot is used, so calls on that thread share it. Once set, it stays on this instance for
-       ' later calls.
-       If Transaction Is Nothing Then
+       ' slot is used, so calls on that thread share it.
+       If Transaction Is Nothing OrElse daTransactionFromSlot Then
            Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+           daTransactionFromSlot = True
        End If
 
    End Sub
