@@ -11,6 +11,7 @@ Public Class iStockTakeLevelDataReader
 	Implements IDisposable
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	Private scmdbuf As String
 
@@ -19,6 +20,7 @@ Public Class iStockTakeLevelDataReader
 	''' again after Close.
 	''' </summary>
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		Initialize()
 		Me.dsDefault = New DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", NordaRex.Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 		Me.m_Disposed = False
@@ -34,6 +36,7 @@ Public Class iStockTakeLevelDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -122,7 +125,9 @@ Public Class iStockTakeLevelDataReader
 				' The nested Finally blocks make sure the connection close and Cleanup still
 				' run if an earlier close throws.
 				Try
-					Me.connDefault.Close()
+					If (Not Me.connDefault Is Nothing) Then
+						Me.connDefault.Close()
+					End If
 
 				Finally
 					Me.Cleanup()
@@ -139,17 +144,20 @@ Public Class iStockTakeLevelDataReader
 	Private m_Disposed As Boolean
 
 	Protected Sub Cleanup()
-		Me.dsDefault.Dispose()
+		If (Not Me.dsDefault Is Nothing) Then
+			Me.dsDefault.Dispose()
+		End If
 	End Sub
 
 	Private Sub Initialize()
 		Me.m_Disposed = False
 		Me.m_Closed = False
 		scmdbuf = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			' When no transaction was set, this takes the one stored in the thread's named
 			' data slot, so a transaction opened earlier on the same thread is joined.
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 
