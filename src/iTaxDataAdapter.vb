@@ -14,6 +14,7 @@ Public Class iTaxDataAdapter
 
 		Private iTaxSet As iTaxDataSet
 		Private daCurrentTransaction As IDbTransaction
+		Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	''' <summary>
@@ -98,6 +99,7 @@ Public Class iTaxDataAdapter
 			End Get
 			Set(ByVal value As IDbTransaction)
 				Me.daCurrentTransaction = value
+				Me.daTransactionFromSlot = False
 			End Set
 		End Property
 
@@ -154,19 +156,20 @@ Public Class iTaxDataAdapter
 	End Function
 
 		Public Overridable Function Fill(ByVal dataSet As iTaxDataSet, ByVal taxID As Long) As Integer Implements IiTaxDataAdapter.Fill
-			' A missing TaxID raises iTaxNotFoundException. The return value is always 0, not
-			' a row count.
+			' A missing TaxID raises iTaxNotFoundException.
+			Dim rowsBefore As Integer = dataSet.iTax.Rows.Count
 			If FillByTaxID(dataSet, taxID) = False Then
 						Throw New iTaxNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iTax")))
 			End If
-			Return 0
+			Return dataSet.iTax.Rows.Count - rowsBefore
 	End Function
 
 		Public Overridable Function Fill(ByVal dataSet As iTaxDataSet) As Integer Implements IiTaxDataAdapter.Fill
-			' Once GetFillParameters has created the parameter, this overload loads only the
-			' row whose TaxID is in its value, and no longer loads all rows.
-			If Not fillDataParameters Is Nothing Then
-				Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Dim rowsBefore As Integer = dataSet.iTax.Rows.Count
+			' Once GetFillParameters has created the parameter and its value is set, this overload
+			' loads only the row whose TaxID is in its value, and no longer loads all rows.
+			If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
+				Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 			Else
 				Try
 					Me.InitializeMembers
@@ -178,7 +181,7 @@ Public Class iTaxDataAdapter
 					Me.Cleanup
 				End Try
 			End If
-			Return 0
+			Return dataSet.iTax.Rows.Count - rowsBefore
 	End Function
 
 		Public Overridable Function FillByTaxID(ByVal dataSet As iTaxDataSet, ByVal taxID As Long) As Boolean Implements IiTaxDataAdapter.FillByTaxID
@@ -207,14 +210,14 @@ Public Class iTaxDataAdapter
 		''' The given dataset is loaded through the typed overload.
 		''' </summary>
 		Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiTaxDataAdapter.Fill
-			Me.iTaxSet = dataSet
+			Me.iTaxSet = TryCast(dataSet, iTaxDataSet)
 				If Not Me.iTaxSet Is Nothing Then
 					Return Me.Fill(Me.iTaxSet)
 				End If
 				Me.iTaxSet = New iTaxDataSet
 				Me.Fill(Me.iTaxSet)
 				dataSet.Merge(Me.iTaxSet)
-				Return 0
+				Return iTaxSet.iTax.Rows.Count
 		End Function
 
 		Public Overridable Function FillPage(ByVal dataSet As iTaxDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiTaxDataAdapter.FillPage
@@ -275,8 +278,9 @@ Public Class iTaxDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiTaxDataAdapter.Update
 		Dim iTax As iTaxDataSet.iTaxRow
 
+		Dim typedSet As iTaxDataSet = dataSet
 		Me.InitializeMembers()
-			Me.iTaxSet = dataSet
+			Me.iTaxSet = typedSet
 			Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 			If Not Me.iTaxSet Is Nothing Then
@@ -305,10 +309,10 @@ Public Class iTaxDataAdapter
 									End If
 							End If
 						Next
-					' Changes are accepted before Commit, so if Commit itself fails the
-					' dataset no longer shows which rows were pending.
-					dataSet.AcceptChanges()
 					Me.connDefault.Commit()
+					' Changes are accepted after Commit, so if Commit itself fails the
+					' dataset still shows which rows were pending.
+					dataSet.AcceptChanges()
 				Catch ex As Exception
 					Me.connDefault.Rollback()
 					Throw ex
@@ -316,6 +320,7 @@ Public Class iTaxDataAdapter
 					Me.Cleanup()
 				End Try
 					Else
+								Me.Cleanup()
 								Throw New ArgumentException(resourceManager.GetString("nulldset"))
 					End If
 			Return 0
@@ -764,8 +769,9 @@ Public Class iTaxDataAdapter
 
 					' An explicit Transaction takes precedence. Otherwise any transaction
 					' stored in the thread's named slot is joined.
-					If Me.Transaction Is Nothing Then
+					If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 							Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+							Me.daTransactionFromSlot = True
 					End If
 	End Sub
 
