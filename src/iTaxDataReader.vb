@@ -16,6 +16,7 @@ Public Class iTaxDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Dim scmdbuf As String
 
     Dim m_Disposed As Boolean
@@ -28,6 +29,9 @@ Public Class iTaxDataReader
 
     Private Sub init_reader()
 
+        If dsDefault IsNot Nothing Then
+            Dispose()
+        End If
 
         Initialize()
 
@@ -47,6 +51,7 @@ Public Class iTaxDataReader
         End Get
         Set(ByVal value As IDbTransaction)
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -109,7 +114,9 @@ Public Class iTaxDataReader
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then
+                        connDefault.Close()
+                    End If
                 Finally
                     Cleanup()
                 End Try
@@ -131,7 +138,9 @@ Public Class iTaxDataReader
 
     Protected Sub Cleanup()
 
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then
+            dsDefault.Dispose()
+        End If
 
     End Sub
 
@@ -141,10 +150,11 @@ Public Class iTaxDataReader
 
         scmdbuf = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' With no transaction set, this picks up the one shared on this thread's named
             ' slot, so reads join the caller's open transaction.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
