@@ -13,6 +13,7 @@ Public Class iTempInventoryDataAdapter
 
    Private iTempInventorySet As iTempInventoryDataSet
    Private daCurrentTransaction As IDbTransaction
+   Private daTransactionFromSlot As Boolean
    Private rowiTempInventory As iTempInventoryDataSet.iTempInventoryRow
 
    Private fillDataParameters As DbParameter()
@@ -343,6 +344,7 @@ Public Class iTempInventoryDataAdapter
       End Get
       Set(ByVal Value As System.Data.IDbTransaction)
          daCurrentTransaction = Value
+         daTransactionFromSlot = False
       End Set
    End Property
 
@@ -389,27 +391,27 @@ Public Class iTempInventoryDataAdapter
    ''' Not implemented since GeneXus uses the default 'Data' name for the table.
    ''' </summary>
    Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-      Dim dta(dataSet.Tables.Count) As DataTable
-      dataSet.Tables.CopyTo(dta, dataSet.Tables.Count)
+      Dim dta(dataSet.Tables.Count - 1) As DataTable
+      dataSet.Tables.CopyTo(dta, 0)
       Return dta
    End Function 'FillSchema
 
    ''' <summary>
-   ''' Adds or refreshes rows in the System.Data.DataSet. The method returns zero.
+   ''' Adds or refreshes rows in the System.Data.DataSet.
    ''' </summary>
    Public Overridable Overloads Function Fill(ByVal dataSet As iTempInventoryDataSet, ByVal dataRecord As IDataRecord) As Integer
       Return Fill(dataSet, CType(dataRecord("TempInventoryID"), System.Int64))
    End Function 'Fill
 
    ''' <summary>
-   ''' Adds or refreshes rows in the System.Data.DataSet. The method returns zero.
+   ''' Adds or refreshes rows in the System.Data.DataSet.
    ''' </summary>
    Public Overridable Overloads Function Fill(ByVal dataSet As iTempInventoryDataSet, ByVal dataRecord As System.Data.DataRow) As Integer
       Return Fill(dataSet, CType(dataRecord("TempInventoryID"), System.Int64))
    End Function 'Fill
 
    ''' <summary>
-   ''' Adds or refreshes rows in the System.Data.DataSet. The method returns zero.
+   ''' Adds or refreshes rows in the System.Data.DataSet.
    ''' </summary>
    ''' <exception cref="iTempInventoryNotFoundException">Thrown if the requested row was not found</exception>
    ''' <param name="dataSet">The System.Data.DataSet to fill.</param>
@@ -417,19 +419,21 @@ Public Class iTempInventoryDataAdapter
    Public Overridable Overloads Function Fill(ByVal dataSet As iTempInventoryDataSet, ByVal tempInventoryID As System.Int64) As Integer Implements IiTempInventoryDataAdapter.Fill
       ' FillByTempInventoryID does the load; this overload only turns a missing row into an
       ' exception.
+      Dim rowsBefore As Integer = dataSet.iTempInventory.Rows.Count
       If FillByTempInventoryID(dataSet, tempInventoryID) = False Then
          Throw New iTempInventoryNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iTempInventory")))
       End If
-      Return 0
+      Return dataSet.iTempInventory.Rows.Count - rowsBefore
    End Function 'Fill
 
 
-   ''' Adds or refreshes rows in the System.Data.DataSet. The method returns zero
+   ''' Adds or refreshes rows in the System.Data.DataSet.
    Public Overridable Overloads Function Fill(ByVal dataSet As iTempInventoryDataSet) As Integer Implements IiTempInventoryDataAdapter.Fill
       ' After GetFillParameters has been called, Fill loads the single row whose
       ' TempInventoryID is that parameter's Value. The Value's text must parse as a Long, and a
       ' missing row throws iTempInventoryNotFoundException. Without the parameters, the whole
       ' table is loaded.
+      Dim rowsBefore As Integer = dataSet.iTempInventory.Rows.Count
       If (fillDataParameters Is Nothing) Then
 
          ' Run transaction 'default'
@@ -448,9 +452,9 @@ Public Class iTempInventoryDataAdapter
       Else
          ' The parameter Value is converted through its text form, so it must be a whole number
          ' within the Int64 range.
-         Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+         Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
       End If
-      Return 0
+      Return dataSet.iTempInventory.Rows.Count - rowsBefore
    End Function
 
 
@@ -584,7 +588,7 @@ Public Class iTempInventoryDataAdapter
          iTempInventorySet = New iTempInventoryDataSet()
          Fill(iTempInventorySet)
          dataSet.Merge(iTempInventorySet)
-         Return 0
+         Return iTempInventorySet.iTempInventory.Rows.Count
       End If
 
    End Function
@@ -661,10 +665,11 @@ Public Class iTempInventoryDataAdapter
 
 
    Public Overridable Overloads Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiTempInventoryDataAdapter.Update
-      InitializeMembers()
       ' A dataset of another type fails this cast. Only Nothing reaches the ArgumentException
       ' below.
-      iTempInventorySet = CType(dataSet, iTempInventoryDataSet)
+      Dim typedSet As iTempInventoryDataSet = CType(dataSet, iTempInventoryDataSet)
+      InitializeMembers()
+      iTempInventorySet = typedSet
       ' The connection joins the Transaction property when one is set.
       connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
       Dim rowiTempInventory As iTempInventoryDataSet.iTempInventoryRow
@@ -694,12 +699,11 @@ Public Class iTempInventoryDataAdapter
                   End If
                End If
             Next
-            ' AcceptChanges runs before Commit but inside the Try. If the commit fails, the
-            ' dataset has already been marked unchanged even though the database was rolled
-            ' back.
-            dataSet.AcceptChanges()
-
+            ' Commit runs before AcceptChanges, so if the commit fails the dataset keeps its
+            ' pending edits while the database is rolled back.
             connDefault.Commit()
+
+            dataSet.AcceptChanges()
 
          Catch exc As Exception
             connDefault.Rollback()
@@ -708,6 +712,7 @@ Public Class iTempInventoryDataAdapter
             Cleanup()
          End Try
       Else
+         Cleanup()
          Throw New ArgumentException(resourceManager.GetString("nulldset"))
       End If
       Return 0
@@ -887,8 +892,12 @@ Public Class iTempInventoryDataAdapter
          ' The new identity is written back into the row. After AcceptChanges, the dataset row
          ' then carries its database key.
          Me.rowiTempInventory.TempInventoryID = Convert.ToInt64(myReader.GetDecimal(0))
+      End If
 
-         myReader.Close()
+      myReader.Close()
+
+      If (cmdInsert.DupKey) Then
+         Throw New System.Data.ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iTempInventory")))
       End If
 
       If (cmdInsert.ForeignKeyError) Then
@@ -1294,8 +1303,9 @@ Public Class iTempInventoryDataAdapter
 
       ' When no transaction was set, the one stored in this thread's named data slot is used.
       ' Work then joins a DeklaritTransaction already started on the same thread.
-      If Me.Transaction Is Nothing Then
+      If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
          Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+         daTransactionFromSlot = True
       End If
    End Sub
 
