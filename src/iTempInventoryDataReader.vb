@@ -16,6 +16,7 @@ Public Class iTempInventoryDataReader
     ' Entity members
     '--------------------------------------------------------------------------------
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
 
     ' SQL statement buffer
     Dim scmdbuf As String
@@ -36,6 +37,10 @@ Public Class iTempInventoryDataReader
     Dim cmiTempInventoryDelete2 As ReadWriteCommand
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then
+            Dispose()
+            connDefault = Nothing
+        End If
         Initialize()
         dsDefault = New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
         m_Disposed = False
@@ -52,6 +57,7 @@ Public Class iTempInventoryDataReader
         Set(ByVal value As IDbTransaction)
             '*Ignore
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -165,7 +171,9 @@ Public Class iTempInventoryDataReader
                 ' The nested Finally blocks close the connection even when closing the reader
                 ' fails, and dispose the data store even when closing the connection fails.
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then
+                        connDefault.Close()
+                    End If
                 Finally
                     Cleanup()
                 End Try
@@ -181,7 +189,9 @@ Public Class iTempInventoryDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then
+            dsDefault.Dispose()
+        End If
     End Sub
 
 
@@ -191,8 +201,9 @@ Public Class iTempInventoryDataReader
         scmdbuf = ""
         ' With no transaction set, this takes the one stored in the thread's named data slot, so
         ' every call joins a transaction running on this thread.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
         '~Begin-Custom-Code: Initialize
