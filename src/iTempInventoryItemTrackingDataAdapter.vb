@@ -64,9 +64,8 @@ Public Class iTempInventoryItemTrackingDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() _
         Implements IDataAdapter.FillSchema
-        ' The array is declared with an upper bound of Count, so it has one more slot than there
-        ' are tables.
-        Dim tables(dataSet.Tables.Count) As DataTable
+        ' The array is declared with an upper bound of Count - 1, so it has one slot per table.
+        Dim tables(dataSet.Tables.Count - 1) As DataTable
         dataSet.Tables.CopyTo(tables, 0)
 
         Return tables
@@ -87,19 +86,21 @@ Public Class iTempInventoryItemTrackingDataAdapter
         Implements IiTempInventoryItemTrackingDataAdapter.Fill
         ' A missing record becomes an exception here; FillByTempInventoryItemTrackingID itself
         ' only returns False.
+        Dim rowsBefore As Integer = dataSet.iTempInventoryItemTracking.Rows.Count
         If Not FillByTempInventoryItemTrackingID(dataSet, tempInventoryItemTrackingID) Then _
         Throw New iTempInventoryItemTrackingNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iTempInventoryItemTracking")))
-        Return 0
+        Return dataSet.iTempInventoryItemTracking.Rows.Count - rowsBefore
     End Function
 
 
     Public Overridable Overloads Function Fill(ByVal dataSet As iTempInventoryItemTrackingDataSet) As Integer _
         Implements IiTempInventoryItemTrackingDataAdapter.Fill
-        ' Once GetFillParameters has created the parameter array, Fill loads only the record whose
-        ' ID is the first parameter's value, and throws when it is not found, instead of loading
-        ' all rows.
-        If Not (fillDataParameters Is Nothing) Then
-            Me.Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
+        Dim rowsBefore As Integer = dataSet.iTempInventoryItemTracking.Rows.Count
+        ' Once GetFillParameters has created the parameter array and its value is set, Fill loads
+        ' only the record whose ID is the first parameter's value, and throws when it is not found,
+        ' instead of loading all rows.
+        If Not (fillDataParameters Is Nothing OrElse fillDataParameters(0).Value Is Nothing) Then
+            Return Me.Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
         Else
             Try
                 InitializeMembers()
@@ -113,7 +114,7 @@ Public Class iTempInventoryItemTrackingDataAdapter
             End Try
         End If
 
-        Return 0
+        Return dataSet.iTempInventoryItemTracking.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillByTempInventoryItemTrackingID(ByVal dataSet As iTempInventoryItemTrackingDataSet, ByVal tempInventoryItemTrackingID As Int64) As Boolean _
@@ -232,7 +233,7 @@ Public Class iTempInventoryItemTrackingDataAdapter
         Me.iTempInventoryItemTrackingSet = New iTempInventoryItemTrackingDataSet
         Me.Fill(Me.iTempInventoryItemTrackingSet)
         dataSet.Merge(Me.iTempInventoryItemTrackingSet)
-        Return 0
+        Return iTempInventoryItemTrackingSet.iTempInventoryItemTracking.Rows.Count
 
     End Function
 
@@ -301,10 +302,11 @@ Public Class iTempInventoryItemTrackingDataAdapter
     Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer _
         Implements IDataAdapter.Update, IiTempInventoryItemTrackingDataAdapter.Update
 
-        InitializeMembers()
         ' CType fails on a dataset of another type before the check below, so only Nothing reaches
         ' the ArgumentException.
-        Me.iTempInventoryItemTrackingSet = CType(dataSet, iTempInventoryItemTrackingDataSet)
+        Dim typedSet As iTempInventoryItemTrackingDataSet = CType(dataSet, iTempInventoryItemTrackingDataSet)
+        InitializeMembers()
+        Me.iTempInventoryItemTrackingSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
         If Not (Me.iTempInventoryItemTrackingSet Is Nothing) Then
@@ -337,9 +339,9 @@ Public Class iTempInventoryItemTrackingDataAdapter
                     End If
                 Next
 
+                connDefault.Commit()
                 ' The whole dataset is marked unchanged only after every row was written.
                 dataSet.AcceptChanges()
-                connDefault.Commit()
             Catch ex As System.Exception
                 connDefault.Rollback()
                 Throw ex
@@ -347,6 +349,7 @@ Public Class iTempInventoryItemTrackingDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
         End If
 
@@ -520,7 +523,11 @@ Public Class iTempInventoryItemTrackingDataAdapter
             ' returns the identity created in this scope, so triggers inserting into other tables
             ' do not change it. The key is read back only when no key error occurred.
             rowiTempInventoryItemTracking.TempInventoryItemTrackingID = Convert.ToInt64(dataRecLastInsertID.GetDecimal(0))
-            dataRecLastInsertID.Close()
+        End If
+        dataRecLastInsertID.Close()
+
+        If cmdLastInsertID.DupKey Then
+            Throw New System.Data.ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iTempInventoryItemTracking")))
         End If
 
         If cmdLastInsertID.ForeignKeyError Then
