@@ -4,12 +4,13 @@ Option Explicit On
 
 ''' <summary>
 ''' Each Open method returns a reader on this object's connection, and the caller ends it by
-''' calling Close or Dispose here. A new call replaces the stored reader and connection.
+''' calling Close or Dispose here. A new call first releases the stored reader and connection.
 ''' </summary>
 Public Class iTempInventoryItemTrackingDataReader
        Implements IDisposable
 
        Private daCurrentTransaction As System.Data.IDbTransaction
+       Private daTransactionFromSlot As Boolean
 
 	Private scmdbuf As String
 	Private m_Disposed As Boolean
@@ -27,6 +28,7 @@ Public Class iTempInventoryItemTrackingDataReader
 
 	' Initialization commands for the dataset (shared by all open methods)
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		Initialize()
            ' Every open or delete builds a new data store and resets the disposed flag, so
            ' Dispose runs again afterwards.
@@ -42,6 +44,7 @@ Public Class iTempInventoryItemTrackingDataReader
            End Get
            Set(ByVal Value As System.Data.IDbTransaction)
                daCurrentTransaction = Value
+               daTransactionFromSlot = False
            End Set
        End Property
 
@@ -144,7 +147,7 @@ Public Class iTempInventoryItemTrackingDataReader
 				' The nested Finally blocks close the connection and dispose the data store
 				' even if closing the reader throws.
 				Try
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -157,7 +160,7 @@ Public Class iTempInventoryItemTrackingDataReader
 	End Sub
 
 	Protected Sub Cleanup()
-           dsDefault.Dispose()
+           If Not dsDefault Is Nothing Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize()
@@ -165,10 +168,11 @@ Public Class iTempInventoryItemTrackingDataReader
            m_Closed = False
 		scmdbuf = ""
 
-           ' A transaction set through the property is kept. The thread's named slot is read only
-           ' when none is set, and the value found there stays for later calls.
-           If Transaction Is Nothing Then
+           ' A transaction set through the property is kept. Otherwise the thread's named slot is
+           ' read again on each call.
+           If Transaction Is Nothing OrElse daTransactionFromSlot Then
                Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+               Me.daTransactionFromSlot = True
            End If
 	End Sub
 
