@@ -16,6 +16,7 @@ Implements IDataAdapter, IiTempItemDataAdapter
 #Region "iTempItem Private Variables"
    Private iTempItemSet As iTempItemDataSet
    Private daCurrentTransaction As IDbTransaction
+   Private daTransactionFromSlot As Boolean
    Private rowiTempItem As iTempItemDataSet.iTempItemRow
    Private fillDataParameters() As DbParameter
 #End Region
@@ -82,6 +83,7 @@ End Class
       End Get
       Set(ByVal Value As IDbTransaction)
          daCurrentTransaction = Value
+         daTransactionFromSlot = False
       End Set
    End Property
    
@@ -269,7 +271,7 @@ End Class
     End Function
 
     Overridable Public Overloads Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IiTempItemDataAdapter.Fill
-        iTempItemSet = CType(dataSet, iTempItemDataSet)
+        iTempItemSet = TryCast(dataSet, iTempItemDataSet)
         If  Not (iTempItemSet Is Nothing) Then
             Return Fill(iTempItemSet)
         Else
@@ -346,12 +348,13 @@ End Class
    ''' <summary>
    ''' Saves every changed row in one transaction. Any exception, including one thrown by an event
    ''' handler, rolls back the whole batch and is rethrown, so either all rows are written or none.
-   ''' AcceptChanges runs before Commit, so a failure in AcceptChanges also rolls the batch back.
+   ''' AcceptChanges runs after Commit, so a failed commit leaves the rows' changes pending.
    ''' </summary>
    Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiTempItemDataAdapter.Update
       
+      Dim typedSet As iTempItemDataSet = CType(dataSet, iTempItemDataSet)
       InitializeMembers()
-      iTempItemSet = CType(dataSet, iTempItemDataSet)
+      iTempItemSet = typedSet
       connDefault = dsDefault.GetReadWritecOnnection( daCurrentTransaction )
       If Not (iTempItemSet Is Nothing) Then
                 
@@ -371,8 +374,8 @@ End Class
                     End If
                 End If
              Next
-             dataSet.AcceptChanges()
                         connDefault.Commit()
+             dataSet.AcceptChanges()
          Catch e As exception
                         connDefault.Rollback()                  
                       throw e 
@@ -381,6 +384,7 @@ End Class
          End Try
                     
       Else
+         cleanup()
          Throw New ArgumentException(resourceManager.GetString("nulldset"))
       End If
       Return 0
@@ -515,7 +519,10 @@ End Class
          ' SCOPE_IDENTITY comes back as a decimal, so it is read as one and converted. Writing it
          ' into the row gives the caller the new TempItemID.
          rowiTempItem.TempItemID = Convert.ToInt64 (iTempItemio104.GetDecimal(0))
-         iTempItemio104.Close()
+      End If
+      iTempItemio104.Close()
+      If CMDInsert.DupKey Then
+         Throw New ConstraintException(String.Format(System.Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iTempItem")))
       End If
       
       If (CMDInsert.ForeignKeyError) Then
@@ -888,7 +895,10 @@ End Class
         m_WhereString = ""
         ' If no transaction was assigned, the one stored in the thread's named data slot is used,
         ' so the adapter joins a transaction already begun on this thread.
-        If Transaction is Nothing Then Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        If Transaction is Nothing OrElse daTransactionFromSlot Then
+            Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
+        End If
    End Sub
 
     Private dsDefault As Datastore
