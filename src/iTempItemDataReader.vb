@@ -13,6 +13,7 @@ Public Class iTempItemDataReader
 	' essentially, this is a local transaction object that passes temporarily stores the
 	' .Net transaction object, to be used by all operations in this class
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private scmdbuf As String
 	Private m_Disposed As Boolean
 	Private m_Closed As Boolean
@@ -28,6 +29,7 @@ Public Class iTempItemDataReader
     End Sub
 
     Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		Initialize()
 		dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler(), _
 				"System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -43,6 +45,7 @@ Public Class iTempItemDataReader
         End Get
         Set(ByVal incomingTransaction As System.Data.IDbTransaction)
             daCurrentTransaction = incomingTransaction
+            daTransactionFromSlot = False
         End Set
 	End Property		
 	
@@ -107,9 +110,9 @@ Public Class iTempItemDataReader
 			Finally
 				' The connection and data store are released even if closing the reader throws.
 				Try
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
-					Cleanup()
+					If Not dsDefault Is Nothing Then Cleanup()
 				End Try
 			End Try
 		End If	
@@ -130,11 +133,12 @@ Public Class iTempItemDataReader
 		scmdbuf = ""
 		' if we are inside a transaction, this reservedDataManipulationObject
 		' will automatically be enlisted into the object
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' The transaction comes from the thread's named data slot only when none was set
 			' explicitly, so a Transaction assigned beforehand takes precedence. The slot is per
 			' thread, so it is found only on the thread that stored it.
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)		
+			daTransactionFromSlot = True
 		End If
 	End Sub
 
