@@ -25,6 +25,7 @@ Public Class iTempPickDataAdapter
 	
 	Private iTempPickSet As iTempPickDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private rowiTempPick As iTempPickDataSet.iTempPickRow
 	Private fillDataParameters() As DbParameter
 	''' <summary>
@@ -70,6 +71,7 @@ Public Class iTempPickDataAdapter
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			Me.daCurrentTransaction = Value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -122,13 +124,14 @@ Public Class iTempPickDataAdapter
 	End Function
 
 	''' <summary>
-	''' Throws when no row has this key. The return value is always 0, not a row count.
+	''' Throws when no row has this key.
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As iTempPickDataSet, ByVal tempPickID As Long) As Integer Implements IiTempPickDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.iTempPick.Rows.Count
 		If Not FillByTempPickID(dataSet, tempPickID)
 			Throw New iTempPickNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iTempPick")))
 		End If
-		return 0
+		return dataSet.iTempPick.Rows.Count - rowsBefore
 	End Function
 
 	''' <summary>
@@ -136,6 +139,7 @@ Public Class iTempPickDataAdapter
 	''' the row whose TempPickID is in parameter 0, whose Value must be set first.
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As iTempPickDataSet) As Integer Implements IiTempPickDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.iTempPick.Rows.Count
 		If fillDataParameters Is Nothing
 			Try
 				InitializeMembers()
@@ -147,9 +151,9 @@ Public Class iTempPickDataAdapter
 				Cleanup()
 			End Try
 		Else
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
 		End If
-		return 0
+		return dataSet.iTempPick.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByTempPickID(ByVal dataSet As iTempPickDataSet, ByVal tempPickID As Long) As Boolean Implements IiTempPickDataAdapter.FillByTempPickID
@@ -247,11 +251,10 @@ Public Class iTempPickDataAdapter
 	End Function
 
 	''' <summary>
-	''' The argument must be an iTempPickDataSet. The implicit conversion throws for any other
-	''' DataSet type.
+	''' Any other DataSet type is filled through a new iTempPickDataSet that is merged into it.
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiTempPickDataAdapter.Fill
-		iTempPickSet = dataSet	  		
+		iTempPickSet = TryCast(dataSet, iTempPickDataSet)	  		
 		If not iTempPickSet is Nothing Then
 			return Fill(iTempPickSet)
 		Else
@@ -259,7 +262,7 @@ Public Class iTempPickDataAdapter
 			Fill(iTempPickSet)
 			dataSet.Merge(iTempPickSet)	
 		End If
-		return 0
+		return iTempPickSet.iTempPick.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As iTempPickDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiTempPickDataAdapter.FillPage
@@ -321,9 +324,10 @@ Public Class iTempPickDataAdapter
 	''' before AcceptChanges is reached, so the rows keep their pending states.
 	''' </summary>
 	Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiTempPickDataAdapter.Update
+		Dim typedSet As iTempPickDataSet = dataSet
 		InitializeMembers()
    
-   iTempPickSet = dataSet
+   iTempPickSet = typedSet
    connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
    If Not (iTempPickSet Is Nothing)
 	   Try
@@ -351,8 +355,8 @@ Public Class iTempPickDataAdapter
 			   End If
 			  End If
 			Next iTempPickSetR
-			dataSet.AcceptChanges()
 			connDefault.Commit()
+			dataSet.AcceptChanges()
 	   Catch ex as System.Exception
 		  connDefault.Rollback()
 		  Throw ex
@@ -361,6 +365,7 @@ Public Class iTempPickDataAdapter
 	   End Try
    Else
 	  ' A null dataset is rejected before any transaction is opened.
+	  Cleanup()
 	  throw new ArgumentException(resourceManager.GetString("nulldset"))
    End If
    Return 0
@@ -509,7 +514,10 @@ Public Class iTempPickDataAdapter
 			' The generated key is written back to the row, so after Update the caller's row holds
 			' the database ID.
 			rowiTempPick.TempPickID = Convert.ToInt64(iTempPickInsert10.GetDecimal(0))
-			iTempPickInsert10.Close()
+		End If
+		iTempPickInsert10.Close()
+		If cmiTempPickInsert10.DupKey
+			Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iTempPick")))
 		End If
 		If cmiTempPickInsert10.ForeignKeyError
 			CheckIntegrityErrorsItemppick()
@@ -806,8 +814,9 @@ Public Class iTempPickDataAdapter
 		IsModified = 0
 		m_WhereString = ""
 
-		If Me.Transaction Is Nothing
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot
 			Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 
