@@ -6,6 +6,7 @@ Imports System.Threading
 Public Class iTempPickDataReader
     Implements IDisposable
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Dim m_Disposed As Boolean
     Dim m_Closed As Boolean
@@ -21,6 +22,10 @@ Public Class iTempPickDataReader
 
 
     Private Sub init_reader()
+
+        If dsDefault IsNot Nothing Then
+            Dispose()
+        End If
 
         Initialize()
 
@@ -41,6 +46,7 @@ Public Class iTempPickDataReader
 
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
 
     End Property
@@ -134,9 +140,13 @@ Public Class iTempPickDataReader
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then
+                        connDefault.Close()
+                    End If
                 Finally
-                    Cleanup()
+                    If dsDefault IsNot Nothing Then
+                        Cleanup()
+                    End If
                 End Try
             End Try
         End If
@@ -164,10 +174,11 @@ Public Class iTempPickDataReader
         m_Closed = False
         scmdbuf = ""
 
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             ' An explicitly set Transaction wins; only when none is set is the one stored in the
             ' thread's named slot picked up.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub
