@@ -24,6 +24,7 @@ Public Class iTransactionDataAdapter
 	
 	Private iTransactionSet As iTransactionDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private rowiTransaction As iTransactionDataSet.iTransactionRow
 	
 	''' <summary>
@@ -53,6 +54,7 @@ Public Class iTransactionDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	
@@ -86,8 +88,8 @@ Public Class iTransactionDataAdapter
 	End Property
 	
 	Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-		Dim DtTbArr(dataSet.Tables.Count) As DataTable
-		dataSet.Tables.CopyTo(DtTbArr, dataSet.Tables.Count)
+		Dim DtTbArr(dataSet.Tables.Count - 1) As DataTable
+		dataSet.Tables.CopyTo(DtTbArr, 0)
 		Return DtTbArr
 	End Function
 	
@@ -104,18 +106,20 @@ Public Class iTransactionDataAdapter
 	
 	Public Overridable Function Fill(ByVal dataSet As iTransactionDataSet, ByVal iTransactionID As Long) As Integer Implements IiTransactionDataAdapter.Fill
 		' Here a missing key is an error, whereas FillByiTransactionID only returns False.
+		Dim rowsBefore As Integer = dataSet.iTransaction.Rows.Count
 		If (Not FillByiTransactionID(dataSet, iTransactionID)) Then
 			Throw New iTransactionNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iTransaction")))
 		End If
 
-		Return 0
+		Return dataSet.iTransaction.Rows.Count - rowsBefore
 	End Function
 	
 	Public Overridable Function Fill(ByVal dataSet As iTransactionDataSet) As Integer Implements IiTransactionDataAdapter.Fill
 		' Once GetFillParameters has made the parameter array, this loads only the record
 		' whose key is the first parameter's value. That value must parse as a Long.
+		Dim rowsBefore As Integer = dataSet.iTransaction.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
 		Else
 			Try
 				InitializeMembers()
@@ -131,7 +135,7 @@ Public Class iTransactionDataAdapter
 				Cleanup()
 			End Try
 		End If
-		Return 0
+		Return dataSet.iTransaction.Rows.Count - rowsBefore
 	End Function
 	
 	Public Overridable Function FillByiTransactionID(ByVal dataSet As iTransactionDataSet, ByVal iTransactionID As Long) As Boolean Implements IiTransactionDataAdapter.FillByiTransactionID
@@ -381,15 +385,15 @@ Public Class iTransactionDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiTransactionDataAdapter.Fill
-		' A dataset of any other type fails this cast with an exception.
-		iTransactionSet = CType(dataSet, iTransactionDataSet)
+		' A dataset of any other type gives Nothing here and is filled through a merge.
+		iTransactionSet = TryCast(dataSet, iTransactionDataSet)
 		If iTransactionSet Is Nothing = False Then
 			Return Fill(iTransactionSet)
 		Else
 			iTransactionSet = New iTransactionDataSet
 			Fill(iTransactionSet)
 			dataSet.Merge(iTransactionSet)
-			Return 0
+			Return iTransactionSet.iTransaction.Rows.Count
 		End If
 	End Function
 	
@@ -453,8 +457,9 @@ Public Class iTransactionDataAdapter
 	End Function
 
 	Public Overridable Overloads Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiTransactionDataAdapter.Update
+		Dim typedSet As iTransactionDataSet = CType(dataSet, iTransactionDataSet)
 		InitializeMembers()
-		iTransactionSet = CType(dataSet, iTransactionDataSet)
+		iTransactionSet = typedSet
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
 		If Not iTransactionSet Is Nothing Then
@@ -491,10 +496,10 @@ Public Class iTransactionDataAdapter
 					End If
 				Next
 
+				connDefault.Commit()
 				' AcceptChanges clears the change state of every row. It removes deleted rows
 				' from the table and keeps the identity values written into added rows.
 				dataSet.AcceptChanges()
-				connDefault.Commit()
 			Catch ex As Exception
 				connDefault.Rollback()
 				Throw ex
@@ -502,6 +507,7 @@ Public Class iTransactionDataAdapter
 				Cleanup()
 			End Try
 		Else
+			Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
 		Return 0
@@ -745,7 +751,10 @@ Public Class iTransactionDataAdapter
 
 			' Get Last Inserted ID
 			rowiTransaction.iTransactionID = Convert.ToInt64(InsReader.GetDecimal(0))
-			InsReader.Close()
+		End If
+		InsReader.Close()
+		If InsCMD.DupKey Then
+			Throw New ConstraintException(String.Format(System.Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iTransaction")))
 		End If
 
 
@@ -1223,8 +1232,9 @@ Public Class iTransactionDataAdapter
 		m_WhereString = ""
 		' With no transaction set, the one stored in the thread's DeklaritTransaction slot is
 		' taken and passed to GetReadWriteConnection.
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = DirectCast(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 	
