@@ -18,6 +18,7 @@ Public Class iTransactionDataReader
     ''' named slot.
     ''' </summary>
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private scmdbuf As String
 
@@ -60,7 +61,12 @@ Public Class iTransactionDataReader
     ''' Initialize the reader.
     ''' </summary>
     Private Sub init_reader()
-        ' Initialize must come first. It settles the transaction before the DataStore is built and
+        ' Release the reader, connection and DataStore left by an earlier call on this instance.
+        If (Not m_Disposed) AndAlso (Not dsDefault Is Nothing) Then
+            Dispose()
+        End If
+
+        ' Initialize must come next. It settles the transaction before the DataStore is built and
         ' GetReadWriteConnection is called with it.
         Initialize()
 
@@ -89,6 +95,7 @@ Public Class iTransactionDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -372,11 +379,11 @@ Public Class iTransactionDataReader
                     m_Closed = True
                     ' The reader is closed first. The finally blocks still close the connection
                     ' and dispose the DataStore, each even if the step before it throws.
-                    iTransactionSelect8.Close()
+                    If Not iTransactionSelect8 Is Nothing Then iTransactionSelect8.Close()
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -401,7 +408,7 @@ Public Class iTransactionDataReader
     ''' </summary>
     Protected Sub Cleanup()
         ' Do the necessary cleanup
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
 #End Region
@@ -416,11 +423,11 @@ Public Class iTransactionDataReader
 
         scmdbuf = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' Only an unset transaction is looked up. The thread slot has the same name the
             ' DataStore is given, so work on this thread joins a transaction opened earlier on it.
-            ' The value found stays in the property for later calls on this instance.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
