@@ -395,7 +395,7 @@ Public Class iTransactionTypeDataSet
             type.Attributes.Add(attribute1)
             Dim attribute2 As New System.Xml.Schema.XmlSchemaAttribute()
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = "InvoiceDataTable"
+            attribute2.FixedValue = "iTransactionTypeDataTable"
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Return type
