@@ -16,6 +16,7 @@ Public Class iTransactionTypeDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -29,6 +30,7 @@ Public Class iTransactionTypeDataReader
     End Sub
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         dsDefault = New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
         m_Disposed = False
@@ -41,6 +43,7 @@ Public Class iTransactionTypeDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -75,14 +78,14 @@ Public Class iTransactionTypeDataReader
             m_Disposed = True
             Try
                 ' Closes the reader only if Open ran and it is still open; the connection is
-                ' closed and the store disposed regardless.
+                ' closed and the store disposed whenever they were set.
                 If Not (m_Closed OrElse iTransactionTypeSelect5 Is Nothing) Then
                     m_Closed = True
                     iTransactionTypeSelect5.Close()
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -96,7 +99,7 @@ Public Class iTransactionTypeDataReader
 
     Protected Sub Cleanup()
 
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
     End Sub
 
@@ -106,7 +109,10 @@ Public Class iTransactionTypeDataReader
         scmdbuf = ""
         ' Without an explicit Transaction, the one stored in the thread's named data slot is
         ' joined, so reads inside a running transaction see its work.
-        If Transaction Is Nothing Then Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
+        End If
     End Sub
 
 End Class
