@@ -22,6 +22,7 @@ Public Class iTransferDataAdapter
     
     Private iTransferSet As iTransferDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private rowiTransfer As iTransferDataSet.iTransferRow
     Private fillDataParameters() As Common.DbParameter
 
@@ -48,6 +49,7 @@ Public Class iTransferDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
         
@@ -101,14 +103,14 @@ Public Class iTransferDataAdapter
     End Function
 
     ''' <summary>
-    ''' This throws iTransferNotFoundException when no row has the key, and otherwise always returns
-    ''' 0.
+    ''' This throws iTransferNotFoundException when no row has the key.
     ''' </summary>
     Overloads Overridable Function Fill(ByVal dataSet As iTransferDataSet, ByVal transferID As Long) As Integer Implements IiTransferDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iTransfer.Rows.Count
         If Not FillByTransferID(dataSet, transferID) Then
             Throw New iTransferNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iTransfer")))
         End If
-        Return (0)
+        Return (dataSet.iTransfer.Rows.Count - rowsBefore)
     End Function
 
     ''' <summary>
@@ -116,6 +118,7 @@ Public Class iTransferDataAdapter
     ''' instead of the whole table.
     ''' </summary>
     Overloads Overridable Function Fill(ByVal dataSet As iTransferDataSet) As Integer Implements IiTransferDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iTransfer.Rows.Count
         If fillDataParameters Is Nothing  Then
             Try
                 InitializeMembers()
@@ -129,9 +132,9 @@ Public Class iTransferDataAdapter
         Else
             ' The parameter's Value must be set and must parse as a Long, or this throws before
             ' any query runs.
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         End If
-        Return (0)
+        Return (dataSet.iTransfer.Rows.Count - rowsBefore)
     End Function
 
     Overloads Overridable Function FillByTransferID(ByVal dataSet As iTransferDataSet, ByVal transferID As Long) As Boolean Implements IiTransferDataAdapter.FillByTransferID
@@ -229,7 +232,7 @@ Public Class iTransferDataAdapter
             Fill(iTransferSet)
             dataSet.Merge(iTransferSet)
         End If
-        Return (0)
+        Return (iTransferSet.iTransfer.Rows.Count)
     End Function
     
     Overloads Overridable Function FillPage(ByVal dataSet As iTransferDataSet ,ByVal startRow AS Integer,ByVal maxRows AS Integer) As Integer Implements IiTransferDataAdapter.FillPage
@@ -289,8 +292,9 @@ Public Class iTransferDataAdapter
     ''' InvalidCastException when the dataset is not an iTransferDataSet.
     ''' </summary>
     Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiTransferDataAdapter.Update
+        Dim typedSet As iTransferDataSet = dataSet
         InitializeMembers()
-        iTransferSet = dataSet
+        iTransferSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         If Not iTransferSet Is Nothing Then
              Try
@@ -312,10 +316,10 @@ Public Class iTransferDataAdapter
                         End If
                     End If
                 Next
+                connDefault.Commit()
                 ' AcceptChanges marks the saved rows unchanged and removes deleted ones from the
                 ' table.
                 dataSet.AcceptChanges()
-                connDefault.Commit()
              Catch e As Exception
                 connDefault.Rollback()
                 Throw e
@@ -323,6 +327,7 @@ Public Class iTransferDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return (0)
@@ -453,11 +458,14 @@ Public Class iTransferDataAdapter
             ' SCOPE_IDENTITY is typed numeric, so it is read as Decimal and converted. Writing the
             ' key back lets the row keep its database TransferID after AcceptChanges.
             rowiTransfer.TransferID = Convert.ToInt64(reader.GetDecimal(0))
-            reader.Close()
         End If
+        reader.Close()
 
         If insertCmd.ForeignKeyError Then
             CheckIntegrityErrorsItransfer()
+        End If
+        If insertCmd.DupKey Then
+            Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iTransfer")))
         End If
 
         ' Updated is raised inside the open transaction, so a handler that throws still rolls back
@@ -563,7 +571,11 @@ Public Class iTransferDataAdapter
                 scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString97 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[TransferID] ) AS DK_PAGENUM   FROM [iTransfer] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & (startRow + 1).ToString & " AND " & (startRow + maxRows).ToString()
             End If
         Else
-            scmdbuf = "SELECT " & m_SelectString97 & " FROM [iTransfer] TM1 WITH (NOLOCK)" &  m_WhereString  & " ORDER BY TM1.[TransferID] "
+            If startRow = 0 Then
+                scmdbuf = "SELECT " & m_SelectString97 & " FROM [iTransfer] TM1 WITH (NOLOCK)" &  m_WhereString  & " ORDER BY TM1.[TransferID] "
+            Else
+                scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString97 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[TransferID] ) AS DK_PAGENUM   FROM [iTransfer] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM > " & startRow.ToString() & " ORDER BY DK_PAGENUM"
+            End If
         End If
         cmiTransferSelect5 = connDefault.GetCommand(scmdbuf, False)
         If cmiTransferSelect5.IDbCommand.Parameters.Count = 0 Then
@@ -732,8 +744,9 @@ Public Class iTransferDataAdapter
         m_WhereString = ""
         ' An ambient transaction stored in the named thread slot is picked up when none was set,
         ' so adapters on the same thread can share it.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 
