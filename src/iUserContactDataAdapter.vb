@@ -21,6 +21,7 @@ Public Class iUserContactDataAdapter
 #Region " Variables "
     Private iUserContactSet As iUserContactDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     'Current Row Loaded, New Row to be Inserted or Deleted
     Private rowiUserContact As iUserContactDataSet.iUserContactRow
@@ -213,6 +214,7 @@ Public Class iUserContactDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -249,8 +251,8 @@ Public Class iUserContactDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim schemaTable(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(schemaTable, dataSet.Tables.Count)
+        Dim schemaTable(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(schemaTable, 0)
         Return schemaTable
     End Function
 
@@ -264,20 +266,21 @@ Public Class iUserContactDataAdapter
     End Function
 
     Public Overridable Overloads Function Fill(ByVal dataSet As iUserContactDataSet, ByVal userContactID As Long) As Integer Implements IiUserContactDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iUserContact.Rows.Count
         If Not FillByUserContactID(dataSet, userContactID) Then
-            ' A missing row throws rather than returning a count. Found or not, the Fill overloads
-            ' return 0.
+            ' A missing row throws rather than returning a count.
             Throw New iUserContactNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iUserContact")))
         End If
-        Return 0
+        Return dataSet.iUserContact.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Overloads Function Fill(ByVal dataSet As iUserContactDataSet) As Integer Implements IiUserContactDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iUserContact.Rows.Count
         If Not fillDataParameters Is Nothing Then
             ' When GetFillParameters was called, Fill loads only the row whose key is in that
             ' parameter's Value. A Value of Nothing throws NullReferenceException, and DBNull or
             ' non-numeric text throws FormatException.
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         Else
             Try
                 InitializeMembers()
@@ -291,7 +294,7 @@ Public Class iUserContactDataAdapter
                 Cleanup()
             End Try
         End If
-        Return 0
+        Return dataSet.iUserContact.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillByUserContactID(ByVal dataSet As iUserContactDataSet, ByVal userContactID As Long) As Boolean Implements IiUserContactDataAdapter.FillByUserContactID
@@ -386,15 +389,15 @@ Public Class iUserContactDataAdapter
     End Function
 
     Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IiUserContactDataAdapter.Fill
-        ' CType throws InvalidCastException for a DataSet of any other type.
-        Me.iUserContactSet = CType(dataSet, iUserContactDataSet)
+        ' A DataSet of any other type gives Nothing here and is filled through a merge.
+        Me.iUserContactSet = TryCast(dataSet, iUserContactDataSet)
         If Not Me.iUserContactSet Is Nothing Then
             Return Fill(Me.iUserContactSet)
         Else
             Me.iUserContactSet = New iUserContactDataSet
             Fill(Me.iUserContactSet)
             dataSet.Merge(Me.iUserContactSet)
-            Return 0
+            Return iUserContactSet.iUserContact.Rows.Count
         End If
     End Function
 
@@ -451,8 +454,9 @@ Public Class iUserContactDataAdapter
 
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Update, IiUserContactDataAdapter.Update
         Dim eRow As iUserContactDataSet.iUserContactRow
+        Dim typedSet As iUserContactDataSet = CType(dataSet, iUserContactDataSet)
         InitializeMembers()
-        iUserContactSet = CType(dataSet, iUserContactDataSet)
+        iUserContactSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         If Not iUserContactSet Is Nothing Then
             Dim rowCounter As Integer
@@ -480,8 +484,8 @@ Public Class iUserContactDataAdapter
                         End If
                     End If
                 Next rowCounter
-                dataSet.AcceptChanges()
                 connDefault.Commit()
+                dataSet.AcceptChanges()
             Catch exception As Exception
                 connDefault.Rollback()
                 Throw exception
@@ -489,6 +493,7 @@ Public Class iUserContactDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
         Return 0
@@ -865,8 +870,9 @@ Public Class iUserContactDataAdapter
         m_WhereString = ""
         ' With no Transaction set, the one stored in the named thread data slot is used, so calls
         ' made inside that ambient transaction join it.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class
