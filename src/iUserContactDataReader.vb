@@ -6,6 +6,7 @@ Imports Deklarit
 Public Class iUserContactDataReader
 	Implements System.IDisposable
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private scmdbuf As String
 	Private m_Disposed As Boolean
 	Private m_Closed As Boolean
@@ -15,6 +16,11 @@ Public Class iUserContactDataReader
 	Private iUserContactSelect6 As IDataReader
 	Private cmiUserContactDelete2 As ReadWriteCommand
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then
+			Call Dispose()
+			connDefault = Nothing
+			iUserContactSelect6 = Nothing
+		End If
 		Call Initialize()
 		dsDefault = New DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 		m_Disposed = False
@@ -29,6 +35,7 @@ Public Class iUserContactDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -102,7 +109,7 @@ Public Class iUserContactDataReader
 				Try
 					' Runs in a finally block, so the connection is closed and Cleanup runs even
 					' if closing the reader throws.
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
 					Call Cleanup()
 				End Try
@@ -115,17 +122,18 @@ Public Class iUserContactDataReader
 	End Sub
 
 	Protected Sub Cleanup()
-			dsDefault.Dispose()
+			If Not dsDefault Is Nothing Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize()
 		m_Disposed = False
 		m_Closed = False
 		scmdbuf = ""
-		If Not Transaction Is Nothing Then Exit Sub
+		If Not Transaction Is Nothing AndAlso Not daTransactionFromSlot Then Exit Sub
 			' Only fills in the thread's ambient transaction when no transaction was set
 			' explicitly, so a caller-assigned transaction always wins.
 			Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 	End Sub
 
 End Class
