@@ -23,6 +23,7 @@ Public Class sAssetTypeStringReturnDataAdapter
 
     Private sAssetTypeStringReturnSet As sAssetTypeStringReturnDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -95,6 +96,7 @@ Public Class sAssetTypeStringReturnDataAdapter
     Public Property Transaction() As IDbTransaction
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
         Get
 
@@ -199,9 +201,9 @@ Public Class sAssetTypeStringReturnDataAdapter
     ''' </summary>
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
 
-        Dim ret(dataSet.Tables.Count) As DataTable
+        Dim ret(dataSet.Tables.Count - 1) As DataTable
 
-        dataSet.Tables.CopyTo(ret, dataSet.Tables.Count)
+        dataSet.Tables.CopyTo(ret, 0)
 
         Return ret
 
@@ -266,7 +268,7 @@ Public Class sAssetTypeStringReturnDataAdapter
     ''' This function fills the dataset with the asset types matching
     ''' the given asset type id.
     ''' </summary>
-    ''' <remarks>Returns 0</remarks>
+    ''' <remarks>Returns the number of rows added</remarks>
     Public Overridable Function Fill(ByVal dataSet As sAssetTypeStringReturnDataSet, ByVal intAssetTypeID As Integer) As Integer Implements IsAssetTypeStringReturnDataAdapter.Fill
 
 
@@ -290,6 +292,7 @@ Public Class sAssetTypeStringReturnDataAdapter
 
 
         ' Execute the query
+        Dim rowsBefore As Integer = dataSet.eaAssetType.Rows.Count
         Try
             ' Reads every row: with maxRows = -1 the row counter can never equal maxRows.
             Me.executePrivate(0, -1)
@@ -299,8 +302,7 @@ Public Class sAssetTypeStringReturnDataAdapter
             Me.Cleanup()
         End Try
 
-        ' Always returns 0, never the number of rows loaded.
-        Return 0
+        Return dataSet.eaAssetType.Rows.Count - rowsBefore
 
     End Function
 
@@ -351,8 +353,7 @@ Public Class sAssetTypeStringReturnDataAdapter
 
             Me.SetFillParameters(intAssetTypeID)
             ' The count uses only the id and the same inner join as the row queries, so asset
-            ' types without a matching category are not counted. Filter is not applied to the
-            ' count.
+            ' types without a matching category are not counted. Filter is applied as there.
             Return GetInternalRecordCount(intAssetTypeID)
 
 
@@ -374,9 +375,9 @@ Public Class sAssetTypeStringReturnDataAdapter
         Dim s As String
 
 
-        s = " WHERE " & "T1.[AssetTypeID] = @intAssetTypeID"
+        s = " WHERE " & filterString & "  TM1.[AssetTypeID] = @intAssetTypeID"
 
-        scmdbuf = "SELECT COUNT(*) FROM ([eaAssetType] T1 INNER JOIN [eaAssetCategory] T2 ON T2.[AssetCategoryID] = T1.[AssetCategoryID])" & s & "  "
+        scmdbuf = "SELECT COUNT(*) FROM ([eaAssetType] TM1 INNER JOIN [eaAssetCategory] T2 ON T2.[AssetCategoryID] = TM1.[AssetCategoryID])" & s & "  "
 
         cmeaAssetTypeSelect1 = connDefault.GetCommand(scmdbuf, False)
 
@@ -407,13 +408,13 @@ Public Class sAssetTypeStringReturnDataAdapter
     ''' <summary>
     ''' This function fills the data set with all matching records
     ''' </summary>
-    ''' <returns>The result of the typed Fill, or 0</returns>
+    ''' <returns>The result of the typed Fill, or the number of rows merged</returns>
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IsAssetTypeStringReturnDataAdapter.Fill
 
 
         ' The DataSet is taken as the typed set. The id then comes from the last value stored in
         ' the fill parameters.
-        sAssetTypeStringReturnSet = dataSet
+        sAssetTypeStringReturnSet = TryCast(dataSet, sAssetTypeStringReturnDataSet)
 
         If Not (sAssetTypeStringReturnSet Is Nothing) Then
             Return Fill(sAssetTypeStringReturnSet)
@@ -425,7 +426,7 @@ Public Class sAssetTypeStringReturnDataAdapter
 
         dataSet.Merge(sAssetTypeStringReturnSet)
 
-        Return 0
+        Return sAssetTypeStringReturnSet.eaAssetType.Rows.Count
 
     End Function
 
@@ -434,7 +435,7 @@ Public Class sAssetTypeStringReturnDataAdapter
     ''' </summary>
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IsAssetTypeStringReturnDataAdapter.FillPage
 
-        sAssetTypeStringReturnSet = dataSet
+        sAssetTypeStringReturnSet = TryCast(dataSet, sAssetTypeStringReturnDataSet)
 
         If Not (sAssetTypeStringReturnSet Is Nothing) Then
             Return FillPage(sAssetTypeStringReturnSet, startRow, maxRows)
@@ -457,7 +458,7 @@ Public Class sAssetTypeStringReturnDataAdapter
         ' array, an ArgumentException is thrown.
         If Not (fillDataParameters Is Nothing) Then
 
-            Me.Fill(dataSet, Int32.Parse(fillDataParameters(0).Value.ToString()))
+            Return Me.Fill(dataSet, Int32.Parse(fillDataParameters(0).Value.ToString()))
 
         Else
 
@@ -611,7 +612,7 @@ Public Class sAssetTypeStringReturnDataAdapter
         Set(ByVal Value As String)
             filterCondition = Value
 
-            ' The SQL fragment is rebuilt on every set. It affects Fill and FillPage but not
+            ' The SQL fragment is rebuilt on every set. It affects Fill, FillPage and
             ' GetRecordCount.
             filterString = QueryHelper.AddFilterString(filterCondition)
 
@@ -672,10 +673,10 @@ Public Class sAssetTypeStringReturnDataAdapter
         m_AssetCategoryID = 0
 
 
-        ' The thread slot is used only when no transaction was assigned. Once taken, it stays for
-        ' later calls on this adapter.
-        If Transaction Is Nothing Then
+        ' The thread slot is used only when no transaction was assigned.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
 
     End Sub
