@@ -20,6 +20,7 @@ Public Class sAssetTypeStringReturnDataReader
 #Region " Class Member Declarations "
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -87,6 +88,7 @@ Public Class sAssetTypeStringReturnDataReader
         Set(ByVal Value As IDbTransaction)
 
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
         Get
             Return daCurrentTransaction
@@ -102,6 +104,7 @@ Public Class sAssetTypeStringReturnDataReader
 
         ' Resets state and rebuilds the order strings, so Order and Filter set before Open apply
         ' to this query.
+        Me.Dispose()
         init_reader()
 
         m_Closed = False
@@ -148,11 +151,11 @@ Public Class sAssetTypeStringReturnDataReader
             ' The nested Finally blocks close the connection and run Cleanup even when closing the
             ' reader throws.
             Try
-                eaAssetTypeSelect3.Close()
+                If eaAssetTypeSelect3 IsNot Nothing Then eaAssetTypeSelect3.Close()
             Finally
                 'V2.0.9 protect the System.IDisposable.Dispose
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -250,7 +253,7 @@ Public Class sAssetTypeStringReturnDataReader
     ''' <remarks>Releases all the resources held by the query class and datastores.
     ''' Connections are also closed and the objects disposed.</remarks>
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
 
@@ -267,8 +270,9 @@ Public Class sAssetTypeStringReturnDataReader
         m_WhereString = ""
 
         ' The thread slot is used only when no transaction was assigned to this reader.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
 
     End Sub
