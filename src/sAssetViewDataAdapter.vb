@@ -14,6 +14,7 @@ Public Class sAssetViewDataAdapter
 
    Private sAssetViewSet As sAssetViewDataSet
 Private daCurrentTransaction As IDbTransaction
+Private daTransactionFromSlot As Boolean
 Private filterCondition As String
 Private filterString As String
 Private filterStringCond As String
@@ -51,6 +52,7 @@ Private orderArray As ArrayList
        End Get
        Set(ByVal txn As IDbTransaction)
            Me.daCurrentTransaction = txn
+           Me.daTransactionFromSlot = False
        End Set
    End Property
 
@@ -125,11 +127,11 @@ Private orderArray As ArrayList
    End Property
 
    Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-       ' Copy original set of tables and increase length by one
-       Dim dataTables(dataSet.Tables.Count) As DataTable
+       ' Copy original set of tables
+       Dim dataTables(dataSet.Tables.Count - 1) As DataTable
 
        ' Copy all tables in the dataset.
-       dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+       dataSet.Tables.CopyTo(dataTables, 0)
 
        Return dataTables
    End Function
@@ -203,18 +205,18 @@ Private orderArray As ArrayList
                                  ByVal boolIsDisposed As Boolean)
        If fillDataParameters Is Nothing Then
            GetFillParameters()
-
-           ' Indexes follow the array order built in GetFillParameters.
-           fillDataParameters(0).Value = strLocationName
-           fillDataParameters(1).Value = strSiteName
-           fillDataParameters(2).Value = strConditionDescription
-           fillDataParameters(3).Value = strSerialNo
-           fillDataParameters(4).Value = strDepartmentName
-           fillDataParameters(5).Value = strCategoryDescription
-           fillDataParameters(6).Value = strAssetNo
-           fillDataParameters(7).Value = boolIsDisposed
-
        End If
+
+       ' Indexes follow the array order built in GetFillParameters.
+       fillDataParameters(0).Value = strLocationName
+       fillDataParameters(1).Value = strSiteName
+       fillDataParameters(2).Value = strConditionDescription
+       fillDataParameters(3).Value = strSerialNo
+       fillDataParameters(4).Value = strDepartmentName
+       fillDataParameters(5).Value = strCategoryDescription
+       fillDataParameters(6).Value = strAssetNo
+       fillDataParameters(7).Value = boolIsDisposed
+
    End Sub
 
    Public Overloads Overridable Function Fill(ByVal dataSet As sAssetViewDataSet, ByVal strLocationName As String, ByVal strSiteName As String, ByVal strConditionDescription As String, ByVal strSerialNo As String, ByVal strDepartmentName As String, ByVal strCategoryDescription As String, ByVal strAssetNo As String, ByVal boolIsDisposed As Boolean) As Integer Implements IsAssetViewDataAdapter.Fill
@@ -243,6 +245,7 @@ Private orderArray As ArrayList
 	orderString = GetOrderString(Me.Order, True)
 	reverseOrderString = GetOrderString(Me.Order, False)
 
+       Dim rowsBefore As Integer = dataSet.eaAsset.Rows.Count
        Try
            ' -1 as maxRows loads every matching row.
            executePrivate(0, -1)
@@ -250,8 +253,7 @@ Private orderArray As ArrayList
            Cleanup()
        End Try
 
-       ' Always 0, not the number of rows loaded. Use GetRecordCount for a count.
-       Return 0
+       Return dataSet.eaAsset.Rows.Count - rowsBefore
    End Function
 
    Public Overloads Overridable Function FillPage(ByVal dataSet As sAssetViewDataSet, ByVal strLocationName As String, ByVal strSiteName As String, ByVal strConditionDescription As String, ByVal strSerialNo As String, ByVal strDepartmentName As String, ByVal strCategoryDescription As String, ByVal strAssetNo As String, ByVal boolIsDisposed As Boolean, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IsAssetViewDataAdapter.FillPage
@@ -328,30 +330,30 @@ Private orderArray As ArrayList
 
        connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-       ' The same eight conditions as the row query in executePrivate, under alias T1 instead of
-       ' TM1. The Filter text is not part of this clause. Each value is padded to 50 characters
+       ' The same Filter text, alias and eight conditions as the row query in executePrivate.
+       ' Each value is padded to 50 characters
        ' with '%' before it is bound. Example: "AB" becomes "AB" followed by 48 '%', which still
        ' matches any value containing AB. An empty value becomes 50 '%' and matches every
        ' non-NULL value. A row whose column is NULL never satisfies the LIKE, even with an empty
        ' filter.
-       Dim sWhereForCount As String = " WHERE" & _
-                                      " (T1.[AssetNo] like '%' + @strAssetNo + '%') AND " & _
+       Dim sWhereForCount As String = " WHERE " & filterString & _
+                                      " (TM1.[AssetNo] like '%' + @strAssetNo + '%') AND " & _
                                       "(T2.[LocationName] like '%' + @strLocationName + '%') AND " & _
                                       "(T3.[SiteName] like '%' + @strSiteName + '%') AND " & _
                                       "(T5.[ConditionDescription] like '%' + @strConditionDescription + '%') AND " & _
-                                      "(T1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND " & _
+                                      "(TM1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND " & _
                                       "(T4.[DepartmentName] like '%' + @strDepartmentName + '%') AND " & _
                                       "(T7.[AssetCategoryDescription] like '%' + @strCategoryDescription + '%') AND " & _
-                                      "(T1.[AssetIsDisposed] = @boolIsDisposed)"
+                                      "(TM1.[AssetIsDisposed] = @boolIsDisposed)"
 
        ' Uses the same joins as the row query. Every join is INNER, so an asset missing a
        ' location, site, department, condition, type or category is neither counted nor loaded.
-       scmdbuf = "SELECT COUNT(*) FROM (((((([eaAsset] T1 " & _
-                                       "INNER JOIN [eaLocation] T2 ON T2.[LocationID] = T1.[LocationID]) " & _
+       scmdbuf = "SELECT COUNT(*) FROM (((((([eaAsset] TM1 " & _
+                                       "INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) " & _
                                        "INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) " & _
-                                       "INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = T1.[DepartmentID]) " & _
-                                       "INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = T1.[ConditionID]) " & _
-                                       "INNER JOIN [eaAssetType] T6 ON T6.[AssetTypeID] = T1.[AssetTypeID]) " & _
+                                       "INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = TM1.[DepartmentID]) " & _
+                                       "INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = TM1.[ConditionID]) " & _
+                                       "INNER JOIN [eaAssetType] T6 ON T6.[AssetTypeID] = TM1.[AssetTypeID]) " & _
                                        "INNER JOIN [eaAssetCategory] T7 ON T7.[AssetCategoryID] = T6.[AssetCategoryID])" & _
                                        sWhereForCount & "  "
 
@@ -429,7 +431,7 @@ Private orderArray As ArrayList
            ' Merge adds tables that the target lacks, because the default MissingSchemaAction for
            ' Merge is Add.
            dataSet.Merge(sAssetViewSet)
-           Return 0
+           Return sAssetViewSet.eaAsset.Rows.Count
        End If
    End Function
 
@@ -459,7 +461,7 @@ Private orderArray As ArrayList
 
        If Me.fillDataParameters IsNot Nothing Then
 
-           Fill(dataSet, _
+           Return Fill(dataSet, _
                fillDataParameters(0).Value.ToString, _
                fillDataParameters(1).Value.ToString, _
                fillDataParameters(2).Value.ToString, _
@@ -531,7 +533,7 @@ Private sWhereSep As String
    Private resourceManagerTables As ResourceManager
    ''' <summary>
    ''' Indexed by the Attribute enum value, so this array and the enum must stay in the same order.
-   ''' The TM1 aliases fit only the executePrivate queries; the count query uses T1.
+   ''' The aliases are those of the executePrivate queries.
    ''' </summary>
    Private Shared attributeNames() As String = New String() { _
            "TM1.[AssetID]", _
@@ -646,6 +648,7 @@ Private sWhereSep As String
        ' up, so cnt never equals -1. When startRow is 0, a plain TOP n is enough. Any other
        ' startRow needs the NOT IN form below.
        If maxRows >= 0 Then
+           If orderString = "" Then orderString = " ORDER BY TM1.[AssetID]"
 
            If startRow = 0 Then
 
@@ -684,9 +687,9 @@ Private sWhereSep As String
                ' The middle TOP maxRows takes the next AssetIDs in the same order. The outer
                ' select loads those rows and sorts them again. Example: startRow 20 and maxRows
                ' 10 skip the first 20 ids and return ids 21 to 30 of the ordering. The query
-               ' relies on AssetID identifying a single result row. With an empty Order list,
-               ' orderString is empty, so the TOP subqueries have no ORDER BY. SQL Server then
-               ' does not guarantee which rows each one picks, so set Order before paging.
+               ' relies on AssetID identifying a single result row. With an empty Order list the
+               ' pages follow AssetID, since SQL Server does not guarantee which rows TOP picks
+               ' without ORDER BY.
                scmdbuf = "SELECT TM1.[AssetID], TM1.[AssetNo], T6.[AssetTypeDescription], T3.[SiteDescription], T2.[LocationDescription], T5.[ConditionDescription], T4.[DepartmentName], T7.[AssetCategoryDescription], TM1.[AssetIsDisposed], TM1.[AssetIsCheckedOut], TM1.[LocationID], T2.[SiteID], TM1.[DepartmentID], TM1.[ConditionID], TM1.[AssetTypeID], T6.[AssetCategoryID], TM1.[AssetSerialNo], T3.[SiteName], T2.[LocationName]" & _
                                                  " FROM (((((([eaAsset] TM1 " & _
                                                  "INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) " & _
@@ -1015,10 +1018,11 @@ Private sWhereSep As String
        m__LocationNameIsNull = False
        m_LocationName = ""
 
-       ' A transaction set by the caller takes precedence. Once taken from the slot, it stays in
-       ' the field for later calls. An empty slot gives Nothing, meaning no transaction.
-       If Me.Transaction Is Nothing Then
+       ' A transaction set by the caller takes precedence. An empty slot gives Nothing, meaning
+       ' no transaction.
+       If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
            Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+           Me.daTransactionFromSlot = True
        End If
    End Sub
 
