@@ -11,6 +11,7 @@ Public Class sDisposeDataAdapter
 
     Private sDisposeSet As sDisposeDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -136,8 +137,8 @@ Public Class sDisposeDataAdapter
 
 
     ''' <summary>
-    ''' Order starts empty, so orderString is "" and rows come back in whatever order SQL Server
-    ''' returns until Order is set.
+    ''' Order starts empty, so orderString is "" and Fill returns rows in whatever order SQL Server
+    ''' returns until Order is set. Pages then follow AssetID.
     ''' </summary>
     Public Sub New()
         dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -153,6 +154,7 @@ Public Class sDisposeDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -225,8 +227,8 @@ Public Class sDisposeDataAdapter
     ''' <summary>Not supported method
     ''' </summary>
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim tables As DataTable() = New DataTable(dataSet.Tables.Count) {}
-        dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+        Dim tables As DataTable() = New DataTable(dataSet.Tables.Count - 1) {}
+        dataSet.Tables.CopyTo(tables, 0)
         Return tables
     End Function
 
@@ -346,13 +348,13 @@ Public Class sDisposeDataAdapter
         ' Recomputed on every fill so that changes made to Order after construction take effect.
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.eaAsset.Rows.Count
         Try
            executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        ' Always returns 0, not the number of rows loaded.
-        Return 0
+        Return dataSet.eaAsset.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>Performs fill page operation for sDisposeDataSet.
@@ -401,22 +403,21 @@ Public Class sDisposeDataAdapter
     Private Function GetInternalRecordCount(ByVal strLocationName As String, ByVal strSiteName As String, ByVal strConditionDescription As String, ByVal strSerialNo As String, ByVal strDepartmentName As String, ByVal strCategoryDescription As String, ByVal strAssetNo As String, ByVal boolIsDisposed As Boolean) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-        ' The same conditions as executePrivate, with alias T1 in place of TM1 and without the
-        ' Filter text.
+        ' The same Filter text, conditions and TM1 alias as executePrivate.
         Dim strwhere As String = _
-        " WHERE (T1.[AssetNo] like '%' + @strAssetNo + '%') AND (T2.[LocationName] like '%' + @strLocationName + '%')" & _
+        " WHERE " & filterString & "  (TM1.[AssetNo] like '%' + @strAssetNo + '%') AND (T2.[LocationName] like '%' + @strLocationName + '%')" & _
         " AND (T3.[SiteName] like '%' + @strSiteName + '%') AND (T5.[ConditionDescription] like '%' + @strConditionDescription + '%')" & _
-        " AND (T1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND (T4.[DepartmentName] like '%' + @strDepartmentName + '%')" & _
-        " AND (T7.[AssetCategoryDescription] like '%' + @strCategoryDescription + '%') AND (T1.[AssetIsDisposed] = @boolIsDisposed)"
+        " AND (TM1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND (T4.[DepartmentName] like '%' + @strDepartmentName + '%')" & _
+        " AND (T7.[AssetCategoryDescription] like '%' + @strCategoryDescription + '%') AND (TM1.[AssetIsDisposed] = @boolIsDisposed)"
 
 
         scmdbuf = _
                 "SELECT COUNT(*)" & _
-            " FROM (((((([eaAsset] T1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = T1.[LocationID])" & _
+            " FROM (((((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID])" & _
              " INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID])" & _
-             " INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = T1.[DepartmentID])" & _
-             " INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = T1.[ConditionID])" & _
-             " INNER JOIN [eaAssetType] T6 ON T6.[AssetTypeID] = T1.[AssetTypeID])" & _
+             " INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = TM1.[DepartmentID])" & _
+             " INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = TM1.[ConditionID])" & _
+             " INNER JOIN [eaAssetType] T6 ON T6.[AssetTypeID] = TM1.[AssetTypeID])" & _
              " INNER JOIN [eaAssetCategory] T7 ON T7.[AssetCategoryID] = T6.[AssetCategoryID])" & strwhere & "  "
         cmeaAssetSelect1 = _
             connDefault.GetCommand(scmdbuf, False)
@@ -481,7 +482,7 @@ Public Class sDisposeDataAdapter
             
             Fill(sDisposeSet)
             dataSet.Merge(sDisposeSet)
-            Return 0
+            Return sDisposeSet.eaAsset.Rows.Count
         End If
     End Function
 
@@ -505,7 +506,7 @@ Public Class sDisposeDataAdapter
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As sDisposeDataSet) As Integer Implements IsDisposeDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString, fillDataParameters(1).Value.ToString, fillDataParameters(2).Value.ToString, fillDataParameters(3).Value.ToString, fillDataParameters(4).Value.ToString, fillDataParameters(5).Value.ToString, fillDataParameters(6).Value.ToString, Boolean.Parse(fillDataParameters(7).Value.ToString))
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString, fillDataParameters(1).Value.ToString, fillDataParameters(2).Value.ToString, fillDataParameters(3).Value.ToString, fillDataParameters(4).Value.ToString, fillDataParameters(5).Value.ToString, fillDataParameters(6).Value.ToString, Boolean.Parse(fillDataParameters(7).Value.ToString))
         Else
             Throw New System.ArgumentException
         End If
@@ -536,6 +537,7 @@ Public Class sDisposeDataAdapter
         ' A maxRows below zero loads every match with no TOP. With startRow 0 a single TOP query
         ' is enough and no count is taken; maxRows 0 there returns no rows.
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[AssetID]"
             If startRow = 0 Then
                 scmdbuf = _
                     "SELECT TOP " & maxRows.ToString & "  TM1.[AssetID], TM1.[AssetNo], T6.[AssetTypeDescription], T3.[SiteDescription], T2.[LocationDescription], T5.[ConditionDescription], T4.[DepartmentName], T7.[AssetCategoryDescription], TM1.[AssetIsDisposed], TM1.[AssetIsCheckedOut], TM1.[LocationID], T2.[SiteID], TM1.[DepartmentID], TM1.[ConditionID], TM1.[AssetTypeID], T6.[AssetCategoryID], TM1.[AssetSerialNo], T3.[SiteName], T2.[LocationName] FROM (((((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID])" & _
@@ -552,8 +554,7 @@ Public Class sDisposeDataAdapter
                 Else
                     sWhereSep = " AND "
                 End If
-                ' The count query is built from the fixed conditions only; text set through Filter
-                ' does not reach it.
+                ' The count query is built from the same Filter text and fixed conditions.
                 m_RecordCount = GetInternalRecordCount(AV8strLoca, AV9strSite, AV10strCon, AV11strSer, AV12strDep, AV13strCat, AV14strAss, AV15boolIs)
                 ' Clamps the page to the rows that exist past startRow. With 25 matches, startRow
                 ' 20 and maxRows 10: 25 is below 30 but at least 20, so the result is 5 rows. With
@@ -567,7 +568,7 @@ Public Class sDisposeDataAdapter
                 ' startRow AssetIDs in order. The middle query takes the next maxRows AssetIDs
                 ' that are not among them. The outer query loads the full rows for those IDs and
                 ' sorts them again. Page edges only hold steady when Order gives a total order.
-                ' With an empty Order the TOP subqueries carry no ORDER BY, and SQL Server may
+                ' With an empty Order they follow AssetID, because TOP without ORDER BY may
                 ' return any rows.
                 scmdbuf = "SELECT TM1.[AssetID], TM1.[AssetNo], T6.[AssetTypeDescription], T3.[SiteDescription], T2.[LocationDescription], T5.[ConditionDescription], T4.[DepartmentName], T7.[AssetCategoryDescription], TM1.[AssetIsDisposed], TM1.[AssetIsCheckedOut], TM1.[LocationID], T2.[SiteID], TM1.[DepartmentID], TM1.[ConditionID], TM1.[AssetTypeID], T6.[AssetCategoryID], TM1.[AssetSerialNo], T3.[SiteName], T2.[LocationName] FROM (((((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID])" & _
                      " INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID])" & _
@@ -792,9 +793,10 @@ Public Class sDisposeDataAdapter
         ' Fills Transaction only when none was set, taking it from the thread's named data slot,
         ' so work on the same thread shares that transaction. Setting Transaction explicitly takes
         ' precedence.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             'We depend in this adapter on shared Transaction
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
