@@ -17,6 +17,7 @@ Public Class sMaintenanceEntryDataAdapter
 
     Private sMaintenanceEntrySet As sMaintenanceEntryDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private filterCondition As String
     Private filterString As String
@@ -174,6 +175,7 @@ Public Class sMaintenanceEntryDataAdapter
 
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
 
     End Property
@@ -282,8 +284,8 @@ Public Class sMaintenanceEntryDataAdapter
 
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim tables(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+        Dim tables(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(tables, 0)
         Return tables
     End Function
 
@@ -346,20 +348,20 @@ Public Class sMaintenanceEntryDataAdapter
         )
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strLocationName
-            fillDataParameters(1).Value = strSiteName
-            fillDataParameters(2).Value = strSerialNo
-            fillDataParameters(3).Value = strDepartmentName
-            fillDataParameters(4).Value = strCategoryDescription
-            fillDataParameters(5).Value = strAssetNo
-            fillDataParameters(6).Value = strAssetTypeDescription
-            fillDataParameters(7).Value = boolIsCheckedOut
         End If
+        fillDataParameters(0).Value = strLocationName
+        fillDataParameters(1).Value = strSiteName
+        fillDataParameters(2).Value = strSerialNo
+        fillDataParameters(3).Value = strDepartmentName
+        fillDataParameters(4).Value = strCategoryDescription
+        fillDataParameters(5).Value = strAssetNo
+        fillDataParameters(6).Value = strAssetTypeDescription
+        fillDataParameters(7).Value = boolIsCheckedOut
     End Sub
 
     ''' <summary>
     ''' Each string argument is a contains-match on its column, and boolIsCheckedOut must match
-    ''' exactly. Rows are appended to dataSet.eaAsset. The result is always 0.
+    ''' exactly. Rows are appended to dataSet.eaAsset.
     ''' </summary>
     Public Overridable Function Fill( _
         ByVal dataSet As sMaintenanceEntryDataSet _
@@ -393,6 +395,7 @@ Public Class sMaintenanceEntryDataAdapter
         ' take effect.
         orderString = GetOrderString(Me.Order, True)
         reverseOrderString = GetOrderString(Me.Order, False)
+        Dim rowsBefore As Integer = dataSet.eaAsset.Rows.Count
         Try
             ' startRow 0 and maxRows -1 select the all-rows shape.
             executePrivate(0, -1)
@@ -400,7 +403,7 @@ Public Class sMaintenanceEntryDataAdapter
             ' The DataStore is disposed even when the query throws.
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.eaAsset.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -444,8 +447,8 @@ Public Class sMaintenanceEntryDataAdapter
 
 
     ''' <summary>
-    ''' The count uses the parameters and the fixed conditions only; the Filter string is not part
-    ''' of this query. This method does not call Initialize.
+    ''' The count uses the parameters, the Filter string and the fixed conditions. This method
+    ''' does not call Initialize.
     ''' </summary>
     Public Overridable Function GetRecordCount( _
             ByVal strLocationName As String _
@@ -493,8 +496,8 @@ Public Class sMaintenanceEntryDataAdapter
         ' come back null. A LIKE against a null column is never true, so an asset whose tested
         ' column is null is excluded even when that filter is empty. Disposed = 0 and maintained =
         ' 1 always apply.
-        Dim where As String = " WHERE (T1.[AssetNo] like '%' + @strAssetNo + '%') AND (T2.[LocationName] like '%' + @strLocationName + '%') AND (T3.[SiteName] like '%' + @strSiteName + '%') AND (T1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND (T4.[DepartmentName] like '%' + @strDepartmentName + '%') AND (T9.[AssetCategoryDescription] like '%' + @strCategoryDescription + '%') AND (T8.[AssetTypeName] like '%' + @strAssetTypeDescription + '%') AND (T1.[AssetIsDisposed] = 0) AND (T1.[AssetIsMaintained] = 1) AND (T1.[AssetIsCheckedOut] = @boolIsCheckedOut)"
-        scmdbuf = "SELECT COUNT(*) FROM (((((((([eaAsset] T1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = T1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = T1.[DepartmentID]) INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = T1.[ConditionID]) LEFT JOIN [eaMaintenance] T6 ON T6.[MaintenanceID] = T1.[MaintenanceID]) LEFT JOIN [eaMaintenanceOccurs] T7 ON T7.[MaintenanceOccursID] = T6.[MaintenanceOccursID]) INNER JOIN [eaAssetType] T8 ON T8.[AssetTypeID] = T1.[AssetTypeID]) INNER JOIN [eaAssetCategory] T9 ON T9.[AssetCategoryID] = T8.[AssetCategoryID])" & where & "  "
+        Dim where As String = " WHERE " & filterString & "  (TM1.[AssetNo] like '%' + @strAssetNo + '%') AND (T2.[LocationName] like '%' + @strLocationName + '%') AND (T3.[SiteName] like '%' + @strSiteName + '%') AND (TM1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND (T4.[DepartmentName] like '%' + @strDepartmentName + '%') AND (T9.[AssetCategoryDescription] like '%' + @strCategoryDescription + '%') AND (T8.[AssetTypeName] like '%' + @strAssetTypeDescription + '%') AND (TM1.[AssetIsDisposed] = 0) AND (TM1.[AssetIsMaintained] = 1) AND (TM1.[AssetIsCheckedOut] = @boolIsCheckedOut)"
+        scmdbuf = "SELECT COUNT(*) FROM (((((((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = TM1.[DepartmentID]) INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = TM1.[ConditionID]) LEFT JOIN [eaMaintenance] T6 ON T6.[MaintenanceID] = TM1.[MaintenanceID]) LEFT JOIN [eaMaintenanceOccurs] T7 ON T7.[MaintenanceOccursID] = T6.[MaintenanceOccursID]) INNER JOIN [eaAssetType] T8 ON T8.[AssetTypeID] = TM1.[AssetTypeID]) INNER JOIN [eaAssetCategory] T9 ON T9.[AssetCategoryID] = T8.[AssetCategoryID])" & where & "  "
         cmeaAssetSelect1 = connDefault.GetCommand(scmdbuf, False)
 
         ' Parameters are added only when the command has none. Their add order must match
@@ -546,7 +549,7 @@ Public Class sMaintenanceEntryDataAdapter
 
     ''' <summary>
     ''' A typed dataset is filled directly. Any other DataSet gets a fresh typed one, which is
-    ''' filled and then merged into the caller's. Either way the result is 0, not a row count.
+    ''' filled and then merged into the caller's.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IsMaintenanceEntryDataAdapter.Fill
         sMaintenanceEntrySet = TryCast(dataSet, sMaintenanceEntryDataSet)
@@ -556,7 +559,7 @@ Public Class sMaintenanceEntryDataAdapter
             sMaintenanceEntrySet = New sMaintenanceEntryDataSet
             Me.Fill(sMaintenanceEntrySet)
             dataSet.Merge(sMaintenanceEntrySet)
-            Return 0
+            Return sMaintenanceEntrySet.eaAsset.Rows.Count
         End If
     End Function
 
@@ -579,7 +582,7 @@ Public Class sMaintenanceEntryDataAdapter
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As sMaintenanceEntryDataSet) As Integer Implements IsMaintenanceEntryDataAdapter.Fill
         If Not Me.fillDataParameters Is Nothing Then
-            Fill _
+            Return Fill _
                 ( _
                         dataSet _
                 , Me.fillDataParameters(0).Value.ToString _
@@ -632,15 +635,16 @@ Public Class sMaintenanceEntryDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         ' filterString is placed directly before the first fixed condition with no connector added
         ' here, so it must be empty or end with its own AND. The fixed part must stay in step with
-        ' the WHERE in GetInternalRecordCount, which uses alias T1 instead of TM1. Otherwise
+        ' the WHERE in GetInternalRecordCount. Otherwise
         ' paging counts and fetched rows disagree.
         m_WhereString = " WHERE " & filterString & "  (TM1.[AssetNo] like '%' + @strAssetNo + '%') AND (T2.[LocationName] like '%' + @strLocationName + '%') AND (T3.[SiteName] like '%' + @strSiteName + '%') AND (TM1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND (T4.[DepartmentName] like '%' + @strDepartmentName + '%') AND (T9.[AssetCategoryDescription] like '%' + @strCategoryDescription + '%') AND (T8.[AssetTypeName] like '%' + @strAssetTypeDescription + '%') AND (TM1.[AssetIsDisposed] = 0) AND (TM1.[AssetIsMaintained] = 1) AND (TM1.[AssetIsCheckedOut] = @boolIsCheckedOut)"
 
 
-        ' A skipped or returned page is defined only by orderString. With an empty Order, TOP has
-        ' no ORDER BY to follow, so successive pages are not guaranteed to be disjoint or
-        ' complete.
+        ' A skipped or returned page is defined only by orderString. With an empty Order it falls
+        ' back to AssetID, since without ORDER BY successive pages are not guaranteed to be
+        ' disjoint or complete.
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[AssetID]"
             If startRow = 0 Then
 
                 'Minimal select query string in the case that we only want the first "maxRows" rows
@@ -912,10 +916,9 @@ Public Class sMaintenanceEntryDataAdapter
         m__LocationNameIsNull = False
         m_LocationName = ""
         ' If the transaction instance variable has not been set manually, get it from the current Thread's slot.
-        If (Transaction Is Nothing) Then
-            ' Once taken from the named thread slot, the transaction stays on this instance for
-            ' later calls, because Transaction is no longer Nothing.
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
