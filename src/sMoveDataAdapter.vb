@@ -51,6 +51,7 @@ Public Class sMoveDataAdapter
 
     Private sMoveSet As sMoveDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Public Property Transaction() As IDbTransaction
         Get
@@ -58,6 +59,7 @@ Public Class sMoveDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -159,8 +161,8 @@ Public Class sMoveDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim arr(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(arr, dataSet.Tables.Count)
+        Dim arr(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(arr, 0)
         Return arr
     End Function
 
@@ -210,14 +212,14 @@ Public Class sMoveDataAdapter
     Private Sub SetFillParameters(ByVal strLocationName As String, ByVal strSiteName As String, ByVal strSerialNo As String, ByVal strDepartmentName As String, ByVal strCategoryDescription As String, ByVal strAssetNo As String, ByVal strAssetTypeDescription As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strLocationName
-            fillDataParameters(1).Value = strSiteName
-            fillDataParameters(2).Value = strSerialNo
-            fillDataParameters(3).Value = strDepartmentName
-            fillDataParameters(4).Value = strCategoryDescription
-            fillDataParameters(5).Value = strAssetNo
-            fillDataParameters(6).Value = strAssetTypeDescription
         End If
+        fillDataParameters(0).Value = strLocationName
+        fillDataParameters(1).Value = strSiteName
+        fillDataParameters(2).Value = strSerialNo
+        fillDataParameters(3).Value = strDepartmentName
+        fillDataParameters(4).Value = strCategoryDescription
+        fillDataParameters(5).Value = strAssetNo
+        fillDataParameters(6).Value = strAssetTypeDescription
     End Sub
 
     Public Overridable Function Fill(ByVal dataSet As sMoveDataSet, ByVal strLocationName As String, ByVal strSiteName As String, ByVal strSerialNo As String, ByVal strDepartmentName As String, ByVal strCategoryDescription As String, ByVal strAssetNo As String, ByVal strAssetTypeDescription As String) As Integer Implements IsMoveDataAdapter.Fill
@@ -246,6 +248,7 @@ Public Class sMoveDataAdapter
         reverseOrderString = GetOrderString(Order, False)
 
 
+        Dim rowsBefore As Integer = dataSet.eaAsset.Rows.Count
         Try
             ' A maxRows of -1 means no limit. rowIndex starts at 0 and only grows, so the loop's
             ' rowIndex <> maxRows test never stops it.
@@ -255,8 +258,7 @@ Public Class sMoveDataAdapter
             Cleanup()
         End Try
 
-        ' Always 0, not the number of rows loaded.
-        Fill = 0
+        Fill = dataSet.eaAsset.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -299,13 +301,13 @@ Public Class sMoveDataAdapter
     End Function
 
     ''' <summary>
-    ''' Runs a COUNT(*) over the same joins as executePrivate with the seven partial-match criteria,
-    ''' with eaAsset aliased T1 instead of TM1.
+    ''' Runs a COUNT(*) over the same joins as executePrivate with the Filter text and the seven
+    ''' partial-match criteria.
     ''' </summary>
     Private Function GetInternalRecordCount(ByVal strLocationName As String, ByVal strSiteName As String, ByVal strSerialNo As String, ByVal strDepartmentName As String, ByVal strCategoryDescription As String, ByVal strAssetNo As String, ByVal strAssetTypeDescription As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
-        Dim sWhere As String = " WHERE (T1.[AssetNo] like '%' + @strAssetNo + '%') AND (T2.[LocationName] like '%' + @strLocationName + '%') AND (T3.[SiteName] like '%' + @strSiteName + '%') AND (T1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND (T4.[DepartmentName] like '%' + @strDepartmentName + '%') AND (T7.[AssetCategoryDescription] like '%' + @strCategoryDescription + '%') AND (T6.[AssetTypeName] like '%' + @strAssetTypeDescription + '%')"
-        scmdbuf = "SELECT COUNT(*) FROM (((((([eaAsset] T1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = T1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = T1.[DepartmentID]) INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = T1.[ConditionID]) INNER JOIN [eaAssetType] T6 ON T6.[AssetTypeID] = T1.[AssetTypeID]) INNER JOIN [eaAssetCategory] T7 ON T7.[AssetCategoryID] = T6.[AssetCategoryID])" & sWhere & "  "
+        Dim sWhere As String = " WHERE " + filterString + "  (TM1.[AssetNo] like '%' + @strAssetNo + '%') AND (T2.[LocationName] like '%' + @strLocationName + '%') AND (T3.[SiteName] like '%' + @strSiteName + '%') AND (TM1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND (T4.[DepartmentName] like '%' + @strDepartmentName + '%') AND (T7.[AssetCategoryDescription] like '%' + @strCategoryDescription + '%') AND (T6.[AssetTypeName] like '%' + @strAssetTypeDescription + '%')"
+        scmdbuf = "SELECT COUNT(*) FROM (((((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = TM1.[DepartmentID]) INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = TM1.[ConditionID]) INNER JOIN [eaAssetType] T6 ON T6.[AssetTypeID] = TM1.[AssetTypeID]) INNER JOIN [eaAssetCategory] T7 ON T7.[AssetCategoryID] = T6.[AssetCategoryID])" & sWhere & "  "
         cmeaAssetSelect1 = connDefault.GetCommand(scmdbuf, False)
         ' Parameters are added only when the command has none yet, so a command that already
         ' carries them is reused with new values.
@@ -375,19 +377,19 @@ Public Class sMoveDataAdapter
     Private sWhereSep As String
 
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements IsMoveDataAdapter.Fill, System.Data.IDataAdapter.Fill
-        sMoveSet = CType(dataSet, sMoveDataSet)
+        sMoveSet = TryCast(dataSet, sMoveDataSet)
         If Not sMoveSet Is Nothing Then
             Fill = Fill(sMoveSet)
         Else
             sMoveSet = New sMoveDataSet
             Fill(sMoveSet)
             dataSet.Merge(sMoveSet)
-            Fill = 0
+            Fill = sMoveSet.eaAsset.Rows.Count
         End If
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IsMoveDataAdapter.FillPage
-        sMoveSet = CType(dataSet, sMoveDataSet)
+        sMoveSet = TryCast(dataSet, sMoveDataSet)
         If Not sMoveSet Is Nothing Then
             FillPage = FillPage(sMoveSet, startRow, maxRows)
         Else
@@ -406,7 +408,7 @@ Public Class sMoveDataAdapter
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As sMoveDataSet) As Integer Implements IsMoveDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), fillDataParameters(3).Value.ToString(), fillDataParameters(4).Value.ToString(), fillDataParameters(5).Value.ToString(), fillDataParameters(6).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), fillDataParameters(3).Value.ToString(), fillDataParameters(4).Value.ToString(), fillDataParameters(5).Value.ToString(), fillDataParameters(6).Value.ToString())
 
         Else
             Throw New ArgumentException
@@ -435,6 +437,7 @@ Public Class sMoveDataAdapter
         m_WhereString = " WHERE " + filterString + "  (TM1.[AssetNo] like '%' + @strAssetNo + '%') AND (T2.[LocationName] like '%' + @strLocationName + '%') AND (T3.[SiteName] like '%' + @strSiteName + '%') AND (TM1.[AssetSerialNo] like '%' + @strSerialNo + '%') AND (T4.[DepartmentName] like '%' + @strDepartmentName + '%') AND (T7.[AssetCategoryDescription] like '%' + @strCategoryDescription + '%') AND (T6.[AssetTypeName] like '%' + @strAssetTypeDescription + '%')"
         Dim i As Integer
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[AssetID]"
             If startRow = 0 Then
                 ' On the first page no rows need skipping, so a plain TOP is enough. A maxRows of
                 ' 0 produces TOP 0 and loads nothing.
@@ -461,8 +464,8 @@ Public Class sMoveDataAdapter
                 ' The innermost subquery takes the first startRow IDs in order. The middle one
                 ' takes the next maxRows IDs not among them, and the outer select reloads those
                 ' rows and sorts them again. All three use orderString, and SQL Server gives TOP
-                ' no defined order without ORDER BY, so pages only line up when Order holds at
-                ' least one attribute.
+                ' no defined order without ORDER BY, so with an empty Order the pages follow
+                ' AssetID.
                 scmdbuf = "SELECT TM1.[AssetID], TM1.[AssetNo], T6.[AssetTypeDescription], T3.[SiteDescription], T2.[LocationDescription], T5.[ConditionDescription], T4.[DepartmentName], T7.[AssetCategoryDescription], TM1.[AssetIsDisposed], TM1.[AssetIsCheckedOut], TM1.[LocationID], T2.[SiteID], TM1.[DepartmentID], TM1.[ConditionID], TM1.[AssetTypeID], T6.[AssetCategoryID], T6.[AssetTypeName], TM1.[AssetSerialNo], T3.[SiteName], T2.[LocationName] FROM (((((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = TM1.[DepartmentID]) INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = TM1.[ConditionID]) INNER JOIN [eaAssetType] T6 ON T6.[AssetTypeID] = TM1.[AssetTypeID]) INNER JOIN [eaAssetCategory] T7 ON T7.[AssetCategoryID] = T6.[AssetCategoryID]) WHERE TM1.[AssetID] IN ( SELECT TOP " + maxRows.ToString() + " TM1.[AssetID]  FROM (((((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = TM1.[DepartmentID]) INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = TM1.[ConditionID]) INNER JOIN [eaAssetType] T6 ON T6.[AssetTypeID] = TM1.[AssetTypeID]) INNER JOIN [eaAssetCategory] T7 ON T7.[AssetCategoryID] = T6.[AssetCategoryID])" + m_WhereString + "" + sWhereSep + "TM1.[AssetID] NOT IN ( SELECT TOP " + startRow.ToString() + " TM1.[AssetID]  FROM (((((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = TM1.[DepartmentID]) INNER JOIN [eaCondition] T5 ON T5.[ConditionID] = TM1.[ConditionID]) INNER JOIN [eaAssetType] T6 ON T6.[AssetTypeID] = TM1.[AssetTypeID]) INNER JOIN [eaAssetCategory] T7 ON T7.[AssetCategoryID] = T6.[AssetCategoryID])" + m_WhereString + "" + orderString + ")" + orderString + ")" + orderString + "" + ""
             End If
         Else
@@ -667,7 +670,7 @@ Public Class sMoveDataAdapter
     ''' The array is indexed by the Attribute enum's integer value, so the entries must stay in the
     ''' same order as the enum members. Attribute.DepartmentName is 6 and maps to
     ''' "T4.[DepartmentName]". The aliases belong to the queries in executePrivate, where eaAsset is
-    ''' TM1, and do not fit the count query, which aliases it T1.
+    ''' TM1.
     ''' </summary>
     Private Shared attributeNames() As String = {"TM1.[AssetID]", "TM1.[AssetNo]", "T6.[AssetTypeDescription]", "T3.[SiteDescription]", "T2.[LocationDescription]", "T5.[ConditionDescription]", "T4.[DepartmentName]", "T7.[AssetCategoryDescription]", "TM1.[AssetIsDisposed]", "TM1.[AssetIsCheckedOut]"}
 #End Region
@@ -750,6 +753,9 @@ Public Class sMoveDataAdapter
         m_LocationName = ""
         ' A transaction set through the Transaction property takes precedence, and the thread slot
         ' is only consulted when it is Nothing.
-        If Me.Transaction Is Nothing Then Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
+            Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
+        End If
     End Sub
 End Class
