@@ -11,6 +11,8 @@ Public Class sMoveDataReader
     'Private variable
     'Current transaction
     Private daCurrentTransaction As IDbTransaction
+    'True when the current transaction was taken from the thread's named slot
+    Private m_SlotTransaction As Boolean
     'Private filterCondition  holds the Filter name attached to the select
     Private filterCondition As String
     'Private filterString holds the SQl Statement containing name of the filter
@@ -64,6 +66,9 @@ Public Class sMoveDataReader
     ''' </summary>
     Private Sub init_reader()
 
+        'Release what a previous Open left open
+        Dispose()
+
         'Initialize the private attributes in the class
         Initialize()
 
@@ -84,6 +89,7 @@ Public Class sMoveDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            m_SlotTransaction = False
         End Set
     End Property
 
@@ -155,13 +161,13 @@ Public Class sMoveDataReader
             'Close the instance using position information
             m_Disposed = True
             Try
-                eaAssetSelect3.Close()
+                If Not eaAssetSelect3 Is Nothing Then eaAssetSelect3.Close()
             Finally
                 ' The nested Finally blocks close the connection and dispose the DataStore
                 ' even when closing the reader fails.
                 Try
 
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Me.Cleanup()
 
@@ -286,7 +292,7 @@ Public Class sMoveDataReader
         Return attributeNames(CInt(attribute))
     End Function
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
     Private Sub Initialize()
 
@@ -302,10 +308,11 @@ Public Class sMoveDataReader
         lV12strCat = ""
         lV14strAss = ""
 
-        If Transaction Is Nothing Then
-            ' The transaction is taken from the thread's named slot only when none was
-            ' assigned through Transaction.
-            Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        If Transaction Is Nothing OrElse m_SlotTransaction Then
+            ' The transaction is taken from the thread's named slot on every Open unless one
+            ' was assigned through Transaction.
+            daCurrentTransaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            m_SlotTransaction = True
         End If
 
     End Sub
