@@ -28,11 +28,13 @@ Public Class vwAddressDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
     Private vwAddressSet As vwAddressDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -190,8 +192,8 @@ Public Class vwAddressDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
 
-        Dim st(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(st, dataSet.Tables.Count)
+        Dim st(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(st, 0)
         Return st
     End Function
 
@@ -214,8 +216,8 @@ Public Class vwAddressDataAdapter
     Private Sub SetFillParameters(ByVal intCompanyID As Integer)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = intCompanyID
         End If
+        fillDataParameters(0).Value = intCompanyID
     End Sub
 
     Public Overridable Function Fill(ByVal dataSet As vwAddressDataSet, ByVal intCompanyID As Integer) As Integer Implements IvwAddressDataAdapter.Fill
@@ -230,13 +232,14 @@ Public Class vwAddressDataAdapter
 
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xAddresses.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
 
-        Return 0
+        Return dataSet.xAddresses.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As vwAddressDataSet, ByVal intCompanyID As Integer, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwAddressDataAdapter.FillPage
@@ -278,8 +281,8 @@ Public Class vwAddressDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
 
-        Dim whereString As String = " WHERE T1.[CompanyID] = @intCompanyID"
-        scmdbuf = "SELECT COUNT(*) FROM ((((([xAddresses] T1 INNER JOIN [xCountries] T2 ON T2.[CountryID] = T1.[CountryID]) INNER JOIN [xStates] T3 ON T3.[StateID] = T1.[StateID]) INNER JOIN [xPostcodes] T4 ON T4.[PostcodeID] = T1.[PostcodeID]) INNER JOIN [xSuburbs] T5 ON T5.[SuburbID] = T1.[SuburbID]) INNER JOIN [xAddressTypes] T6 ON T6.[AddressTypeID] = T1.[AddressTypeID])" & whereString & "  "
+        Dim whereString As String = " WHERE " & filterString & "  TM1.[CompanyID] = @intCompanyID"
+        scmdbuf = "SELECT COUNT(*) FROM ((((([xAddresses] TM1 INNER JOIN [xCountries] T2 ON T2.[CountryID] = TM1.[CountryID]) INNER JOIN [xStates] T3 ON T3.[StateID] = TM1.[StateID]) INNER JOIN [xPostcodes] T4 ON T4.[PostcodeID] = TM1.[PostcodeID]) INNER JOIN [xSuburbs] T5 ON T5.[SuburbID] = TM1.[SuburbID]) INNER JOIN [xAddressTypes] T6 ON T6.[AddressTypeID] = TM1.[AddressTypeID])" & whereString & "  "
         cmxAddressesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxAddressesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxAddressesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@intCompanyID", System.Data.DbType.Int32))
@@ -307,7 +310,7 @@ Public Class vwAddressDataAdapter
             vwAddressSet = New vwAddressDataSet
             Fill(vwAddressSet)
             dataSet.Merge(vwAddressSet)
-            Return 0
+            Return vwAddressSet.xAddresses.Rows.Count
         End If
     End Function
 
@@ -325,7 +328,7 @@ Public Class vwAddressDataAdapter
 
     Public Overridable Function Fill(ByVal dataSet As vwAddressDataSet) As Integer Implements IvwAddressDataAdapter.Fill
         If fillDataParameters IsNot Nothing Then
-            Fill(dataSet, Integer.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Integer.Parse(fillDataParameters(0).Value.ToString))
         Else
             Throw New ArgumentException
 
@@ -509,8 +512,9 @@ Public Class vwAddressDataAdapter
         m__CompanyIDIsNull = False
         m_CompanyID = 0
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub
