@@ -12,12 +12,14 @@ Public Class vwAddressTypeByNameDataAdapter
     Dim vwAddressTypeByNameSet As vwAddressTypeByNameDataSet
 
     Dim daCurrentTransaction As System.Data.IDbTransaction
+    Dim daTransactionFromSlot As Boolean
     Public Overloads Property Transaction() As System.Data.IDbTransaction
         Get
             Return daCurrentTransaction
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -166,8 +168,8 @@ Public Class vwAddressTypeByNameDataAdapter
 
     Public Overridable Overloads Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
         'do nothing for now.
-        Dim dta(dataSet.Tables.Count) As System.Data.DataTable
-        dataSet.Tables.CopyTo(dta, dataSet.Tables.Count)
+        Dim dta(dataSet.Tables.Count - 1) As System.Data.DataTable
+        dataSet.Tables.CopyTo(dta, 0)
         Return dta
     End Function
 
@@ -234,6 +236,7 @@ Public Class vwAddressTypeByNameDataAdapter
         orderString = GetOrderString(Me.Order, True)
         reverseOrderString = GetOrderString(Me.Order, False)
 
+        Dim rowsBefore As Integer = dataSet.xAddressTypes.Rows.Count
         Try
             ' A maxRows of -1 means no limit. The Finally disposes the store even if the query
             ' fails.
@@ -241,8 +244,7 @@ Public Class vwAddressTypeByNameDataAdapter
         Finally
             Cleanup()
         End Try
-        ' Always returns 0, not the number of rows loaded.
-        Return 0
+        Return dataSet.xAddressTypes.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Overloads Function FillPage( _
@@ -292,10 +294,8 @@ Public Class vwAddressTypeByNameDataAdapter
                             ) As Integer
 
         connDefault = Me.dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        ' The count applies only the name test and not Filter, so with a filter set it can exceed
-        ' the rows the page query can match.
-        Dim statementPartWhere As String = " WHERE [AddressTypeName] = @strName"
-        Me.scmdbuf = "SELECT COUNT(*) FROM [xAddressTypes]" & statementPartWhere & "  "
+        Dim statementPartWhere As String = " WHERE " & filterString & "  [AddressTypeName] = @strName"
+        Me.scmdbuf = "SELECT COUNT(*) FROM [xAddressTypes] TM1" & statementPartWhere & "  "
         Me.cmxAddressTypesSelect1 = Me.connDefault.GetCommand(Me.scmdbuf, False)
         If Me.cmxAddressTypesSelect1.IDbCommand.Parameters.Count = 0 Then
             Me.cmxAddressTypesSelect1.IDbCommand.Parameters.Add(Me.dsDefault.GetDbParameter("@strName", System.Data.DbType.String, 50))
@@ -326,7 +326,7 @@ Public Class vwAddressTypeByNameDataAdapter
             vwAddressTypeByNameSet = New vwAddressTypeByNameDataSet
             Fill(vwAddressTypeByNameSet)
             dataSet.Merge(vwAddressTypeByNameSet)
-            Return 0
+            Return vwAddressTypeByNameSet.xAddressTypes.Rows.Count
         End If
     End Function
 
@@ -352,7 +352,7 @@ Public Class vwAddressTypeByNameDataAdapter
         If Not fillDataParameters Is Nothing Then
             ' Uses the name last stored through SetFillParameters or by a caller. Throws
             ' ArgumentException when the parameters were never created.
-            Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
         Else
             Throw New System.ArgumentException
         End If
@@ -390,6 +390,7 @@ Public Class vwAddressTypeByNameDataAdapter
                     "  TM1.[AddressTypeName] = @strName"
         'ExecutePrivate
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[AddressTypeID]"
             ' With no rows to skip, a single TOP is enough.
             If startRow = 0 Then 'implemented new version of paging when we have startRow=0
                 scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[AddressTypeID], TM1.[AddressTypeName] FROM [xAddressTypes] TM1" & m_WhereString & "" & orderString & ""
@@ -407,8 +408,8 @@ Public Class vwAddressTypeByNameDataAdapter
                 ' The innermost TOP startRow list holds the rows to skip, the middle TOP maxRows
                 ' takes the next ones, and the outer query sorts them again. startRow 20 and
                 ' maxRows 10 return rows 21 to 30. The same orderString must appear in all three
-                ' places for the skipped and taken sets to line up. With an empty Order there is
-                ' no ORDER BY, so which rows TOP picks is not defined.
+                ' places for the skipped and taken sets to line up. With an empty Order it is
+                ' AddressTypeID, since without ORDER BY which rows TOP picks is not defined.
                 scmdbuf = "SELECT TM1.[AddressTypeID], TM1.[AddressTypeName] FROM [xAddressTypes] TM1 WHERE TM1.[AddressTypeID] IN ( SELECT TOP " & maxRows.ToString & " TM1.[AddressTypeID]  FROM [xAddressTypes] TM1" & m_WhereString & "" & sWhereSep & "TM1.[AddressTypeID] NOT IN ( SELECT TOP " & startRow.ToString & " TM1.[AddressTypeID]  FROM [xAddressTypes] TM1" & m_WhereString & "" & orderString & ")" & orderString & ")" & orderString & ""
             End If
         Else
@@ -531,8 +532,9 @@ Public Class vwAddressTypeByNameDataAdapter
         m_AddressTypeName = ""
         ' With no transaction set explicitly, the one in the thread's named data slot is used; it
         ' may still be Nothing.
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 #End Region
