@@ -8,12 +8,14 @@ Public Class vwAddressTypeByNameDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Public Overloads Property Transaction() As System.Data.IDbTransaction
         Get
             Return daCurrentTransaction
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -166,6 +168,7 @@ Public Class vwAddressTypeByNameDataReader
 
         ' Each Open builds a new DataStore and rebuilds the order strings, so changes to Order or
         ' Filter made after construction take effect here.
+        Me.Dispose()
         Me.init_reader()
         m_Closed = False
         connDefault = Me.dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -200,10 +203,10 @@ Public Class vwAddressTypeByNameDataReader
             ' The nested Finally blocks close the connection and dispose the store even when
             ' closing the reader throws.
             Try
-                Me.xAddressTypesSelect3.Close()
+                If Me.xAddressTypesSelect3 IsNot Nothing Then Me.xAddressTypesSelect3.Close()
             Finally
                 Try
-                    connDefault.Close() 'reader can disconnect the dataset and return connection to the pool
+                    If connDefault IsNot Nothing Then connDefault.Close() 'reader can disconnect the dataset and return connection to the pool
                 Finally
                     Me.Cleanup()
                 End Try
@@ -222,7 +225,7 @@ Public Class vwAddressTypeByNameDataReader
 #End Region
 
     Protected Sub Cleanup()
-        Me.dsDefault.Dispose()
+        If Me.dsDefault IsNot Nothing Then Me.dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()
@@ -234,8 +237,9 @@ Public Class vwAddressTypeByNameDataReader
 
         ' With no transaction set explicitly, the one stored in the thread's named data slot is
         ' used, so work on the same thread joins it; the result may still be Nothing.
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
