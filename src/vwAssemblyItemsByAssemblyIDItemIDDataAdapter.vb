@@ -22,6 +22,7 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
   Dim vwAssemblyItemsByAssemblyIDItemIDSet As vwAssemblyItemsByAssemblyIDItemIDDataSet
 
   Private daCurrentTransaction As System.Data.IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Private filterCondition As String
   Private filterString As String
   Private filterStringCond As String
@@ -41,6 +42,7 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
   End Get
   Set(ByVal Value As IDbTransaction)
     daCurrentTransaction = Value
+    daTransactionFromSlot = False
   End Set
   End Property
 
@@ -112,8 +114,8 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
   End Property
 
   Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-    Dim adt(dataSet.Tables.Count) As DataTable
-    dataSet.Tables.CopyTo(adt, dataSet.Tables.Count)
+    Dim adt(dataSet.Tables.Count - 1) As DataTable
+    dataSet.Tables.CopyTo(adt, 0)
     Return adt
   End Function
 
@@ -150,22 +152,21 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
 
 
   ''' <summary>
-  ''' Values are stored only on the call that creates the cache. Once the cache exists, later calls
-  ''' leave the stored keys unchanged.
+  ''' The cache is created when needed, and the keys are stored in it on every call.
   ''' </summary>
   Private Sub SetFillParameters(ByVal longAssemblyID As Long, ByVal longItemID As Long)
     If fillDataParameters Is Nothing Then
       GetFillParameters()
-      fillDataParameters(0).Value = longAssemblyID
-      fillDataParameters(1).Value = longItemID
     End If
+    fillDataParameters(0).Value = longAssemblyID
+    fillDataParameters(1).Value = longItemID
 
   End Sub
   
   ''' <summary>
   ''' Initialize resets AV8longAss and AV9longIte to 0, so the keys must be assigned after it and
   ''' before executePrivate. The order strings are rebuilt here, so changes to Order after
-  ''' construction take effect. Always returns 0, not the row count. Cleanup runs even when the
+  ''' construction take effect. Cleanup runs even when the
   ''' query fails.
   ''' </summary>
   Public Overridable Function Fill(ByVal dataSet As vwAssemblyItemsByAssemblyIDItemIDDataSet, ByVal longAssemblyID As Long, ByVal longItemID As Long) As Integer Implements IvwAssemblyItemsByAssemblyIDItemIDDataAdapter.Fill
@@ -179,12 +180,13 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
     AV9longIte = longItemID
     orderString = GetOrderString(Order, True)
     reverseOrderString = GetOrderString(Order, False)
+    Dim rowsBefore As Integer = dataSet.iAssemblyItems.Rows.Count
     Try
       executePrivate(0, -1)
     Finally
       Cleanup()
     End Try
-    Return 0
+    Return dataSet.iAssemblyItems.Rows.Count - rowsBefore
   End Function
 
   ''' <summary>
@@ -210,8 +212,7 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
   End Function
 
   ''' <summary>
-  ''' Counts every row matching both keys. Filter is not applied, so the count can exceed what a
-  ''' filtered Fill returns.
+  ''' Counts every row matching both keys and Filter.
   ''' </summary>
   Public Overridable Function GetRecordCount(ByVal longAssemblyID As Long, ByVal longItemID As Long) As Integer Implements IvwAssemblyItemsByAssemblyIDItemIDDataAdapter.GetRecordCount
     Dim GetRecordCountValue As Integer
@@ -229,8 +230,8 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
 
     ' The parameters are added ItemID first, AssemblyID second. SetParameter indexes 0 and 1
     ' depend on that order.
-    Dim countCondition As String = " WHERE ([ItemID] = @longItemID) AND ([AssemblyID] = @longAssemblyID)"
-    scmdbuf = "SELECT COUNT(*) FROM [iAssemblyItems]" & countCondition & "  "
+    Dim countCondition As String = " WHERE " & filterString & "  ([ItemID] = @longItemID) AND ([AssemblyID] = @longAssemblyID)"
+    scmdbuf = "SELECT COUNT(*) FROM [iAssemblyItems] TM1" & countCondition & "  "
     cmiAssemblyItemsSelect1 = connDefault.GetCommand(scmdbuf, False)
     If cmiAssemblyItemsSelect1.IDbCommand.Parameters.Count = 0 Then
       cmiAssemblyItemsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longItemID", System.Data.DbType.Int64))
@@ -262,7 +263,7 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
       vwAssemblyItemsByAssemblyIDItemIDSet = New vwAssemblyItemsByAssemblyIDItemIDDataSet
       Fill(vwAssemblyItemsByAssemblyIDItemIDSet)
       dataSet.Merge(vwAssemblyItemsByAssemblyIDItemIDSet)
-      Return 0
+      Return vwAssemblyItemsByAssemblyIDItemIDSet.iAssemblyItems.Rows.Count
     End If
   End Function
 
@@ -284,7 +285,7 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
   ''' </summary>
   Public Overridable Function Fill(ByVal dataSet As vwAssemblyItemsByAssemblyIDItemIDDataSet) As Integer Implements IvwAssemblyItemsByAssemblyIDItemIDDataAdapter.Fill
     If Not fillDataParameters Is Nothing Then
-      Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), Long.Parse(fillDataParameters(1).Value.ToString()))
+      Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), Long.Parse(fillDataParameters(1).Value.ToString()))
     Else
       Throw New System.ArgumentException()
     End If
@@ -402,8 +403,8 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
   End Class
 
   ''' <summary>
-  ''' Stores the raw condition and the derived text that executePrivate puts after WHERE. Setting it
-  ''' does not affect GetRecordCount.
+  ''' Stores the raw condition and the derived text that executePrivate and GetRecordCount put
+  ''' after WHERE.
   ''' </summary>
   Public Property Filter() As String Implements IvwAssemblyItemsByAssemblyIDItemIDDataAdapter.Filter
   Get
@@ -462,7 +463,7 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
 
   ''' <summary>
   ''' Resets per-call state. When no transaction was set explicitly, the one stored in the thread's
-  ''' named data slot is used. It then stays on this instance for later calls.
+  ''' named data slot is used.
   ''' </summary>
   Private Sub Initialize()
     resourceManager = Deklarit.Utils.ResourceManager.Instance
@@ -487,8 +488,9 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
     m_AssemblyID = 0
 
 
-    If Transaction Is Nothing Then
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
       Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+      daTransactionFromSlot = True
     End If
   End Sub
 
