@@ -16,6 +16,7 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataReader
 Implements IDisposable
 
 Private daCurrentTransaction As System.Data.IDbTransaction
+Private daTransactionFromSlot As Boolean
 Private filterCondition As String
 Private filterString As String
 Private filterStringCond As String
@@ -36,6 +37,7 @@ End Get
 
 Set(ByVal Value As IDbTransaction)
   daCurrentTransaction = Value
+  daTransactionFromSlot = False
 End Set
 End Property
 
@@ -51,6 +53,9 @@ Private Sub init_reader()
 End Sub
 
 Public Function Open(ByVal longAssemblyID As Long, ByVal longItemID As Long) As IDataReader
+  Dispose()
+  iAssemblyItemsSelect3 = Nothing
+  connDefault = Nothing
   init_reader()
   m_Closed = False
   connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -81,10 +86,10 @@ Public Sub Dispose() Implements IDisposable.Dispose
 If Not m_Disposed Then
   m_Disposed = True
   Try
-    iAssemblyItemsSelect3.Close()
+    If Not iAssemblyItemsSelect3 Is Nothing Then iAssemblyItemsSelect3.Close()
   Finally
     Try
-      connDefault.Close()
+      If Not connDefault Is Nothing Then connDefault.Close()
     Finally
         Cleanup()
     End Try
@@ -197,15 +202,16 @@ Private Sub Initialize()
   scmdbuf = ""
   m_WhereString = ""
 
-  If Transaction Is Nothing Then
+  If Transaction Is Nothing OrElse daTransactionFromSlot Then
     Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+    daTransactionFromSlot = True
   End If
 End Sub
 
 
 Private dsDefault As DataStore
 Protected Sub Cleanup()
-  dsDefault.Dispose()
+  If Not dsDefault Is Nothing Then dsDefault.Dispose()
 End Sub
 Private connDefault As ReadWriteConnection
 Private cmiAssemblyItemsSelect3 As ReadWriteCommand
