@@ -35,6 +35,7 @@ Public Class vwAssemblyKitItemDataAdapter
 #Region " Private member variables and initialization "
     Private vwAssemblyKitItemSet As vwAssemblyKitItemDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -85,6 +86,7 @@ Public Class vwAssemblyKitItemDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 #End Region 'Methods to get and set transaction
@@ -149,8 +151,8 @@ Public Class vwAssemblyKitItemDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim dataTables(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+        Dim dataTables(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(dataTables, 0)
         Return dataTables
     End Function
 
@@ -184,12 +186,13 @@ Public Class vwAssemblyKitItemDataAdapter
         AV8longAss = longAssemblyKitID
         orderString = vwAssemblyKitItemDataAdapter.GetOrderString(Order, True)
         reverseOrderString = vwAssemblyKitItemDataAdapter.GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iAssemblyKitItem.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iAssemblyKitItem.Rows.Count - rowsBefore
     End Function
     Public Overridable Function FillPage(ByVal dataSet As vwAssemblyKitItemDataSet, ByVal longAssemblyKitID As Long, ByVal startRow As Integer, ByVal maxRows As Integer) As Int32 Implements IvwAssemblyKitItemDataAdapter.FillPage
         Initialize()
@@ -219,8 +222,8 @@ Public Class vwAssemblyKitItemDataAdapter
 
     Private Function GetInternalRecordCount(ByVal longAssemblyKitID As Long) As Int32
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim jtcmdbuf As String = " WHERE T1.[AssemblyKitID] = @longAssemblyKitID"
-        scmdbuf = "SELECT COUNT(*) FROM ([iAssemblyKitItem] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID])" & jtcmdbuf & "  "
+        Dim jtcmdbuf As String = " WHERE " + Me.filterString + "  TM1.[AssemblyKitID] = @longAssemblyKitID"
+        scmdbuf = "SELECT COUNT(*) FROM ([iAssemblyKitItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & jtcmdbuf & "  "
         cmiAssemblyKitItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiAssemblyKitItemSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiAssemblyKitItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longAssemblyKitID", DbType.Int64))
@@ -238,19 +241,19 @@ Public Class vwAssemblyKitItemDataAdapter
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IvwAssemblyKitItemDataAdapter.Fill
-        vwAssemblyKitItemSet = dataSet
+        vwAssemblyKitItemSet = TryCast(dataSet, vwAssemblyKitItemDataSet)
         If Not vwAssemblyKitItemSet Is Nothing Then
             Return Fill(vwAssemblyKitItemSet)
         Else
             vwAssemblyKitItemSet = New vwAssemblyKitItemDataSet
             Fill(vwAssemblyKitItemSet)
             dataSet.Merge(vwAssemblyKitItemSet)
-            Return 0
+            Return vwAssemblyKitItemSet.iAssemblyKitItem.Rows.Count
         End If
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwAssemblyKitItemDataAdapter.FillPage
-        vwAssemblyKitItemSet = dataSet
+        vwAssemblyKitItemSet = TryCast(dataSet, vwAssemblyKitItemDataSet)
         If Not vwAssemblyKitItemSet Is Nothing Then
             Return FillPage(vwAssemblyKitItemSet, startRow, maxRows)
         Else
@@ -263,7 +266,7 @@ Public Class vwAssemblyKitItemDataAdapter
 
     Public Overridable Function Fill(ByVal dataSet As vwAssemblyKitItemDataSet) As Integer Implements IvwAssemblyKitItemDataAdapter.Fill
         If Not Me.fillDataParameters Is Nothing Then
-            Fill(dataSet, Int64.Parse(Me.fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Int64.Parse(Me.fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException
         End If
@@ -283,6 +286,7 @@ Public Class vwAssemblyKitItemDataAdapter
         Dim RecordCount As Integer
         m_WhereString = " WHERE " + Me.filterString + "  TM1.[AssemblyKitID] = @longAssemblyKitID"
         If maxRows >= 0 Then
+            If Me.orderString = "" Then Me.orderString = " ORDER BY TM1.[AssemblyKitItemID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[AssemblyKitItemID], TM1.[AssemblyKitID], TM1.[ItemID], T2.[ItemNo], TM1.[AssemblyKitItemQuantity] FROM ([iAssemblyKitItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & m_WhereString & "" & Me.orderString & ""
             Else
@@ -388,8 +392,9 @@ Public Class vwAssemblyKitItemDataAdapter
         m_ItemNo = ""
         m__AssemblyKitItemQuantityIsNull = False
         m_AssemblyKitItemQuantity = 0
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 #End Region 'Method to initialize member variables
