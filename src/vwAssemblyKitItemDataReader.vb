@@ -32,6 +32,7 @@ Public Class vwAssemblyKitItemDataReader
 
 #Region " Private member variables and initialization "
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -66,6 +67,7 @@ Public Class vwAssemblyKitItemDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 #End Region 'Methods to get and set transaction
@@ -81,6 +83,7 @@ Public Class vwAssemblyKitItemDataReader
 
 #Region " Open Database "
     Public Function Open(ByVal longAssemblyKitID As Int64) As IDataReader
+        If dsDefault IsNot Nothing Then Dispose()
         init_reader()
         m_Closed = False
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -103,10 +106,10 @@ Public Class vwAssemblyKitItemDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iAssemblyKitItemSelect3.Close()
+                If iAssemblyKitItemSelect3 IsNot Nothing Then iAssemblyKitItemSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -181,7 +184,7 @@ Public Class vwAssemblyKitItemDataReader
 
 #Region " Method to cleanup resources "
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 #End Region 'Method to cleanup resources
 
@@ -191,8 +194,9 @@ Public Class vwAssemblyKitItemDataReader
         m_Closed = False
         scmdbuf = ""
         m_WhereString = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 #End Region 'Method to initialize member variables
