@@ -15,6 +15,7 @@ Public Class vwCategoryByNameDataAdapter
     Implements IDataAdapter, IvwCategoryByNameDataAdapter
     Private vwCategoryByNameSet As vwCategoryByNameDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -54,8 +55,8 @@ Public Class vwCategoryByNameDataAdapter
 
     Public Sub New()
         Init_order_Icategory()
-        ' Order is still empty here, so both strings come out as "" and queries carry no ORDER BY
-        ' until sort columns are added.
+        ' Order is still empty here, so both strings come out as "" and Fill's query carries no
+        ' ORDER BY until sort columns are added. Pages then follow CategoryID.
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
     End Sub
@@ -70,6 +71,7 @@ Public Class vwCategoryByNameDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -155,8 +157,8 @@ Public Class vwCategoryByNameDataAdapter
     ''' Returns an array holding the tables of the data set.
     ''' </summary>
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim Tb(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(Tb, dataSet.Tables.Count)
+        Dim Tb(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(Tb, 0)
         Return Tb
     End Function
 
@@ -194,8 +196,8 @@ Public Class vwCategoryByNameDataAdapter
     Private Sub SetFillParameters(ByVal strName As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strName
         End If
+        fillDataParameters(0).Value = strName
     End Sub
 
     ''' <summary>
@@ -219,6 +221,7 @@ Public Class vwCategoryByNameDataAdapter
         ' Rebuilt on every call so that changes made to Order after construction take effect.
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iCategory.Rows.Count
         Try
             ' A maxRows of -1 selects the unpaged query and lets the read loop run to the end.
             executePrivate(0, -1)
@@ -226,8 +229,7 @@ Public Class vwCategoryByNameDataAdapter
             ' Runs even when the query throws, so the data store is always released.
             Cleanup()
         End Try
-        ' Always 0, not the number of rows filled.
-        Return 0
+        Return dataSet.iCategory.Rows.Count - rowsBefore
     End Function
 
 
@@ -286,10 +288,9 @@ Public Class vwCategoryByNameDataAdapter
     ''' <exclude />
     Private Function GetInternalRecordCount(ByVal strName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        ' Only the description match is counted. Filter is not part of this WHERE.
-        Dim sFromWhere As String = " WHERE [CategoryDescription] = @strName"
+        Dim sFromWhere As String = " WHERE " + filterString + "  [CategoryDescription] = @strName"
 
-        scmdbuf = "SELECT COUNT(*) FROM [iCategory]" + sFromWhere + "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iCategory] TM1" + sFromWhere + "  "
         cmiCategorySelect1 = connDefault.GetCommand(scmdbuf, False)
 
         ' Creates parameters in the command objects
@@ -339,7 +340,7 @@ Public Class vwCategoryByNameDataAdapter
             Fill(vwCategoryByNameSet)
             dataSet.Merge(vwCategoryByNameSet)
         End If
-        Return 0
+        Return vwCategoryByNameSet.iCategory.Rows.Count
     End Function
 
     ''' <summary>
@@ -373,7 +374,7 @@ Public Class vwCategoryByNameDataAdapter
         ' Without earlier parameters there is no name to search for, so this throws
         ' ArgumentException.
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
         Else
             Throw New ArgumentException
         End If
@@ -400,6 +401,7 @@ Public Class vwCategoryByNameDataAdapter
         m_WhereString = " WHERE " + filterString + "  TM1.[CategoryDescription] = @strName"
         ' A negative maxRows means all rows. A maxRows of 0 with startRow 0 yields TOP 0.
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[CategoryID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[CategoryID], TM1.[CategoryDescription] FROM [iCategory] TM1" + m_WhereString + "" + orderString + ""
             Else
@@ -421,8 +423,8 @@ Public Class vwCategoryByNameDataAdapter
                 ' The innermost TOP startRow IDs are excluded, the next TOP maxRows IDs are taken,
                 ' and the outer query sorts them. Example: startRow 20 and maxRows 10 skip 20 IDs
                 ' and return the next 10. This depends on CategoryID being unique and on the same
-                ' orderString at all three levels. With an empty Order the TOP sets follow no
-                ' defined order.
+                ' orderString at all three levels. With an empty Order that is CategoryID, since
+                ' the TOP sets would otherwise follow no defined order.
                 scmdbuf = "SELECT TM1.[CategoryID], TM1.[CategoryDescription] FROM [iCategory] TM1 WHERE TM1.[CategoryID] IN ( SELECT TOP " + maxRows.ToString() + " TM1.[CategoryID]  FROM [iCategory] TM1" + m_WhereString + "" + sWhereSep + "TM1.[CategoryID] NOT IN ( SELECT TOP " + startRow.ToString() + " TM1.[CategoryID]  FROM [iCategory] TM1" + m_WhereString + "" + orderString + ")" + orderString + ")" + orderString + ""
             End If
         Else
@@ -572,10 +574,10 @@ Public Class vwCategoryByNameDataAdapter
         'If a transaction is not specified. Try to see if one
         'was started outside this code using the Enterprise Services 
         'transaction handler.
-        If Transaction Is Nothing Then
-            ' Only read when no transaction is set. Because it is stored in Transaction, later
-            ' calls keep using it.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            ' Only read when no transaction is set explicitly.
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
 
     End Sub
