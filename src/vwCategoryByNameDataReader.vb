@@ -14,10 +14,11 @@ Imports Deklarit.Exceptions
 Public Class vwCategoryByNameDataReader
     Implements IDisposable
     ''' <summary>
-    ''' Holds the state of a single open reader. A second Open on the same instance replaces the
-    ''' command, reader and data store.
+    ''' Holds the state of a single open reader. A second Open on the same instance releases the
+    ''' reader and data store of the first before replacing them.
     ''' </summary>
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -64,6 +65,7 @@ Public Class vwCategoryByNameDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -77,6 +79,7 @@ Public Class vwCategoryByNameDataReader
     ''' </remarks>
     Public Function Open(ByVal strName As String) As IDataReader
         ' Retrieval of the data store information
+        If dsDefault IsNot Nothing Then Dispose()
         init_reader()
         ' Initialization of the data store
         m_Closed = False
@@ -121,10 +124,10 @@ Public Class vwCategoryByNameDataReader
         ' Nested Finally blocks let the connection close and the data store be released even if
         ' closing the reader throws.
         Try
-            iCategorySelect3.Close()
+            If iCategorySelect3 IsNot Nothing Then iCategorySelect3.Close()
         Finally
             Try
-                connDefault.Close()
+                If connDefault IsNot Nothing Then connDefault.Close()
             Finally
                 Cleanup()
             End Try
@@ -234,7 +237,7 @@ Public Class vwCategoryByNameDataReader
 
     ''' <exclude /> 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     ''' <exclude /> 
@@ -249,10 +252,10 @@ Public Class vwCategoryByNameDataReader
         'If a transaction is not specified. Try to see if one
         'was started outside this code using the Enterprise Services 
         'transaction handler.
-        If Transaction Is Nothing Then
-            ' Only read when no transaction is set. Because it is stored in Transaction, it stays
-            ' for later Opens.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            ' Only read when no transaction is set explicitly.
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class
