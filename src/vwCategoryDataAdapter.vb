@@ -13,6 +13,7 @@ Public Class vwCategoryDataAdapter
 
     Private vwCategorySet As vwCategoryDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -63,6 +64,7 @@ Public Class vwCategoryDataAdapter
 
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -124,8 +126,8 @@ Public Class vwCategoryDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim result(dataSet.Tables.Count) As System.Data.DataTable
-        dataSet.Tables.CopyTo(result, dataSet.Tables.Count)
+        Dim result(dataSet.Tables.Count - 1) As System.Data.DataTable
+        dataSet.Tables.CopyTo(result, 0)
         Return result
     End Function
 
@@ -152,7 +154,7 @@ Public Class vwCategoryDataAdapter
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer _
      Implements System.Data.IDataAdapter.Fill, IvwCategoryDataAdapter.Fill
 
-        vwCategorySet = CType(dataSet, vwCategoryDataSet)
+        vwCategorySet = TryCast(dataSet, vwCategoryDataSet)
         If vwCategorySet IsNot Nothing Then
             Return Fill(vwCategorySet)
         End If
@@ -160,13 +162,13 @@ Public Class vwCategoryDataAdapter
         vwCategorySet = New vwCategoryDataSet
         Fill(vwCategorySet)
         dataSet.Merge(vwCategorySet)
-        Return 0
+        Return vwCategorySet.iCategory.Rows.Count
     End Function 'Fill
 
     Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer _
     Implements IvwCategoryDataAdapter.FillPage
 
-        vwCategorySet = CType(dataSet, vwCategoryDataSet)
+        vwCategorySet = TryCast(dataSet, vwCategoryDataSet)
 
         If vwCategorySet IsNot Nothing Then
             Return FillPage(vwCategorySet, startRow, maxRows)
@@ -187,12 +189,13 @@ Public Class vwCategoryDataAdapter
         rowiCategory = vwCategorySet.iCategory.NewiCategoryRow
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = vwCategorySet.iCategory.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return vwCategorySet.iCategory.Rows.Count - rowsBefore
     End Function 'Fill
 
 
@@ -225,7 +228,7 @@ Public Class vwCategoryDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         Dim sGroupString As String
         sGroupString = ""
-        scmdbuf = "SELECT COUNT(*) FROM [iCategory]" + sGroupString + "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iCategory] TM1" + filterString + sGroupString + "  "
         cmiCategorySelect1 = connDefault.GetCommand(scmdbuf, False)
         cmiCategorySelect1.ErrorMask = cmiCategorySelect1.ErrorMask Or ErrorMask.RowNotFound
         iCategorySelect1 = cmiCategorySelect1.FetchData()
@@ -246,6 +249,7 @@ Public Class vwCategoryDataAdapter
         m_WhereString = "" + filterString + "  "
 
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[CategoryID]"
             ' User selected paging
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[CategoryID], TM1.[CategoryDescription] FROM [iCategory] TM1" + m_WhereString + "" + orderString + ""
@@ -376,8 +380,9 @@ Public Class vwCategoryDataAdapter
         m__CategoryDescriptionIsNull = False
         m_CategoryDescription = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
