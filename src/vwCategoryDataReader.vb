@@ -9,6 +9,7 @@ Public Class vwCategoryDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -33,6 +34,7 @@ Public Class vwCategoryDataReader
     End Sub
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
@@ -54,6 +56,7 @@ Public Class vwCategoryDataReader
 
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -77,12 +80,12 @@ Public Class vwCategoryDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iCategorySelect3.Close()
+                If Not iCategorySelect3 Is Nothing Then iCategorySelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
-                    Cleanup()
+                    If Not dsDefault Is Nothing Then Cleanup()
                 End Try
             End Try
 
@@ -172,8 +175,9 @@ Public Class vwCategoryDataReader
         scmdbuf = ""
         m_WhereString = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
