@@ -52,6 +52,7 @@ Public Class vwCommsAssetDataAdapter
 
 
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	Public Property Transaction() As System.Data.IDbTransaction
 		Get
@@ -59,6 +60,7 @@ Public Class vwCommsAssetDataAdapter
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -203,8 +205,8 @@ Public Class vwCommsAssetDataAdapter
 
 
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-		Dim listTables(dataSet.Tables.Count) As DataTable
-		dataSet.Tables.CopyTo(listTables, dataSet.Tables.Count)
+		Dim listTables(dataSet.Tables.Count - 1) As DataTable
+		dataSet.Tables.CopyTo(listTables, 0)
 		Return listTables
 	End Function
 
@@ -265,12 +267,13 @@ Public Class vwCommsAssetDataAdapter
 		Me.orderString = GetOrderString(Me.Order, True)
 		Me.reverseOrderString = GetOrderString(Me.Order, False)
 
+		Dim rowsBefore As Integer = dataSet.eaAsset.Rows.Count
 		Try
 			executePrivate(0, -1)
 		Finally
 			Cleanup()
 		End Try
-		Return 0
+		Return dataSet.eaAsset.Rows.Count - rowsBefore
 	End Function
 
 
@@ -314,8 +317,8 @@ Public Class vwCommsAssetDataAdapter
 
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-		Dim strWhere As String = " WHERE (T2.[LocationName] like '%' + @strLocationCode + '%') AND (T3.[SiteName] like '%' + @strSiteCode + '%') AND (T4.[DepartmentCode] like '%' + @strDepartmentCode + '%') AND (T5.[AssetTypeName] like '%' + @strAssetTypeCode + '%')"
-		scmdbuf = "SELECT COUNT(*) FROM (((([eaAsset] T1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = T1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = T1.[DepartmentID]) INNER JOIN [eaAssetType] T5 ON T5.[AssetTypeID] = T1.[AssetTypeID])" & strWhere & "  "
+		Dim strWhere As String = " WHERE " & filterString & "  (T2.[LocationName] like '%' + @strLocationCode + '%') AND (T3.[SiteName] like '%' + @strSiteCode + '%') AND (T4.[DepartmentCode] like '%' + @strDepartmentCode + '%') AND (T5.[AssetTypeName] like '%' + @strAssetTypeCode + '%')"
+		scmdbuf = "SELECT COUNT(*) FROM (((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = TM1.[DepartmentID]) INNER JOIN [eaAssetType] T5 ON T5.[AssetTypeID] = TM1.[AssetTypeID])" & strWhere & "  "
 
 		cmeaAssetSelect1 = connDefault.GetCommand(scmdbuf, False)
 		If (cmeaAssetSelect1.IDbCommand.Parameters.Count = 0) Then
@@ -350,19 +353,19 @@ Public Class vwCommsAssetDataAdapter
 
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwCommsAssetDataAdapter.Fill
-		Me.vwCommsAssetSet = dataSet
+		Me.vwCommsAssetSet = TryCast(dataSet, vwCommsAssetDataSet)
 		If (Not Me.vwCommsAssetSet Is Nothing) Then
 			Return Fill(Me.vwCommsAssetSet)
 		Else
 			Me.vwCommsAssetSet = New vwCommsAssetDataSet()
 			Fill(Me.vwCommsAssetSet)
 			dataSet.Merge(Me.vwCommsAssetSet)
-			Return 0
+			Return vwCommsAssetSet.eaAsset.Rows.Count
 		End If
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCommsAssetDataAdapter.FillPage
-		Me.vwCommsAssetSet = dataSet
+		Me.vwCommsAssetSet = TryCast(dataSet, vwCommsAssetDataSet)
 		If (Not Me.vwCommsAssetSet Is Nothing) Then
 			Return FillPage(Me.vwCommsAssetSet, startRow, maxRows)
 		Else
@@ -376,7 +379,7 @@ Public Class vwCommsAssetDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As vwCommsAssetDataSet) As Integer Implements IvwCommsAssetDataAdapter.Fill
 		If (Not fillDataParameters Is Nothing) Then
-			Fill(dataSet, fillDataParameters(0).Value.ToString, fillDataParameters(1).Value.ToString, fillDataParameters(2).Value.ToString, fillDataParameters(3).Value.ToString)
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString, fillDataParameters(1).Value.ToString, fillDataParameters(2).Value.ToString, fillDataParameters(3).Value.ToString)
 		Else
 			Throw New ArgumentException()
 		End If
@@ -400,6 +403,7 @@ Public Class vwCommsAssetDataAdapter
 
 
 		If (maxRows >= 0) Then
+			If Me.orderString = "" Then Me.orderString = " ORDER BY TM1.[AssetID]"
 			If (startRow = 0) Then
 				scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[AssetID], T2.[LocationName], T3.[SiteName], T5.[AssetTypeName], T5.[AssetTypeDescription], TM1.[AssetSerialNo], TM1.[AssetNo], T4.[DepartmentCode], TM1.[LocationID], T2.[SiteID], TM1.[DepartmentID], TM1.[AssetTypeID] FROM (((([eaAsset] TM1 INNER JOIN [eaLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [eaSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [xDepartment] T4 ON T4.[DepartmentID] = TM1.[DepartmentID]) INNER JOIN [eaAssetType] T5 ON T5.[AssetTypeID] = TM1.[AssetTypeID])" & m_WhereString & "" & Me.orderString & ""
 			Else
@@ -560,8 +564,9 @@ Public Class vwCommsAssetDataAdapter
 		m__AssetTypeIDIsNull = False
 		m_AssetTypeID = 0
 
-		If (Me.Transaction Is Nothing) Then
+		If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 
