@@ -29,7 +29,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
     Implements IDataAdapter, IvwCompanyByCompanyNameCompanyTypeDataAdapter
 
     ''' <summary>
-    ''' Order starts empty, so no ORDER BY is produced until entries are added. Fill and FillPage
+    ''' Order starts empty, so Fill produces no ORDER BY until entries are added. Fill and FillPage
     ''' recompute both order strings, so later changes to Order take effect.
     ''' </summary>
     Public Sub New()
@@ -95,8 +95,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
 
     ''' <summary>
     ''' Initialize clears AV8strName and AV9strType to "", so they must be assigned after it and
-    ''' before executePrivate. A maxRows of -1 means no paging. The return value is always 0, not
-    ''' the number of rows loaded.
+    ''' before executePrivate. A maxRows of -1 means no paging.
     ''' </summary>
     Public Overloads Function Fill(ByVal dataSet As vwCompanyByCompanyNameCompanyTypeDataSet,  strName As String, strType As String) As Integer Implements IvwCompanyByCompanyNameCompanyTypeDataAdapter.Fill
 
@@ -114,6 +113,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
         
         Me.orderString = Me.GetOrderString(Me.Order, True)
         Me.reverseOrderString = Me.GetOrderString(Me.Order, False)
+        Dim rowsBefore As Integer = dataSet.xCompanies.Rows.Count
             Try
             Call Me.executePrivate(0, -1)
         Finally
@@ -121,7 +121,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
             Call Cleanup()
         End Try
 
-        Return (0)
+        Return (dataSet.xCompanies.Rows.Count - rowsBefore)
     End Function ' Fill
 
     ''' <summary>
@@ -177,8 +177,8 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         Dim sWhereString As String
-        sWhereString = " WHERE (T1.[CompanyIsActive] = 1) AND (T1.[CompanyName] = @strName) AND (T2.[CompanyTypeName] = @strType)"
-              scmdbuf = "SELECT COUNT(*) FROM ([xCompanies] T1 INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = T1.[CompanyTypeID])" & sWhereString & "  "
+        sWhereString = " WHERE " + Me.filterString + "  (TM1.[CompanyIsActive] = 1) AND (TM1.[CompanyName] = @strName) AND (T2.[CompanyTypeName] = @strType)"
+              scmdbuf = "SELECT COUNT(*) FROM ([xCompanies] TM1 INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = TM1.[CompanyTypeID])" & sWhereString & "  "
         cmxCompaniesSelect1 = connDefault.GetCommand(scmdbuf, False)
 
         ' Add parameter descriptors
@@ -223,7 +223,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
             vwCompanyByCompanyNameCompanyTypeSet = New vwCompanyByCompanyNameCompanyTypeDataSet
             Me.Fill(vwCompanyByCompanyNameCompanyTypeSet)
             dataSet.Merge(vwCompanyByCompanyNameCompanyTypeSet)
-            Return (0)
+            Return (vwCompanyByCompanyNameCompanyTypeSet.xCompanies.Rows.Count)
         End If
     End Function
 
@@ -265,6 +265,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
 
         ' Build (page) SELECT statement
         If (Not (maxRows < 0)) Then
+            If Me.orderString = "" Then Me.orderString = " ORDER BY TM1.[CompanyID]"
             If (startRow = 0) Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[CompanyID], TM1.[CompanyTypeID], TM1.[CompanyIsActive], T2.[CompanyTypeName], TM1.[CompanyName] FROM ([xCompanies] TM1 INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = TM1.[CompanyTypeID])" & m_WhereString & "" & Me.orderString & ""
             Else
@@ -290,8 +291,8 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
 
                 ' Skips the first startRow CompanyIDs and then takes the next maxRows IDs. This
                 ' depends on CompanyID being unique and on each TOP subquery seeing the same
-                ' ordering. With an empty Order the subqueries have no ORDER BY, and SQL Server
-                ' does not fix which rows TOP picks.
+                ' ordering. With an empty Order that is CompanyID, since without ORDER BY SQL
+                ' Server does not fix which rows TOP picks.
                 scmdbuf = "SELECT TM1.[CompanyID], TM1.[CompanyTypeID], TM1.[CompanyIsActive], T2.[CompanyTypeName], TM1.[CompanyName] FROM ([xCompanies] TM1 INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = TM1.[CompanyTypeID]) WHERE TM1.[CompanyID] IN ( SELECT TOP " & maxRows.ToString() & " TM1.[CompanyID]  FROM ([xCompanies] TM1 INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = TM1.[CompanyTypeID])" & m_WhereString & "" & sWhereSep & "TM1.[CompanyID] NOT IN ( SELECT TOP " & startRow.ToString() & " TM1.[CompanyID]  FROM ([xCompanies] TM1 INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = TM1.[CompanyTypeID])" & m_WhereString & "" & Me.orderString & ")" & Me.orderString & ")" & Me.orderString & ""
             End If
         Else
@@ -359,6 +360,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -425,6 +427,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
     End Property
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 #Region "Filter Implementation"
     Dim filterCondition As String
     Dim filterString As String
@@ -574,8 +577,9 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataAdapter
 
         ' A transaction set explicitly takes precedence. Otherwise the one stored in the thread's
         ' named data slot is used, which may be Nothing.
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
