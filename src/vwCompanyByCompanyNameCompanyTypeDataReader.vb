@@ -144,6 +144,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataReader
     ''' Clears m_Disposed, so an instance can be opened again after Dispose.
     ''' </summary>
     Private Sub init_reader()
+        Dispose()
         Initialize()
         Me.orderString = Me.GetOrderString(Me.Order, True)
         Me.reverseOrderString = Me.GetOrderString(Me.Order, False)
@@ -161,10 +162,10 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataReader
         If Not (m_Disposed) Then
             m_Disposed = True
             Try
-                xCompaniesSelect3.Close()
+                If xCompaniesSelect3 IsNot Nothing Then xCompaniesSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -185,6 +186,7 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -217,10 +219,11 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataReader
 #Region "Local Private Variables"
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 #End Region
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
     End Sub
 
@@ -234,8 +237,9 @@ Public Class vwCompanyByCompanyNameCompanyTypeDataReader
 
         ' A transaction set explicitly takes precedence over the one stored in the thread's named
         ' data slot.
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
