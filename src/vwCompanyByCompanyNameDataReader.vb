@@ -17,6 +17,7 @@ Public Class vwCompanyByCompanyNameDataReader
     ''' Variables and properties implemented to allow grouping of Data Access operations in Transactions.
     '''</summary>
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     ''' <summary>
     ''' When left Nothing, Open fills this from the current thread's transaction slot, so the
     ''' reader joins a transaction already open on this thread.
@@ -27,6 +28,7 @@ Public Class vwCompanyByCompanyNameDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -78,6 +80,11 @@ Public Class vwCompanyByCompanyNameDataReader
     End Sub
 
     Private Sub init_reader()
+        If Not m_Disposed AndAlso dsDefault IsNot Nothing Then
+            Dispose()
+        End If
+        xCompaniesSelect3 = Nothing
+        connDefault = Nothing
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
@@ -123,10 +130,14 @@ Public Class vwCompanyByCompanyNameDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                xCompaniesSelect3.Close()
+                If xCompaniesSelect3 IsNot Nothing Then
+                    xCompaniesSelect3.Close()
+                End If
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then
+                        connDefault.Close()
+                    End If
                 Finally
                     Cleanup()
                 End Try
@@ -188,7 +199,9 @@ Public Class vwCompanyByCompanyNameDataReader
     End Function
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then
+            dsDefault.Dispose()
+        End If
     End Sub
 
     Private Sub Initialize()
@@ -198,10 +211,11 @@ Public Class vwCompanyByCompanyNameDataReader
         m_WhereString = ""
 
         'Set Transaction to the current thread Transation that the Post Handler may have started
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' If the slot is empty, Transaction stays Nothing. If the slot holds something
             ' that is not an IDbTransaction, CType throws InvalidCastException.
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
