@@ -19,6 +19,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
     ' This is used if Visual Studio is unable to properly determine the Transaction to
     ' associate with this DataAdapter.
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
 #Region "Filter and Order Declarations"
     ' Filter specified as a string
@@ -91,8 +92,8 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
 #End Region
 
     ''' <summary>
-    ''' Order starts empty, so both order strings start as "" and queries have no ORDER BY until
-    ''' Order is filled.
+    ''' Order starts empty, so both order strings start as "" and Fill's query has no ORDER BY
+    ''' until Order is filled. Pages then follow CompanyID.
     ''' </summary>
     Public Sub New()
         dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -111,6 +112,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 #End Region
@@ -185,8 +187,8 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim dataTables(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+        Dim dataTables(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(dataTables, 0)
         Return dataTables
     End Function
 
@@ -217,8 +219,8 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
     Private Sub SetFillParameters(ByVal strCompanyTypeName As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strCompanyTypeName
         End If
+        fillDataParameters(0).Value = strCompanyTypeName
     End Sub
 
 #End Region
@@ -242,6 +244,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.xCompanies.Rows.Count
         Try
             ' startRow 0 with maxRows -1 selects the unpaged query; -1 never equals the row
             ' counter, so the read loop runs to the end.
@@ -250,7 +253,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
             ' Cleanup disposes the data store even when the query throws.
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xCompanies.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -279,7 +282,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
     End Function
 
     ''' <summary>
-    ''' The count uses only the search text and the active flag; Filter and Order take no part.
+    ''' The count uses Filter, the search text and the active flag; Order takes no part.
     ''' </summary>
     Public Overridable Function GetRecordCount(ByVal strCompanyTypeName As String) As Integer Implements IvwCompanyByCompanyTypeDataSetDataAdapter.GetRecordCount
 
@@ -298,13 +301,12 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
         ' The search text matches anywhere in CompanyTypeName, and only active companies are
-        ' counted. This query uses alias T1, while Filter text is joined only into the TM1
-        ' queries.
-        Dim sFilterWhere As String = " WHERE (T2.[CompanyTypeName] like '%' + @strCompanyTypeName + '%') AND (T1.[CompanyIsActive] = 1)"
+        ' counted. Filter text is joined in as in the TM1 queries.
+        Dim sFilterWhere As String = " WHERE " & filterString & "  (T2.[CompanyTypeName] like '%' + @strCompanyTypeName + '%') AND (TM1.[CompanyIsActive] = 1)"
 
         scmdbuf = "SELECT COUNT(*) " & _
-            "FROM ([xCompanies] T1 " & _
-            "INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = T1.[CompanyTypeID])" & sFilterWhere & "  "
+            "FROM ([xCompanies] TM1 " & _
+            "INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = TM1.[CompanyTypeID])" & sFilterWhere & "  "
         cmxCompaniesSelect1 = connDefault.GetCommand(scmdbuf, False)
         ' The parameter is added only when the command has none, so a command returned with its
         ' parameter in place does not get a second one.
@@ -336,14 +338,14 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
     ''' already held in the fill parameters.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer
-        vwCompanyByCompanyTypeDataSetSet = CType(dataSet, vwCompanyByCompanyTypeDataSetDataSet)
+        vwCompanyByCompanyTypeDataSetSet = TryCast(dataSet, vwCompanyByCompanyTypeDataSetDataSet)
         If Not vwCompanyByCompanyTypeDataSetSet Is Nothing Then
             Return Fill(vwCompanyByCompanyTypeDataSetSet)
         Else
             vwCompanyByCompanyTypeDataSetSet = New vwCompanyByCompanyTypeDataSetDataSet()
             Fill(vwCompanyByCompanyTypeDataSetSet)
             dataSet.Merge(vwCompanyByCompanyTypeDataSetSet)
-            Return 0
+            Return vwCompanyByCompanyTypeDataSetSet.xCompanies.Rows.Count
         End If
     End Function
     Private Function fill1(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill
@@ -354,7 +356,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCompanyByCompanyTypeDataSetDataAdapter.FillPage
-        vwCompanyByCompanyTypeDataSetSet = CType(dataSet, vwCompanyByCompanyTypeDataSetDataSet)
+        vwCompanyByCompanyTypeDataSetSet = TryCast(dataSet, vwCompanyByCompanyTypeDataSetDataSet)
         If Not vwCompanyByCompanyTypeDataSetSet Is Nothing Then
             Return FillPage(vwCompanyByCompanyTypeDataSetSet, startRow, maxRows)
         Else
@@ -371,7 +373,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As vwCompanyByCompanyTypeDataSetDataSet) As Integer Implements IvwCompanyByCompanyTypeDataSetDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If
@@ -399,6 +401,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
         m_WhereString = " WHERE " & filterString & "  (T2.[CompanyTypeName] like '%' + @strCompanyTypeName + '%') AND (TM1.[CompanyIsActive] = 1)"
 
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[CompanyID]"
             'use maxRows only
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[CompanyID], T2.[CompanyTypeName], TM1.[CompanyName], TM1.[CompanyIsActive], TM1.[CompanyTypeID] " & _
@@ -414,7 +417,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
                 Else
                     sWhereSep = " AND "
                 End If
-                ' Counted for the same search text but, unlike the page query, without Filter.
+                ' Counted for the same search text and Filter as the page query.
                 countRecords = GetInternalRecordCount(AV8strComp)
 
                 'TopRowCount is min between remaining records number and page size
@@ -430,7 +433,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
                 ' the next maxRows IDs not among them, and the outer query returns their columns
                 ' in Order. Example: startRow 20, maxRows 10 yields matches 21 to 30. Each
                 ' CompanyID must name one row, and without an Order TOP picks rows in no defined
-                ' order, so pages only line up when Order is set.
+                ' order, so the pages then follow CompanyID.
                 scmdbuf = "SELECT TM1.[CompanyID], T2.[CompanyTypeName], TM1.[CompanyName], TM1.[CompanyIsActive], TM1.[CompanyTypeID] " & _
                     "FROM ([xCompanies] TM1 " & _
                     "INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = TM1.[CompanyTypeID]) " & _
@@ -608,10 +611,10 @@ Public Class vwCompanyByCompanyTypeDataSetDataAdapter
         m__CompanyTypeIDIsNull = False
         m_CompanyTypeID = 0
 
-        ' With no Transaction set, the one in the thread's named slot is used; once found it stays
-        ' set for later calls.
-        If Transaction Is Nothing Then
+        ' With no Transaction set, the one in the thread's named slot is used.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 #End Region
