@@ -16,6 +16,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataReader
     ' This is used if Visual Studio is unable to properly determine the Transaction to
     ' associate with this DataAdapter.
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
 
 #Region "Filter and Order Declarations"
@@ -73,6 +74,8 @@ Public Class vwCompanyByCompanyTypeDataSetDataReader
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
         dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
+        xCompaniesSelect3 = Nothing
+        connDefault = Nothing
         Me.m_Disposed = False
         Me.m_Closed = True
     End Sub
@@ -88,6 +91,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -97,6 +101,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataReader
     ''' padding to 50 characters.
     ''' </summary>
     Public Function Open(ByVal strCompanyTypeName As String) As IDataReader
+        If dsDefault IsNot Nothing AndAlso Not Me.m_Disposed Then Dispose()
         init_reader()
 
         Me.m_Closed = False
@@ -136,10 +141,10 @@ Public Class vwCompanyByCompanyTypeDataSetDataReader
         If Not (Me.m_Disposed) Then
             m_Disposed = True
             Try
-                xCompaniesSelect3.Close()
+                If xCompaniesSelect3 IsNot Nothing Then xCompaniesSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -258,7 +263,7 @@ Public Class vwCompanyByCompanyTypeDataSetDataReader
 #End Region
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     ' generated code for command CompaniesSelect (SqlWebDataAdapter)
@@ -271,8 +276,9 @@ Public Class vwCompanyByCompanyTypeDataSetDataReader
         lV8strComp = ""
 
         ' With no Transaction set, the one in the thread's named slot is used.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 
