@@ -19,6 +19,7 @@ Public Class vwCountryByNameDataAdapter
 
     '#### TRANSACTION OBJECT
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     '## BASIC FILTER CONDITION
     Private filterCondition As String
@@ -88,6 +89,7 @@ Public Class vwCountryByNameDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -216,8 +218,8 @@ Public Class vwCountryByNameDataAdapter
     Private Sub SetFillParameters(ByVal strName As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strName
         End If
+        fillDataParameters(0).Value = strName
     End Sub
 
     Public Overridable Function Fill(ByVal dataSet As vwCountryByNameDataSet, ByVal strName As String) As Integer Implements IvwCountryByNameDataAdapter.Fill
@@ -236,13 +238,13 @@ Public Class vwCountryByNameDataAdapter
       Me.orderString = vwCountryByNameDataAdapter.GetOrderString(Me.Order, True)
       Me.reverseOrderString = vwCountryByNameDataAdapter.GetOrderString(Me.Order, False)
 
+      Dim rowsBefore As Integer = dataSet.xCountries.Rows.Count
       Try
         executePrivate(0, -1)
       Finally
         Me.Cleanup()
       End Try
-      ' Always returns 0, not the number of rows; read the filled table for the count.
-      Return 0
+      Return dataSet.xCountries.Rows.Count - rowsBefore
 
   End Function
 
@@ -274,7 +276,7 @@ Public Class vwCountryByNameDataAdapter
 
         Try
             SetFillParameters(strName)
-            ' The count query tests CountryName only. Filter and Order do not enter it.
+            ' The count query tests Filter and CountryName. Order does not enter it.
             GetRecordCount = GetInternalRecordCount(strName)
 
         Finally
@@ -288,9 +290,9 @@ Public Class vwCountryByNameDataAdapter
         Dim sWhereAND As String
 
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        sWhereAND = " WHERE [CountryName] = @strName"
+        sWhereAND = " WHERE " & filterString & "  [CountryName] = @strName"
 
-        scmdbuf = "SELECT COUNT(*) FROM [xCountries]" & sWhereAND & "  "
+        scmdbuf = "SELECT COUNT(*) FROM [xCountries] TM1" & sWhereAND & "  "
         cmxCountriesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If (cmxCountriesSelect1.IDbCommand.Parameters.Count = 0) Then
             cmxCountriesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strName", DbType.String, 50))
@@ -317,19 +319,19 @@ Public Class vwCountryByNameDataAdapter
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IvwCountryByNameDataAdapter.Fill, System.Data.IDataAdapter.Fill
         ' Both branches end in the typed overload, which takes the name from the cached fill
         ' parameter.
-        Me.vwCountryByNameSet = CType(dataSet, NORDAREX.vwCountryByNameDataSet)
+        Me.vwCountryByNameSet = TryCast(dataSet, NORDAREX.vwCountryByNameDataSet)
         If Not Me.vwCountryByNameSet Is Nothing Then
             Return Fill(Me.vwCountryByNameSet)
         Else
             Me.vwCountryByNameSet = New NORDAREX.vwCountryByNameDataSet
             Fill(Me.vwCountryByNameSet)
             dataSet.Merge(Me.vwCountryByNameSet)
-            Return 0
+            Return vwCountryByNameSet.xCountries.Rows.Count
         End If
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCountryByNameDataAdapter.FillPage
-        Me.vwCountryByNameSet = CType(dataSet, NORDAREX.vwCountryByNameDataSet)
+        Me.vwCountryByNameSet = TryCast(dataSet, NORDAREX.vwCountryByNameDataSet)
         If Not Me.vwCountryByNameSet Is Nothing Then
             Return FillPage(Me.vwCountryByNameSet, startRow, maxRows)
         Else
@@ -345,7 +347,7 @@ Public Class vwCountryByNameDataAdapter
         If Not fillDataParameters Is Nothing Then
             ' The parameterless fills need the parameter array to exist already. Without it they
             ' throw ArgumentException.
-            Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
         Else
             Throw New ArgumentException
         End If
@@ -369,6 +371,7 @@ Public Class vwCountryByNameDataAdapter
         ' A negative maxRows means all rows. Fill passes -1, and the read loop's i <> maxRows test
         ' then never stops it early.
         If maxRows >= 0 Then
+            If Me.orderString = "" Then Me.orderString = " ORDER BY TM1.[CountryID]"
             If startRow = 0 Then
                 Me.scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[CountryID], TM1.[CountryName]" & " FROM " & "[xCountries]" & " TM1" & m_WhereString & "" & Me.orderString & ""
 
@@ -490,10 +493,10 @@ Public Class vwCountryByNameDataAdapter
         Me.m_CountryName = ""
 
 
-        If Transaction Is Nothing Then
-            ' With no transaction set, the one in the thread's named slot is used. It then stays
-            ' on the adapter for later calls.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            ' With no transaction set, the one in the thread's named slot is used.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
         ' ### End INITIALIZE
