@@ -14,6 +14,7 @@ Public Class vwCountryByNameDataReader
 
     '## DATA DECLARATIONS:
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
 
     Private filterCondition As String
@@ -76,11 +77,17 @@ Public Class vwCountryByNameDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
     Public Function Open(ByVal strName As String) As IDataReader
 
+        If Not m_Disposed Then
+            Dispose()
+        End If
+        xCountriesSelect3 = Nothing
+        connDefault = Nothing
         init_reader()
         m_Closed = False
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -115,10 +122,14 @@ Public Class vwCountryByNameDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                xCountriesSelect3.Close()
+                If xCountriesSelect3 IsNot Nothing Then
+                    xCountriesSelect3.Close()
+                End If
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then
+                        connDefault.Close()
+                    End If
                 Finally
                     Me.Cleanup()
                 End Try
@@ -224,7 +235,9 @@ Public Class vwCountryByNameDataReader
 
     Protected Sub Cleanup()
         ' #### : clean up DataStores
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then
+            dsDefault.Dispose()
+        End If
 
         '### End of clean up
     End Sub
@@ -237,10 +250,10 @@ Public Class vwCountryByNameDataReader
         scmdbuf = ""
         m_WhereString = ""
 
-        If Transaction Is Nothing Then
-            ' With no transaction set, the one in the thread's named slot is used. Once picked up,
-            ' it stays on this instance.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            ' With no transaction set, the one in the thread's named slot is used.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
         ' ### End INITIALIZE
