@@ -16,6 +16,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 	
 	Private vwCustomerCompanyIDByCustomerNameSet As vwCustomerCompanyIDByCustomerNameDataSet
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition, filterString, filterStringCond As String
 	Private orderString, reverseOrderString As String
 	Private orderArray As ArrayList
@@ -65,6 +66,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 		End Get
 		Set
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	
@@ -135,8 +137,8 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 	End Property
 	
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-		Dim tables(dataSet.Tables.Count) As System.Data.DataTable
-		dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+		Dim tables(dataSet.Tables.Count - 1) As System.Data.DataTable
+		dataSet.Tables.CopyTo(tables, 0)
 		Return tables
 	End Function
 	
@@ -160,14 +162,14 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 	End Function
 	
 	''' <summary>
-	''' The name is stored only when this call creates the parameter array. Once the array
-	''' exists, later calls leave the stored value unchanged.
+	''' The name is stored on every call. The parameter array is created first when it does
+	''' not exist yet.
 	''' </summary>
 	Private Sub SetFillParameters(ByVal strCustomerName As String)
 		If fillDataParameters Is Nothing Then
 			GetFillParameters
-			fillDataParameters(0).Value = strCustomerName
 		End If
+		fillDataParameters(0).Value = strCustomerName
 	End Sub
 	
 	Public Overridable Function Fill(ByVal dataSet As vwCustomerCompanyIDByCustomerNameDataSet, ByVal strCustomerName As String) As Integer Implements IvwCustomerCompanyIDByCustomerNameDataAdapter.Fill
@@ -186,6 +188,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 		orderString = GetOrderString(Order)
 		reverseOrderString = GetOrderString(Order, false)
 		
+		Dim rowsBefore As Integer = dataSet.xCompanies.Rows.Count
 		Try
 			
 			' A maxRows of -1 means no limit: the unpaged query is built and the read loop
@@ -195,8 +198,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 			Cleanup
 		End Try
 		
-		' Always 0, not the number of rows loaded.
-		Return 0
+		Return dataSet.xCompanies.Rows.Count - rowsBefore
 	End Function
 	
 	''' <summary>
@@ -237,12 +239,12 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 	End Function
 	
 	''' <summary>
-	''' Counts by name only; the Filter is not part of this WHERE clause.
+	''' Counts by name and Filter.
 	''' </summary>
 	Private Function GetInternalRecordCount(ByVal strCustomerName As String) As Integer
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-		Dim whereString As String = " WHERE [CompanyName] = @strCustomerName"
-		scmdbuf = "SELECT COUNT(*) FROM [xCompanies]" & whereString & "  "
+		Dim whereString As String = " WHERE " & filterString & "  [CompanyName] = @strCustomerName"
+		scmdbuf = "SELECT COUNT(*) FROM [xCompanies] TM1" & whereString & "  "
 		cmxCompaniesSelect1 = connDefault.GetCommand(scmdbuf, False)
 		If cmxCompaniesSelect1.IDbCommand.Parameters.Count = 0 Then
 			cmxCompaniesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCustomerName",  System.Data.DbType.String, 250))
@@ -263,23 +265,23 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 	End Function
 	
 	''' <summary>
-	''' CType throws InvalidCastException when dataSet is not a
-	''' vwCustomerCompanyIDByCustomerNameDataSet.
+	''' When dataSet is not a vwCustomerCompanyIDByCustomerNameDataSet, a new typed set is
+	''' filled and merged into it.
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwCustomerCompanyIDByCustomerNameDataAdapter.Fill
-		vwCustomerCompanyIDByCustomerNameSet = CType(dataSet,vwCustomerCompanyIDByCustomerNameDataSet)
+		vwCustomerCompanyIDByCustomerNameSet = TryCast(dataSet,vwCustomerCompanyIDByCustomerNameDataSet)
 		If Not (vwCustomerCompanyIDByCustomerNameSet Is Nothing) Then
 			Return Fill(vwCustomerCompanyIDByCustomerNameSet)
 		Else
 			vwCustomerCompanyIDByCustomerNameSet = New vwCustomerCompanyIDByCustomerNameDataSet
 			Fill(vwCustomerCompanyIDByCustomerNameSet)
 			dataSet.Merge(vwCustomerCompanyIDByCustomerNameSet)
-			Return 0
+			Return vwCustomerCompanyIDByCustomerNameSet.xCompanies.Rows.Count
 		End If
 	End Function
 	
 	Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCustomerCompanyIDByCustomerNameDataAdapter.FillPage
-		vwCustomerCompanyIDByCustomerNameSet = CType(dataSet,vwCustomerCompanyIDByCustomerNameDataSet)
+		vwCustomerCompanyIDByCustomerNameSet = TryCast(dataSet,vwCustomerCompanyIDByCustomerNameDataSet)
 		If Not (vwCustomerCompanyIDByCustomerNameSet Is Nothing) Then
 			Return FillPage(vwCustomerCompanyIDByCustomerNameSet, startRow, maxRows)
 		Else
@@ -296,7 +298,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As vwCustomerCompanyIDByCustomerNameDataSet) As Integer Implements IvwCustomerCompanyIDByCustomerNameDataAdapter.Fill
 		If Not (fillDataParameters Is Nothing) Then
-			Fill(dataSet, fillDataParameters(0).Value.ToString)
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString)
 		Else
 			Throw New System.ArgumentException
 		End If
@@ -320,6 +322,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 		
 		
 		If maxRows >= 0 Then
+			If orderString = "" Then orderString = " ORDER BY TM1.[CompanyID]"
 			If startRow = 0 Then
 				scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[CompanyID], TM1.[CompanyName] FROM [xCompanies] TM1" & m_WhereString & "" & orderString & ""
 				
@@ -345,7 +348,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 				' Skips the first startRow IDs with NOT IN, takes the next maxRows IDs, then
 				' sorts again. Example: startRow 20 and maxRows 10 take the TOP 10 of the IDs
 				' not in the TOP 20. Without an Order, SQL Server does not guarantee which
-				' rows TOP picks, so pages can overlap.
+				' rows TOP picks, so the pages then follow CompanyID.
 				scmdbuf = "SELECT TM1.[CompanyID], TM1.[CompanyName] FROM [xCompanies] TM1 WHERE TM1.[CompanyID] IN ( SELECT TOP " & _
 					maxRows.ToString & " TM1.[CompanyID]  FROM [xCompanies] TM1" & m_WhereString & "" & sWhereSep & _
 					"TM1.[CompanyID] NOT IN ( SELECT TOP " & _
@@ -419,8 +422,8 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 		Set
 			
 			filterCondition = Value
-			' The raw condition goes through AddFilterString. Fill and FillPage use the
-			' result; GetRecordCount does not.
+			' The raw condition goes through AddFilterString. Fill, FillPage and
+			' GetRecordCount use the result.
 			filterString = Deklarit.Data.QueryHelper.AddFilterString(filterCondition)
 		End Set
 	End Property
@@ -438,7 +441,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 	
 	''' <summary>
 	''' Resets per-fill state. When no Transaction was set, the one in the thread's named data
-	''' slot is taken and kept through the property for later fills.
+	''' slot is taken.
 	''' </summary>
 	Private Sub Initialize()
 		resourceManager = Deklarit.Utils.ResourceManager.Instance
@@ -453,9 +456,10 @@ Public Class vwCustomerCompanyIDByCustomerNameDataAdapter
 		m_CompanyID = 0
 		m__CompanyNameIsNull = False
 		m_CompanyName = ""
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), _
 				System.Data.IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 	
