@@ -14,6 +14,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataReader
 	Implements System.IDisposable
 	
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition, filterString, filterStringCond As String
 	Private orderString, reverseOrderString As String
 	Private orderArray As ArrayList
@@ -41,6 +42,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataReader
 	''' strings are recomputed so that changes to Order made before Open take effect.
 	''' </summary>
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		Initialize
 		orderString = GetOrderString(Order)
 		reverseOrderString = GetOrderString(Order, false)
@@ -55,6 +57,7 @@ Public Class vwCustomerCompanyIDByCustomerNameDataReader
 		End Get
 		Set
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	
@@ -87,12 +90,12 @@ Public Class vwCustomerCompanyIDByCustomerNameDataReader
 			' The nested Finally blocks close the connection and dispose the store even if
 			' closing the reader throws.
 			Try
-				xCompaniesSelect3.Close
+				If Not xCompaniesSelect3 Is Nothing Then xCompaniesSelect3.Close
 			Finally
 				Try
-					connDefault.Close
+					If Not connDefault Is Nothing Then connDefault.Close
 				Finally
-					Cleanup
+					If Not dsDefault Is Nothing Then Cleanup
 				End Try
 			End Try
 		End If
@@ -165,9 +168,10 @@ Public Class vwCustomerCompanyIDByCustomerNameDataReader
 		m_Closed = False
 		scmdbuf = ""
 		m_WhereString = ""
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), _
 				System.Data.IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 		
 	End Sub
