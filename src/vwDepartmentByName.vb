@@ -18,6 +18,7 @@ Public Class vwDepartmentByNameDataAdapter
 
     Dim vwDepartmentByNameSet As vwDepartmentByNameDataSet
     Dim daCurrentTransaction As IDbTransaction		
+    Dim daTransactionFromSlot As Boolean
     Dim filterCondition As String
     Dim filterString, filterStringCond As String
     Dim orderString, reverseOrderString As string
@@ -43,7 +44,7 @@ Public Class vwDepartmentByNameDataAdapter
     
     ''' <summary>
     ''' The data store comes from the configured connection string. Order starts as an empty list,
-    ''' so no ORDER BY is added until the caller fills Order.
+    ''' so Fill adds no ORDER BY and pages follow DepartmentID until the caller fills Order.
     ''' </summary>
     Public Sub New()
         dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -58,6 +59,7 @@ Public Class vwDepartmentByNameDataAdapter
 		end get
 		set
 			daCurrentTransaction = value
+			daTransactionFromSlot = False
 		end set	
 	End Property
 
@@ -122,8 +124,8 @@ Public Class vwDepartmentByNameDataAdapter
     End Property
 	
 	Public Overridable Function FillSchema(dataSet as DataSet, schemaType as SchemaType) as System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim tables(dataSet.Tables.Count) as System.Data.DataTable
-        dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+        Dim tables(dataSet.Tables.Count - 1) as System.Data.DataTable
+        dataSet.Tables.CopyTo(tables, 0)
         FillSchema = tables
     End Function
     
@@ -162,8 +164,7 @@ Public Class vwDepartmentByNameDataAdapter
 ''' <summary>
 ''' Initialize must run before the connection is taken, because it may load the transaction from the
 ''' thread slot. It also clears AV8strName, so the name is assigned after it. The order strings are
-''' rebuilt so that changes to Order after construction take effect. The return value is always 0,
-''' not the row count.
+''' rebuilt so that changes to Order after construction take effect.
 ''' </summary>
 Public Overridable Function Fill(ByVal dataSet As vwDepartmentByNameDataSet, ByVal strName As String) As Integer Implements IvwDepartmentByNameDataAdapter.Fill
     Initialize()
@@ -175,13 +176,14 @@ Public Overridable Function Fill(ByVal dataSet As vwDepartmentByNameDataSet, ByV
     orderString = vwDepartmentByNameDataAdapter.GetOrderString(Order, True)
     reverseOrderString = vwDepartmentByNameDataAdapter.GetOrderString(Order, False)
 
+    Dim rowsBefore As Integer = dataSet.xDepartment.Rows.Count
     Try
         executePrivate(0, -1)
     Finally
    
         Cleanup()
     End Try
-    Return 0
+    Return dataSet.xDepartment.Rows.Count - rowsBefore
 End Function	
 
 ''' <summary>
@@ -218,9 +220,9 @@ End Function
     Private Function GetInternalRecordCount(ByVal strName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)        
         Dim sWhere As String
-        ' The count uses only the name condition. Filter and Order are not applied here.
-        sWhere = " WHERE [DepartmentName] = @strName"
-        scmdbuf = "SELECT COUNT(*) FROM [xDepartment]" & sWhere & "  " 
+        ' The count uses Filter and the name condition. Order is not applied here.
+        sWhere = " WHERE " & filterString & "  [DepartmentName] = @strName"
+        scmdbuf = "SELECT COUNT(*) FROM [xDepartment] TM1" & sWhere & "  " 
         cmxDepartmentSelect1 = connDefault.GetCommand(scmdbuf, False)
         ' @strName is added only when the command has no parameters, so it is never added twice.
         If cmxDepartmentSelect1.IDbCommand.Parameters.Count = 0 Then
@@ -242,23 +244,23 @@ End Function
     End Function
 
     ''' <summary>
-    ''' The argument must be a vwDepartmentByNameDataSet, otherwise DirectCast throws. The name used
+    ''' Any other dataset is filled through a new vwDepartmentByNameDataSet that is merged into it. The name used
     ''' is the one stored by the last fill or count.
     ''' </summary>
     Public Overridable Function Fill (ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwDepartmentByNameDataAdapter.Fill
-        vwDepartmentByNameSet = DirectCast(dataSet, vwDepartmentByNameDataSet)
+        vwDepartmentByNameSet = TryCast(dataSet, vwDepartmentByNameDataSet)
         If Not vwDepartmentByNameSet Is Nothing Then
             Fill = Fill (vwDepartmentByNameSet)
         Else
             vwDepartmentByNameSet = New vwDepartmentByNameDataSet
             Fill (vwDepartmentByNameSet)
             dataSet.Merge(vwDepartmentByNameSet)
-            Fill = 0
+            Fill = vwDepartmentByNameSet.xDepartment.Rows.Count
         End If					
     End Function
 	
     Public Overridable Function FillPage (ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwDepartmentByNameDataAdapter.FillPage
-        vwDepartmentByNameSet = DirectCast(dataSet, vwDepartmentByNameDataSet)
+        vwDepartmentByNameSet = TryCast(dataSet, vwDepartmentByNameDataSet)
         If Not vwDepartmentByNameSet Is Nothing Then
             FillPage = FillPage (vwDepartmentByNameSet, startRow, maxRows)
         Else
@@ -275,7 +277,7 @@ End Function
     ''' </summary>
     Public Overridable Function Fill (ByVal dataSet As vwDepartmentByNameDataSet) As Integer Implements IvwDepartmentByNameDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
         Else
             Throw New System.ArgumentException
         End If
@@ -376,8 +378,9 @@ End Function
         m_DepartmentID = 0
         m__DepartmentNameIsNull = False
         m_DepartmentName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
     
@@ -391,6 +394,7 @@ End Function
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " & filterString & " " & " TM1.[DepartmentName] = @strName"
         If maxRows >= 0 Then
+          If orderString = "" Then orderString = " ORDER BY TM1.[DepartmentID]"
           If startRow = 0 Then
             scmdbuf = "SELECT TOP " & maxRows.ToString() & " " & " TM1.[DepartmentID], TM1.[DepartmentName] FROM [xDepartment] TM1" & m_WhereString & "" & orderString & ""
           Else
@@ -458,6 +462,7 @@ End Function
             Implements System.IDisposable
             
     Dim daCurrentTransaction As IDbTransaction		
+    Dim daTransactionFromSlot As Boolean
     Dim filterCondition As String
     Dim filterString, filterStringCond As String
     Dim orderString, reverseOrderString As string
@@ -478,6 +483,7 @@ End Function
     ''' change between opens.
     ''' </summary>
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         orderString = vwDepartmentByNameDataReader.GetOrderString(Order, True)
         reverseOrderString = vwDepartmentByNameDataReader.GetOrderString(Order, False) 
@@ -494,6 +500,7 @@ End Function
 		end get
 		set
 			daCurrentTransaction = value
+			daTransactionFromSlot = False
 		end set	
 	End Property
 
