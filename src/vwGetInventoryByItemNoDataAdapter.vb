@@ -14,6 +14,8 @@ Public Class vwGetInventoryByItemNoDataAdapter
 
     Private daCurrentTransaction As System.Data.IDbTransaction
 
+    Private daTransactionFromSlot As Boolean
+
     ''' <summary>
     ''' When set, this transaction is passed to every connection the adapter opens. When it is
     ''' not set, Initialize may fill it from the thread slot.
@@ -24,6 +26,7 @@ Public Class vwGetInventoryByItemNoDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -241,8 +244,8 @@ Public Class vwGetInventoryByItemNoDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim datatables(dataSet.Tables.Count) As System.Data.DataTable
-        dataSet.Tables.CopyTo(datatables, dataSet.Tables.Count)
+        Dim datatables(dataSet.Tables.Count - 1) As System.Data.DataTable
+        dataSet.Tables.CopyTo(datatables, 0)
         Return datatables
     End Function
     ''' <summary>
@@ -283,11 +286,10 @@ Public Class vwGetInventoryByItemNoDataAdapter
 
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strItemNo
-            fillDataParameters(1).Value = strLocationName
-            fillDataParameters(2).Value = strSiteName
-
         End If
+        fillDataParameters(0).Value = strItemNo
+        fillDataParameters(1).Value = strLocationName
+        fillDataParameters(2).Value = strSiteName
     End Sub
 
     Public Overridable Function Fill( _
@@ -313,14 +315,14 @@ Public Class vwGetInventoryByItemNoDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iInventory.Rows.Count
         Try
             executePrivate(0, -1)
 
         Finally
             Cleanup()
         End Try
-        ' Always returns 0, not the number of rows loaded.
-        Return 0
+        Return dataSet.iInventory.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillPage( _
@@ -383,6 +385,7 @@ Public Class vwGetInventoryByItemNoDataAdapter
         ' set through the Transaction property.
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         Dim SelectWhere As String = " WHERE " _
+        & filterString _
         & "(T2.[ItemNo] like '%' + @strItemNo + '%') AND " _
         & "(T3.[LocationName] like '%' + @strLocationName + '%') AND " _
         & "(T4.[SiteName] like '%' + @strSiteName + '%')"
@@ -390,8 +393,8 @@ Public Class vwGetInventoryByItemNoDataAdapter
 
 
         Me.scmdbuf = _
-            "SELECT COUNT(*) FROM (((" + "[iInventory] T1" + " INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID])" _
-            + " INNER JOIN [iLocation] T3 ON T3.[LocationID] = T1.[LocationID])" _
+            "SELECT COUNT(*) FROM (((" + "[iInventory] TM1" + " INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" _
+            + " INNER JOIN [iLocation] T3 ON T3.[LocationID] = TM1.[LocationID])" _
             + " INNER JOIN [iSite] T4 ON T4.[SiteID] = T3.[SiteID])" _
             + SelectWhere + "  "
 
@@ -439,9 +442,9 @@ Public Class vwGetInventoryByItemNoDataAdapter
             ByVal dataSet As System.Data.DataSet _
         ) As Integer _
     Implements IvwGetInventoryByItemNoDataAdapter.Fill, System.Data.IDataAdapter.Fill
-        ' Under Option Strict Off this assignment converts the DataSet to the typed set, so a
-        ' DataSet of any other type throws InvalidCastException here.
-        Me.vwGetInventoryByItemNoSet = dataSet
+        ' TryCast gives Nothing for a DataSet of any other type, which is then filled through a
+        ' new typed set and merged.
+        Me.vwGetInventoryByItemNoSet = TryCast(dataSet, vwGetInventoryByItemNoDataSet)
         If (Not (Me.vwGetInventoryByItemNoSet) Is Nothing) Then
             ' The argument now has the typed static type, so this calls the typed overload and
             ' not this method again.
@@ -450,7 +453,7 @@ Public Class vwGetInventoryByItemNoDataAdapter
             Me.vwGetInventoryByItemNoSet = New vwGetInventoryByItemNoDataSet
             Me.Fill(Me.vwGetInventoryByItemNoSet)
             dataSet.Merge(Me.vwGetInventoryByItemNoSet)
-            Return 0
+            Return vwGetInventoryByItemNoSet.iInventory.Rows.Count
         End If
     End Function
 
@@ -459,7 +462,7 @@ Public Class vwGetInventoryByItemNoDataAdapter
             , _
             ByVal startRow As Integer, ByVal maxRows As Integer _
         ) As Integer Implements IvwGetInventoryByItemNoDataAdapter.FillPage
-        Me.vwGetInventoryByItemNoSet = dataSet
+        Me.vwGetInventoryByItemNoSet = TryCast(dataSet, vwGetInventoryByItemNoDataSet)
         If (Not (Me.vwGetInventoryByItemNoSet) Is Nothing) Then
             ' The argument now has the typed static type, so this calls the typed overload and
             ' not this method again.
@@ -481,7 +484,7 @@ Public Class vwGetInventoryByItemNoDataAdapter
         ' on ToString.
         If Not fillDataParameters Is Nothing Then
 
-            Me.Fill(dataSet, _
+            Return Me.Fill(dataSet, _
             fillDataParameters(0).Value.ToString(), _
             fillDataParameters(1).Value.ToString(), _
             fillDataParameters(2).Value.ToString() _
@@ -531,6 +534,7 @@ Public Class vwGetInventoryByItemNoDataAdapter
         & "(T4.[SiteName] like '%' + @strSiteName + '%')"
         ' Command to retrieve the iInventorys
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[InventoryID]"
             ' A first page needs no offset, so a plain TOP query is enough. With maxRows = 0
             ' it asks for TOP 0 and the read loop also stops at once, because j starts equal
             ' to maxRows.
@@ -705,8 +709,9 @@ Public Class vwGetInventoryByItemNoDataAdapter
         ' This runs only when no transaction was set explicitly. The transaction is then taken
         ' from the thread's named data slot, so a fill joins a transaction already opened on
         ' the same thread.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 #End Region
