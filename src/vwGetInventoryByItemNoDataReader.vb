@@ -8,6 +8,7 @@ Public Class vwGetInventoryByItemNoDataReader
 	Implements System.IDisposable
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -45,11 +46,13 @@ Public Class vwGetInventoryByItemNoDataReader
 		End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
 	End Property
 
 	Public Function Open(ByVal strItemNo As String, ByVal strLocationName As String, ByVal strSiteName As String) As IDataReader
 
+		If dsDefault IsNot Nothing Then Dispose()
 		init_reader()
 		m_Closed = False
 
@@ -105,13 +108,13 @@ Public Class vwGetInventoryByItemNoDataReader
 
             Try
 
-                iInventorySelect3.Close()
+                If iInventorySelect3 IsNot Nothing Then iInventorySelect3.Close()
 
             Finally
 
                 Try
 
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
 
                 Finally
 
@@ -217,7 +220,7 @@ Public Class vwGetInventoryByItemNoDataReader
 	End Function
 	Protected Sub Cleanup()
 
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
 	End Sub
 
@@ -248,7 +251,10 @@ Public Class vwGetInventoryByItemNoDataReader
 		lV10strSit = ""
 		' An explicitly set Transaction takes precedence; the thread's named slot is read only
 		' when none was set.
-		If Transaction Is Nothing Then Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
+			Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
+		End If
 	End Sub
 
 End Class
