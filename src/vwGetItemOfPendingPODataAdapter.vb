@@ -14,6 +14,7 @@ Public Class vwGetItemOfPendingPODataAdapter
   #Region "fields"
   #Region "base fields"
   Private daCurrentTransaction As System.Data.IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Private filterCondition As String
   Private filterString As String
   Private filterStringCond As String
@@ -84,6 +85,7 @@ Public Class vwGetItemOfPendingPODataAdapter
     End Get
     Set(ByVal Value As System.Data.IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
   Public Property Order() As System.Collections.ArrayList
@@ -156,8 +158,8 @@ Public Class vwGetItemOfPendingPODataAdapter
 
   Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
     'Not implemented for user-defined data adapters
-    Dim tables(dataSet.Tables.Count) As System.Data.DataTable
-    dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+    Dim tables(dataSet.Tables.Count - 1) As System.Data.DataTable
+    dataSet.Tables.CopyTo(tables, 0)
     Return tables
   End Function
 
@@ -187,13 +189,12 @@ Public Class vwGetItemOfPendingPODataAdapter
 
 	''' <summary>set the @lngItemID parameter</summary>
 	Private Sub SetFillParameters(ByVal lngItemID As Long)
-		' The parameter array is created and given the item id only on the first call. Later calls
-		' leave the stored value as it is.
+		' The parameter array is created only on the first call. Every call stores the given item id.
 		If fillDataParameters Is Nothing Then
 			'Get information needed to create a parameter for each parameter
 			GetFillParameters()
-			fillDataParameters(0).Value = lngItemID
 		End If
+		fillDataParameters(0).Value = lngItemID
 	End Sub
 
 	''' <summary>
@@ -221,6 +222,7 @@ Public Class vwGetItemOfPendingPODataAdapter
 		reverseOrderString = GetOrderString(Order, False)
 		
 		'Fetch data from all tables
+		Dim rowsBefore As Integer = dataSet.iPurchaseOrderItem.Rows.Count
 		Try
 			' A maxRows of -1 means no limit: there is no TOP, no paging, and the read loop never
 			' reaches the count.
@@ -229,8 +231,7 @@ Public Class vwGetItemOfPendingPODataAdapter
 			'Cleanup
 			Me.Cleanup()
 		End Try
-		' Always 0, not the number of rows read. GetRecordCount gives the count.
-		Return 0 'as default
+		Return dataSet.iPurchaseOrderItem.Rows.Count - rowsBefore
 	End Function
 
   ''' <summary>
@@ -284,9 +285,9 @@ Public Class vwGetItemOfPendingPODataAdapter
     'Get the connection object
     connDefault = Me.dsDefault.GetReadWriteConnection(daCurrentTransaction)
     'CursorSelect1
-	Dim sWhereString As String = " WHERE (T1.[ItemID] = @lngItemID) AND (T2.[PurchaseOrderIsClosed] = 0)"
-    ' The count uses only the item id and the open-order test. Filter and Order do not affect it.
-    scmdbuf = "SELECT COUNT(*) FROM ([iPurchaseOrderItem] T1 INNER JOIN [iPurchaseOrder] T2 ON T2.[PurchaseOrderID] = T1.[PurchaseOrderID])" + sWhereString + "  "
+	Dim sWhereString As String = " WHERE " + Me.filterString + "  (TM1.[ItemID] = @lngItemID) AND (T2.[PurchaseOrderIsClosed] = 0)"
+    ' The count uses Filter, the item id and the open-order test. Order does not affect it.
+    scmdbuf = "SELECT COUNT(*) FROM ([iPurchaseOrderItem] TM1 INNER JOIN [iPurchaseOrder] T2 ON T2.[PurchaseOrderID] = TM1.[PurchaseOrderID])" + sWhereString + "  "
     cmiPurchaseOrderItemSelect1 = connDefault.GetCommand(scmdbuf, False)
     ' The parameter is added only when the command has none, so a command that already carries it
     ' does not get a second one.
@@ -307,18 +308,18 @@ Public Class vwGetItemOfPendingPODataAdapter
   End Function
 
   ''' <summary>
-  ''' The DataSet must be a vwGetItemOfPendingPODataSet. It is filled with the item id stored from
-  ''' an earlier call.
+  ''' A DataSet that is not a vwGetItemOfPendingPODataSet is filled through a new typed set merged
+  ''' into it. It is filled with the item id stored from an earlier call.
   ''' </summary>
   Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer
-    vwGetItemOfPendingPOSet = CType(dataSet, vwGetItemOfPendingPODataSet)
+    vwGetItemOfPendingPOSet = TryCast(dataSet, vwGetItemOfPendingPODataSet)
     If Not vwGetItemOfPendingPOSet Is Nothing Then
       Return Fill(vwGetItemOfPendingPOSet)
     Else
       vwGetItemOfPendingPOSet = New vwGetItemOfPendingPODataSet()
       Fill(vwGetItemOfPendingPOSet)
       dataSet.Merge(vwGetItemOfPendingPOSet)
-      Return 0
+      Return vwGetItemOfPendingPOSet.iPurchaseOrderItem.Rows.Count
     End If
   End Function
 
@@ -335,7 +336,7 @@ Public Class vwGetItemOfPendingPODataAdapter
   End Function
 
   Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwGetItemOfPendingPODataAdapter.FillPage
-    vwGetItemOfPendingPOSet = CType(dataSet, vwGetItemOfPendingPODataSet)
+    vwGetItemOfPendingPOSet = TryCast(dataSet, vwGetItemOfPendingPODataSet)
     If Not vwGetItemOfPendingPOSet Is Nothing Then
       Return FillPage(vwGetItemOfPendingPOSet, startRow, maxRows)
     Else
@@ -352,7 +353,7 @@ Public Class vwGetItemOfPendingPODataAdapter
   ''' </summary>
   Public Overridable Function Fill(ByVal dataSet As vwGetItemOfPendingPODataSet) As Integer Implements IvwGetItemOfPendingPODataAdapter.Fill
     If Not fillDataParameters Is Nothing Then
-    Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+    Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
     Else
     Throw New System.ArgumentException()
     End If
@@ -487,8 +488,9 @@ Public Class vwGetItemOfPendingPODataAdapter
     m_PurchaseOrderID = 0
 	    ' An explicitly set Transaction wins. Otherwise the one stored in the thread's named
 	    ' transaction slot is used, so calls on the same thread share it.
-	    If (Transaction Is Nothing) Then
+	    If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
       Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+      daTransactionFromSlot = True
     End If
 	End Sub
 
