@@ -11,6 +11,7 @@ Public Class vwInventoryByInventoryIDDataAdapter
 
     Private vwInventoryByInventoryIDSet As vwInventoryByInventoryIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daAssignedTransaction As IDbTransaction
     Private filterCondition As String
 #End Region
 
@@ -134,6 +135,7 @@ Public Class vwInventoryByInventoryIDDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daAssignedTransaction = Value
         End Set
     End Property
 
@@ -207,8 +209,8 @@ Public Class vwInventoryByInventoryIDDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim dt(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(dt, dataSet.Tables.Count)
+        Dim dt(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(dt, 0)
 
         Return dt
     End Function
@@ -238,8 +240,8 @@ Public Class vwInventoryByInventoryIDDataAdapter
     Private Sub SetFillParameters(ByVal longInventoryID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = CLng(longInventoryID)
         End If
+        fillDataParameters(0).Value = CLng(longInventoryID)
     End Sub
 
 
@@ -256,6 +258,7 @@ Public Class vwInventoryByInventoryIDDataAdapter
     ' here.
     orderString = GetOrderString(Order, True)
     reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iInventory.Rows.Count
         Try
 
             ' A start of 0 with maxRows = -1 requests every row, unpaged.
@@ -263,8 +266,7 @@ Public Class vwInventoryByInventoryIDDataAdapter
         Finally
             Cleanup()
         End Try
-        ' Returns 0 whatever the number of rows loaded.
-        Return 0
+        Return dataSet.iInventory.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As vwInventoryByInventoryIDDataSet, ByVal longInventoryID As Long, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwInventoryByInventoryIDDataAdapter.FillPage
@@ -299,9 +301,9 @@ Public Class vwInventoryByInventoryIDDataAdapter
     End Function
     Private Function GetInternalRecordCount(ByVal longInventoryID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        ' The count query uses alias T1, not TM1, and adds only the inventory condition.
-        Dim whereConditions As String = " WHERE T1.[InventoryID] = @longInventoryID"
-        scmdbuf = "SELECT COUNT(*) FROM ((([iInventory] T1 INNER JOIN [iLocation] T2 ON T2.[LocationID] = T1.[LocationID]) INNER JOIN [iSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [iItem] T4 ON T4.[ItemID] = T1.[ItemID])" & whereConditions & "  "
+        ' The count query uses alias TM1 and adds Filter and the inventory condition.
+        Dim whereConditions As String = " WHERE " & filterString & "  TM1.[InventoryID] = @longInventoryID"
+        scmdbuf = "SELECT COUNT(*) FROM ((([iInventory] TM1 INNER JOIN [iLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [iSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [iItem] T4 ON T4.[ItemID] = TM1.[ItemID])" & whereConditions & "  "
             cmiInventorySelect1 = connDefault.GetCommand(scmdbuf, False)
             If cmiInventorySelect1.IDbCommand.Parameters.Count = 0 Then
                 cmiInventorySelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longInventoryID", DbType.Int64))
@@ -331,7 +333,7 @@ Public Class vwInventoryByInventoryIDDataAdapter
             vwInventoryByInventoryIDSet = New vwInventoryByInventoryIDDataSet
             Fill(vwInventoryByInventoryIDSet)
             dataSet.Merge(vwInventoryByInventoryIDSet)
-            Return 0
+            Return vwInventoryByInventoryIDSet.iInventory.Rows.Count
         End If
     End Function
 
@@ -357,7 +359,7 @@ Public Class vwInventoryByInventoryIDDataAdapter
     Public Overridable Function Fill(ByVal dataSet As vwInventoryByInventoryIDDataSet) As Integer Implements IvwInventoryByInventoryIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
             ' The stored value is parsed back from its string form into a Long.
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException()
         End If
@@ -560,8 +562,8 @@ Public Class vwInventoryByInventoryIDDataAdapter
             m_LocationName = ""
         ' An explicitly assigned transaction wins. Otherwise the one stored in the thread's named
         ' data slot is used, and that may be Nothing.
-        If Transaction Is Nothing Then
-            Transaction = System.Threading.Thread.GetData( _
+        If daAssignedTransaction Is Nothing Then
+            daCurrentTransaction = System.Threading.Thread.GetData( _
             System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
         End If
     End Sub
