@@ -11,9 +11,11 @@ Public Class vwInventoryByInventoryIDDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	
 	' ======================================================================================== Open
 	
@@ -67,10 +69,10 @@ Public Class vwInventoryByInventoryIDDataReader
 		' The nested Finally blocks still close the connection and dispose the store if closing
 		' the reader throws.
 		Try
-			iInventorySelect3.Close()
+			If Not iInventorySelect3 Is Nothing Then iInventorySelect3.Close()
 		Finally
 			Try
-				connDefault.Close()
+				If Not connDefault Is Nothing Then connDefault.Close()
 			Finally
 				Cleanup()
 			End Try
@@ -172,7 +174,7 @@ Public Class vwInventoryByInventoryIDDataReader
 	
 	Protected Sub Cleanup()
 		
-		dsDefault.Dispose()
+		If Not dsDefault Is Nothing Then dsDefault.Dispose()
 		
 	End Sub
 	
@@ -186,10 +188,11 @@ Public Class vwInventoryByInventoryIDDataReader
 		scmdbuf = ""
 		m_WhereString = ""
 		
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' With no transaction set, the one stored in the thread's named data slot is used, if
 			' any.
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 		
 	End Sub
@@ -207,6 +210,7 @@ Public Class vwInventoryByInventoryIDDataReader
 	End Sub
 	
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		
 		Initialize()
 
