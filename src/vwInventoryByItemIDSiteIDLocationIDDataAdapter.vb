@@ -18,6 +18,7 @@ Public Class vwInventoryByItemIDSiteIDLocationIDDataAdapter
     Implements IDataAdapter, IvwInventoryByItemIDSiteIDLocationIDDataAdapter
     Private vwInventoryByItemIDSiteIDLocationIDSet As vwInventoryByItemIDSiteIDLocationIDDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -113,6 +114,7 @@ Public Class vwInventoryByItemIDSiteIDLocationIDDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -182,8 +184,8 @@ Public Class vwInventoryByItemIDSiteIDLocationIDDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
         Dim dt As DataTable()
-        ReDim dt(dataSet.Tables.Count)
-        dataSet.Tables.CopyTo(dt, dataSet.Tables.Count)
+        ReDim dt(dataSet.Tables.Count - 1)
+        dataSet.Tables.CopyTo(dt, 0)
         Return dt
     End Function
 
@@ -225,14 +227,14 @@ Public Class vwInventoryByItemIDSiteIDLocationIDDataAdapter
   )
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longItemID
-            fillDataParameters(1).Value = longSiteID
-            fillDataParameters(2).Value = longLocationID
         End If
+        fillDataParameters(0).Value = longItemID
+        fillDataParameters(1).Value = longSiteID
+        fillDataParameters(2).Value = longLocationID
     End Sub
 
     ''' <summary>
-    ''' Always returns 0, not the row count. Rows are added to dataSet.iInventory, and Filter and
+    ''' Rows are added to dataSet.iInventory, and Filter and
     ''' Order are read at call time.
     ''' </summary>
     Public Overridable Function Fill( _
@@ -260,6 +262,7 @@ longLocationID)
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iInventory.Rows.Count
         Try
             ' maxRows -1 means no limit: the read loop's recordCount <> maxRows test never becomes
             ' false.
@@ -268,7 +271,7 @@ longLocationID)
             Cleanup()
         End Try
 
-        Return 0
+        Return dataSet.iInventory.Rows.Count - rowsBefore
     End Function
 
 
@@ -310,7 +313,7 @@ longLocationID)
     End Function
 
     ''' <summary>
-    ''' Filter and Order play no part here, because the count query has its own fixed WHERE clause.
+    ''' Order plays no part here. Filter does, in the same WHERE clause as the row query.
     ''' </summary>
     Public Overridable Function GetRecordCount( _
  ByVal longItemID As Long, _
@@ -345,9 +348,9 @@ longLocationID)
 
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-        ' Uses alias T1, so filterString, which is written against TM1, is not spliced in.
-        Dim whereString As String = " WHERE (T1.[ItemID] = @longItemID) AND (T2.[SiteID] = @longSiteID) AND (T1.[LocationID] = @longLocationID)"
-        scmdbuf = "SELECT COUNT(*) FROM ([iInventory] T1 INNER JOIN [iLocation] T2 ON T2.[LocationID] = T1.[LocationID])" + _
+        ' Uses alias TM1, so filterString, which is written against TM1, is spliced in.
+        Dim whereString As String = " WHERE " + filterString + "  (TM1.[ItemID] = @longItemID) AND (T2.[SiteID] = @longSiteID) AND (TM1.[LocationID] = @longLocationID)"
+        scmdbuf = "SELECT COUNT(*) FROM ([iInventory] TM1 INNER JOIN [iLocation] T2 ON T2.[LocationID] = TM1.[LocationID])" + _
             whereString + _
             "  "
 
@@ -382,19 +385,19 @@ longLocationID)
     ''' Passes through to the typed overload, which takes its keys from fillDataParameters.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, NordaRex.IvwInventoryByItemIDSiteIDLocationIDDataAdapter.Fill
-        vwInventoryByItemIDSiteIDLocationIDSet = CType(dataSet, vwInventoryByItemIDSiteIDLocationIDDataSet)
+        vwInventoryByItemIDSiteIDLocationIDSet = TryCast(dataSet, vwInventoryByItemIDSiteIDLocationIDDataSet)
         If vwInventoryByItemIDSiteIDLocationIDSet Is Nothing Then
             vwInventoryByItemIDSiteIDLocationIDSet = New vwInventoryByItemIDSiteIDLocationIDDataSet()
             Fill(vwInventoryByItemIDSiteIDLocationIDSet)
             dataSet.Merge(vwInventoryByItemIDSiteIDLocationIDSet)
-            Return 0
+            Return vwInventoryByItemIDSiteIDLocationIDSet.iInventory.Rows.Count
         Else
             Return Fill(vwInventoryByItemIDSiteIDLocationIDSet)
         End If
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwInventoryByItemIDSiteIDLocationIDDataAdapter.FillPage
-        vwInventoryByItemIDSiteIDLocationIDSet = CType(dataSet, vwInventoryByItemIDSiteIDLocationIDDataSet)
+        vwInventoryByItemIDSiteIDLocationIDSet = TryCast(dataSet, vwInventoryByItemIDSiteIDLocationIDDataSet)
         If vwInventoryByItemIDSiteIDLocationIDSet Is Nothing Then
             vwInventoryByItemIDSiteIDLocationIDSet = New vwInventoryByItemIDSiteIDLocationIDDataSet()
             FillPage(vwInventoryByItemIDSiteIDLocationIDSet, startRow, maxRows)
@@ -406,12 +409,12 @@ longLocationID)
     End Function
 
     ''' <summary>
-    ''' Reuses the keys stored when fillDataParameters was first created by a keyed call. If none
+    ''' Reuses the keys stored by the latest keyed call. If none
     ''' exist yet, ArgumentException is thrown. Each Value must parse as a Long.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As vwInventoryByItemIDSiteIDLocationIDDataSet) As Integer Implements IvwInventoryByItemIDSiteIDLocationIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), Long.Parse(fillDataParameters(1).Value.ToString()), Long.Parse(fillDataParameters(2).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), Long.Parse(fillDataParameters(1).Value.ToString()), Long.Parse(fillDataParameters(2).Value.ToString()))
         Else
             Throw New ArgumentException()
         End If
@@ -569,8 +572,9 @@ longLocationID)
         m_ItemID = 0
         ' Falls back to the transaction in the thread's named data slot, only when none was set
         ' explicitly.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 #End Region
