@@ -17,6 +17,7 @@ Public Class vwInventoryByItemIDSiteIDLocationIDDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -94,6 +95,7 @@ Public Class vwInventoryByItemIDSiteIDLocationIDDataReader
     ''' construction takes effect, and it creates a new DataStore each time.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
@@ -113,6 +115,7 @@ Public Class vwInventoryByItemIDSiteIDLocationIDDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -174,12 +177,12 @@ ByVal longItemID As Long, _
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iInventorySelect3.Close()
+                If iInventorySelect3 IsNot Nothing Then iInventorySelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
-                    Cleanup()
+                    If dsDefault IsNot Nothing Then Cleanup()
                 End Try
             End Try
         End If
@@ -286,8 +289,9 @@ ByVal longItemID As Long, _
         m_WhereString = ""
         ' Falls back to the transaction held in the thread's named data slot, only when none was
         ' set explicitly.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub
