@@ -8,6 +8,7 @@ Public Class vwInventoryItemTrackingByInventoryIDDataAdapter
 
     Private vwInventoryItemTrackingByInventoryIDSet As vwInventoryItemTrackingByInventoryIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Public Property Transaction() As IDbTransaction
         Get
@@ -15,6 +16,7 @@ Public Class vwInventoryItemTrackingByInventoryIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -81,8 +83,8 @@ Public Class vwInventoryItemTrackingByInventoryIDDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim vDataTable(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(vDataTable, dataSet.Tables.Count)
+        Dim vDataTable(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(vDataTable, 0)
         Return vDataTable
     End Function
 
@@ -121,12 +123,13 @@ Public Class vwInventoryItemTrackingByInventoryIDDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Me.Cleanup()
         End Try
-        Return 0
+        Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As vwInventoryItemTrackingByInventoryIDDataSet, ByVal longInventoryID As Long, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwInventoryItemTrackingByInventoryIDDataAdapter.FillPage
@@ -161,8 +164,8 @@ Public Class vwInventoryItemTrackingByInventoryIDDataAdapter
 
     Private Function GetInternalRecordCount(ByVal longInventoryID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim stWhereString As String = " WHERE T1.[InventoryID] = @longInventoryID"
-        scmdbuf = "SELECT COUNT(*) FROM (([iInventoryItemTracking] T1 LEFT JOIN [iLot] T2 ON T2.[LotID] = T1.[LotID]) LEFT JOIN [iPallet] T3 ON T3.[PalletID] = T1.[PalletID])" + stWhereString + "  "
+        Dim stWhereString As String = " WHERE " + filterString + "  TM1.[InventoryID] = @longInventoryID"
+        scmdbuf = "SELECT COUNT(*) FROM (([iInventoryItemTracking] TM1 LEFT JOIN [iLot] T2 ON T2.[LotID] = TM1.[LotID]) LEFT JOIN [iPallet] T3 ON T3.[PalletID] = TM1.[PalletID])" + stWhereString + "  "
         cmiInventoryItemTrackingSelect1 = connDefault.GetCommand(scmdbuf, False)
 
         If cmiInventoryItemTrackingSelect1.IDbCommand.Parameters.Count = 0 Then
@@ -182,19 +185,19 @@ Public Class vwInventoryItemTrackingByInventoryIDDataAdapter
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwInventoryItemTrackingByInventoryIDDataAdapter.Fill
-        vwInventoryItemTrackingByInventoryIDSet = CType(dataSet, vwInventoryItemTrackingByInventoryIDDataSet)
+        vwInventoryItemTrackingByInventoryIDSet = TryCast(dataSet, vwInventoryItemTrackingByInventoryIDDataSet)
         If Not (vwInventoryItemTrackingByInventoryIDSet Is Nothing) Then
             Return Fill(vwInventoryItemTrackingByInventoryIDSet)
         Else
             vwInventoryItemTrackingByInventoryIDSet = New vwInventoryItemTrackingByInventoryIDDataSet
             Fill(vwInventoryItemTrackingByInventoryIDSet)
             dataSet.Merge(vwInventoryItemTrackingByInventoryIDSet)
-            Return 0
+            Return vwInventoryItemTrackingByInventoryIDSet.iInventoryItemTracking.Rows.Count
         End If
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwInventoryItemTrackingByInventoryIDDataAdapter.FillPage
-        vwInventoryItemTrackingByInventoryIDSet = CType(dataSet, vwInventoryItemTrackingByInventoryIDDataSet)
+        vwInventoryItemTrackingByInventoryIDSet = TryCast(dataSet, vwInventoryItemTrackingByInventoryIDDataSet)
         If Not (vwInventoryItemTrackingByInventoryIDSet Is Nothing) Then
             Return FillPage(vwInventoryItemTrackingByInventoryIDSet, startRow, maxRows)
         Else
@@ -207,7 +210,7 @@ Public Class vwInventoryItemTrackingByInventoryIDDataAdapter
 
     Public Overridable Function Fill(ByVal dataSet As vwInventoryItemTrackingByInventoryIDDataSet) As Integer Implements IvwInventoryItemTrackingByInventoryIDDataAdapter.Fill
         If Not (fillDataParameters Is Nothing) Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New System.ArgumentException()
         End If
@@ -399,8 +402,9 @@ Public Class vwInventoryItemTrackingByInventoryIDDataAdapter
         m__CheckOutQuantityIsNull = False
         m_CheckOutQuantity = 0
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub 'Initialize
 
