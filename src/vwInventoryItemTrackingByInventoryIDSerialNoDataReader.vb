@@ -13,6 +13,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataReader
 #Region " Custom Reader Variables section "
 
 	Dim daCurrentTransaction As System.Data.IDbTransaction
+	Dim daTransactionFromSlot As Boolean
 	Dim filterCondition, filterString, filterStringCond As String
 	Dim orderString, reverseOrderString As String
 	Dim orderArray As ArrayList
@@ -64,12 +65,18 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataReader
 
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
 	Public Function Open(longInventoryID As Int64, strSerialNumber As String) As System.Data.IDataReader
 		' Each Open builds a new DataStore and rebuilds the order strings, so an Order set
 		' after construction takes effect here.
+		If dsDefault IsNot Nothing Then
+			Dispose()
+			iInventoryItemTrackingSelect3 = Nothing
+			connDefault = Nothing
+		End If
 		init_reader()
 		m_Closed = False
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -103,12 +110,12 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataReader
 			' The nested Finally blocks close the connection and dispose the DataStore even if
 			' closing the reader throws. m_Disposed is set first, so later calls do nothing.
 			Try
-				iInventoryItemTrackingSelect3.Close()
+				If iInventoryItemTrackingSelect3 IsNot Nothing Then iInventoryItemTrackingSelect3.Close()
 			Finally
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
-					Cleanup()
+					If dsDefault IsNot Nothing Then Cleanup()
 				End Try
 			End Try
 		End If
@@ -242,8 +249,9 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataReader
 		m_WhereString = ""
 		' A Transaction set by the caller wins. Only when none is set is it taken from the
 		' thread's named data slot.
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 
