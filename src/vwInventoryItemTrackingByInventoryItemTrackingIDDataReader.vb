@@ -20,6 +20,7 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataReader
 	Implements IDisposable
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private dsDefault As DataStore
 	Private connDefault As ReadWriteConnection
 	Private cmiInventoryItemTrackingSelect3 As ReadWriteCommand
@@ -59,12 +60,14 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataReader
 		End Get
 		Set(ByVal transaction As IDbTransaction)
 			daCurrentTransaction = transaction
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
 	Public Function Open( ByVal longInventoryItemTrackingID As Long ) As IDataReader
 		' Every Open builds a new DataStore and recomputes the ORDER BY strings, so changes made
 		' to Order after construction take effect here.
+		If dsDefault IsNot Nothing Then Dispose()
 		init_reader()
 		m_Closed = False
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -98,10 +101,10 @@ cmiInventoryItemTrackingSelect3.IDbCommand.Parameters.Add(dsDefault.GetDbParamet
 			m_Disposed = True
 
 			Try
-				iInventoryItemTrackingSelect3.Close()
+				If iInventoryItemTrackingSelect3 IsNot Nothing Then iInventoryItemTrackingSelect3.Close()
 			Finally
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					cleanup()
 				End Try
@@ -174,7 +177,7 @@ cmiInventoryItemTrackingSelect3.IDbCommand.Parameters.Add(dsDefault.GetDbParamet
 
 	'Clean up this data reader
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 
 	'Initialize the new instance as a doing complete dispose
@@ -183,10 +186,11 @@ cmiInventoryItemTrackingSelect3.IDbCommand.Parameters.Add(dsDefault.GetDbParamet
 		m_Closed = False
 		scmdbuf = ""
 		m_WhereString = ""
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' An explicitly set transaction wins; otherwise the one stored in the thread's named
-			' slot is used, and it stays set for later Opens.
+			' slot is used.
 			Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)),IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 
