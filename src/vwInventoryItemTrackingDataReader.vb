@@ -16,6 +16,7 @@ Public Class vwInventoryItemTrackingDataReader
 Implements IDisposable
 
   Dim daCurrentTransaction As IDbTransaction
+  Dim m_ExplicitTransaction As Boolean
   Dim filterCondition As String
   Dim filterString As String
   Dim filterStringCond As String
@@ -99,12 +100,14 @@ Implements IDisposable
       End Get
       Set(ByVal Value As IDbTransaction)
           daCurrentTransaction = Value
+          m_ExplicitTransaction = Not Value Is Nothing
       End Set
   End Property
 
   Public Function Open(ByVal strItemNo As String, ByVal strSerialNumber As String, ByVal strPallet As String, ByVal strLot As String, ByVal strDateCode As String, ByVal longSiteID As Long, ByVal longLocationID As Long) As IDataReader
       ' init_reader resets m_Disposed, so the same instance can be opened again after
-      ' Dispose.
+      ' Dispose. A reader still open from an earlier Open is released first.
+      Me.Dispose()
       init_reader()
       m_Closed = False
       connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -164,10 +167,10 @@ Implements IDisposable
       If m_Disposed = False Then
           m_Disposed = True
           Try
-              iInventoryItemTrackingSelect3.Close()
+              If Not iInventoryItemTrackingSelect3 Is Nothing Then iInventoryItemTrackingSelect3.Close()
           Finally
               Try
-                  connDefault.Close()
+                  If Not connDefault Is Nothing Then connDefault.Close()
               Finally
                   Cleanup()
               End Try
@@ -258,7 +261,7 @@ Implements IDisposable
   End Function
 
   Protected Sub Cleanup()
-      dsDefault.Dispose()
+      If Not dsDefault Is Nothing Then dsDefault.Dispose()
   End Sub
 
   Private Sub Initialize()
@@ -274,8 +277,8 @@ Implements IDisposable
 
       ' A transaction set explicitly wins. Otherwise the one stored in the thread's named
       ' data slot is picked up, which may also be Nothing.
-      If Transaction Is Nothing Then
-          Transaction = CType(System.Threading.Thread.GetData( _
+      If Not m_ExplicitTransaction Then
+          daCurrentTransaction = CType(System.Threading.Thread.GetData( _
           System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)),  _
           IDbTransaction)
       End If
