@@ -13,6 +13,7 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
     Private vwInventoryNewJobItemByJobNoSet As vwInventoryNewJobItemByJobNoDataSet
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private filterCondition As String
     Private filterString As String
@@ -61,8 +62,8 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
     Private Shared attributeNames() As String = New String() {"TM1.[NewJobItemNo]", "TM1.[NewJobItemQty]"}
 
     ''' <summary>
-    ''' Order starts empty, so both order strings start as "" and queries carry no ORDER BY until
-    ''' Order is filled.
+    ''' Order starts empty, so both order strings start as "" and Fill's query carries no ORDER BY
+    ''' until Order is filled. Pages then follow InventoryNewJobItemID.
     ''' </summary>
     Public Sub New()
         dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -78,6 +79,7 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
 
         Set(ByVal value As System.Data.IDbTransaction)
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -143,9 +145,9 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim dataTables(dataSet.Tables.Count) As DataTable
+        Dim dataTables(dataSet.Tables.Count - 1) As DataTable
 
-        dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+        dataSet.Tables.CopyTo(dataTables, 0)
 
         Return dataTables
     End Function
@@ -180,14 +182,14 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
     End Function
 
     ''' <summary>
-    ''' The value is written only when the array is first created. Later calls leave the stored job
-    ''' number as it was. The explicit overloads query with AV8JobNo, not with this value.
+    ''' The array is created when first needed, and every call stores the job number. The
+    ''' explicit overloads query with AV8JobNo, not with this value.
     ''' </summary>
     Private Sub SetFillParameters(ByVal jobNo As String)
         If Me.fillDataParameters Is Nothing Then
             Me.GetFillParameters()
-            Me.fillDataParameters(0).Value = jobNo
         End If
+        Me.fillDataParameters(0).Value = jobNo
     End Sub
 
     Public Overridable Overloads Function Fill(ByVal dataSet As vwInventoryNewJobItemByJobNoDataSet, ByVal jobNo As String) As Integer Implements IvwInventoryNewJobItemByJobNoDataAdapter.Fill
@@ -206,6 +208,7 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
         Me.reverseOrderString = vwInventoryNewJobItemByJobNoDataAdapter.GetOrderString(Me.Order, False)
 
 
+        Dim rowsBefore As Integer = dataSet.iInventoryNewJobItem.Rows.Count
         Try
             ' A negative maxRows means no TOP clause and no row limit in the read loop, so every
             ' matching row is loaded.
@@ -215,6 +218,7 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
             Cleanup()
         End Try
 
+        Return dataSet.iInventoryNewJobItem.Rows.Count - rowsBefore
 
     End Function
 
@@ -240,7 +244,7 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
     End Function
 
     ''' <summary>
-    ''' Counts by job number alone. Filter is not part of this query.
+    ''' Counts by job number and Filter.
     ''' </summary>
     Public Overridable Overloads Function GetRecordCount(ByVal jobNo As String) As Integer Implements IvwInventoryNewJobItemByJobNoDataAdapter.GetRecordCount
 
@@ -257,8 +261,8 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
 
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         Dim whereString As String
-        whereString = " WHERE [NewJobNo] = @JobNo"
-        scmdbuf = "SELECT COUNT(*) FROM [iInventoryNewJobItem]" & whereString & "  "
+        whereString = " WHERE " & filterString & "  [NewJobNo] = @JobNo"
+        scmdbuf = "SELECT COUNT(*) FROM [iInventoryNewJobItem] TM1" & whereString & "  "
 
         cmiInventoryNewJobItemSelect1 = connDefault.GetCommand(scmdbuf, False)
 
@@ -294,7 +298,7 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwInventoryNewJobItemByJobNoDataAdapter.Fill
 
-        vwInventoryNewJobItemByJobNoSet = CType(dataSet, vwInventoryNewJobItemByJobNoDataSet)
+        vwInventoryNewJobItemByJobNoSet = TryCast(dataSet, vwInventoryNewJobItemByJobNoDataSet)
         If Not vwInventoryNewJobItemByJobNoSet Is Nothing Then
             Return Fill(vwInventoryNewJobItemByJobNoSet)
         End If
@@ -305,14 +309,14 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
 
         dataSet.Merge(vwInventoryNewJobItemByJobNoSet)
 
-        Return 0
+        Return vwInventoryNewJobItemByJobNoSet.iInventoryNewJobItem.Rows.Count
 
 
     End Function
 
     Public Overridable Overloads Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwInventoryNewJobItemByJobNoDataAdapter.FillPage
 
-        vwInventoryNewJobItemByJobNoSet = CType(dataSet, vwInventoryNewJobItemByJobNoDataSet)
+        vwInventoryNewJobItemByJobNoSet = TryCast(dataSet, vwInventoryNewJobItemByJobNoDataSet)
         If Not vwInventoryNewJobItemByJobNoSet Is Nothing Then
             Return FillPage(vwInventoryNewJobItemByJobNoSet, startRow, maxRows)
         End If
@@ -336,7 +340,7 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
     Public Overridable Overloads Function Fill(ByVal dataSet As vwInventoryNewJobItemByJobNoDataSet) As Integer Implements IvwInventoryNewJobItemByJobNoDataAdapter.Fill
 
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
 
         Else
             Throw New ArgumentException()
@@ -373,6 +377,7 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
         m_WhereString = " WHERE " & filterString & "  TM1.[NewJobNo] = @JobNo"
 
         If maxRows >= 0 Then        ' Call here SELECT TOP ....  
+            If orderString = "" Then orderString = " ORDER BY TM1.[InventoryNewJobItemID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[InventoryNewJobItemID], TM1.[NewJobItemNo], TM1.[NewJobItemQty], TM1.[NewJobNo] FROM [iInventoryNewJobItem] TM1" & m_WhereString & "" & orderString & ""
             Else
@@ -398,7 +403,7 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
                 ' maxRows IDs that are not among them. The outer query loads those rows in the
                 ' same order. Pages only line up when InventoryNewJobItemID is unique and
                 ' orderString gives a stable order. Without ORDER BY, SQL Server does not
-                ' guarantee which rows TOP picks.
+                ' guarantee which rows TOP picks, so an empty Order falls back to the ID.
                 scmdbuf = "SELECT TM1.[InventoryNewJobItemID], TM1.[NewJobItemNo], TM1.[NewJobItemQty], TM1.[NewJobNo] FROM [iInventoryNewJobItem] TM1" & " WHERE TM1.[InventoryNewJobItemID] IN ( SELECT TOP " & maxRows.ToString & " TM1.[InventoryNewJobItemID] " & " FROM [iInventoryNewJobItem] TM1" & m_WhereString & "" & sWhereSep & "TM1.[InventoryNewJobItemID] NOT IN ( SELECT TOP " & startRow.ToString & " TM1.[InventoryNewJobItemID] " & " FROM [iInventoryNewJobItem] TM1" & m_WhereString & "" & orderString & ")" & orderString & ")" & orderString & ""
 
             End If
@@ -513,8 +518,9 @@ Public Class vwInventoryNewJobItemByJobNoDataAdapter
         m__NewJobNoIsNull = False
         m_NewJobNo = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 
