@@ -10,6 +10,7 @@ Public Class vwInventoryNewJobItemByJobNoDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -63,6 +64,7 @@ Public Class vwInventoryNewJobItemByJobNoDataReader
 
         Set(ByVal value As System.Data.IDbTransaction)
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -72,6 +74,7 @@ Public Class vwInventoryNewJobItemByJobNoDataReader
     ''' </summary>
     Public Function Open(ByVal jobNo As String) As IDataReader
 
+        If dsDefault IsNot Nothing Then Dispose()
         init_reader()
         m_Closed = False
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
@@ -111,12 +114,12 @@ Public Class vwInventoryNewJobItemByJobNoDataReader
 
         m_Disposed = True
         Try
-            iInventoryNewJobItemSelect3.Close()
+            If iInventoryNewJobItemSelect3 IsNot Nothing Then iInventoryNewJobItemSelect3.Close()
         Finally
             Try
-                connDefault.Close()
+                If connDefault IsNot Nothing Then connDefault.Close()
             Finally
-                Cleanup()
+                If dsDefault IsNot Nothing Then Cleanup()
             End Try
         End Try
 
@@ -195,8 +198,9 @@ Public Class vwInventoryNewJobItemByJobNoDataReader
         scmdbuf = ""
         m_WhereString = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 
