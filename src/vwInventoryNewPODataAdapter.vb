@@ -52,6 +52,7 @@ Public Class vwInventoryNewPODataAdapter
     
     Private vwInventoryNewPOSet As vwInventoryNewPODataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -112,6 +113,7 @@ Public Class vwInventoryNewPODataAdapter
         End Get
         Set
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     
@@ -218,7 +220,7 @@ Public Class vwInventoryNewPODataAdapter
             vwInventoryNewPOSet = New vwInventoryNewPODataSet
             Fill(vwInventoryNewPOSet)
             dataSet.Merge(vwInventoryNewPOSet)
-            Return 0
+            Return vwInventoryNewPOSet.iInventoryNewPO.Rows.Count
         End If
     End Function
     
@@ -250,6 +252,7 @@ Public Class vwInventoryNewPODataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
         
+        Dim rowsBefore As Integer = dataSet.iInventoryNewPO.Rows.Count
         Try
             ' A maxRows of -1 means no TOP and no row cap, so every matching row is loaded.
             executePrivate(0, -1)
@@ -259,6 +262,7 @@ Public Class vwInventoryNewPODataAdapter
             
             Cleanup()
         End Try
+        Return dataSet.iInventoryNewPO.Rows.Count - rowsBefore
         
     End Function
     
@@ -299,8 +303,8 @@ Public Class vwInventoryNewPODataAdapter
         
         countStar = ""
         
-        ' The count has no WHERE clause, so it covers every row in the table.
-        scmdbuf = "SELECT COUNT(*) FROM [iInventoryNewPO]" & countStar & "  "
+        ' The count uses the same filter as the select, so it covers only the matching rows.
+        scmdbuf = "SELECT COUNT(*) FROM [iInventoryNewPO] TM1" & filterString & countStar & "  "
         
         
         cmiInventoryNewPOSelect1 = connDefault.GetCommand( _
@@ -325,6 +329,7 @@ Public Class vwInventoryNewPODataAdapter
         m_WhereString = "" & filterString & "  "
         
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[InventoryNewPOID]"
             
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[InventoryNewPOID], TM1.[InventoryNewPONo], TM1.[InventoryNewPODatePlaced], TM1.[InventoryNewPODateRequired], TM1.[InventoryNewPOShipTo] FROM [iInventoryNewPO] TM1" & m_WhereString & "" & orderString & ""
@@ -458,8 +463,9 @@ Public Class vwInventoryNewPODataAdapter
         
         ' A transaction assigned explicitly takes precedence. Otherwise the one stored in the
         ' named thread slot is used, if any.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
     
