@@ -41,6 +41,7 @@ Public Class vwInventoryNewPODataReader
     End Class
     
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -97,14 +98,21 @@ Public Class vwInventoryNewPODataReader
         End Get
         Set
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     
     ''' <summary>
-    ''' Dispose expects Open to have run first, since it closes the reader and connection that Open
-    ''' sets.
+    ''' Dispose closes the reader and connection that Open sets, if any. A second Open first
+    ''' releases those left by the previous one.
     ''' </summary>
     Public Function Open() As IDataReader
+        
+        If Not m_Disposed AndAlso dsDefault IsNot Nothing Then
+            Dispose()
+        End If
+        iInventoryNewPOSelect3 = Nothing
+        connDefault = Nothing
         
         init_reader()
         
@@ -137,10 +145,10 @@ Public Class vwInventoryNewPODataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iInventoryNewPOSelect3.Close()
+                If iInventoryNewPOSelect3 IsNot Nothing Then iInventoryNewPOSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -206,7 +214,7 @@ Public Class vwInventoryNewPODataReader
     Protected Sub Cleanup()
         
         ' ..Cleanup
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
             
     Private Sub Initialize()
@@ -219,8 +227,9 @@ Public Class vwInventoryNewPODataReader
         
         ' An explicitly set Transaction is kept. Otherwise the one in the named thread slot is
         ' taken, if any.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
     
