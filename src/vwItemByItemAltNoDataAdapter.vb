@@ -20,6 +20,7 @@ Public Class vwItemByItemAltNoDataAdapter
     Implements IDataAdapter, IvwItemByItemAltNoDataAdapter
     Private vwItemByItemAltNoSet As vwItemByItemAltNoDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -87,6 +88,7 @@ Public Class vwItemByItemAltNoDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -144,8 +146,8 @@ Public Class vwItemByItemAltNoDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim tables(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+        Dim tables(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(tables, 0)
         Return tables
     End Function
 
@@ -171,14 +173,14 @@ Public Class vwItemByItemAltNoDataAdapter
 
     Private Sub SetFillParameters(ByVal strItemAltNo As String, ByVal blnInactive As Boolean)
 
-        ' Values are stored only when the array is first created. Later calls with other arguments
-        ' leave the stored values as they were. The parameterless Fill and FillPage overloads read
+        ' The array is created on first use. Every call stores its arguments, replacing the
+        ' earlier values. The parameterless Fill and FillPage overloads read
         ' these stored values.
         If Me.fillDataParameters Is Nothing Then
             Me.GetFillParameters()
-            Me.fillDataParameters(0).Value = strItemAltNo
-            Me.fillDataParameters(1).Value = blnInactive
         End If
+        Me.fillDataParameters(0).Value = strItemAltNo
+        Me.fillDataParameters(1).Value = blnInactive
     End Sub
 
     Public Overridable Function Fill(ByVal dataSet As vwItemByItemAltNoDataSet _
@@ -202,14 +204,13 @@ Public Class vwItemByItemAltNoDataAdapter
         ' Recomputed on each call so an Order set after construction is applied.
         Me.orderString = GetOrderString(Me.Order, True)
         Me.reverseOrderString = GetOrderString(Me.Order, False)
+        Dim rowsBefore As Integer = dataSet.iItem.Rows.Count
         Try
             Me.executePrivate(0, -1) 'startRow is 0 and maxRows is -1 for full fill
         Finally
             Me.Cleanup()
         End Try
-        ' Always returns 0, whatever the number of rows loaded. Use GetRecordCount or the table's
-        ' row count.
-        Return 0
+        Return dataSet.iItem.Rows.Count - rowsBefore
 
     End Function
 
@@ -264,11 +265,10 @@ Public Class vwItemByItemAltNoDataAdapter
 
         Me.connDefault = Me.dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
-        ' Only the alternate number and inactive flag are counted; the Filter condition is not
-        ' part of this query.
-        Dim sWhereString As String = " WHERE (" _
+        ' The Filter condition, the alternate number and the inactive flag are counted.
+        Dim sWhereString As String = " WHERE " + filterString + "  (" _
  & "[ItemAltNo] = @strItemAltNo) AND ([ItemIsInactive] = @blnInactive)"
-        Me.scmdbuf = "SELECT COUNT(*) FROM [iItem]" + sWhereString + "  "
+        Me.scmdbuf = "SELECT COUNT(*) FROM [iItem] TM1" + sWhereString + "  "
         Me.cmiItemSelect1 = Me.connDefault.GetCommand(Me.scmdbuf, False)
 
         '---------------------------------------------------
@@ -301,7 +301,7 @@ Public Class vwItemByItemAltNoDataAdapter
 
     Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwItemByItemAltNoDataAdapter.Fill
         ' A typed set is filled directly. Any other DataSet gets a new typed set filled and merged
-        ' into it, and 0 is returned.
+        ' into it.
         Me.vwItemByItemAltNoSet = TryCast(dataSet, vwItemByItemAltNoDataSet)
         If Not Me.vwItemByItemAltNoSet Is Nothing Then
             'dataset was created with wizard
@@ -315,7 +315,7 @@ Public Class vwItemByItemAltNoDataAdapter
                 .Fill(vwItemByItemAltNoSet)
             End With
             dataSet.Merge(vwItemByItemAltNoSet)
-            Return 0
+            Return vwItemByItemAltNoSet.iItem.Rows.Count
         End If
     End Function
 
@@ -343,7 +343,7 @@ Public Class vwItemByItemAltNoDataAdapter
         If Not Me.fillDataParameters Is Nothing Then
             'dataset created with wizard
             With Me
-                .Fill(dataSet, _
+                Return .Fill(dataSet, _
                 Me.fillDataParameters(0).Value.ToString, _
                 Boolean.Parse(Me.fillDataParameters(1).Value.ToString))
             End With
@@ -373,6 +373,7 @@ Public Class vwItemByItemAltNoDataAdapter
         Dim totRecords As Integer
         ' maxRows >= 0 means paging. The first page is a plain TOP query.
         If maxRows >= 0 Then 'FillPage
+            If orderString = "" Then orderString = " ORDER BY TM1.[ItemID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString + _
                         " " + " TM1.[ItemID], TM1.[ItemNo], TM1.[ItemCheckoutLength], TM1.[ItemIsInactive], TM1.[ItemAltNo] FROM [iItem] TM1" + _
@@ -397,8 +398,8 @@ Public Class vwItemByItemAltNoDataAdapter
 
                 ' The innermost TOP startRow picks the ItemIDs to skip. The middle TOP maxRows
                 ' takes the next ItemIDs. The outer query returns them in order again. This relies
-                ' on ItemID being unique. With an empty Order there is no ORDER BY, so SQL Server
-                ' does not guarantee which rows each TOP picks.
+                ' on ItemID being unique. With an empty Order the pages follow ItemID, since SQL
+                ' Server does not guarantee which rows each TOP picks without ORDER BY.
                 scmdbuf = "SELECT TM1.[ItemID], TM1.[ItemNo], TM1.[ItemCheckoutLength], TM1.[ItemIsInactive], TM1.[ItemAltNo] FROM [iItem] TM1" + _
                 " WHERE TM1.[ItemID] IN " + _
                 "( SELECT TOP " + maxRows.ToString + " TM1.[ItemID] " + " FROM [iItem] TM1" + m_WhereString + "" + sWhereSep + _
@@ -544,8 +545,9 @@ Public Class vwItemByItemAltNoDataAdapter
         m_ItemAltNo = ""
 
         ' The thread slot is read only when no transaction was set explicitly.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
