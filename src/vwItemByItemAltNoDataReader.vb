@@ -22,6 +22,7 @@ Public Class vwItemByItemAltNoDataReader
     '               Private variables
     '----------------------------------------------
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -87,6 +88,7 @@ Public Class vwItemByItemAltNoDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -94,6 +96,7 @@ Public Class vwItemByItemAltNoDataReader
                     , ByVal blnInactive As Boolean _
                     ) As IDataReader
 
+        If dsDefault IsNot Nothing Then Dispose()
         init_reader()
 
         m_Closed = False
@@ -142,10 +145,12 @@ Public Class vwItemByItemAltNoDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iItemSelect3.Close()
+                If iItemSelect3 IsNot Nothing Then iItemSelect3.Close()
+                iItemSelect3 = Nothing
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
+                    connDefault = Nothing
                 Finally
                     Cleanup()
                 End Try
@@ -247,7 +252,8 @@ Public Class vwItemByItemAltNoDataReader
 
     Protected Sub Cleanup()
         'Get rid of data store
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
+        dsDefault = Nothing
 
     End Sub
 
@@ -258,10 +264,11 @@ Public Class vwItemByItemAltNoDataReader
         scmdbuf = ""
         m_WhereString = ""
         ' The thread slot is read only when no transaction was set explicitly.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
 
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
 
+            daTransactionFromSlot = True
         End If
     End Sub
 
