@@ -407,7 +407,7 @@ Public Class vwItemByItemAltNoDataSet
             type.Attributes.Add(attribute1)
             Dim attribute2 As New Xml.Schema.XmlSchemaAttribute
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = "InvoiceDataTable"
+            attribute2.FixedValue = "iItemDataTable"
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Return type
