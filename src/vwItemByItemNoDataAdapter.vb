@@ -10,6 +10,7 @@ Public Class vwItemByItemNoDataAdapter
 #Region " Member Variables "
     Private  vwItemByItemNoSet  As vwItemByItemNoDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -109,6 +110,7 @@ Public Class vwItemByItemNoDataAdapter
 		End Get
 		Set(ByVal daSetCurrentTransaction As IDbTransaction)
 			daCurrentTransaction = daSetCurrentTransaction
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	
@@ -188,8 +190,8 @@ Public Class vwItemByItemNoDataAdapter
 	End Property
 	
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-		Dim dataTables(dataSet.Tables.Count) As System.Data.DataTable
-		dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+		Dim dataTables(dataSet.Tables.Count - 1) As System.Data.DataTable
+		dataSet.Tables.CopyTo(dataTables, 0)
 		Return dataTables
 	End Function
 	
@@ -235,7 +237,7 @@ Public Class vwItemByItemNoDataAdapter
 	
 	#Region " Specific Fill method"
 	''' <summary>
-	''' Returns 0, not the number of rows loaded.
+	''' Returns the number of rows loaded.
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As vwItemByItemNoDataSet, ByVal strItemNo As String, ByVal blnInactive As Boolean) As Integer Implements IvwItemByItemNoDataAdapter.Fill
 		Initialize()
@@ -250,6 +252,7 @@ Public Class vwItemByItemNoDataAdapter
 		reverseOrderString = GetOrderString(Order, False)
 		
 		
+		Dim rowsBefore As Integer = dataSet.iItem.Rows.Count
 		Try
 			
 			' A maxRows of -1 means no limit. executePrivate then skips TOP, and the row loop
@@ -258,7 +261,7 @@ Public Class vwItemByItemNoDataAdapter
 		Finally
 			Cleanup()
 		End Try
-		Return 0
+		Return dataSet.iItem.Rows.Count - rowsBefore
 	End Function
 	
 	Public Overridable Function FillPage(ByVal dataSet As vwItemByItemNoDataSet, ByVal strItemNo As String, ByVal blnInactive As Boolean, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwItemByItemNoDataAdapter.FillPage
@@ -291,14 +294,14 @@ Public Class vwItemByItemNoDataAdapter
 	End Function
 	
 	''' <summary>
-	''' Counts on [iItem] with the two fixed conditions only, and no Filter text or table alias.
+	''' Counts on [iItem] TM1 with the Filter text and the two fixed conditions.
 	''' </summary>
 	Private Function GetInternalRecordCount(ByVal strItemNo As String, ByVal blnInactive As Boolean) As Integer
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		Dim strRecordCountWhereString As String
 		
-		strRecordCountWhereString = " WHERE ([ItemNo] = @strItemNo) AND ([ItemIsInactive] = @blnInactive)"
-		scmdbuf = "SELECT COUNT(*) FROM [iItem]" & strRecordCountWhereString & "  "
+		strRecordCountWhereString = " WHERE " & filterString & "  ([ItemNo] = @strItemNo) AND ([ItemIsInactive] = @blnInactive)"
+		scmdbuf = "SELECT COUNT(*) FROM [iItem] TM1" & strRecordCountWhereString & "  "
 		
 		cmiItemSelect1 = connDefault.GetCommand(scmdbuf, False)
 		' The command is reused, so the parameters are added only the first time and only their
@@ -327,7 +330,7 @@ Public Class vwItemByItemNoDataAdapter
 	
 	Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwItemByItemNoDataAdapter.Fill
 		
-		vwItemByItemNoSet = CType(dataSet, vwItemByItemNoDataSet)
+		vwItemByItemNoSet = TryCast(dataSet, vwItemByItemNoDataSet)
 		If Not vwItemByItemNoSet Is Nothing Then
 			
 			Return Fill(vwItemByItemNoSet)
@@ -337,13 +340,13 @@ Public Class vwItemByItemNoDataAdapter
 			vwItemByItemNoSet = New vwItemByItemNoDataSet()
 			Fill(vwItemByItemNoSet)
 			dataSet.Merge(vwItemByItemNoSet)
-			Return 0
+			Return vwItemByItemNoSet.iItem.Rows.Count
 		End If
 	End Function
 	
 	Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwItemByItemNoDataAdapter.FillPage
 		
-		vwItemByItemNoSet = CType(dataSet, vwItemByItemNoDataSet)
+		vwItemByItemNoSet = TryCast(dataSet, vwItemByItemNoDataSet)
 		If Not vwItemByItemNoSet Is Nothing Then
 			
 			Return FillPage(vwItemByItemNoSet, startRow, maxRows)
@@ -364,7 +367,7 @@ Public Class vwItemByItemNoDataAdapter
 		If Not fillDataParameters Is Nothing Then
 			
 			' The stored Boolean turns into "True" or "False", which Boolean.Parse accepts.
-			Fill(dataSet, fillDataParameters(0).Value.ToString, Boolean.Parse(fillDataParameters(1).Value.ToString))
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString, Boolean.Parse(fillDataParameters(1).Value.ToString))
 			
 		Else
 			
@@ -398,6 +401,7 @@ Public Class vwItemByItemNoDataAdapter
 		
 		
 		If maxRows >= 0 Then
+			If orderString = "" Then orderString = " ORDER BY TM1.[ItemID]"
 			If startRow = 0 Then
 				scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[ItemID], TM1.[ItemCheckoutLength], TM1.[ItemIsInactive], TM1.[ItemNo] " & _
 				"FROM [iItem] TM1" & _
@@ -561,8 +565,9 @@ Public Class vwItemByItemNoDataAdapter
 		m_ItemNo = ""
 		' A transaction set explicitly takes precedence. Only when none is set is the one stored
 		' in the thread's named data slot used.
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 		End If
 	End Sub
 	
