@@ -17,6 +17,7 @@ Public Class vwItemPriceByItemIDDataAdapter
 
     ' To deal with transactions
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
 #Region "WhereStringsByQuery"
 
@@ -167,6 +168,7 @@ Public Class vwItemPriceByItemIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -221,9 +223,9 @@ Public Class vwItemPriceByItemIDDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
 
-        Dim outDataSet(dataSet.Tables.Count) As DataTable
+        Dim outDataSet(dataSet.Tables.Count - 1) As DataTable
 
-        dataSet.Tables.CopyTo(outDataSet, dataSet.Tables.Count)
+        dataSet.Tables.CopyTo(outDataSet, 0)
 
         Return outDataSet
 
@@ -291,6 +293,7 @@ Public Class vwItemPriceByItemIDDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iItemPrice.Rows.Count
         Try
             ' Start row 0 with -1 as the maximum loads every record of the item.
             Me.executePrivate(0, -1)
@@ -299,7 +302,7 @@ Public Class vwItemPriceByItemIDDataAdapter
             Me.Cleanup()
         End Try
 
-        Return 0
+        Return dataSet.iItemPrice.Rows.Count - rowsBefore
 
     End Function
 
@@ -341,10 +344,10 @@ Public Class vwItemPriceByItemIDDataAdapter
 
         conndefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-        ' The count applies only the item id. Filter and Order play no part in it.
-        Dim sWhere As String = " WHERE [ItemID] = @longItemID"
+        ' The count applies Filter and the item id. Order plays no part in it.
+        Dim sWhere As String = " WHERE " & filterString & "  [ItemID] = @longItemID"
 
-        scmdbuf = "SELECT COUNT(*) FROM [iItemPrice]" & sWhere & "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iItemPrice] TM1" & sWhere & "  "
         cmiItemPriceSelect1 = conndefault.GetCommand(scmdbuf, False)
         ' The parameter is added only when the command has none, so a command that already has
         ' it does not get a second one.
@@ -372,7 +375,7 @@ Public Class vwItemPriceByItemIDDataAdapter
     Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwItemPriceByItemIDDataAdapter.Fill
 
         ' A typed set is filled directly. Any other DataSet gets a new typed set that is
-        ' filled and then merged into it, and the call returns 0.
+        ' filled and then merged into it.
         vwItemPriceByItemIDSet = TryCast(dataSet, vwItemPriceByItemIDDataSet)
 
         If (Not vwItemPriceByItemIDSet Is Nothing) Then
@@ -387,7 +390,7 @@ Public Class vwItemPriceByItemIDDataAdapter
 
             Call dataSet.Merge(Me.vwItemPriceByItemIDSet)
 
-            Return 0
+            Return vwItemPriceByItemIDSet.iItemPrice.Rows.Count
 
         End If
 
@@ -416,7 +419,7 @@ Public Class vwItemPriceByItemIDDataAdapter
         ' This overload reuses the item id stored by an earlier Fill, FillPage or
         ' GetRecordCount. If no parameters exist yet it throws ArgumentException.
         If (Not Me.fillDataParameters Is Nothing) Then
-            Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString))
+            Return Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString))
 
         Else
             Throw New System.ArgumentException()
@@ -618,7 +621,10 @@ Public Class vwItemPriceByItemIDDataAdapter
         m_ItemSalePriceLevel5 = 0.0
         ' With no transaction set, the one stored in the thread's named slot is used. If that
         ' slot is empty, the adapter works without a transaction.
-        If Transaction Is Nothing Then Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
+        End If
     End Sub
 
 #End Region
