@@ -77,6 +77,7 @@ Public Class vwItemPriceByItemIDDataReader
 #Region " Attributes "
 
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
 
     '<summary>
     ' This property gets or sets the current transaction.
@@ -89,6 +90,7 @@ Public Class vwItemPriceByItemIDDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -106,6 +108,7 @@ Public Class vwItemPriceByItemIDDataReader
     '</summary>
     Public Overloads Function Open(ByVal longItemID As Long) As System.Data.IDataReader
 
+        If dsDefault IsNot Nothing Then Dispose()
         init_reader()
         m_Closed = False
 
@@ -169,13 +172,13 @@ Public Class vwItemPriceByItemIDDataReader
 
                 ' Close readers/connections.
 
-                iItemPriceSelect3.Close()
+                If iItemPriceSelect3 IsNot Nothing Then iItemPriceSelect3.Close()
 
             Finally
 
                 Try
 
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
 
                 Finally
 
@@ -363,9 +366,10 @@ Public Class vwItemPriceByItemIDDataReader
         ' Get the transaction from the thread slot if it exists.
         Dim iSlot As LocalDataStoreSlot
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             iSlot = Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)
             Transaction = Thread.GetData(iSlot)
+            daTransactionFromSlot = True
         End If
 
     End Sub
@@ -376,7 +380,7 @@ Public Class vwItemPriceByItemIDDataReader
     '</summary>
     Protected Sub Cleanup()
 
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
     End Sub
 
