@@ -13,6 +13,7 @@ Implements IDataAdapter, IvwJobDataAdapter
 
     Private vwJobSet As vwJobDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -34,6 +35,7 @@ Implements IDataAdapter, IvwJobDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -103,7 +105,7 @@ Implements IDataAdapter, IvwJobDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim schemaTables(dataSet.Tables.Count) As DataTable
+        Dim schemaTables(dataSet.Tables.Count - 1) As DataTable
         dataSet.Tables.CopyTo(schemaTables, 0)
         Return schemaTables
     End Function
@@ -143,11 +145,10 @@ Implements IDataAdapter, IvwJobDataAdapter
     Private Sub SetFillParameters(ByVal strJobNo As String, ByVal blnComplete As Boolean, ByVal blnInactive As Boolean)
         If (fillDataParameters Is Nothing) Then
             GetFillParameters()
-            fillDataParameters(0).Value = strJobNo
-            fillDataParameters(1).Value = blnComplete
-            fillDataParameters(2).Value = blnInactive
-
         End If
+        fillDataParameters(0).Value = strJobNo
+        fillDataParameters(1).Value = blnComplete
+        fillDataParameters(2).Value = blnInactive
 
     End Sub
 
@@ -168,15 +169,14 @@ Implements IDataAdapter, IvwJobDataAdapter
         orderString = Me.GetOrderString(Order, True)
         reverseOrderString = Me.GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iJob.Rows.Count
         Try
             executePrivate(startRow:=0, maxRows:=-1)
         Finally
             Cleanup()
         End Try
 
-        ' Always returns 0 and not the number of rows loaded. Count the rows in vwJobSet.iJob
-        ' instead.
-        Return 0
+        Return dataSet.iJob.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As vwJobDataSet, ByVal strJobNo As String, ByVal blnComplete As Boolean, ByVal blnInactive As Boolean, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwJobDataAdapter.FillPage
@@ -213,8 +213,8 @@ Implements IDataAdapter, IvwJobDataAdapter
     Private Function GetInternalRecordCount(ByVal strJobNo As String, ByVal blnComplete As Boolean, ByVal blnInactive As Boolean) As Integer
 
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim sWhereCount As String = " WHERE ([JobNo] like '%' + @strJobNo + '%') AND ([JobIsComplete] = @blnComplete) AND ([JobIsInactive] = @blnInactive)"
-        scmdbuf = "SELECT COUNT(*) FROM [iJob]" + sWhereCount + "  "
+        Dim sWhereCount As String = " WHERE " + filterString + "  ([JobNo] like '%' + @strJobNo + '%') AND ([JobIsComplete] = @blnComplete) AND ([JobIsInactive] = @blnInactive)"
+        scmdbuf = "SELECT COUNT(*) FROM [iJob] TM1" + sWhereCount + "  "
         cmiJobSelect1 = connDefault.GetCommand(scmdbuf, False)
 
         ' Parameters are added only when the command has none, so a command returned with
@@ -258,7 +258,7 @@ Implements IDataAdapter, IvwJobDataAdapter
             vwJobSet = New vwJobDataSet()
             Fill(vwJobSet)
             dataSet.Merge(vwJobSet)
-            Return 0
+            Return vwJobSet.iJob.Rows.Count
         End If
     End Function
 
@@ -280,7 +280,7 @@ Implements IDataAdapter, IvwJobDataAdapter
             ' This overload reuses the values held in fillDataParameters. The flags are
             ' round-tripped through ToString and Boolean.Parse, so they must hold "True" or
             ' "False" text. It throws ArgumentException when no parameters were ever created.
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()), Boolean.Parse(fillDataParameters(2).Value.ToString()))
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()), Boolean.Parse(fillDataParameters(2).Value.ToString()))
         Else
             Throw New ArgumentException()
         End If
@@ -307,6 +307,7 @@ Implements IDataAdapter, IvwJobDataAdapter
         Dim TotalRowCount As Integer
         ' A negative maxRows means no limit. Fill passes -1 and gets the plain query with no TOP.
         If (Not (maxRows < 0)) Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[JobID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[JobID], TM1.[JobNo], " +
                 "TM1.[iEmployeeContactContactID], TM1.[JobStartDate], TM1.[JobFinishDate], " +
@@ -334,8 +335,8 @@ Implements IDataAdapter, IvwJobDataAdapter
 
                 ' Paging without ROW_NUMBER: take the first maxRows IDs that are not among the
                 ' first startRow IDs. The same orderString is used in all three SELECTs so the
-                ' skipped set and the page agree. With an empty Order there is no ORDER BY, and
-                ' TOP then has no fixed row order.
+                ' skipped set and the page agree. With an empty Order that is JobID, since TOP
+                ' without ORDER BY has no fixed row order.
                 scmdbuf = "SELECT TM1.[JobID], TM1.[JobNo], " +
                 "TM1.[iEmployeeContactContactID], TM1.[JobStartDate], TM1.[JobFinishDate], " +
                 "TM1.[JobDescription], TM1.[JobSite], TM1.[JobLocation], " +
@@ -553,9 +554,10 @@ Implements IDataAdapter, IvwJobDataAdapter
         m_JobIsInactive = False
 
         ' When no transaction was assigned, the one stored in the thread's DeKlarit transaction
-        ' slot is used, so the reads join an ambient transaction on the same thread.
-        If (Transaction Is Nothing) Then
+        ' slot is read again on every fill, so the reads join an ambient transaction on the same thread.
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
@@ -614,7 +616,8 @@ Implements IDataAdapter, IvwJobDataAdapter
 #End Region
 
     ''' <summary>
-    ''' Starts with an empty Order, which gives unordered results until sort attributes are added.
+    ''' Starts with an empty Order, which gives unordered fills and pages by JobID until sort
+    ''' attributes are added.
     ''' </summary>
     Public Sub New()
         Init_order_Ijob()
