@@ -15,6 +15,7 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 	' member variables
 	Private vwJobItemByJobIDAndItemIDSet As vwJobItemByJobIDAndItemIDDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -72,6 +73,7 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -145,8 +147,8 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 	End Property
 
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-		Dim tables(0 To dataSet.Tables.Count) As DataTable
-		dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+		Dim tables(dataSet.Tables.Count - 1) As DataTable
+		dataSet.Tables.CopyTo(tables, 0)
 		Return tables
 	End Function
 
@@ -175,18 +177,17 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 	End Function
 
 	Private Sub SetFillParameters(ByVal longJobID As Int64, ByVal longItemID As Int64)
-		' Values are stored only when the cache is first built. Later calls leave the first
-		' job and item ids in place, and the dataset-only Fill and FillPage overloads read
-		' those.
+		' Values are stored on every call. The dataset-only Fill and FillPage overloads read
+		' the most recent job and item ids.
 		If fillDataParameters Is Nothing Then
 			GetFillParameters()
-			fillDataParameters(0).Value = longJobID
-			fillDataParameters(1).Value = longItemID
 		End If
+		fillDataParameters(0).Value = longJobID
+		fillDataParameters(1).Value = longItemID
 	End Sub
 
 	''' <summary>
-	''' Always returns 0, not the number of rows read.
+	''' Returns the number of rows read.
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As vwJobItemByJobIDAndItemIDDataSet, ByVal longJobID As Int64, ByVal longItemID As Int64) As Integer Implements IvwJobItemByJobIDAndItemIDDataAdapter.Fill
 		Me.Initialize()
@@ -198,13 +199,14 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 		'Initialize order after initialize for transaction scenarios
 		orderString = GetOrderString(Me.Order, True)
 		reverseOrderString = GetOrderString(Me.Order, False)
+		Dim rowsBefore As Integer = dataSet.iJobItem.Rows.Count
 		Try
 			' execute the query
 			Me.executePrivate(0, -1)
 		Finally
 			Me.Cleanup()
 		End Try
-		Return 0
+		Return dataSet.iJobItem.Rows.Count - rowsBefore
 	End Function
 
 
@@ -231,8 +233,7 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 	Public Overridable Function GetRecordCount(ByVal longJobID As Int64, ByVal longItemID As Int64) As Integer Implements IvwJobItemByJobIDAndItemIDDataAdapter.GetRecordCount
 		Try
 			Me.SetFillParameters(longJobID, longItemID)
-			' The count uses only the two ids. The Filter is not applied, so it can differ
-			' from what a filtered Fill returns.
+			' The count uses the Filter and the two ids.
 			Return GetInternalRecordCount(longJobID, longItemID)
 		Finally
 			Me.Cleanup()
@@ -242,9 +243,9 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 	Private Function GetInternalRecordCount(ByVal longJobID As Int64, ByVal longItemID As Int64) As Integer
 
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-		Dim strStr_whereString As String = " WHERE ([ItemID] = @longItemID) AND ([JobID] = @longJobID)"
+		Dim strStr_whereString As String = " WHERE " & filterString & "  ([ItemID] = @longItemID) AND ([JobID] = @longJobID)"
 
-		scmdbuf = "SELECT COUNT(*) FROM [iJobItem]" & strStr_whereString & "  "
+		scmdbuf = "SELECT COUNT(*) FROM [iJobItem] TM1" & strStr_whereString & "  "
 		cmiJobItemSelect1 = connDefault.GetCommand(scmdbuf, False)
 
 		' Parameters are added only when the command has none. The indexes passed to
@@ -278,7 +279,7 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 			vwJobItemByJobIDAndItemIDSet = New vwJobItemByJobIDAndItemIDDataSet
 			Fill(vwJobItemByJobIDAndItemIDSet)
 			dataSet.Merge(vwJobItemByJobIDAndItemIDSet)
-			Return 0
+			Return vwJobItemByJobIDAndItemIDSet.iJobItem.Rows.Count
 		End If
 	End Function
 
@@ -299,7 +300,7 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 		If Not (fillDataParameters Is Nothing) Then
 			' The stored ids are parsed back from their text form. Without an earlier call
 			' that stored them, ArgumentException is thrown.
-			Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString), Int64.Parse(fillDataParameters(1).Value.ToString))
+			Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString), Int64.Parse(fillDataParameters(1).Value.ToString))
 		Else
 			Throw New ArgumentException
 		End If
@@ -450,11 +451,11 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 		m__ItemIDIsNull = False
 		m_ItemID = 0
 
-		' The transaction in the thread slot is taken only when none is set. Once taken, it
-		' stays for later calls on this instance.
-		If Me.Transaction Is Nothing Then
+		' The transaction in the thread slot is taken only when none is set.
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), _
 			System.Data.IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 
