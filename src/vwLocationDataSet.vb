@@ -389,7 +389,7 @@ ExtendedProperties.Add("Deklarit.LowCardinality", "False")
             type.Attributes.Add(attribute1)
             Dim attribute2 As New System.Xml.Schema.XmlSchemaAttribute
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = "InvoiceDataTable"
+            attribute2.FixedValue = "iLocationDataTable"
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Return type

@@ -706,7 +706,7 @@ Public Class vwReportPurchaseOrderDataSet
 
             attribute2.Name = "tableTypeName"
 
-            attribute2.FixedValue = "InvoiceDataTable"
+            attribute2.FixedValue = "iPurchaseOrderItemDataTable"
 
             type.Attributes.Add(attribute2)
 

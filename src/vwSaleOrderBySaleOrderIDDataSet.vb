@@ -431,7 +431,7 @@ Public Class vwSaleOrderBySaleOrderIDDataSet
             type.Attributes.Add(attribute1)
             Dim attribute2 As System.Xml.Schema.XmlSchemaAttribute = New System.Xml.Schema.XmlSchemaAttribute()
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = "InvoiceDataTable"
+            attribute2.FixedValue = "iSaleOrderDataTable"
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Return type

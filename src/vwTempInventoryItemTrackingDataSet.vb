@@ -484,7 +484,7 @@ Public Class vwTempInventoryItemTrackingDataSet
             type.Attributes.Add(attribute1)
             Dim attribute2 As XmlSchemaAttribute = New XmlSchemaAttribute()
             attribute2.Name = "tableTypeName"
-            attribute2.FixedValue = "InvoiceDataTable"
+            attribute2.FixedValue = "iTempInventoryItemTrackingDataTable"
             type.Attributes.Add(attribute2)
             type.Particle = sequence
             Return type
