@@ -84,4 +84,21 @@ Public Class J22FactoryTests
         Assert.Equal(1, Factory.GetiTaxDataAdapter().GetRecordCount())
     End Sub
 
+    <Fact>
+    Public Sub AdaptersAndReadersUsedInAnEndedSharedTransactionJoinTheNextOne()
+        Dim adapter = Factory.GetiTaxDataAdapter(), reader As New iTaxDataReader()
+        Dim transaction = Factory.GetDeklaritTransaction()
+        Assert.Equal(0, adapter.GetRecordCount())
+        Assert.Empty(ReadAll(reader.Open()))
+        transaction.Commit()
+
+        transaction = Factory.GetDeklaritTransaction()
+        SaveTax(10D)
+        Assert.Equal(1, adapter.GetRecordCount())
+        Assert.Single(ReadAll(reader.Open()))
+        transaction.Rollback()
+        Assert.Equal(0, adapter.GetRecordCount())
+        Assert.Empty(ReadAll(reader.Open()))
+    End Sub
+
 End Class
