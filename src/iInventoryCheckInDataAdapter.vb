@@ -284,7 +284,8 @@ Public Class iInventoryCheckInDataAdapter
 		Dim iInventoryCheckIn As iInventoryCheckInDataSet.iInventoryCheckInRow
 
 		Me.InitializeMembers()
-		Me.iInventoryCheckInSet = dataSet
+		Me.iInventoryCheckInSet = typedSet
+		Dim typedSet As iInventoryCheckInDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.iInventoryCheckInSet Is Nothing Then
@@ -318,6 +319,7 @@ Public Class iInventoryCheckInDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -247,7 +247,8 @@ Public Class iInventoryNewPOItemDataAdapter
 
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiInventoryNewPOItemDataAdapter.Update
         Me.InitializeMembers()
-        iInventoryNewPOItemSet = dataSet
+        iInventoryNewPOItemSet = typedSet
+        Dim typedSet As iInventoryNewPOItemDataSet = dataSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
 
@@ -291,6 +292,7 @@ Public Class iInventoryNewPOItemDataAdapter
             ' transaction is started for it.
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
+            Cleanup()
         Return 0
     End Function
 

@@ -452,7 +452,8 @@ Public Class iItemDataAdapter
 		Dim iItem As iItemDataSet.iItemRow
 
 		Me.InitializeMembers()
-		Me.iItemSet = dataSet
+		Me.iItemSet = typedSet
+		Dim typedSet As iItemDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.iItemSet Is Nothing Then
@@ -486,6 +487,7 @@ Public Class iItemDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -316,10 +316,11 @@ Public Class iPurchaseOrderDataAdapter
     End Function
 
     Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiPurchaseOrderDataAdapter.Update
-        InitializeMembers()
         ' A DataSet that is not an iPurchaseOrderDataSet fails this cast. Only a null argument
         ' reaches the ArgumentException below.
-        Me.iPurchaseOrderSet = CType(dataSet, iPurchaseOrderDataSet)
+        Dim typedSet As iPurchaseOrderDataSet = CType(dataSet, iPurchaseOrderDataSet)
+        InitializeMembers()
+        Me.iPurchaseOrderSet = typedSet
         Me.connDefault = Me.dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
         If (Not (Me.iPurchaseOrderSet) Is Nothing) Then
             Try
@@ -357,6 +358,7 @@ Public Class iPurchaseOrderDataAdapter
         Else
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
+            Cleanup()
         Return 0
     End Function
 

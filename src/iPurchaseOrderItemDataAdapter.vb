@@ -370,11 +370,12 @@ Public Class iPurchaseOrderItemDataAdapter
     End Function
 
     Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiPurchaseOrderItemDataAdapter.Update
-        InitializeMembers()
         ' Option Strict is off here, so a DataSet that is not an iPurchaseOrderItemDataSet fails
         ' this implicit conversion with InvalidCastException. Nothing passes the conversion and is
         ' rejected below.
-        iPurchaseOrderItemSet = dataSet
+        Dim typedSet As iPurchaseOrderItemDataSet = dataSet
+        InitializeMembers()
+        iPurchaseOrderItemSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
         If Not iPurchaseOrderItemSet Is Nothing Then
             Try
@@ -409,6 +410,7 @@ Public Class iPurchaseOrderItemDataAdapter
         Else
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
+            Cleanup()
         Return 0
     End Function
 

@@ -382,7 +382,8 @@ Public Class iTransactionTypeDataAdapter
 
 
         InitializeMembers()
-        iTransactionTypeSet = CType(dataSet, iTransactionTypeDataSet)
+        iTransactionTypeSet = typedSet
+        Dim typedSet As iTransactionTypeDataSet = CType(dataSet, iTransactionTypeDataSet)
         connDefault = dsDefault.GetReadWriteConnection(Me.Transaction)
         ' A DataSet of another type already fails at the CType above. Only Nothing reaches the
         ' ArgumentException branch.
@@ -437,6 +438,7 @@ Public Class iTransactionTypeDataAdapter
         Else
             Throw New System.ArgumentException(resManager.GetString("nulldset"))
         End If
+            Cleanup()
 
     End Function
 

@@ -228,7 +228,8 @@ Public Class xAddressTypesDataAdapter
 		Dim xAddressTypes As xAddressTypesDataSet.xAddressTypesRow
 
 		Me.InitializeMembers()
-		Me.xAddressTypesSet = dataSet
+		Me.xAddressTypesSet = typedSet
+		Dim typedSet As xAddressTypesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xAddressTypesSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xAddressTypesDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

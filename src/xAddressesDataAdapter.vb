@@ -564,7 +564,8 @@ Public Class xAddressesDataAdapter
 		Dim xAddresses As xAddressesDataSet.xAddressesRow
 
 		Me.InitializeMembers()
-		Me.xAddressesSet = dataSet
+		Me.xAddressesSet = typedSet
+		Dim typedSet As xAddressesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xAddressesSet Is Nothing Then
@@ -598,6 +599,7 @@ Public Class xAddressesDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

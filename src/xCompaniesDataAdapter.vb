@@ -284,7 +284,8 @@ Public Class xCompaniesDataAdapter
 		Dim xCompanies As xCompaniesDataSet.xCompaniesRow
 
 		Me.InitializeMembers()
-		Me.xCompaniesSet = dataSet
+		Me.xCompaniesSet = typedSet
+		Dim typedSet As xCompaniesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xCompaniesSet Is Nothing Then
@@ -318,6 +319,7 @@ Public Class xCompaniesDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -228,7 +228,8 @@ Public Class xCompanyTypesDataAdapter
 		Dim xCompanyTypes As xCompanyTypesDataSet.xCompanyTypesRow
 
 		Me.InitializeMembers()
-		Me.xCompanyTypesSet = dataSet
+		Me.xCompanyTypesSet = typedSet
+		Dim typedSet As xCompanyTypesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xCompanyTypesSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xCompanyTypesDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -228,7 +228,8 @@ Public Class xConfigurationsDataAdapter
 		Dim xConfigurations As xConfigurationsDataSet.xConfigurationsRow
 
 		Me.InitializeMembers()
-		Me.xConfigurationsSet = dataSet
+		Me.xConfigurationsSet = typedSet
+		Dim typedSet As xConfigurationsDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xConfigurationsSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xConfigurationsDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -340,7 +340,8 @@ Public Class xContactAttachmentDataAdapter
 		Dim xContactAttachment As xContactAttachmentDataSet.xContactAttachmentRow
 
 		Me.InitializeMembers()
-		Me.xContactAttachmentSet = dataSet
+		Me.xContactAttachmentSet = typedSet
+		Dim typedSet As xContactAttachmentDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xContactAttachmentSet Is Nothing Then
@@ -374,6 +375,7 @@ Public Class xContactAttachmentDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

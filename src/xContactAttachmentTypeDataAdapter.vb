@@ -228,7 +228,8 @@ Public Class xContactAttachmentTypeDataAdapter
 		Dim xContactAttachmentType As xContactAttachmentTypeDataSet.xContactAttachmentTypeRow
 
 		Me.InitializeMembers()
-		Me.xContactAttachmentTypeSet = dataSet
+		Me.xContactAttachmentTypeSet = typedSet
+		Dim typedSet As xContactAttachmentTypeDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xContactAttachmentTypeSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xContactAttachmentTypeDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

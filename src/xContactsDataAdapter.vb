@@ -396,7 +396,8 @@ Public Class xContactsDataAdapter
 		Dim xContacts As xContactsDataSet.xContactsRow
 
 		Me.InitializeMembers()
-		Me.xContactsSet = dataSet
+		Me.xContactsSet = typedSet
+		Dim typedSet As xContactsDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xContactsSet Is Nothing Then
@@ -430,6 +431,7 @@ Public Class xContactsDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -228,7 +228,8 @@ Public Class xCountriesDataAdapter
 		Dim xCountries As xCountriesDataSet.xCountriesRow
 
 		Me.InitializeMembers()
-		Me.xCountriesSet = dataSet
+		Me.xCountriesSet = typedSet
+		Dim typedSet As xCountriesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xCountriesSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xCountriesDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

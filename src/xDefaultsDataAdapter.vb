@@ -228,7 +228,8 @@ Public Class xDefaultsDataAdapter
 		Dim xDefaults As xDefaultsDataSet.xDefaultsRow
 
 		Me.InitializeMembers()
-		Me.xDefaultsSet = dataSet
+		Me.xDefaultsSet = typedSet
+		Dim typedSet As xDefaultsDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xDefaultsSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xDefaultsDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

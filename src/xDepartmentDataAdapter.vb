@@ -228,7 +228,8 @@ Public Class xDepartmentDataAdapter
 		Dim xDepartment As xDepartmentDataSet.xDepartmentRow
 
 		Me.InitializeMembers()
-		Me.xDepartmentSet = dataSet
+		Me.xDepartmentSet = typedSet
+		Dim typedSet As xDepartmentDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xDepartmentSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xDepartmentDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -284,7 +284,8 @@ Public Class xErrorLoggingDataAdapter
 		Dim xErrorLogging As xErrorLoggingDataSet.xErrorLoggingRow
 
 		Me.InitializeMembers()
-		Me.xErrorLoggingSet = dataSet
+		Me.xErrorLoggingSet = typedSet
+		Dim typedSet As xErrorLoggingDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xErrorLoggingSet Is Nothing Then
@@ -318,6 +319,7 @@ Public Class xErrorLoggingDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

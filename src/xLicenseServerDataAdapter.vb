@@ -228,7 +228,8 @@ Public Class xLicenseServerDataAdapter
 		Dim xLicenseServer As xLicenseServerDataSet.xLicenseServerRow
 
 		Me.InitializeMembers()
-		Me.xLicenseServerSet = dataSet
+		Me.xLicenseServerSet = typedSet
+		Dim typedSet As xLicenseServerDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xLicenseServerSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xLicenseServerDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -228,7 +228,8 @@ Public Class xLicensesDataAdapter
 		Dim xLicenses As xLicensesDataSet.xLicensesRow
 
 		Me.InitializeMembers()
-		Me.xLicensesSet = dataSet
+		Me.xLicensesSet = typedSet
+		Dim typedSet As xLicensesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xLicensesSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xLicensesDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -228,7 +228,8 @@ Public Class xPostcodesDataAdapter
 		Dim xPostcodes As xPostcodesDataSet.xPostcodesRow
 
 		Me.InitializeMembers()
-		Me.xPostcodesSet = dataSet
+		Me.xPostcodesSet = typedSet
+		Dim typedSet As xPostcodesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xPostcodesSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xPostcodesDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

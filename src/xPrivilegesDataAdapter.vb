@@ -228,7 +228,8 @@ Public Class xPrivilegesDataAdapter
 		Dim xPrivileges As xPrivilegesDataSet.xPrivilegesRow
 
 		Me.InitializeMembers()
-		Me.xPrivilegesSet = dataSet
+		Me.xPrivilegesSet = typedSet
+		Dim typedSet As xPrivilegesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xPrivilegesSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xPrivilegesDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

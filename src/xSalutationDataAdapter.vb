@@ -228,7 +228,8 @@ Public Class xSalutationDataAdapter
 		Dim xSalutation As xSalutationDataSet.xSalutationRow
 
 		Me.InitializeMembers()
-		Me.xSalutationSet = dataSet
+		Me.xSalutationSet = typedSet
+		Dim typedSet As xSalutationDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xSalutationSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xSalutationDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

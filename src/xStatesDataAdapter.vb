@@ -228,7 +228,8 @@ Public Class xStatesDataAdapter
 		Dim xStates As xStatesDataSet.xStatesRow
 
 		Me.InitializeMembers()
-		Me.xStatesSet = dataSet
+		Me.xStatesSet = typedSet
+		Dim typedSet As xStatesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xStatesSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xStatesDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -228,7 +228,8 @@ Public Class xStatusDataAdapter
 		Dim xStatus As xStatusDataSet.xStatusRow
 
 		Me.InitializeMembers()
-		Me.xStatusSet = dataSet
+		Me.xStatusSet = typedSet
+		Dim typedSet As xStatusDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xStatusSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xStatusDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

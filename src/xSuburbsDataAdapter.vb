@@ -228,7 +228,8 @@ Public Class xSuburbsDataAdapter
 		Dim xSuburbs As xSuburbsDataSet.xSuburbsRow
 
 		Me.InitializeMembers()
-		Me.xSuburbsSet = dataSet
+		Me.xSuburbsSet = typedSet
+		Dim typedSet As xSuburbsDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xSuburbsSet Is Nothing Then
@@ -262,6 +263,7 @@ Public Class xSuburbsDataAdapter
 		Else
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
+			Me.Cleanup()
 		Return 0
 	End Function
 

@@ -397,7 +397,8 @@ Public Class xUsersDataAdapter
        Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements IDataAdapter.Update, IxUsersDataAdapter.Update
 
            InitializeMembers()
-           xUsersSet = DirectCast(dataSet, xUsersDataSet)
+           xUsersSet = typedSet
+           Dim typedSet As xUsersDataSet = DirectCast(dataSet, xUsersDataSet)
 
            connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
            If (Not xUsersSet Is Nothing) Then
@@ -436,6 +437,7 @@ Public Class xUsersDataAdapter
            Else
                Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
            End If
+               Cleanup()
 
            Return 0
        End Function
