@@ -15,6 +15,7 @@ Public Class eaDepreciationClassDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -35,6 +36,7 @@ Public Class eaDepreciationClassDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -148,8 +150,9 @@ Public Class eaDepreciationClassDataReader
         
         ' A transaction assigned through the property before opening takes precedence; only when
         ' none is set is the thread's DeKlarit slot used.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

@@ -6,6 +6,7 @@ Option Strict Off
 Public Class eaDepreciationDataReader
 Implements IDisposable
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 	Private scmdbuf As String
 	Private m_Disposed As Boolean
 	Private m_Closed As Boolean
@@ -40,6 +41,7 @@ Implements IDisposable
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -172,10 +174,11 @@ Implements IDisposable
         m_Disposed = False
         m_Closed = False
         scmdbuf = ""
-        If Me.daCurrentTransaction Is Nothing Then
+        If Me.daCurrentTransaction Is Nothing OrElse Me.daTransactionFromSlot Then
             ' An explicitly assigned Transaction always wins; the one stored in the thread's named
             ' data slot is used only when none was set.
             Me.daCurrentTransaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
 End Sub
 

@@ -10,6 +10,7 @@ Imports Deklarit.Data
 ''' </summary>
 Public Class eaMaintenanceDataReader: Implements IDisposable
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed, m_Closed As Boolean
     Private dsDefault As DataStore
@@ -45,6 +46,7 @@ Public Class eaMaintenanceDataReader: Implements IDisposable
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -146,8 +148,9 @@ Public Class eaMaintenanceDataReader: Implements IDisposable
         m_Closed = False
         scmdbuf = ""
         ' An explicitly set transaction takes priority over the thread-slot one.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -12,6 +12,7 @@ Public Class eaMobileCheckOutDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
 
  Private m_Disposed As Boolean 
@@ -41,6 +42,7 @@ Public Class eaMobileCheckOutDataReader
   End Get
   Set(ByVal Value As System.Data.IDbTransaction)
    daCurrentTransaction = Value
+   daTransactionFromSlot = False
   End Set
  End Property
 
@@ -153,10 +155,11 @@ Public Class eaMobileCheckOutDataReader
   m_Closed = False
 
   scmdbuf=""
-  If Me.Transaction Is Nothing Then
+  If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
    ' An explicitly set Transaction wins. Otherwise the one stored in the thread's named DeKlarit
    ' slot is joined, which may be Nothing.
    Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+   Me.daTransactionFromSlot = True
   End If
  End Sub
 End Class

@@ -9,6 +9,7 @@ Public Class eaMobileDisposeDataReader
 Implements IDisposable
 #Region "Private Data Members"
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed, m_Closed As Boolean
     Private dsDefault As DataStore
@@ -36,6 +37,7 @@ Implements IDisposable
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -143,10 +145,11 @@ Implements IDisposable
         m_Disposed = False
         m_Closed = False
         scmdbuf = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' An explicitly set Transaction wins; only when none is set is the transaction taken
             ' from the thread's named data slot, so calls on the same thread join it.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class

@@ -16,6 +16,7 @@ Public Class eaReasonDataReader
 
 #Region "Variables declaration"
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
     Dim scmdbuf As String
 
     Private m_Disposed As Boolean
@@ -59,6 +60,7 @@ Public Class eaReasonDataReader
 
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -163,10 +165,11 @@ Public Class eaReasonDataReader
         m_Disposed = False
         m_Closed = False
         scmdbuf = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' An explicitly set transaction wins; otherwise the one stored in the thread's
             ' named slot is joined, or none if the slot is empty.
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

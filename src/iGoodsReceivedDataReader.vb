@@ -10,6 +10,7 @@ Public Class iGoodsReceivedDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
 
 #Region " DataStores declarations "
@@ -51,6 +52,7 @@ Public Class iGoodsReceivedDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -234,11 +236,12 @@ Public Class iGoodsReceivedDataReader
         m_Closed = False
         scmdbuf = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' A transaction already stored in the named slot for this thread is joined here, but
             ' only when the caller has not set Transaction, so an explicitly assigned transaction
             ' always wins.
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class

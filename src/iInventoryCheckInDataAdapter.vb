@@ -12,6 +12,7 @@ Public Class iInventoryCheckInDataAdapter
 
 	Private iInventoryCheckInSet As iInventoryCheckInDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class iInventoryCheckInEventArgs
@@ -87,6 +88,7 @@ Public Class iInventoryCheckInDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -283,9 +285,9 @@ Public Class iInventoryCheckInDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiInventoryCheckInDataAdapter.Update
 		Dim iInventoryCheckIn As iInventoryCheckInDataSet.iInventoryCheckInRow
 
+		Dim typedSet As iInventoryCheckInDataSet = dataSet
 		Me.InitializeMembers()
 		Me.iInventoryCheckInSet = typedSet
-		Dim typedSet As iInventoryCheckInDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.iInventoryCheckInSet Is Nothing Then
@@ -317,9 +319,9 @@ Public Class iInventoryCheckInDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -773,8 +775,9 @@ Public Class iInventoryCheckInDataAdapter
 		Me.m__InventoryItemTrackingIDOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -19,6 +19,7 @@ Public Class iInventoryNewPOItemDataAdapter
 
     Dim iInventoryNewPOItemSet As iInventoryNewPOItemDataSet
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
 
     Dim rowiInventoryNewPOItem As iInventoryNewPOItemDataSet.iInventoryNewPOItemRow
     Dim fillDataParameters() As DbParameter
@@ -45,6 +46,7 @@ Public Class iInventoryNewPOItemDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -246,9 +248,9 @@ Public Class iInventoryNewPOItemDataAdapter
 
 
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiInventoryNewPOItemDataAdapter.Update
+        Dim typedSet As iInventoryNewPOItemDataSet = dataSet
         Me.InitializeMembers()
         iInventoryNewPOItemSet = typedSet
-        Dim typedSet As iInventoryNewPOItemDataSet = dataSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
 
@@ -290,9 +292,9 @@ Public Class iInventoryNewPOItemDataAdapter
         Else
             ' A Nothing DataSet is rejected only after a connection was obtained, and no
             ' transaction is started for it.
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
-            Cleanup()
         Return 0
     End Function
 
@@ -786,7 +788,10 @@ Public Class iInventoryNewPOItemDataAdapter
         m_WhereString = ""
         ' When no transaction is assigned, the one stored in the thread's named DeKlarit slot
         ' is used, so calls made on the same thread join the same transaction.
-        If (Transaction Is Nothing) Then Transaction = Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
+            Transaction = Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
+        End If
 
 
     End Sub

@@ -8,6 +8,7 @@ Public Class iInventoryRemoveDataReader
 	Implements IDisposable
 	
 	Private daCurrentTransaction as IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private scmdbuf as string
 	
 	Private m_Disposed as Boolean
@@ -41,6 +42,7 @@ Public Class iInventoryRemoveDataReader
 		End Get
 		Set(ByVal value as IDbTransaction)
 			daCurrentTransaction = value
+			daTransactionFromSlot = False
 		End Set
 	End Property		
 	
@@ -163,10 +165,11 @@ Public Class iInventoryRemoveDataReader
 		
 		scmdbuf = ""
 		
-		If Transaction is Nothing Then
+		If Transaction is Nothing OrElse daTransactionFromSlot Then
 			' With no transaction set, this takes the one stored for the current thread in the
 			' named slot, so the reader joins an ambient transaction on that thread.
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 End Class

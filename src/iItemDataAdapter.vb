@@ -12,6 +12,7 @@ Public Class iItemDataAdapter
 
 	Private iItemSet As iItemDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class iItemEventArgs
@@ -87,6 +88,7 @@ Public Class iItemDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -451,9 +453,9 @@ Public Class iItemDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiItemDataAdapter.Update
 		Dim iItem As iItemDataSet.iItemRow
 
+		Dim typedSet As iItemDataSet = dataSet
 		Me.InitializeMembers()
 		Me.iItemSet = typedSet
-		Dim typedSet As iItemDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.iItemSet Is Nothing Then
@@ -485,9 +487,9 @@ Public Class iItemDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -1739,8 +1741,9 @@ Public Class iItemDataAdapter
 		Me.m__iSupplierCompanyIDOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -7,6 +7,7 @@ Option Explicit On
 Public Class iJobDataReader
 	Implements IDisposable
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private scmdbuf As String
 	Private m_Disposed As Boolean
 	Private m_Closed As Boolean
@@ -36,6 +37,7 @@ Public Class iJobDataReader
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	
@@ -147,10 +149,11 @@ Public Class iJobDataReader
 		m_Closed = False
 		scmdbuf = ""
 
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' A Transaction set explicitly takes precedence. Only when none is set is the one
 			' from the thread's named slot used, and that may be Nothing.
 			Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 		End If
 	End Sub
 	

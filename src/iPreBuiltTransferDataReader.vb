@@ -7,6 +7,7 @@ Imports Deklarit.Data
 Public Class iPreBuiltTransferDataReader
     Implements IDisposable
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private scmdbuf As String
     Private m_Disposed As Boolean
     Private m_Closed As Boolean
@@ -29,6 +30,7 @@ Public Class iPreBuiltTransferDataReader
         End Get
         Set(ByVal value As IDbTransaction)
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -131,7 +133,10 @@ Public Class iPreBuiltTransferDataReader
 
         ' This is how calls join the caller's transaction. When none was set explicitly, the one
         ' stored in the thread's named data slot is used.
-        If Transaction Is Nothing Then Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
+        End If
     End Sub
 
 End Class

@@ -13,6 +13,7 @@ Public Class iPurchaseOrderDataAdapter
 
     Private iPurchaseOrderSet As iPurchaseOrderDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private rowiPurchaseOrder As iPurchaseOrderDataSet.iPurchaseOrderRow
     Private fillDataParameters() As System.Data.Common.DbParameter
     Private ReadOnly m_SelectString78 As String = "TM1.[PurchaseOrderID], TM1.[PurchaseOrderNo], TM1.[PurchaseOrderDatePlaced], TM1.[PurchaseOrderDateRequired], TM1.[PurchaseOrderStatus], TM1.[PurchaseOrderSupplierName], TM1.[PurchaseOrderSupplierEmail], TM1.[PurchaseOrderRequisitioner], TM1.[PurchaseOrderConfirmingTo], TM1.[PurchaseOrderShipTo], TM1.[PurchaseOrderShipvia], TM1.[PurchaseOrderNote], TM1.[PurchaseOrderIsClosed], TM1.[iSupplierCompanyID] AS iSupplierCompanyID"
@@ -75,6 +76,7 @@ Public Class iPurchaseOrderDataAdapter
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
 
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -356,9 +358,9 @@ Public Class iPurchaseOrderDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
-            Cleanup()
         Return 0
     End Function
 
@@ -1136,8 +1138,9 @@ iPurchaseOrderSel24.Close()
         Me.m_WhereString = ""
         ' If no transaction was set, the adapter joins the one stored in the thread's named data
         ' slot, if any. Its reads and writes then run inside that transaction.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
         Me.Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+        Me.daTransactionFromSlot = True
         End If
  End Sub
 #End Region

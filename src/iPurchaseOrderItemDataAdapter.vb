@@ -23,6 +23,7 @@ Public Class iPurchaseOrderItemDataAdapter
     Implements IDataAdapter, IiPurchaseOrderItemDataAdapter
     Private iPurchaseOrderItemSet As iPurchaseOrderItemDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     '---------------- Sdts -----------------
     Private rowiPurchaseOrderItem As iPurchaseOrderItemDataSet.iPurchaseOrderItemRow
     '--------------- fill Data parameters ---------------
@@ -78,6 +79,7 @@ Public Class iPurchaseOrderItemDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -408,9 +410,9 @@ Public Class iPurchaseOrderItemDataAdapter
                 Cleanup()
             End Try
         Else
+            Cleanup()
             Throw New ArgumentException(resourceManager.GetString("nulldset"))
         End If
-            Cleanup()
         Return 0
     End Function
 
@@ -879,11 +881,12 @@ Public Class iPurchaseOrderItemDataAdapter
         m__ItemIDOriginal = New Object
         IsModified = 0
         m_WhereString = ""
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             ' With no explicit transaction, the adapter joins the one stored in the thread's named
-            ' data slot. Once set, that transaction stays on this adapter for later calls. A
-            ' transaction assigned through the Transaction property is never replaced here.
+            ' data slot. A transaction assigned through the Transaction property is never replaced
+            ' here.
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

@@ -39,6 +39,7 @@ Public Class iSaleOrderItemDataReader
     Implements IDisposable
 
     Dim daCurrentTransaction As System.Data.IDbTransaction
+    Dim daTransactionFromSlot As Boolean
 
     Dim scmdbuf As String
     Dim m_Disposed As Boolean
@@ -75,6 +76,7 @@ Public Class iSaleOrderItemDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     Public Function Open() As IDataReader
@@ -255,11 +257,12 @@ Public Class iSaleOrderItemDataReader
         scmdbuf = ""
 
         'Automatically associate the reader with the current transaction if necessary
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             ' Thread.GetData returns Nothing when the slot is empty, so the reader then runs
             ' without a transaction.
             Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot( _
             DeklaritTransaction.TransactionSlotName))
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

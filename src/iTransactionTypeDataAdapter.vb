@@ -24,6 +24,7 @@ Public Class iTransactionTypeDataAdapter
 
     Private iTransactionTypeSet As iTransactionTypeDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private rowiTransactionType As iTransactionTypeDataSet.iTransactionTypeRow
     Private fillDataParameters() As DbParameter
     ''' <summary>
@@ -102,6 +103,7 @@ Public Class iTransactionTypeDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -381,9 +383,9 @@ Public Class iTransactionTypeDataAdapter
     Public Overridable Function Update(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Update, IiTransactionTypeDataAdapter.Update
 
 
+        Dim typedSet As iTransactionTypeDataSet = CType(dataSet, iTransactionTypeDataSet)
         InitializeMembers()
         iTransactionTypeSet = typedSet
-        Dim typedSet As iTransactionTypeDataSet = CType(dataSet, iTransactionTypeDataSet)
         connDefault = dsDefault.GetReadWriteConnection(Me.Transaction)
         ' A DataSet of another type already fails at the CType above. Only Nothing reaches the
         ' ArgumentException branch.
@@ -436,9 +438,9 @@ Public Class iTransactionTypeDataAdapter
             Return 0
 
         Else
+            Cleanup()
             Throw New System.ArgumentException(resManager.GetString("nulldset"))
         End If
-            Cleanup()
 
     End Function
 
@@ -961,8 +963,9 @@ Public Class iTransactionTypeDataAdapter
 
         ' When no transaction was set, this takes the one stored in the thread's named data slot,
         ' so work on the same thread joins that ambient transaction.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 	End Sub
 

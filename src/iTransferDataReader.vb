@@ -6,6 +6,7 @@ Imports Deklarit.Data.DataStore
 Public Class iTransferDataReader
     Implements IDisposable
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
     Dim scmdbuf As String  '  SQL statement being constructed
     Dim m_Disposed As Boolean
     Dim m_Closed As Boolean
@@ -32,6 +33,7 @@ Public Class iTransferDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -141,8 +143,9 @@ Public Class iTransferDataReader
         scmdbuf = ""
         ' A transaction set through the property takes priority. The thread slot is read only when
         ' none is set.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

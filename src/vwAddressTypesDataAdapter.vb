@@ -11,6 +11,7 @@ Public Class vwAddressTypesDataAdapter
     Implements IDataAdapter, IvwAddressTypesDataAdapter
     Private vwAddressTypesSet As vwAddressTypesDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwAddressTypesDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -357,8 +359,9 @@ Public Class vwAddressTypesDataAdapter
         m_AddressTypeID = 0
         m__AddressTypeNameIsNull = False
         m_AddressTypeName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

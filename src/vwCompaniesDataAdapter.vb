@@ -11,6 +11,7 @@ Public Class vwCompaniesDataAdapter
     Implements IDataAdapter, IvwCompaniesDataAdapter
     Private vwCompaniesSet As vwCompaniesDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwCompaniesDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -432,8 +434,9 @@ Public Class vwCompaniesDataAdapter
         m_CompanyIsActive = False
         m__CompanyShowIsNull = False
         m_CompanyShow = False
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

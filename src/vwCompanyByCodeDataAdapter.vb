@@ -11,6 +11,7 @@ Public Class vwCompanyByCodeDataAdapter
     Implements IDataAdapter, IvwCompanyByCodeDataAdapter
     Private vwCompanyByCodeSet As vwCompanyByCodeDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwCompanyByCodeDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -359,8 +361,9 @@ Public Class vwCompanyByCodeDataAdapter
         m_CompanyCode = ""
         m__CompanyNameIsNull = False
         m_CompanyName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -20,6 +20,7 @@ Public Class vwCompanyByCompanyNameDataAdapter
     ''' Variables and properties implemented to allow grouping of Data Access operations in Transactions.
     '''</summary>
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     ''' <summary>
     ''' When left Nothing, Initialize fills this from the current thread's transaction slot
     ''' before each fill, so fills join a transaction already open on this thread.
@@ -30,6 +31,7 @@ Public Class vwCompanyByCompanyNameDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -467,10 +469,11 @@ Public Class vwCompanyByCompanyNameDataAdapter
         m_CompanyName = ""
 
         'Set Transaction to the current thread Transation that the Post Handler may have started
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' If the slot is empty, Transaction stays Nothing. If the slot holds something
             ' that is not an IDbTransaction, CType throws InvalidCastException.
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
     ''' <summary>

@@ -11,6 +11,7 @@ Public Class vwCompanyInfoContactsDataAdapter
     Implements IDataAdapter, IvwCompanyInfoContactsDataAdapter
     Private vwCompanyInfoContactsSet As vwCompanyInfoContactsDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwCompanyInfoContactsDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -380,8 +382,9 @@ Public Class vwCompanyInfoContactsDataAdapter
         m_CompanyID = 0
         m__ContactIsActiveIsNull = False
         m_ContactIsActive = False
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -11,6 +11,7 @@ Public Class vwCompanyTypeByNameDataAdapter
     Implements IDataAdapter, IvwCompanyTypeByNameDataAdapter
     Private vwCompanyTypeByNameSet As vwCompanyTypeByNameDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwCompanyTypeByNameDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -354,8 +356,9 @@ Public Class vwCompanyTypeByNameDataAdapter
         m_CompanyTypeID = 0
         m__CompanyTypeNameIsNull = False
         m_CompanyTypeName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -11,6 +11,7 @@ Public Class vwConfigurationsDataAdapter
     Implements IDataAdapter, IvwConfigurationsDataAdapter
     Private vwConfigurationsSet As vwConfigurationsDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwConfigurationsDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -390,8 +392,9 @@ Public Class vwConfigurationsDataAdapter
         m_ConfigurationValue = ""
         m__ConfigurationPCIsNull = False
         m_ConfigurationPC = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -11,6 +11,7 @@ Public Class vwContactByCompanyTypeDataAdapter
     Implements IDataAdapter, IvwContactByCompanyTypeDataAdapter
     Private vwContactByCompanyTypeSet As vwContactByCompanyTypeDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwContactByCompanyTypeDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -374,8 +376,9 @@ Public Class vwContactByCompanyTypeDataAdapter
         m_CompanyName = ""
         m__CompanyTypeNameIsNull = False
         m_CompanyTypeName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

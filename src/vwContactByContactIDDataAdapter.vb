@@ -11,6 +11,7 @@ Public Class vwContactByContactIDDataAdapter
     Implements IDataAdapter, IvwContactByContactIDDataAdapter
     Private vwContactByContactIDSet As vwContactByContactIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwContactByContactIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -384,8 +386,9 @@ Public Class vwContactByContactIDDataAdapter
         m_DepartmentID = 0
         m__ContactIsActiveIsNull = False
         m_ContactIsActive = False
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

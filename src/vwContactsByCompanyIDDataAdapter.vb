@@ -11,6 +11,7 @@ Public Class vwContactsByCompanyIDDataAdapter
     Implements IDataAdapter, IvwContactsByCompanyIDDataAdapter
     Private vwContactsByCompanyIDSet As vwContactsByCompanyIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwContactsByCompanyIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -392,8 +394,9 @@ Public Class vwContactsByCompanyIDDataAdapter
         m_ContactLastName = ""
         m__CompanyIDIsNull = False
         m_CompanyID = 0
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -11,6 +11,7 @@ Public Class vwCountriesDataAdapter
     Implements IDataAdapter, IvwCountriesDataAdapter
     Private vwCountriesSet As vwCountriesDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwCountriesDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -376,8 +378,9 @@ Public Class vwCountriesDataAdapter
         m_CountryCode = ""
         m__CountryNameIsNull = False
         m_CountryName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -11,6 +11,7 @@ Public Class vwDefaultsDataAdapter
     Implements IDataAdapter, IvwDefaultsDataAdapter
     Private vwDefaultsSet As vwDefaultsDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwDefaultsDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -362,8 +364,9 @@ Public Class vwDefaultsDataAdapter
         m_DefaultKey = ""
         m__DefaultValueIsNull = False
         m_DefaultValue = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

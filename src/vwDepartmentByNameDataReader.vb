@@ -151,8 +151,9 @@ Partial Public Class vwDepartmentByNameDataReader
         m_WhereString = ""
         ' An explicitly set Transaction takes precedence over the one held in the thread's named
         ' data slot.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
     

@@ -17,6 +17,7 @@ Public Class vwDepartmentDataAdapter
 #Region " Variables "
 	Private vwDepartmentSet As vwDepartmentDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -107,6 +108,7 @@ Public Class vwDepartmentDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 		End Property
 
@@ -360,8 +362,9 @@ Public Class vwDepartmentDataAdapter
 		m__DepartmentCodeIsNull = False
 		m_DepartmentCode = ""
 		
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 #End Region

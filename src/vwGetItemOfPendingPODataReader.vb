@@ -14,6 +14,7 @@ Public Class vwGetItemOfPendingPODataReader
   #Region "fields"
   #Region "Base fields"
   Private daCurrentTransaction As System.Data.IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Private filterCondition As String
   Private filterString As String
   Private filterStringCond As String
@@ -64,6 +65,7 @@ Public Class vwGetItemOfPendingPODataReader
     End Get
     Set(ByVal Value As System.Data.IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
 
@@ -200,8 +202,9 @@ Public Class vwGetItemOfPendingPODataReader
     m_WhereString = ""
     ' An explicitly set Transaction wins. Otherwise the one in the thread's named transaction slot
     ' is used.
-    If (Transaction Is Nothing) Then
+    If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
       Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+      daTransactionFromSlot = True
     End If
   End Sub
 

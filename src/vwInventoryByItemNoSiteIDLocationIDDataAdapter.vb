@@ -11,6 +11,7 @@ Public Class vwInventoryByItemNoSiteIDLocationIDDataAdapter
     Implements IDataAdapter, IvwInventoryByItemNoSiteIDLocationIDDataAdapter
     Private vwInventoryByItemNoSiteIDLocationIDSet As vwInventoryByItemNoSiteIDLocationIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwInventoryByItemNoSiteIDLocationIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -396,8 +398,9 @@ Public Class vwInventoryByItemNoSiteIDLocationIDDataAdapter
         m_ItemID = 0
         m__ItemNoIsNull = False
         m_ItemNo = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -11,6 +11,7 @@ Public Class vwInventoryDataAdapter
     Implements IDataAdapter, IvwInventoryDataAdapter
     Private vwInventorySet As vwInventoryDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwInventoryDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -429,8 +431,9 @@ Public Class vwInventoryDataAdapter
         m_LocationID = 0
         m__LocationNameIsNull = False
         m_LocationName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

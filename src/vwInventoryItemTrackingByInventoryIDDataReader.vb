@@ -6,6 +6,7 @@ Public Class vwInventoryItemTrackingByInventoryIDDataReader
 #Region "Member variables"
 	' Execution state management
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -108,6 +109,7 @@ Public Class vwInventoryItemTrackingByInventoryIDDataReader
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -239,8 +241,9 @@ Public Class vwInventoryItemTrackingByInventoryIDDataReader
 
 		' The transaction stored in the thread's named slot is used only when none was set
 		' explicitly.
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 #End Region

@@ -18,6 +18,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
 
 	Dim vwInventoryItemTrackingByInventoryIDSerialNoSet As vwInventoryItemTrackingByInventoryIDSerialNoDataSet
 	Dim daCurrentTransaction As IDbTransaction
+	Dim daTransactionFromSlot As Boolean
 
     Dim filterCondition As String
     Dim filterString As String
@@ -80,6 +81,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -459,8 +461,9 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
 		m_CheckOutQuantity = 0
 	    ' With no transaction set, the one stored in the thread's named data slot for
 	    ' DeklaritTransaction is taken and later passed to GetReadWriteConnection.
-	    if Transaction is Nothing Then
+	    If Transaction is Nothing OrElse daTransactionFromSlot Then
     		Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+    		daTransactionFromSlot = True
 	    End If
     End Sub
 

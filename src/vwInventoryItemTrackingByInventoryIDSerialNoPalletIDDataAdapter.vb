@@ -11,6 +11,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter
     Implements IDataAdapter, IvwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter
     Private vwInventoryItemTrackingByInventoryIDSerialNoPalletIDSet As vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -406,8 +408,9 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter
         m_Quantity = 0
         m__CheckOutQuantityIsNull = False
         m_CheckOutQuantity = 0
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -11,6 +11,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDa
     Implements IDataAdapter, IvwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDataAdapter
     Private vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeSet As vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDa
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -428,8 +430,9 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDa
         m_Quantity = 0
         m__CheckOutQuantityIsNull = False
         m_CheckOutQuantity = 0
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

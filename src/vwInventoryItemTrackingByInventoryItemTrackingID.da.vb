@@ -27,6 +27,7 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
    Private vwInventoryItemTrackingByInventoryItemTrackingIDSet As vwInventoryItemTrackingByInventoryItemTrackingIDDataSet
    
    Private daCurrentTransaction As IDbTransaction
+   Private daTransactionFromSlot As Boolean
    Private filterCondition As String
    Private filterString As String
    Private filterStringCond As String
@@ -156,6 +157,7 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
       End Get
       Set
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
       End Set
    End Property
    
@@ -613,8 +615,9 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
       ' When no transaction was set, the transaction stored in this thread's named data slot is
       ' taken. The connection in Fill and FillPage is opened after this call, so it joins that
       ' per-thread transaction.
-      If (Transaction Is Nothing) Then
+      If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
          Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+         daTransactionFromSlot = True
       End If
    End Sub
 End Class

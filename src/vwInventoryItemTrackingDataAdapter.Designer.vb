@@ -120,6 +120,7 @@ Public Class vwInventoryItemTrackingDataAdapter
 #End Region
     Private vwInventoryItemTrackingSet As vwInventoryItemTrackingDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -147,6 +148,7 @@ Public Class vwInventoryItemTrackingDataAdapter
         End Get
         Set(ByVal value As IDbTransaction)
             Me.daCurrentTransaction = value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -782,8 +784,9 @@ Public Class vwInventoryItemTrackingDataAdapter
         m_SiteID = 0
         m__LocationIDIsNull = False
         m_LocationID = 0
-        If (Me.Transaction Is Nothing) Then
+        If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
             Me.Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

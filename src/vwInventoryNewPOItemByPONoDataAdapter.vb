@@ -11,6 +11,7 @@ Public Class vwInventoryNewPOItemByPONoDataAdapter
     Implements IDataAdapter, IvwInventoryNewPOItemByPONoDataAdapter
     Private vwInventoryNewPOItemByPONoSet As vwInventoryNewPOItemByPONoDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwInventoryNewPOItemByPONoDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -364,8 +366,9 @@ Public Class vwInventoryNewPOItemByPONoDataAdapter
         m_InventoryNewPOItemQty = 0
         m__NewPONoIsNull = False
         m_NewPONo = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

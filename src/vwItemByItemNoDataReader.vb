@@ -8,6 +8,7 @@ Option Explicit On
 Public Class vwItemByItemNoDataReader 
     Implements IDisposable
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -246,10 +247,11 @@ Public Class vwItemByItemNoDataReader
 		
 		scmdbuf = ""
 		m_WhereString = ""
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' The cast is required because Option Strict On does not allow the implicit conversion
 			' from Object.
 			Transaction = CType(Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
         End If
 
 	End Sub
@@ -263,6 +265,7 @@ Public Class vwItemByItemNoDataReader
         End Get
         Set(ByVal daSetCurrentTransaction As IDbTransaction)
             daCurrentTransaction = daSetCurrentTransaction
+            daTransactionFromSlot = False
         End Set
     End Property
 	#End Region

@@ -10,6 +10,7 @@ Public Class vwItemLowStockDataReader
 
     ' Transaction that will be enrolled on Open().
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -53,6 +54,7 @@ Public Class vwItemLowStockDataReader
         End Get
         Set
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 	Public Function Open(ByVal strItemNo as String, ByVal strItemDesc as String, ByVal strItemCategory as String, ByVal strItemType as String) as IDataReader
@@ -257,10 +259,11 @@ Public Class vwItemLowStockDataReader
         lV11strIte = ""
 
         ' If no transaction is manually set, then use the transaction on the thread
-        If Me.Transaction Is Nothing Then
-            ' A transaction set explicitly is kept for later Opens; the thread slot is read only
-            ' while none is set.
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
+            ' A transaction set explicitly is kept for later Opens; otherwise the thread slot is read
+            ' on each Open.
             Me.Transaction = Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            Me.daTransactionFromSlot = True
         End If
 
     End Sub

@@ -10,6 +10,7 @@ Public Class vwJobByJobNumberDataAdapter
     Implements IDataAdapter, IvwJobByJobNumberDataAdapter
     Private vwJobByJobNumberSet As vwJobByJobNumberDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -77,6 +78,7 @@ Public Class vwJobByJobNumberDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -456,8 +458,9 @@ Public Class vwJobByJobNumberDataAdapter
         m_JobIsComplete = False
         m__JobIsInactiveIsNull = False
         m_JobIsInactive = False
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -13,6 +13,7 @@ Public Class vwJobItemByJobIDAndItemIDDataReader
 
 	' member variables
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -64,6 +65,7 @@ Public Class vwJobItemByJobIDAndItemIDDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -176,9 +178,10 @@ Public Class vwJobItemByJobIDAndItemIDDataReader
 		scmdbuf = ""
 		m_WhereString = ""
 
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), _
 			System.Data.IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 
 	End Sub

@@ -26,6 +26,7 @@ Imports System.Reflection
 
 			' Current DAL transaction (used for library; allows use of multiple, independent transactions)
 			Dim daCurrentTransaction As IDbTransaction
+			Dim daTransactionFromSlot As Boolean
 
 			' Filter and order settings
 			' Condition for filtering (as given by the user of the class)
@@ -146,6 +147,7 @@ Imports System.Reflection
 			End Get
 			Set(ByVal Value As IDbTransaction)
 				daCurrentTransaction = Value
+				daTransactionFromSlot = False
 			End Set
 		End Property
 
@@ -547,9 +549,11 @@ Imports System.Reflection
 			m_JobItemQty = 0
 			m__ItemIDIsNull = False
 			m_ItemID = 0
-			' The thread-slot transaction is taken only when none is set. Once taken, it stays for
-			' later calls on this instance.
-			If Transaction Is Nothing Then Transaction = CType(GetData(GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			' The thread-slot transaction is taken only when none is set.
+			If Transaction Is Nothing OrElse daTransactionFromSlot Then
+				Transaction = CType(GetData(GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+				daTransactionFromSlot = True
+			End If
 		End Sub
 
     End Class

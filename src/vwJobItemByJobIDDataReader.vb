@@ -22,6 +22,7 @@ Public Class vwJobItemByJobIDDataReader
 
 		' Current DAL transaction (used for library; allows use of multiple, independent transactions)
 		Dim daCurrentTransaction As IDbTransaction
+		Dim daTransactionFromSlot As Boolean
 		' Filter and order settings
 		' Condition for filtering (as given by the user of the class)
 		Private filterCondition As String = Nothing
@@ -115,6 +116,7 @@ Public Class vwJobItemByJobIDDataReader
 		End Get
 		Set
 			daCurrentTransaction = value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -244,9 +246,11 @@ End Sub
        m_Closed = False
        scmdbuf = ""
        m_WhereString = ""
-       ' The thread-slot transaction is taken only when none is set, and it is kept for later
-       ' Opens.
-       If Transaction Is Nothing Then Transaction = CType(GetData(GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+       ' The thread-slot transaction is taken only when none is set.
+       If Transaction Is Nothing OrElse daTransactionFromSlot Then
+           Transaction = CType(GetData(GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+           daTransactionFromSlot = True
+       End If
    End Sub
 
 End Class

@@ -17,6 +17,7 @@ Public Class vwJobItemByJobItemIDDataAdapter
 #Region "Data Members"
     Private vwJobItemByJobItemIDSet As vwJobItemByJobItemIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -41,6 +42,7 @@ Public Class vwJobItemByJobItemIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 #End Region
@@ -441,8 +443,9 @@ Public Class vwJobItemByJobItemIDDataAdapter
 
         ' With no transaction set, the one stored in the thread's named data slot is used, so
         ' fills on the same thread join that transaction.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 
@@ -486,12 +489,14 @@ Public Class vwJobItemByJobItemIDDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 #End Region
 
 #Region "Data Members"
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
 
     Private filterString As String
@@ -657,8 +662,9 @@ Public Class vwJobItemByJobItemIDDataReader
         scmdbuf = ""
         m_WhereString = ""
         ' Falls back to the transaction in the thread's named data slot, as the adapter does.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class

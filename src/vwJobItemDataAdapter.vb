@@ -11,6 +11,7 @@ Public Class vwJobItemDataAdapter
     Implements IDataAdapter, IvwJobItemDataAdapter
     Private vwJobItemSet As vwJobItemDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwJobItemDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -409,8 +411,9 @@ Public Class vwJobItemDataAdapter
         m_ItemDescription = ""
         m__JobItemQtyIsNull = False
         m_JobItemQty = 0
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

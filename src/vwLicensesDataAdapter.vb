@@ -11,6 +11,7 @@ Public Class vwLicensesDataAdapter
     Implements IDataAdapter, IvwLicensesDataAdapter
     Private vwLicensesSet As vwLicensesDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwLicensesDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -371,8 +373,9 @@ Public Class vwLicensesDataAdapter
         m_LicenseKey = ""
         m__LicenseValueIsNull = False
         m_LicenseValue = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

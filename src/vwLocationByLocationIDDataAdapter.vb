@@ -12,6 +12,7 @@ Public Class vwLocationByLocationIDDataAdapter
 
     Dim vwLocationByLocationIDSet As vwLocationByLocationIDDataSet
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
     Dim filterCondition As String
     Dim filterString As String
     Dim filterStringCond As String
@@ -39,6 +40,7 @@ Public Class vwLocationByLocationIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -460,8 +462,9 @@ Public Class vwLocationByLocationIDDataAdapter
 
         ' An explicitly set Transaction wins. Otherwise the transaction stored in this thread's
         ' named data slot is used, so ambient work on the same thread shares it.
-        If (Me.Transaction Is Nothing) Then
+        If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
             Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 
@@ -471,6 +474,7 @@ Public Class vwLocationByLocationIDDataReader
     Implements IDisposable
 
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
     Dim filterCondition As String
     Dim filterString As String
     Dim filterStringCond As String
@@ -507,6 +511,7 @@ Public Class vwLocationByLocationIDDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -648,8 +653,9 @@ Public Class vwLocationByLocationIDDataReader
         scmdbuf = ""
         m_WhereString = ""
 
-        If (Me.Transaction Is Nothing) Then
+        If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
             Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 End Class

@@ -47,6 +47,7 @@ Public Class vwLocationBySiteIDDataAdapter
 	''' </summary>
 	Private vwLocationBySiteIDSet As vwLocationBySiteIDDataSet
 	Dim daCurrentTransaction As IDbTransaction
+	Dim daTransactionFromSlot As Boolean
 	Dim filterCondition as String
 	Dim filterString as String
 	Dim filterStringCond as String
@@ -72,6 +73,7 @@ Public Class vwLocationBySiteIDDataAdapter
 	  End Get
 		Set(Value as IDbTransaction)
 		daCurrentTransaction = Value
+		daTransactionFromSlot = False
 		End Set
 	End Property	
 	
@@ -516,8 +518,9 @@ Public Class vwLocationBySiteIDDataAdapter
 
 			' An explicitly set Transaction wins. The thread's named data slot is used only when
 			' none is set.
-			If Transaction Is Nothing Then
+			If Transaction Is Nothing OrElse daTransactionFromSlot Then
 		  		Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+		  		daTransactionFromSlot = True
 			End If
 		End Sub
 	

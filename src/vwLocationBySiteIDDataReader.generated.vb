@@ -40,6 +40,7 @@ Public Class vwLocationBySiteIDDataReader
 	End Class
 	
 	Dim daCurrentTransaction As IDbTransaction
+	Dim daTransactionFromSlot As Boolean
 	Dim filterCondition as String
 	Dim filterString as String
 	Dim filterStringCond as String
@@ -77,6 +78,7 @@ Public Class vwLocationBySiteIDDataReader
 	  End Get
 	    Set(Value as IDbTransaction)
 	    daCurrentTransaction = Value
+	    daTransactionFromSlot = False
 	    End Set
 	End Property	
 	
@@ -238,8 +240,9 @@ Public Class vwLocationBySiteIDDataReader
 
 			' An explicitly set Transaction wins. The thread's named data slot is used only when
 			' none is set.
-			If Transaction Is Nothing Then
+			If Transaction Is Nothing OrElse daTransactionFromSlot Then
 		  		Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+		  		daTransactionFromSlot = True
 			End If
 		End Sub
 	

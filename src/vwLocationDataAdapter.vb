@@ -13,6 +13,7 @@ Public Class vwLocationDataAdapter
 
     Private vwLocationSet As vwLocationDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -64,6 +65,7 @@ Public Class vwLocationDataAdapter
         End Get
         Set(ByVal value As IDbTransaction)
             daCurrentTransaction = value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -450,9 +452,9 @@ End Function
         m_SiteID = Nothing
         
         ' The transaction in the thread's named data slot is taken only when none was set.
-        ' Once taken, it stays for later calls.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -22,6 +22,7 @@ Public Class vwLotByLotNameDataAdapter
   Private vwLotByLotNameSet As vwLotByLotNameDataSet
 
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
 
   Private filterCondition As String
   Private filterString As String
@@ -94,6 +95,7 @@ Public Class vwLotByLotNameDataAdapter
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
 
@@ -495,8 +497,9 @@ End Sub
     m__LotDescriptionIsNull = False
     m_LotDescription = ""
 
-    If Transaction Is Nothing Then
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
       Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+      daTransactionFromSlot = True
     End If
   End Sub
 #End Region

@@ -19,6 +19,7 @@ Public Class vwLotByLotNameDataReader
   Implements IDisposable
 
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
 
   Private filterCondition As String
   Private filterString As String
@@ -84,6 +85,7 @@ Public Class vwLotByLotNameDataReader
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
 
@@ -223,8 +225,9 @@ Private Shared attributeNames() As String = { _
     m_Closed = False
     scmdbuf = ""
     m_WhereString = ""
-    If Transaction Is Nothing Then
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
       Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+      daTransactionFromSlot = True
     End If
   End Sub
 #End Region

@@ -16,6 +16,7 @@ Public Class vwLotDataAdapter
 #Region " Variables "
 	Private vwLotSet As vwLotDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -103,6 +104,7 @@ Public Class vwLotDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 		End Property
 
@@ -352,8 +354,9 @@ Public Class vwLotDataAdapter
 		m__LotDescriptionIsNull = False
 		m_LotDescription = ""
 		
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 #End Region

@@ -34,6 +34,7 @@ Public Class vwMobileAssetDataAdapter
 
     Dim vwMobileAssetSet As vwMobileAssetDataSet
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
     Dim filterCondition As String
     Dim filterString, filterStringCond As String
     Dim orderString As String
@@ -115,6 +116,7 @@ Public Class vwMobileAssetDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -540,10 +542,11 @@ Public Class vwMobileAssetDataAdapter
         m__NewAssetDepartmentCodeIsNull = false
         m_NewAssetDepartmentCode = ""
         ' TRANSACTION
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' When no transaction was assigned, the one stored in the thread's named slot is
             ' picked up. Commands then run inside the caller's ambient transaction.
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
         ' /TRANSACTION
     End Sub

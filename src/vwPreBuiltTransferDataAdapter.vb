@@ -15,6 +15,7 @@ Public Class vwPreBuiltTransferDataAdapter
 
 	Private vwPreBuiltTransferSet As vwPreBuiltTransferDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	' FILTER properties
 	Private filterCondition As String
@@ -83,6 +84,7 @@ Public Class vwPreBuiltTransferDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			Me.daCurrentTransaction = Value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -357,8 +359,9 @@ Public Class vwPreBuiltTransferDataAdapter
 		m__PreBuiltQuantityIsNull = False
 		m_PreBuiltQuantity = 0
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub

@@ -8,6 +8,7 @@ Public Class vwPreBuiltTransferDataReader
 	Implements IDisposable
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	' FILTER properties
 	Private filterCondition As String
@@ -64,6 +65,7 @@ Public Class vwPreBuiltTransferDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			Me.daCurrentTransaction = Value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -156,8 +158,9 @@ Public Class vwPreBuiltTransferDataReader
 		scmdbuf = ""
 		m_WhereString = ""
 
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

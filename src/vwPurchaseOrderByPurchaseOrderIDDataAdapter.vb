@@ -10,6 +10,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
     Private vwPurchaseOrderByPurchaseOrderIDSet As vwPurchaseOrderByPurchaseOrderIDDataSet    ' this is the DataSet that we use to communicate
     ' between the client and the data adapter.
     Private daCurrentTransaction As IDbTransaction  ' the current transaction which this data adapter should
+    Private daTransactionFromSlot As Boolean
     ' use to access the database
     Private filterCondition As String
     Private filterString As String
@@ -88,6 +89,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -589,9 +591,10 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
         Me.m__PurchaseOrderIsClosedIsNull = False
         Me.m_PurchaseOrderIsClosed = False
         ' An explicitly set Transaction wins; otherwise the transaction stored in the thread's
-        ' named slot is used and kept for later calls.
-        If Me.Transaction Is Nothing Then
+        ' named slot is used.
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

@@ -17,6 +17,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataReader
     End Sub
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private filterCondition As String
     Private filterString As String
@@ -62,6 +63,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -197,12 +199,12 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataReader
         m_Closed = False
         scmdbuf = ""
         m_WhereString = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' If no transaction was set, one is taken from the thread's named data slot, or
-            ' Nothing if the slot is empty. Once taken it stays in Transaction, so later Opens
-            ' reuse it.
+            ' Nothing if the slot is empty.
             Dim current As Object = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
             Transaction = CType(current, IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

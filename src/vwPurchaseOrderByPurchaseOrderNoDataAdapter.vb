@@ -27,6 +27,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
     End Enum
     Private vwPurchaseOrderByPurchaseOrderNoSet As vwPurchaseOrderByPurchaseOrderNoDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -79,6 +80,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
     Public Property Transaction() As IDbTransaction
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
         Get
             Return daCurrentTransaction
@@ -495,10 +497,10 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
         m__PurchaseOrderNoIsNull = False
         m_PurchaseOrderNo = ""
 
-        ' Uses the transaction stored in the thread's named data slot when none was set. Once
-        ' taken, it stays on this instance for later calls.
-        If Transaction Is Nothing Then
+        ' Uses the transaction stored in the thread's named data slot when none was set.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -20,6 +20,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataReader
         PurchaseOrderIsClosed
     End Enum
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -85,6 +86,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataReader
     Public Property Transaction() As IDbTransaction
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
         Get
             Return daCurrentTransaction
@@ -200,8 +202,9 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataReader
         scmdbuf = ""
         m_WhereString = ""
         ' Uses the transaction in the thread's named data slot only when none was set explicitly.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -12,6 +12,7 @@ Public Class vwPurchaseOrderDataAdapter
 #Region "Class Data Members"
 Private vwPurchaseOrderSet As vwPurchaseOrderDataSet
 Private daCurrentTransaction as IDbTransaction
+Private daTransactionFromSlot As Boolean
 
 #Const UseSqlClient = -1
 #Const UseOleDB = 0
@@ -131,6 +132,7 @@ Private  m_PurchaseOrderNote as String
 
        Set(ByVal Value As IDbTransaction)
            daCurrentTransaction = Value
+           daTransactionFromSlot = False
        End Set
 
    End Property
@@ -506,8 +508,9 @@ Public Overridable Function FillPage (ByVal dataSet As vwPurchaseOrderDataSet, B
        m__PurchaseOrderIsClosedIsNull =  false
        m_PurchaseOrderIsClosed =  false
 
-       If (Transaction Is Nothing) Then
+       If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
            Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+           daTransactionFromSlot = True
        End If
 
    End Sub

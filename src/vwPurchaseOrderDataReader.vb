@@ -22,6 +22,7 @@ Public Class vwPurchaseOrderDataReader
     ' please use the Initialize() method below
     '
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     ' Variable used to implement the ORDER BY clause
     Private filterCondition As String
@@ -87,6 +88,7 @@ Public Class vwPurchaseOrderDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     '====================================================================
@@ -372,9 +374,10 @@ Public Class vwPurchaseOrderDataReader
         m_WhereString = ""
         lV8strPurc = ""
         ' An explicitly set Transaction wins. Otherwise the one stored in the thread's named data
-        ' slot is used. Once set, it is kept for later Open calls.
-        If Transaction Is Nothing Then
+        ' slot is used.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
     '=====================================================================

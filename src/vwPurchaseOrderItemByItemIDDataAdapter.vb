@@ -20,6 +20,7 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
 
     Private vwPurchaseOrderItemByItemIDSet As vwPurchaseOrderItemByItemIDDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -87,6 +88,7 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -601,12 +603,12 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
         Me.m__ItemIDIsNull = False
         Me.m_ItemID = 0
 
-        ' Transaction is filled only while it is Nothing, so the slot's transaction is
-        ' captured on the first call and kept for later ones.
-        If Me.Transaction Is Nothing Then
+        ' Unless a Transaction was set, the slot's transaction is taken on each call.
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(System.Threading.Thread. _
                         GetData(System.Threading.Thread. _
                         GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
 
 

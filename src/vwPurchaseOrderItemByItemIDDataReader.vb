@@ -19,6 +19,7 @@ Public Class vwPurchaseOrderItemByItemIDDataReader
     Implements System.IDisposable
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -76,6 +77,7 @@ Public Class vwPurchaseOrderItemByItemIDDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -245,12 +247,12 @@ Public Class vwPurchaseOrderItemByItemIDDataReader
         scmdbuf = ""
         m_WhereString = ""
 
-        ' Transaction is captured only while it is Nothing, so later Opens keep the first
-        ' transaction found.
-        If Me.Transaction Is Nothing Then
+        ' Unless a Transaction was set, the slot's transaction is taken on each Open.
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(System.Threading.Thread. _
                         GetData(System.Threading.Thread. _
                         GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
 
 

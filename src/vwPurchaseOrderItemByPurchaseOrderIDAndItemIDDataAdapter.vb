@@ -10,6 +10,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
     Implements IDataAdapter, IvwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
     Private vwPurchaseOrderItemByPurchaseOrderIDAndItemIDSet As vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -62,6 +63,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -412,8 +414,9 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
         m_PurchaseOrderItemReceivedQty = 0
         m__PurchaseOrderItemIDIsNull = False
         m_PurchaseOrderItemID = 0
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -10,6 +10,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDDataAdapter
     Implements IDataAdapter, IvwPurchaseOrderItemByPurchaseOrderIDDataAdapter
     Private vwPurchaseOrderItemByPurchaseOrderIDSet As vwPurchaseOrderItemByPurchaseOrderIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -67,6 +68,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -421,8 +423,9 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDDataAdapter
         m_PurchaseOrderItemQty = 0
         m__PurchaseOrderItemReceivedQtyIsNull = False
         m_PurchaseOrderItemReceivedQty = 0
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -14,6 +14,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
     Implements IDataAdapter, IvwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
     Private vwPurchaseOrderItemByPurchaseOrderItemIDSet As vwPurchaseOrderItemByPurchaseOrderItemIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -102,6 +103,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -511,8 +513,9 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
         m__PurchaseOrderItemIDIsNull = False
         m_PurchaseOrderItemID = 0
 
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
 
     End Sub

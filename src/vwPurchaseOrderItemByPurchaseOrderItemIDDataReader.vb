@@ -12,6 +12,7 @@ Imports Deklarit.Data
 Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataReader
     Implements IDisposable
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -84,6 +85,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -221,8 +223,9 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataReader
         scmdbuf = ""
         m_WhereString = ""
 
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

@@ -22,6 +22,7 @@ Public Class vwPurchaseOrderItemDataAdapter
   Implements IvwPurchaseOrderItemDataAdapter
   Private vwPurchaseOrderItemSet As vwPurchaseOrderItemDataSet
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Private filterCondition As String
   Private filterString As String
   Private filterStringCond As String
@@ -78,6 +79,7 @@ Public Class vwPurchaseOrderItemDataAdapter
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
 
@@ -510,8 +512,9 @@ Public Class vwPurchaseOrderItemDataAdapter
     Me.m_PurchaseOrderIsClosed = False
     ' A Transaction set by the caller wins. Otherwise the one stored in the thread's named data
     ' slot is used, which may be Nothing.
-    If (Transaction Is Nothing) Then
+    If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
       Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+      daTransactionFromSlot = True
     End If
   End Sub
 

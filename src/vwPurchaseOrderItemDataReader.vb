@@ -6,6 +6,7 @@ Imports Deklarit.Data
 Public Class vwPurchaseOrderItemDataReader 
     Implements IDisposable
 Private daCurrentTransaction As System.Data.IDbTransaction
+Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -60,6 +61,7 @@ Private daCurrentTransaction As System.Data.IDbTransaction
         End Get
         Set (ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     Private lV8strPurc As String
@@ -200,8 +202,9 @@ Private daCurrentTransaction As System.Data.IDbTransaction
         lV8strPurc = ""
         ' An explicitly set transaction takes precedence over the one stored in the thread's named
         ' data slot.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)),System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class

@@ -25,6 +25,7 @@ Public Class vwReasonDataAdapter
 #Region "DataAdapter fields's declarations (DEKLARIT)"
     Private vwReasonSet As vwReasonDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     'Search conditions declarations
     Private filterCondition As String
@@ -87,6 +88,7 @@ Public Class vwReasonDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             Me.daCurrentTransaction = Value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
     Public Property Order() As ArrayList
@@ -493,8 +495,9 @@ Public Class vwReasonDataAdapter
 
         ' An explicitly set transaction is kept. Otherwise the transaction stored in the
         ' thread's named slot is used, which may be Nothing.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

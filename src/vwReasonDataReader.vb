@@ -19,6 +19,7 @@ Public Class vwReasonDataReader
 
 #Region "DataAdapter fields's declarations (DEKLARIT)"
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     'Search conditions declarations
     Private filterCondition As String
@@ -72,6 +73,7 @@ Public Class vwReasonDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     ''' <summary>
@@ -192,8 +194,9 @@ Public Class vwReasonDataReader
 
         ' An explicitly set transaction is kept. Otherwise the one stored in the thread's
         ' named slot is used.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

@@ -10,6 +10,7 @@ Public Class vwReportInventoryDataAdapter
     Implements IDataAdapter, IvwReportInventoryDataAdapter
     Private vwReportInventorySet As vwReportInventoryDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -78,6 +79,7 @@ Public Class vwReportInventoryDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -468,8 +470,9 @@ Public Class vwReportInventoryDataAdapter
         m_LocationID = 0
         m__LocationNameIsNull = False
         m_LocationName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -10,6 +10,7 @@ Public Class vwReportInventoryItemsDataAdapter
     Implements IDataAdapter, IvwReportInventoryItemsDataAdapter
     Private vwReportInventoryItemsSet As vwReportInventoryItemsDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -80,6 +81,7 @@ Public Class vwReportInventoryItemsDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -475,8 +477,9 @@ Public Class vwReportInventoryItemsDataAdapter
         m_SiteID = 0
         m__LocationIDIsNull = False
         m_LocationID = 0
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

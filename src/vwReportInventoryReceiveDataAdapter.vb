@@ -33,6 +33,7 @@ Public Class vwReportInventoryReceiveDataAdapter
 #Region " Generic DA code "
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -73,6 +74,7 @@ Public Class vwReportInventoryReceiveDataAdapter
         End Get
         Set
             Me.daCurrentTransaction = value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -710,7 +712,10 @@ Public Class vwReportInventoryReceiveDataAdapter
         ' A transaction set through the Transaction property takes precedence. Otherwise the
         ' transaction stored in the current thread's named data slot is used. Because
         ' Thread.GetData is per thread, a transaction opened on another thread is not seen.
-        If Transaction Is Nothing Then Transaction = DirectCast(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            Transaction = DirectCast(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
+        End If
     End Sub
 
 #Region " Class variables "

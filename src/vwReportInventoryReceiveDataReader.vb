@@ -12,6 +12,7 @@ Public Class vwReportInventoryReceiveDataReader
 #Region "Data members"
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	Private filterCondition As String
 	Private filterString As String
@@ -85,6 +86,7 @@ Public Class vwReportInventoryReceiveDataReader
 
 			daCurrentTransaction = Value
 
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	' Open
@@ -301,8 +303,9 @@ Public Class vwReportInventoryReceiveDataReader
 
 		' If no transaction was set, Open joins the one stored in the thread's named data
 		' slot.
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 
 	End Sub

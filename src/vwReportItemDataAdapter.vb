@@ -31,6 +31,7 @@ Public Class vwReportItemDataAdapter
 	'--- Vars to store referenced resources
 	Private vwReportItemSet As vwReportItemDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	'--- Filter condition and filter string
 	Private filterCondition, filterString, filterStringCond As String
@@ -68,6 +69,7 @@ Public Class vwReportItemDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			Me.daCurrentTransaction = Value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -616,8 +618,9 @@ Public Class vwReportItemDataAdapter
            m__CategoryDescriptionIsNull = False
            m_CategoryDescription = ""
 
-           If Me.Transaction Is Nothing Then
+           If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
                Me.Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+               Me.daTransactionFromSlot = True
            End If
 	End Sub
 End Class

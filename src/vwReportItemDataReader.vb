@@ -11,6 +11,7 @@ Imports Deklarit.Utils
 Public Class vwReportItemDataReader
     Implements IDisposable
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -71,6 +72,7 @@ Public Class vwReportItemDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     Private scmdbuf As String
@@ -232,8 +234,9 @@ Public Class vwReportItemDataReader
         lV13strCat = ""
         ' When no transaction was assigned, the one stored in the thread's named slot is used.
         ' That value may be Nothing.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 End Class

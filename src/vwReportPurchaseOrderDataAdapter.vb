@@ -74,6 +74,7 @@ Public Class vwReportPurchaseOrderDataAdapter
 
     Private vwReportPurchaseOrderSet As vwReportPurchaseOrderDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private filterCondition As String
     Private filterString As String
@@ -150,6 +151,7 @@ Public Class vwReportPurchaseOrderDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -268,7 +270,10 @@ Public Class vwReportPurchaseOrderDataAdapter
         m_CompanyABN = ""
 
         ' Integrates the adapter with standard DeklaritTransactions
-        If (Me.Transaction Is Nothing) Then Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
+            Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
+        End If
 
     End Sub
 

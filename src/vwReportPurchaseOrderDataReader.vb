@@ -9,6 +9,7 @@ Public Class vwReportPurchaseOrderDataReader
   ' The following private fields are used for deferring the opening
   ' of the associated data reader until the latest possible moment.
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Private filterCondition As String
   Private filterString As String
   Private filterStringCond As String
@@ -122,6 +123,7 @@ Public Class vwReportPurchaseOrderDataReader
   Public Property Transaction() As IDbTransaction
     Set(ByVal Value As IDbTransaction)
       Me.daCurrentTransaction = Value
+      Me.daTransactionFromSlot = False
     End Set
     Get
       Return Me.daCurrentTransaction
@@ -264,8 +266,9 @@ Public Class vwReportPurchaseOrderDataReader
 
     ' A transaction set through the Transaction property takes precedence. The one stored in the
     ' thread's named data slot is used only when none was set.
-    If Transaction Is Nothing Then
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
       Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      daTransactionFromSlot = True
     End If
 
   End Sub

@@ -8,6 +8,7 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
     
     Private vwSaleOrderBySaleOrderIDSet As vwSaleOrderBySaleOrderIDDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -70,6 +71,7 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property 'Transaction
     
@@ -482,9 +484,10 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
             m__SaleOrderIsInactiveIsNull = False
             m_SaleOrderIsInactive = False
             ' When no transaction was assigned, the one stored in the named thread slot is
-            ' adopted. Once set, it is kept for later calls on this instance.
-            If (Transaction Is Nothing) Then
+            ' adopted.
+            If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
                 Transaction = Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName))
+                daTransactionFromSlot = True
             End If
     End Sub 
     
@@ -499,6 +502,7 @@ Public Class vwSaleOrderBySaleOrderIDDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -545,6 +549,7 @@ Public Class vwSaleOrderBySaleOrderIDDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property 'Transaction
     
@@ -686,10 +691,10 @@ Public Class vwSaleOrderBySaleOrderIDDataReader
             m_Closed = False
             scmdbuf = ""
             m_WhereString = ""
-            ' When no transaction was assigned, the one in the named thread slot is adopted and
-            ' then kept for later opens.
-            If (Transaction Is Nothing) Then
+            ' When no transaction was assigned, the one in the named thread slot is adopted.
+            If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
                 Transaction = Threading.Thread.GetData(Threading.Thread.GetNamedDataSlot(NordaRex.DeklaritTransaction.TransactionSlotName))
+                daTransactionFromSlot = True
             End If
     End Sub 
     

@@ -20,6 +20,7 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 	Implements IvwSaleOrderBySaleOrderNoDataAdapter
 	Private vwSaleOrderBySaleOrderNoSet As vwSaleOrderBySaleOrderNoDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -85,6 +86,7 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -509,8 +511,9 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 		m_SaleOrderNo = ""
 		' With no transaction set, the one stored in the thread's named data slot is used, so
 		' a fill on the same thread joins that transaction.
-		If (Me.Transaction Is Nothing = True) Then
+		If (Me.Transaction Is Nothing = True OrElse Me.daTransactionFromSlot) Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 
@@ -549,6 +552,7 @@ Public Class vwSaleOrderBySaleOrderNoDataReader
 	'    Public variables
 	' **********************
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -615,6 +619,7 @@ Public Class vwSaleOrderBySaleOrderNoDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -730,8 +735,9 @@ Public Class vwSaleOrderBySaleOrderNoDataReader
 		scmdbuf = ""
 		m_WhereString = ""
 		' With no transaction set, the one stored in the thread's named data slot is used.
-		If (Me.Transaction Is Nothing = True) Then
+		If (Me.Transaction Is Nothing = True OrElse Me.daTransactionFromSlot) Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -31,6 +31,7 @@ Public Class vwSaleOrderDataAdapter
     End Enum 'Attribute
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String 
     Private filterString As String
     Private filterStringCond As String
@@ -111,6 +112,7 @@ Public Class vwSaleOrderDataAdapter
         End Get
         Set(ByVal newTransaction As IDbTransaction)
             daCurrentTransaction = newTransaction
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -545,8 +547,9 @@ Public Class vwSaleOrderDataAdapter
 
         ' When no transaction was set, the one stored in this thread's named data slot is joined.
         ' Another thread's slot is not seen.
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
 
     End Sub

@@ -43,12 +43,14 @@ Public Class vwSaleOrderDataReader
     End Sub
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Public Property Transaction() As IDbTransaction
         Get
             Return daCurrentTransaction
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -252,7 +254,10 @@ Public Class vwSaleOrderDataReader
 
         ' An explicitly set Transaction takes precedence. Otherwise the transaction stored in
         ' the thread's named data slot is used.
-        If Transaction Is Nothing Then Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), Global.System.Data.IDbTransaction)
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
+            Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), Global.System.Data.IDbTransaction)
+            daTransactionFromSlot = True
+        End If
 
 
     End Sub

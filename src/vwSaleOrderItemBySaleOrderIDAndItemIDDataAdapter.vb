@@ -14,12 +14,14 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
 
   Private vwSaleOrderItemBySaleOrderIDAndItemIDSet As vwSaleOrderItemBySaleOrderIDAndItemIDDataSet
   Private daCurrentTransaction As IDbTransaction
+  Private daTransactionFromSlot As Boolean
   Public Property Transaction() As IDbTransaction
     Get
       Return daCurrentTransaction
     End Get
     Set(ByVal Value As IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
     End Set
   End Property
 
@@ -511,9 +513,10 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
     m_SaleOrderItemPickedQty = 0
 
     ' With no transaction set, the one stored in the thread's named slot is used. This is the
-    ' same slot name the data store was created with. Once set, it stays for later fills.
-    If Transaction Is Nothing Then
+    ' same slot name the data store was created with.
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
       Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+      daTransactionFromSlot = True
     End If
   End Sub
 

@@ -16,6 +16,7 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataReader
 
 
 	Private daCurrentTransaction As System.Data.IDbTransaction 
+	Private daTransactionFromSlot As Boolean
 	
 		
 	Private filterCondition As String
@@ -79,6 +80,7 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataReader
 			End Get
         	Set(ByVal vNewValue As System.Data.IDbTransaction)
 	           	daCurrentTransaction = vNewValue
+	           	daTransactionFromSlot = False
 		    End Set
 		End Property
 		
@@ -278,8 +280,9 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataReader
 		
 		' The transaction stored in the thread's named slot is used only when no Transaction was
 		' set.
-		If (Transaction Is Nothing) Then
+		If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
 			Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeKlaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 		
 	End Sub

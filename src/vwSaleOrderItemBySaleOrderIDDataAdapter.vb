@@ -15,6 +15,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
 	#Region " Class Member Declarations "
 	Private vwSaleOrderItemBySaleOrderIDSet As vwSaleOrderItemBySaleOrderIDDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	Private filterCondition As String
 	Private filterString As String
@@ -96,6 +97,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
 		End Get
 		Set(Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -539,8 +541,9 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
         m_SaleOrderItemPickedQty = 0
         m_SaleOrderItemTotalPrice = 0
 
-		If Transaction Is Nothing
+		If Transaction Is Nothing OrElse daTransactionFromSlot
 			Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -10,6 +10,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataReader
     Implements IDisposable
 
     Dim daCurrentTransaction As IDbTransaction
+    Dim daTransactionFromSlot As Boolean
     Dim filterCondition As String
     Dim filterString As String
     Dim filterStringCond As String
@@ -94,6 +95,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -220,10 +222,9 @@ Public Class vwSaleOrderItemBySaleOrderIDDataReader
         m_WhereString = ""
 
         'IF TRANSACTION IS NOTHING, CHECK IF TRANSACTION IS IN THREADS' JUNK SLOT
-        If Transaction Is Nothing Then
-            ' A transaction taken from the thread slot is kept in Transaction, so later Open
-            ' calls reuse it.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeKlaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

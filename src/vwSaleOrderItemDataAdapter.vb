@@ -21,6 +21,7 @@ Public Class vwSaleOrderItemDataAdapter
 
     Private vwSaleOrderItemSet As vwSaleOrderItemDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
 #Region " Filter handling "
   Private filterCondition, filterString, filterStringCond As String
@@ -89,6 +90,7 @@ Public Class vwSaleOrderItemDataAdapter
   End Get
   Set(ByVal Value As System.Data.IDbTransaction)
       daCurrentTransaction = Value
+      daTransactionFromSlot = False
   End Set
   End Property
 #End Region
@@ -466,10 +468,10 @@ Public Class vwSaleOrderItemDataAdapter
     m__SaleOrderItemPickedQtyIsNull = False
     m_SaleOrderItemPickedQty = 0
     m_SaleOrderItemTotalPrice = 0
-    ' The transaction stored in the thread's named slot is picked up only when none is set. Once
-    ' taken it stays in Transaction for later calls.
-    If Transaction Is Nothing Then
+    ' The transaction stored in the thread's named slot is picked up only when none is set.
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
       Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+      daTransactionFromSlot = True
     End If
   End Sub
 

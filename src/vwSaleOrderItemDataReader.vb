@@ -19,6 +19,7 @@ Public Class vwSaleOrderItemDataReader
   End Enum
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
   Private filterCondition, filterString, filterStringCond As String
   Private orderString, reverseOrderString As String
@@ -54,6 +55,7 @@ Public Class vwSaleOrderItemDataReader
     Public Property Transaction() As System.Data.IDbTransaction
   Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
   End Set
   Get
             Return daCurrentTransaction
@@ -189,10 +191,10 @@ Public Class vwSaleOrderItemDataReader
         m_Closed = False
         scmdbuf = ""
         m_WhereString = ""
-        ' The transaction stored in the thread's named slot is used only when none was set. It
-        ' then stays in Transaction for later Opens.
-        If Transaction Is Nothing Then
+        ' The transaction stored in the thread's named slot is used only when none was set.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class

@@ -10,6 +10,7 @@ Public Class vwSaluteByNameDataAdapter
     Implements IDataAdapter, IvwSaluteByNameDataAdapter
     Private vwSaluteByNameSet As vwSaluteByNameDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -55,6 +56,7 @@ Public Class vwSaluteByNameDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -377,8 +379,9 @@ Public Class vwSaluteByNameDataAdapter
         m_SalutationID = 0
         m__SalutationNameIsNull = False
         m_SalutationName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

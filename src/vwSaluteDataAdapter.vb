@@ -16,6 +16,7 @@ Public Class vwSaluteDataAdapter
 #Region " Variables "
 	Private vwSaluteSet As vwSaluteDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -103,6 +104,7 @@ Public Class vwSaluteDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 		End Property
 
@@ -352,8 +354,9 @@ Public Class vwSaluteDataAdapter
 		m__SalutationNameIsNull = False
 		m_SalutationName = ""
 		
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 #End Region

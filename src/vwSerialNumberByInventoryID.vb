@@ -16,6 +16,7 @@ Public Class vwSerialNumberByInventoryIDDataAdapter
 		' Declare the dataset for the dataadapter
 		Private vwSerialNumberByInventoryIDSet As vwSerialNumberByInventoryIDDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	
 		' Declare the filter string and attributes
 		Private filterCondition As String
@@ -96,6 +97,7 @@ Private sCleanupOrder As String
 
 		daCurrentTransaction = value
 	
+		daTransactionFromSlot = False
 	End Set
 	
 	End Property
@@ -662,11 +664,11 @@ Private sCleanupOrder As String
 
 		' Set the transaction if necessary
 		
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			' When no transaction was set, the one stored in the thread's named data slot is
-			' taken. Once stored it stays for later calls, because Initialize only fills it when
-			' empty.
+			' taken.
 			Me.Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 #End Region
@@ -677,6 +679,7 @@ Public Class vwSerialNumberByInventoryIDDataReader
 	Implements IDisposable
 	
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	
 		' Declare the filter string and attributes
 		Private filterCondition As String
@@ -754,6 +757,7 @@ Dim lV9strSeri As String
 
 		daCurrentTransaction = value
 	
+		daTransactionFromSlot = False
 	End Set
 	
 	End Property
@@ -970,10 +974,10 @@ Dim lV9strSeri As String
 		Me.m_WhereString = ""
 		Me.lV9strSeri = ""
 
-		If Me.Transaction Is Nothing Then
-			' As in the adapter, the thread-slot transaction is taken only when none is set, and
-			' it is kept for later Opens.
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
+			' As in the adapter, the thread-slot transaction is taken only when none is set.
 			Me.Transaction = DirectCast(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 #End Region

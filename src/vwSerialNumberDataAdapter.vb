@@ -10,6 +10,7 @@ Public Class vwSerialNumberDataAdapter
 
 #Region "Variables"
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -83,6 +84,7 @@ Public Class vwSerialNumberDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -365,8 +367,9 @@ Public Class vwSerialNumberDataAdapter
 		m_InventoryID = 0
 		m__SerialNumberIsNull = False
 		m_SerialNumber = ""
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 		End If
 	End Sub
 #End Region

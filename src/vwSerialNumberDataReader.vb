@@ -7,6 +7,7 @@ Public Class vwSerialNumberDataReader
 
 #Region "Variables"
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -69,6 +70,7 @@ Public Class vwSerialNumberDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 #End Region
@@ -195,8 +197,9 @@ Public Class vwSerialNumberDataReader
 
 		m_WhereString = ""
 
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 		End If
 
 

@@ -15,6 +15,7 @@ Public Class vwSiteDataAdapter
 
     ' Optional transaction argument
     Private daCurrentTransaction As IDbTransaction = Nothing
+    Private daTransactionFromSlot As Boolean
 
 
     ' Filter condition string
@@ -87,6 +88,7 @@ Public Class vwSiteDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -544,8 +546,9 @@ Public Class vwSiteDataAdapter
         m_SiteName = ""
 
         '' Get transaction from Thread Data Storage
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 
@@ -584,6 +587,7 @@ Public Class vwSiteDataReader
 
     ' Optional transaction argument
     Private daCurrentTransaction As IDbTransaction = Nothing
+    Private daTransactionFromSlot As Boolean
 
     ' Filter condition string
     Private filterCondition As String
@@ -645,6 +649,7 @@ Public Class vwSiteDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -781,8 +786,9 @@ Public Class vwSiteDataReader
         lV8strSite = ""
 
         '' Get transaction from Thread Data Storage
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -20,6 +20,7 @@ Public Class vwSiteBySiteIDDataAdapter
     Private vwSiteBySiteIDSet As vwSiteBySiteIDDataSet
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private filterCondition As String
     Private filterString As String
@@ -62,6 +63,7 @@ Public Class vwSiteBySiteIDDataAdapter
         End Get
         Set(ByVal value As IDbTransaction)
             Me.daCurrentTransaction = value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -568,8 +570,9 @@ Public Class vwSiteBySiteIDDataAdapter
         m__SiteIDIsNull = False
         m_SiteID = CType(0, Int64)
 
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

@@ -14,6 +14,7 @@ Public Class vwSiteBySiteIDDataReader
     Implements IDisposable
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private filterCondition As String
     Private filterString As String
@@ -57,6 +58,7 @@ Public Class vwSiteBySiteIDDataReader
         End Get
         Set(ByVal value As IDbTransaction)
             Me.daCurrentTransaction = value
+            Me.daTransactionFromSlot = False
         End Set
     End Property
 
@@ -274,8 +276,9 @@ Public Class vwSiteBySiteIDDataReader
         m_WhereString = ""
         ' An explicitly set Transaction takes precedence. Otherwise the transaction stored in the
         ' thread's named slot is used, so a reader opened on the same thread joins it.
-        If Me.Transaction Is Nothing Then
+        If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

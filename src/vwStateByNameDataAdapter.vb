@@ -26,6 +26,7 @@ Public Class vwStateByNameDataAdapter
     Private vwStateByNameSet As vwStateByNameDataSet
 
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     '       Implementation of properties
 ''' <summary>
@@ -156,6 +157,7 @@ Public Property Transaction() As IDbTransaction
     End Get
     Set(ByVal Value As IDbTransaction)
         daCurrentTransaction = Value
+        daTransactionFromSlot = False
     End Set
 End Property
 
@@ -712,9 +714,10 @@ Private Sub Initialize()
     m_StateName = ""
 
     ' A Transaction set by the caller is kept. Otherwise the one stored in the thread's named
-    ' slot is used, and it then stays on this instance for later calls.
-    If Transaction Is Nothing Then
+    ' slot is used.
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
         Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        daTransactionFromSlot = True
     End If
 
 End Sub

@@ -19,6 +19,7 @@ Public Class vwStateByNameDataReader
 
 ' declaration of Transaction property
 Private daCurrentTransaction As IDbTransaction
+Private daTransactionFromSlot As Boolean
 
 
     ''' <summary>
@@ -101,6 +102,7 @@ End Sub
             End Get
             Set(ByVal Value As IDbTransaction)
                 daCurrentTransaction = Value
+                daTransactionFromSlot = False
             End Set
         End Property
 
@@ -300,8 +302,9 @@ Private Sub Initialize()
 
     ' A Transaction set by the caller is kept. Otherwise the one in the thread's named slot is
     ' used.
-    If Transaction Is Nothing Then
+    If Transaction Is Nothing OrElse daTransactionFromSlot Then
         Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+        daTransactionFromSlot = True
 End If
 
 End Sub

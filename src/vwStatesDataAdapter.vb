@@ -11,6 +11,7 @@ Public Class vwStatesDataAdapter
     Implements IDataAdapter, IvwStatesDataAdapter
     Private vwStatesSet As vwStatesDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwStatesDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -357,8 +359,9 @@ Public Class vwStatesDataAdapter
         m_StateID = 0
         m__StateNameIsNull = False
         m_StateName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

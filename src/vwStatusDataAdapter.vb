@@ -11,6 +11,7 @@ Public Class vwStatusDataAdapter
     Implements IDataAdapter, IvwStatusDataAdapter
     Private vwStatusSet As vwStatusDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwStatusDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -357,8 +359,9 @@ Public Class vwStatusDataAdapter
         m_StatusID = 0
         m__StatusDescriptionIsNull = False
         m_StatusDescription = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

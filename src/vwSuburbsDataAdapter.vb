@@ -11,6 +11,7 @@ Public Class vwSuburbsDataAdapter
     Implements IDataAdapter, IvwSuburbsDataAdapter
     Private vwSuburbsSet As vwSuburbsDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwSuburbsDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -357,8 +359,9 @@ Public Class vwSuburbsDataAdapter
         m_SuburbID = 0
         m__SuburbNameIsNull = False
         m_SuburbName = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

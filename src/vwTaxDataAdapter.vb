@@ -21,6 +21,7 @@ Public Class vwTaxDataAdapter
 #Region " Variables "
 	Private vwTaxSet As vwTaxDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -108,6 +109,7 @@ Public Class vwTaxDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 		End Property
 
@@ -359,8 +361,9 @@ Public Class vwTaxDataAdapter
 		m__TaxAmountIsNull = False
 		m_TaxAmount = 0
 		
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 #End Region

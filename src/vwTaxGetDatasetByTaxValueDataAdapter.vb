@@ -10,6 +10,7 @@ Public Class vwTaxGetDatasetByTaxValueDataAdapter
     Implements IDataAdapter, IvwTaxGetDatasetByTaxValueDataAdapter
     Private vwTaxGetDatasetByTaxValueSet As vwTaxGetDatasetByTaxValueDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -55,6 +56,7 @@ Public Class vwTaxGetDatasetByTaxValueDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -379,8 +381,9 @@ Public Class vwTaxGetDatasetByTaxValueDataAdapter
         m_TaxID = 0
         m__TaxAmountIsNull = False
         m_TaxAmount = 0
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

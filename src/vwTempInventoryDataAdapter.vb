@@ -20,6 +20,7 @@ Public Class vwTempInventoryDataAdapter
 #Region " Variables "
 	Private vwTempInventorySet As vwTempInventoryDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -119,6 +120,7 @@ Public Class vwTempInventoryDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 		End Property
 
@@ -384,8 +386,9 @@ Public Class vwTempInventoryDataAdapter
 		m__InventoryInStockQtyIsNull = False
 		m_InventoryInStockQty = 0
 		
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 #End Region

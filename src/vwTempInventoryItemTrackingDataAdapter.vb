@@ -25,6 +25,7 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 	'
 	Private vwTempInventoryItemTrackingSet As vwTempInventoryItemTrackingDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	Private filterCondition As String
 	Private filterString As String
@@ -118,6 +119,7 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			Me.daCurrentTransaction = Value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -555,11 +557,11 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 		m__CheckOutQuantityIsNull = False
 		m_CheckOutQuantity = 0
 
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' With no Transaction set, the transaction stored in the thread's named slot is used.
-			' This is the same slot name the DataStore was built with. Once assigned, it stays for
-			' later calls on this instance.
+			' This is the same slot name the DataStore was built with.
 			Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 
 	End Sub

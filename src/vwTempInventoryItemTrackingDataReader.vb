@@ -6,6 +6,7 @@ Imports Deklarit.Data
 Public Class vwTempInventoryItemTrackingDataReader
     Implements IDisposable
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -44,6 +45,7 @@ Public Class vwTempInventoryItemTrackingDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property 'Transaction
     Public Function Open() As IDataReader
@@ -189,10 +191,11 @@ Public Class vwTempInventoryItemTrackingDataReader
         m_Closed = FALSE
         scmdbuf = ""
         m_WhereString = ""
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             ' The thread's named transaction slot is used only when no transaction was set
             ' explicitly.
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 End Class

@@ -19,6 +19,7 @@ Public Class vwTempItemDataAdapter
 
 	Private vwTempItemSet As vwTempItemDataSet
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	Private filterCondition As String
 	Private filterString As String
@@ -74,6 +75,7 @@ Public Class vwTempItemDataAdapter
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -456,7 +458,10 @@ Public Class vwTempItemDataAdapter
 
 		' With no explicit transaction, the one stored in this thread's named data slot is
 		' taken, so the query runs inside it.
-		If Transaction Is Nothing Then Transaction = System.Threading.Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
+			Transaction = System.Threading.Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
+		End If
 
 	End Sub
 

@@ -15,6 +15,7 @@ Public Class vwTempItemDataReader
 	Implements IDisposable
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	Private filterCondition As String
 	Private filterString As String
@@ -69,6 +70,7 @@ Public Class vwTempItemDataReader
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -212,7 +214,10 @@ Public Class vwTempItemDataReader
 
 		' With no explicit transaction, the one stored in this thread's named data slot is
 		' used.
-		If Transaction Is Nothing Then Transaction = System.Threading.Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
+			Transaction = System.Threading.Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
+		End If
 
 	End Sub
 

@@ -34,6 +34,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
 
     Private vwTransferByInventoryItemTrackingIDSet As vwTransferByInventoryItemTrackingIDDataSet
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private filterCondition As String
     Private filterString As String
@@ -89,6 +90,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -440,10 +442,10 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
         m__InventoryItemTrackingIDIsNull = False
         m_InventoryItemTrackingID = 0
 
-        ' Uses the transaction in the thread's named slot only when none has been assigned. Once
-        ' taken, it stays set for later calls.
-        If (Transaction Is Nothing) Then
+        ' Uses the transaction in the thread's named slot only when none has been assigned.
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
 
     End Sub

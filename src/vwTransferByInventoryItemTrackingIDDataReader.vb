@@ -29,6 +29,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataReader : Implements IDisposa
 #Region " Declarations "
 
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private filterCondition As String
     Private filterString As String
@@ -82,6 +83,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataReader : Implements IDisposa
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
     ''' <summary>
@@ -208,10 +210,10 @@ Public Class vwTransferByInventoryItemTrackingIDDataReader : Implements IDisposa
         scmdbuf = ""
         m_WhereString = ""
 
-        ' Uses the transaction in the thread's named slot only when none has been assigned. Once
-        ' taken, it stays set for later calls to Open.
-        If (Transaction Is Nothing) Then
+        ' Uses the transaction in the thread's named slot only when none has been assigned.
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
 
     End Sub

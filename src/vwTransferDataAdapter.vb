@@ -20,6 +20,7 @@ Public Class vwTransferDataAdapter
 #Region " Declarations "
     Private vwTransferSet As vwTransferDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -108,6 +109,7 @@ Public Class vwTransferDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -578,9 +580,10 @@ Public Class vwTransferDataAdapter
 
         ' New Transaction Model ADO Framework
         ' check if a transaction exists for the current thread
-        If (Transaction Is Nothing) Then
+        If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
             ' perform SqlCommands in the current thread transaction ( figured out by ADO Framework)
             Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

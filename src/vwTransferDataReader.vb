@@ -4,6 +4,7 @@ Public Class vwTransferDataReader
 	Implements IDisposable
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition, filterString, filterStringCond, orderString, reverseOrderString As String
 	Private orderArray As ArrayList
 	Private scmdbuf, m_WhereString As String
@@ -53,6 +54,7 @@ Public Class vwTransferDataReader
 		End Get
 		Set(ByVal value As IDbTransaction)
 			daCurrentTransaction = value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -140,7 +142,10 @@ Public Class vwTransferDataReader
 		scmdbuf = ""
 		m_WhereString = ""
 
-		If Me.Transaction Is Nothing Then Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
+			Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
+		End If
 	End Sub
 
 	Public Class OrderAttribute

@@ -21,6 +21,7 @@ Public Class vwUserByContactIDDataAdapter
 
     ' transaction in which is executed the current adapter
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -80,6 +81,7 @@ Public Class vwUserByContactIDDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -456,8 +458,9 @@ Public Class vwUserByContactIDDataAdapter
 
         m__ContactIDIsNull = False
         m_ContactID = CType(0, Int64)
-        If (Me.Transaction Is Nothing) Then
+        If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

@@ -30,6 +30,7 @@ Public Class vwUserByContactIDDataReader
 
 #Region " Members "
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -55,6 +56,7 @@ Public Class vwUserByContactIDDataReader
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -220,8 +222,9 @@ Public Class vwUserByContactIDDataReader
         m_Closed = False
         scmdbuf = ""
         m_WhereString = ""
-        If (Me.Transaction Is Nothing) Then
+        If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+            Me.daTransactionFromSlot = True
         End If
     End Sub
 

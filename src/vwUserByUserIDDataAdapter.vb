@@ -16,6 +16,7 @@ Public Class vwUserByUserIDDataAdapter
    Private vwUserByUserIDSet As vwUserByUserIDDataSet
 
    Private daCurrentTransaction As IDbTransaction
+   Private daTransactionFromSlot As Boolean
 
    'Filters
    Private filterCondition As String
@@ -28,6 +29,7 @@ Public Class vwUserByUserIDDataAdapter
       End Get
       Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
       End Set
    End Property
 
@@ -456,8 +458,9 @@ Public Class vwUserByUserIDDataAdapter
       m_PrivilegeDescription = ""
       m__PrivilegeIDIsNull = false
       m_PrivilegeID = 0
-      If (Transaction Is Nothing) Then
+      If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
          Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+         daTransactionFromSlot = True
       End If
    End Sub
 

@@ -12,6 +12,7 @@ Public Class vwUserByUserIDDataReader
    Implements System.IDisposable
 
 	   Private daCurrentTransaction  As IDbTransaction
+	   Private daTransactionFromSlot As Boolean
 
     'Filters
     Private filterCondition As String
@@ -25,6 +26,7 @@ Public Class vwUserByUserIDDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
         End Set
 	End Property
  
@@ -204,8 +206,9 @@ Public Class vwUserByUserIDDataReader
 		m_Closed = False
 		scmdbuf = "" 
         m_WhereString = ""
-		If (Transaction Is Nothing) Then
+		If (Transaction Is Nothing OrElse daTransactionFromSlot) Then
 			Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			daTransactionFromSlot = True
 		End If
 	End Sub
 

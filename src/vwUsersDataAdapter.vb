@@ -11,6 +11,7 @@ Public Class vwUsersDataAdapter
     Implements IDataAdapter, IvwUsersDataAdapter
     Private vwUsersSet As vwUsersDataSet
     Private daCurrentTransaction As IDbTransaction
+    Private daTransactionFromSlot As Boolean
     Private filterCondition As String
     Private filterString As String
     Private filterStringCond As String
@@ -31,6 +32,7 @@ Public Class vwUsersDataAdapter
         End Get
         Set(ByVal Value As IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -402,8 +404,9 @@ Public Class vwUsersDataAdapter
         m_PrivilegeDescription = ""
         m__UserIsActiveIsNull = False
         m_UserIsActive = False
-        If Transaction Is Nothing Then
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -26,6 +26,7 @@ Public Class vwiLocationDataAdapter
 #Region "Class Member Declarations"
 	Private vwiLocationSet As vwiLocationDataSet
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -80,6 +81,7 @@ Public Class vwiLocationDataAdapter
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -508,10 +510,11 @@ Public Class vwiLocationDataAdapter
 		m__iLocationIsInactiveIsNull = False
 		m_iLocationIsInactive = False
 
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			' An explicitly set Transaction is kept. Otherwise the one stored in the thread's
 			' named data slot is used, which may be Nothing.
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 
 	End Sub

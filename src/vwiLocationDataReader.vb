@@ -18,6 +18,7 @@ Public Class vwiLocationDataReader
 
 #Region "Class Member Declarations"
 	Private daCurrentTransaction As System.Data.IDbTransaction
+	Private daTransactionFromSlot As Boolean
 	Private filterCondition As String
 	Private filterString As String
 	Private filterStringCond As String
@@ -60,6 +61,7 @@ Public Class vwiLocationDataReader
 		End Get
 		Set(ByVal Value As System.Data.IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -212,8 +214,9 @@ Public Class vwiLocationDataReader
 		scmdbuf = ""
 		m_WhereString = ""
 		lV8striLoc = ""
-		If Transaction Is Nothing Then
+		If Transaction Is Nothing OrElse daTransactionFromSlot Then
 			Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), System.Data.IDbTransaction)
+			daTransactionFromSlot = True
 		End If
 	End Sub
 #Region "ConcurrencyViolationHandler"

@@ -10,6 +10,7 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
     Private vwiTempPickByInventoryItemTrackingIDSet As vwiTempPickByInventoryItemTrackingIDDataSet
     ' ADO Transaction
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     ' Define what variables will be used to filter rows
     Private filterCondition As String
@@ -183,6 +184,7 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -654,13 +656,13 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
         m__InventoryItemTrackingIDIsNull = False
         m_InventoryItemTrackingID = 0
 
-        ' A transaction is taken from the thread's named data slot only when none is set. Once
-        ' taken, it stays for later calls on this adapter.
-        If Transaction Is Nothing Then
+        ' A transaction is taken from the thread's named data slot only when none is set.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType( _
             System.Threading.Thread.GetData( _
             System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), _
             System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 

@@ -5,6 +5,7 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataReader
 
 #Region "Variable declaration"
     Private daCurrentTransaction As System.Data.IDbTransaction
+    Private daTransactionFromSlot As Boolean
 
     Private filterCondition As String
     Private filterString As String
@@ -156,6 +157,7 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataReader
         End Get
         Set(ByVal Value As System.Data.IDbTransaction)
             daCurrentTransaction = Value
+            daTransactionFromSlot = False
         End Set
     End Property
 
@@ -270,12 +272,13 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataReader
         m_WhereString = ""
 
         ' A transaction is taken from the thread's named data slot only when none is set. One
-        ' assigned through Transaction, or picked up by an earlier Open, is kept.
-        If Transaction Is Nothing Then
+        ' assigned through Transaction is kept.
+        If Transaction Is Nothing OrElse daTransactionFromSlot Then
             Transaction = CType( _
             System.Threading.Thread.GetData( _
             System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), _
             System.Data.IDbTransaction)
+            daTransactionFromSlot = True
         End If
     End Sub
 #End Region

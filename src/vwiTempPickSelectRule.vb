@@ -6,6 +6,7 @@ Imports Deklarit.Data
 Public Class vwiTempPickDataAdapter: Implements System.Data.IDataAdapter, IvwiTempPickDataAdapter
 Private vwiTempPickSet as vwiTempPickDataset
 Private daCurrentTransaction As IDbTransaction
+Private daTransactionFromSlot As Boolean
 Private filterCondition AS String
 Private filterString AS String
 Private filterStringCond AS String
@@ -66,6 +67,7 @@ Return daCurrentTransaction
 End Get
 Set(ByVal Value As IDBTransaction)
 daCurrentTransaction = Value
+daTransactionFromSlot = False
 End Set
 End Property
 
@@ -476,8 +478,9 @@ m_InventoryID = 0
 ' Runs at the start of each fill, so the adapter joins a transaction stored in the
 ' thread's named slot when none was set. GetRecordCount does not call Initialize and
 ' uses only the Transaction already set.
-If Transaction Is Nothing Then
+If Transaction Is Nothing OrElse daTransactionFromSlot Then
 Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+daTransactionFromSlot = True
 End If
 End Sub
 End Class
@@ -489,6 +492,7 @@ End Class
 ''' </summary>
 Public Class vwiTempPickDataReader : Implements IDisposable
 Dim daCurrentTransaction As IDbTransaction
+Dim daTransactionFromSlot As Boolean
 dim filterCondition AS String
 Dim filterString AS String
 Dim filterStringCond AS String
@@ -532,6 +536,7 @@ Return daCurrentTransaction
 End Get
 Set(ByVal Value As IDBTransaction)
 daCurrentTransaction = Value
+daTransactionFromSlot = False
 End Set
 End Property
 
@@ -671,8 +676,9 @@ m_Disposed = False
 m_Closed = False
 scmdbuf = ""
 m_WhereString = ""
-If Transaction Is Nothing Then
+If Transaction Is Nothing OrElse daTransactionFromSlot Then
 Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+daTransactionFromSlot = True
 End If
 End Sub
 End Class

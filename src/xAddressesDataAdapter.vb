@@ -12,6 +12,7 @@ Public Class xAddressesDataAdapter
 
 	Private xAddressesSet As xAddressesDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xAddressesEventArgs
@@ -87,6 +88,7 @@ Public Class xAddressesDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -563,9 +565,9 @@ Public Class xAddressesDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxAddressesDataAdapter.Update
 		Dim xAddresses As xAddressesDataSet.xAddressesRow
 
+		Dim typedSet As xAddressesDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xAddressesSet = typedSet
-		Dim typedSet As xAddressesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xAddressesSet Is Nothing Then
@@ -597,9 +599,9 @@ Public Class xAddressesDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -1178,8 +1180,9 @@ Public Class xAddressesDataAdapter
 		Me.m__CompanyIDOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

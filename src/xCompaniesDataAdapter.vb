@@ -12,6 +12,7 @@ Public Class xCompaniesDataAdapter
 
 	Private xCompaniesSet As xCompaniesDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xCompaniesEventArgs
@@ -87,6 +88,7 @@ Public Class xCompaniesDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -283,9 +285,9 @@ Public Class xCompaniesDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxCompaniesDataAdapter.Update
 		Dim xCompanies As xCompaniesDataSet.xCompaniesRow
 
+		Dim typedSet As xCompaniesDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xCompaniesSet = typedSet
-		Dim typedSet As xCompaniesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xCompaniesSet Is Nothing Then
@@ -317,9 +319,9 @@ Public Class xCompaniesDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -788,8 +790,9 @@ Public Class xCompaniesDataAdapter
 		Me.m__CompanyShowOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -12,6 +12,7 @@ Public Class xConfigurationsDataAdapter
 
 	Private xConfigurationsSet As xConfigurationsDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xConfigurationsEventArgs
@@ -87,6 +88,7 @@ Public Class xConfigurationsDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -227,9 +229,9 @@ Public Class xConfigurationsDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxConfigurationsDataAdapter.Update
 		Dim xConfigurations As xConfigurationsDataSet.xConfigurationsRow
 
+		Dim typedSet As xConfigurationsDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xConfigurationsSet = typedSet
-		Dim typedSet As xConfigurationsDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xConfigurationsSet Is Nothing Then
@@ -261,9 +263,9 @@ Public Class xConfigurationsDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -584,8 +586,9 @@ Public Class xConfigurationsDataAdapter
 		Me.m__ConfigurationPCOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

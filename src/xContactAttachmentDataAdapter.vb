@@ -12,6 +12,7 @@ Public Class xContactAttachmentDataAdapter
 
 	Private xContactAttachmentSet As xContactAttachmentDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xContactAttachmentEventArgs
@@ -87,6 +88,7 @@ Public Class xContactAttachmentDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -339,9 +341,9 @@ Public Class xContactAttachmentDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxContactAttachmentDataAdapter.Update
 		Dim xContactAttachment As xContactAttachmentDataSet.xContactAttachmentRow
 
+		Dim typedSet As xContactAttachmentDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xContactAttachmentSet = typedSet
-		Dim typedSet As xContactAttachmentDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xContactAttachmentSet Is Nothing Then
@@ -373,9 +375,9 @@ Public Class xContactAttachmentDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -772,8 +774,9 @@ Public Class xContactAttachmentDataAdapter
 		Me.m__ContactIDOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

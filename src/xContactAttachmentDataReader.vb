@@ -10,6 +10,7 @@ Public Class xContactAttachmentDataReader
 	implements IDisposable
 	
 	Dim daCurrentTransaction As IDbTransaction
+	Dim daTransactionFromSlot As Boolean
 	Dim scmdbuf As String
 	Dim m_Disposed As Boolean
 	Dim m_Closed as Boolean
@@ -49,6 +50,7 @@ Public Class xContactAttachmentDataReader
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	
@@ -179,10 +181,11 @@ Public Class xContactAttachmentDataReader
 		m_Disposed = FALSE
 		m_Closed = FALSE
 		scmdbuf = ""
-		If Me.Transaction is Nothing Then
+		If Me.Transaction is Nothing OrElse Me.daTransactionFromSlot Then
 			' Only fills an empty Transaction, so one set explicitly wins over the transaction
 			' stored in the thread's named data slot.
 			Me.Transaction = CType( System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 	

@@ -12,6 +12,7 @@ Public Class xContactsDataAdapter
 
 	Private xContactsSet As xContactsDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xContactsEventArgs
@@ -87,6 +88,7 @@ Public Class xContactsDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -395,9 +397,9 @@ Public Class xContactsDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxContactsDataAdapter.Update
 		Dim xContacts As xContactsDataSet.xContactsRow
 
+		Dim typedSet As xContactsDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xContactsSet = typedSet
-		Dim typedSet As xContactsDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xContactsSet Is Nothing Then
@@ -429,9 +431,9 @@ Public Class xContactsDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -1078,8 +1080,9 @@ Public Class xContactsDataAdapter
 		Me.m__DepartmentIDOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -12,6 +12,7 @@ Public Class xCountriesDataAdapter
 
 	Private xCountriesSet As xCountriesDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xCountriesEventArgs
@@ -87,6 +88,7 @@ Public Class xCountriesDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -227,9 +229,9 @@ Public Class xCountriesDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxCountriesDataAdapter.Update
 		Dim xCountries As xCountriesDataSet.xCountriesRow
 
+		Dim typedSet As xCountriesDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xCountriesSet = typedSet
-		Dim typedSet As xCountriesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xCountriesSet Is Nothing Then
@@ -261,9 +263,9 @@ Public Class xCountriesDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -584,8 +586,9 @@ Public Class xCountriesDataAdapter
 		Me.m__CountryCodeOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

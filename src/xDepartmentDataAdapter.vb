@@ -12,6 +12,7 @@ Public Class xDepartmentDataAdapter
 
 	Private xDepartmentSet As xDepartmentDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xDepartmentEventArgs
@@ -87,6 +88,7 @@ Public Class xDepartmentDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -227,9 +229,9 @@ Public Class xDepartmentDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxDepartmentDataAdapter.Update
 		Dim xDepartment As xDepartmentDataSet.xDepartmentRow
 
+		Dim typedSet As xDepartmentDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xDepartmentSet = typedSet
-		Dim typedSet As xDepartmentDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xDepartmentSet Is Nothing Then
@@ -261,9 +263,9 @@ Public Class xDepartmentDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -584,8 +586,9 @@ Public Class xDepartmentDataAdapter
 		Me.m__DepartmentCodeOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

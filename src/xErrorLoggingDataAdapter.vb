@@ -12,6 +12,7 @@ Public Class xErrorLoggingDataAdapter
 
 	Private xErrorLoggingSet As xErrorLoggingDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xErrorLoggingEventArgs
@@ -87,6 +88,7 @@ Public Class xErrorLoggingDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -283,9 +285,9 @@ Public Class xErrorLoggingDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxErrorLoggingDataAdapter.Update
 		Dim xErrorLogging As xErrorLoggingDataSet.xErrorLoggingRow
 
+		Dim typedSet As xErrorLoggingDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xErrorLoggingSet = typedSet
-		Dim typedSet As xErrorLoggingDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xErrorLoggingSet Is Nothing Then
@@ -317,9 +319,9 @@ Public Class xErrorLoggingDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -733,8 +735,9 @@ Public Class xErrorLoggingDataAdapter
 		Me.m__UserIDOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -12,6 +12,7 @@ Public Class xLicenseServerDataAdapter
 
 	Private xLicenseServerSet As xLicenseServerDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xLicenseServerEventArgs
@@ -87,6 +88,7 @@ Public Class xLicenseServerDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -227,9 +229,9 @@ Public Class xLicenseServerDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxLicenseServerDataAdapter.Update
 		Dim xLicenseServer As xLicenseServerDataSet.xLicenseServerRow
 
+		Dim typedSet As xLicenseServerDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xLicenseServerSet = typedSet
-		Dim typedSet As xLicenseServerDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xLicenseServerSet Is Nothing Then
@@ -261,9 +263,9 @@ Public Class xLicenseServerDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -558,8 +560,9 @@ Public Class xLicenseServerDataAdapter
 		Me._Gxremove = False
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

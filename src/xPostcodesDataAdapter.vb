@@ -12,6 +12,7 @@ Public Class xPostcodesDataAdapter
 
 	Private xPostcodesSet As xPostcodesDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xPostcodesEventArgs
@@ -87,6 +88,7 @@ Public Class xPostcodesDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -227,9 +229,9 @@ Public Class xPostcodesDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxPostcodesDataAdapter.Update
 		Dim xPostcodes As xPostcodesDataSet.xPostcodesRow
 
+		Dim typedSet As xPostcodesDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xPostcodesSet = typedSet
-		Dim typedSet As xPostcodesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xPostcodesSet Is Nothing Then
@@ -261,9 +263,9 @@ Public Class xPostcodesDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -574,8 +576,9 @@ Public Class xPostcodesDataAdapter
 		Me.m__PostcodeNumberOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

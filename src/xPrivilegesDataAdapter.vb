@@ -12,6 +12,7 @@ Public Class xPrivilegesDataAdapter
 
 	Private xPrivilegesSet As xPrivilegesDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xPrivilegesEventArgs
@@ -87,6 +88,7 @@ Public Class xPrivilegesDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -227,9 +229,9 @@ Public Class xPrivilegesDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxPrivilegesDataAdapter.Update
 		Dim xPrivileges As xPrivilegesDataSet.xPrivilegesRow
 
+		Dim typedSet As xPrivilegesDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xPrivilegesSet = typedSet
-		Dim typedSet As xPrivilegesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xPrivilegesSet Is Nothing Then
@@ -261,9 +263,9 @@ Public Class xPrivilegesDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -615,8 +617,9 @@ Public Class xPrivilegesDataAdapter
 		Me.m__PrivilegeDescriptionOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -12,6 +12,7 @@ Public Class xSalutationDataAdapter
 
 	Private xSalutationSet As xSalutationDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xSalutationEventArgs
@@ -87,6 +88,7 @@ Public Class xSalutationDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -227,9 +229,9 @@ Public Class xSalutationDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxSalutationDataAdapter.Update
 		Dim xSalutation As xSalutationDataSet.xSalutationRow
 
+		Dim typedSet As xSalutationDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xSalutationSet = typedSet
-		Dim typedSet As xSalutationDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xSalutationSet Is Nothing Then
@@ -261,9 +263,9 @@ Public Class xSalutationDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -574,8 +576,9 @@ Public Class xSalutationDataAdapter
 		Me.m__SalutationNameOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -12,6 +12,7 @@ Public Class xStatesDataAdapter
 
 	Private xStatesSet As xStatesDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xStatesEventArgs
@@ -87,6 +88,7 @@ Public Class xStatesDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -227,9 +229,9 @@ Public Class xStatesDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxStatesDataAdapter.Update
 		Dim xStates As xStatesDataSet.xStatesRow
 
+		Dim typedSet As xStatesDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xStatesSet = typedSet
-		Dim typedSet As xStatesDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xStatesSet Is Nothing Then
@@ -261,9 +263,9 @@ Public Class xStatesDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -574,8 +576,9 @@ Public Class xStatesDataAdapter
 		Me.m__StateNameOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

@@ -12,6 +12,7 @@ Public Class xSuburbsDataAdapter
 
 	Private xSuburbsSet As xSuburbsDataSet
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 #Region " Class Events "
 
 	Public Class xSuburbsEventArgs
@@ -87,6 +88,7 @@ Public Class xSuburbsDataAdapter
 		End Get
 		Set(ByVal value As IDbTransaction)
 			Me.daCurrentTransaction = value
+			Me.daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -227,9 +229,9 @@ Public Class xSuburbsDataAdapter
 	Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Update, IxSuburbsDataAdapter.Update
 		Dim xSuburbs As xSuburbsDataSet.xSuburbsRow
 
+		Dim typedSet As xSuburbsDataSet = dataSet
 		Me.InitializeMembers()
 		Me.xSuburbsSet = typedSet
-		Dim typedSet As xSuburbsDataSet = dataSet
 		Me.connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
 		If Not Me.xSuburbsSet Is Nothing Then
@@ -261,9 +263,9 @@ Public Class xSuburbsDataAdapter
 				Me.Cleanup()
 			End Try
 		Else
+			Me.Cleanup()
 			Throw New ArgumentException(resourceManager.GetString("nulldset"))
 		End If
-			Me.Cleanup()
 		Return 0
 	End Function
 
@@ -574,8 +576,9 @@ Public Class xSuburbsDataAdapter
 		Me.m__SuburbNameOriginal = New Object()
 		Me.IsModified = 0
 		Me.m_WhereString = ""
-		If Me.Transaction Is Nothing Then
+		If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
 			Me.Transaction = System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName))
+			Me.daTransactionFromSlot = True
 		End If
 	End Sub
 

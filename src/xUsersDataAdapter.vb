@@ -17,6 +17,7 @@ Public Class xUsersDataAdapter
        Private xUsersSet As xUsersDataSet
 
 	Private daCurrentTransaction As IDbTransaction
+	Private daTransactionFromSlot As Boolean
 
 	Private rowxUsers As xUsersDataSet.xUsersRow
 	Private fillDataParameters() As DbParameter
@@ -86,6 +87,7 @@ Public Class xUsersDataAdapter
 		End Get
 		Set(ByVal Value As IDbTransaction)
 			daCurrentTransaction = Value
+			daTransactionFromSlot = False
 		End Set
 	End Property
 	
@@ -396,9 +398,9 @@ Public Class xUsersDataAdapter
        ' -- Perform an update on the DataSet --
        Public Overridable Function Update(ByVal dataSet As System.Data.DataSet) As Integer Implements IDataAdapter.Update, IxUsersDataAdapter.Update
 
+           Dim typedSet As xUsersDataSet = DirectCast(dataSet, xUsersDataSet)
            InitializeMembers()
            xUsersSet = typedSet
-           Dim typedSet As xUsersDataSet = DirectCast(dataSet, xUsersDataSet)
 
            connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
            If (Not xUsersSet Is Nothing) Then
@@ -435,9 +437,9 @@ Public Class xUsersDataAdapter
                    Cleanup()
                End Try
            Else
+               Cleanup()
                Throw New System.ArgumentException(resourceManager.GetString("nulldset"))
            End If
-               Cleanup()
 
            Return 0
        End Function
@@ -1232,8 +1234,9 @@ Public Class xUsersDataAdapter
            m__ContactIDOriginal = New Object()
            IsModified = 0
            m_WhereString = ""
-           If (Me.Transaction Is Nothing) Then
+           If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
                Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+               Me.daTransactionFromSlot = True
            End If
        End Sub
 

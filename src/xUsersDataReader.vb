@@ -11,6 +11,7 @@ Public Class xUsersDataReader
 
 	' Instance variables and routine member variables
 	Private daCurrentTransaction As IDbTransaction 'Singular transaction object
+	Private daTransactionFromSlot As Boolean
 	Private scmdbuf As String
 	Private m_Disposed As Boolean
 	Private m_Closed As Boolean
@@ -45,6 +46,7 @@ Public Class xUsersDataReader
 		End Get
 		Set(ByVal TransactionObject As IDbTransaction)
 			daCurrentTransaction = TransactionObject
+			daTransactionFromSlot = False
 		End Set
 	End Property
 
@@ -218,11 +220,12 @@ Public Class xUsersDataReader
 		m_Closed = False
 		scmdbuf = ""
 
-		If (Me.Transaction Is Nothing) Then
+		If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
 			' Only when no transaction was set through the property does the call join the one
 			' stored in the thread's named data slot. A transaction assigned before opening
 			' therefore takes precedence.
 			Me.Transaction = CType(Thread.GetData(Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
+			Me.daTransactionFromSlot = True
 		End If
 		' End of initialize implementation
 	End Sub
