@@ -583,7 +583,10 @@ cmiPurchaseOrderUpd13.SetParameter(12, rowiPurchaseOrder("iSupplierCompanyID"))
         ' key is written back into the row, and the Updated event and the caller see it. Example:
         ' 1042.0 becomes 1042.
         rowiPurchaseOrder.PurchaseOrderID = Convert.ToInt64(iPurchaseOrderUpd13.GetDecimal(0))
-        iPurchaseOrderUpd13.Close()
+    End If
+    iPurchaseOrderUpd13.Close()
+    If cmiPurchaseOrderUpd13.DupKey Then
+        Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iPurchaseOrder")))
     End If
 	' A foreign-key failure on insert is turned into a specific exception by
 	' CheckIntegrityErrorsIpurchaseorder. That method always throws, so the Updated event is not

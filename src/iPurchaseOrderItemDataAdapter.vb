@@ -588,7 +588,10 @@ Public Class iPurchaseOrderItemDataAdapter
             ' the identity made by this INSERT, not one made by a trigger. For example, 1042D
             ' becomes the key 1042L written back into the row.
             rowiPurchaseOrderItem.PurchaseOrderItemID = Convert.ToInt64(iTemp4.GetDecimal(0))
-            iTemp4.Close()
+        End If
+        iTemp4.Close()
+        If cmiTemp4.DupKey Then
+            Throw New ConstraintException(String.Format(System.Globalization.CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("iPurchaseOrderItem")))
         End If
         If cmiTemp4.ForeignKeyError Then
             CheckIntegrityErrorsIpurchaseorderitem()

@@ -606,7 +606,11 @@ Public Class xUsersDataAdapter
            xUsersReader = xUsersCommand.FetchData()
            If Not (xUsersCommand.ForeignKeyError OrElse xUsersCommand.DupKey) Then
                rowxUsers.UserID = Convert.ToInt64(xUsersReader.GetDecimal(0))
-               xUsersReader.Close()
+           End If
+           xUsersReader.Close()
+
+           If (xUsersCommand.DupKey) Then
+               Throw New ConstraintException(String.Format(CultureInfo.InvariantCulture, "Duplicate key in {0}.", resourceManagerTables.GetString("xUsers")))
            End If
 
            If (xUsersCommand.ForeignKeyError) Then
