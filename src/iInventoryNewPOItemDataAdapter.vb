@@ -278,10 +278,10 @@ Public Class iInventoryNewPOItemDataAdapter
                     End If
 
                 Next
-                ' AcceptChanges runs before Commit, so saved rows lose their pending state and
-                ' the generated IDs stay on the rows.
-                dataSet.AcceptChanges()
                 connDefault.Commit()
+                ' AcceptChanges runs after Commit, so saved rows lose their pending state only
+                ' once they are stored. The generated IDs stay on the rows.
+                dataSet.AcceptChanges()
             Catch ex As Exception
                 connDefault.Rollback()
                 Throw ex

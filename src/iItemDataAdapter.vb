@@ -478,8 +478,8 @@ Public Class iItemDataAdapter
 						End If
 					End If
 				Next
-				dataSet.AcceptChanges()
 				Me.connDefault.Commit()
+				dataSet.AcceptChanges()
 			Catch ex As Exception
 				Me.connDefault.Rollback()
 				Throw ex

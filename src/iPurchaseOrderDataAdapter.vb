@@ -345,10 +345,10 @@ Public Class iPurchaseOrderDataAdapter
                         End If
                     End If
                 Next
-                ' AcceptChanges runs before Commit, so the rows in the DataSet are marked
-                ' unchanged before the commit is made.
-                dataSet.AcceptChanges()
                 Me.connDefault.Commit()
+                ' AcceptChanges runs after Commit, so the rows in the DataSet are marked
+                ' unchanged only once the commit is made.
+                dataSet.AcceptChanges()
             Catch e As Exception
                 ' Cleanup in the Finally block disposes the DataStore whether the commit succeeds
                 ' or the rollback runs.

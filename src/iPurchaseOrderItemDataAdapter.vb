@@ -399,10 +399,10 @@ Public Class iPurchaseOrderItemDataAdapter
                         End If
                     End If
                 Next
+                connDefault.Commit()
                 ' Added and modified rows become Unchanged and deleted rows leave the table, so
                 ' calling Update again writes nothing.
                 dataSet.AcceptChanges()
-                connDefault.Commit()
             Catch ex As Exception
                 connDefault.Rollback()
                 Throw ex

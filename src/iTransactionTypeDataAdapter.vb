@@ -419,12 +419,12 @@ Public Class iTransactionTypeDataAdapter
                         End If
                     Next
 
+                    connDefault.Commit()
+
+
                     ' This is reached only when every row succeeded. On failure the rows keep
                     ' their Added, Modified and Deleted states.
                     dataSet.AcceptChanges()
-
-
-                    connDefault.Commit()
 
                 Catch EX As Exception
 

@@ -590,8 +590,8 @@ Public Class xAddressesDataAdapter
 						End If
 					End If
 				Next
-				dataSet.AcceptChanges()
 				Me.connDefault.Commit()
+				dataSet.AcceptChanges()
 			Catch ex As Exception
 				Me.connDefault.Rollback()
 				Throw ex

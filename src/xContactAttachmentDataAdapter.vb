@@ -366,8 +366,8 @@ Public Class xContactAttachmentDataAdapter
 						End If
 					End If
 				Next
-				dataSet.AcceptChanges()
 				Me.connDefault.Commit()
+				dataSet.AcceptChanges()
 			Catch ex As Exception
 				Me.connDefault.Rollback()
 				Throw ex

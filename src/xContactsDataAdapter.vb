@@ -422,8 +422,8 @@ Public Class xContactsDataAdapter
 						End If
 					End If
 				Next
-				dataSet.AcceptChanges()
 				Me.connDefault.Commit()
+				dataSet.AcceptChanges()
 			Catch ex As Exception
 				Me.connDefault.Rollback()
 				Throw ex

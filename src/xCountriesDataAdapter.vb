@@ -254,8 +254,8 @@ Public Class xCountriesDataAdapter
 						End If
 					End If
 				Next
-				dataSet.AcceptChanges()
 				Me.connDefault.Commit()
+				dataSet.AcceptChanges()
 			Catch ex As Exception
 				Me.connDefault.Rollback()
 				Throw ex

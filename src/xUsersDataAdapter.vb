@@ -428,8 +428,8 @@ Public Class xUsersDataAdapter
                        End If
 
                    Next
-                   dataSet.AcceptChanges()
                    connDefault.Commit()
+                   dataSet.AcceptChanges()
                Catch e As System.Exception
                    connDefault.Rollback()
                    Throw e
