@@ -124,7 +124,7 @@ Public Class eaDepreciationClassDataReader
                     ' The nested Finally blocks still close the connection and dispose the
                     ' DataStore when closing the reader throws.
                     Try
-                        .connDefault.Close()
+                        If .connDefault IsNot Nothing Then .connDefault.Close()
                     Finally
                         
                         Cleanup()
@@ -140,7 +140,7 @@ Public Class eaDepreciationClassDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

@@ -151,7 +151,7 @@ Implements IDisposable
                 ' The connection is closed and the data store disposed even when closing the
                 ' reader throws.
                 Try
-                    Me.connDefault.Close()
+                    If Not (Me.connDefault Is Nothing) Then Me.connDefault.Close()
                 Finally
                     Me.Cleanup()
                 End Try
@@ -167,7 +167,7 @@ Implements IDisposable
     End Sub
 
     Protected Overloads Sub Cleanup()
-        dsDefault.Dispose()
+        If Not (dsDefault Is Nothing) Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

@@ -127,7 +127,7 @@ Public Class eaMaintenanceDataReader: Implements IDisposable
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -140,7 +140,7 @@ Public Class eaMaintenanceDataReader: Implements IDisposable
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

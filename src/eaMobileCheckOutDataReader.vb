@@ -137,7 +137,7 @@ Public Class eaMobileCheckOutDataReader
     ' The nested Finally blocks make sure the connection is closed and the data store disposed,
     ' even if closing the reader throws.
     Try
-     CType(connDefault,Connection).Close()
+     If Not connDefault Is Nothing Then CType(connDefault,Connection).Close()
     Finally
      Call Cleanup()
     End Try
@@ -148,7 +148,7 @@ Public Class eaMobileCheckOutDataReader
   Call Me.Dispose()
  End Sub
  Protected Sub Cleanup()
-  dsDefault.Dispose()
+  If Not dsDefault Is Nothing Then dsDefault.Dispose()
  End Sub
  Private Sub Initialize()
   m_Disposed = False

@@ -126,7 +126,7 @@ Implements IDisposable
                 Try
                     ' The nested Finally blocks make Cleanup run even when closing the reader or
                     ' connection throws.
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -139,7 +139,7 @@ Implements IDisposable
     End Sub
     'get rid of open resources
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
     Private Sub Initialize()
         m_Disposed = False

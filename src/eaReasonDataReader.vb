@@ -137,7 +137,7 @@ Public Class eaReasonDataReader
                 End If
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -157,7 +157,7 @@ Public Class eaReasonDataReader
 #Region "Deklarit.Data Code"
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     'Any initialization goes here

@@ -142,7 +142,7 @@ Public Class iInventoryRemoveDataReader
 				' Nested finally blocks close the connection and dispose the DataStore even if
 				' closing the reader throws.
 				try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				finally
 					Cleanup()
 				end try
@@ -156,7 +156,7 @@ Public Class iInventoryRemoveDataReader
 	End Sub
 	
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 	
 	Private Sub Initialize()

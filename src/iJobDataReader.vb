@@ -128,7 +128,7 @@ Public Class iJobDataReader
 				Try 
 					' The connection is closed even if closing the reader throws, and the
 					' store is disposed even if that fails.
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -141,7 +141,7 @@ Public Class iJobDataReader
 	End Sub
 	
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If Not dsDefault Is Nothing Then dsDefault.Dispose()
 	End Sub
 	
 	Private Sub Initialize()

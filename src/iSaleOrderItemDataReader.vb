@@ -219,7 +219,7 @@ Public Class iSaleOrderItemDataReader
                 ' The nested Finally blocks still close the connection and dispose the data store
                 ' if closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
 
                 Finally
                     Cleanup()
@@ -243,7 +243,7 @@ Public Class iSaleOrderItemDataReader
 #Region " Protected Methods "
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
 #End Region

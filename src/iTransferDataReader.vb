@@ -121,7 +121,7 @@ Public Class iTransferDataReader
                 ' The nested Finally blocks close the connection and dispose the data store even
                 ' if an earlier close throws.
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -134,7 +134,7 @@ Public Class iTransferDataReader
     End Sub
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

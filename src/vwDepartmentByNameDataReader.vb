@@ -53,10 +53,10 @@ Partial Public Class vwDepartmentByNameDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try 
-                xDepartmentSelect3.Close()
+                If xDepartmentSelect3 IsNot Nothing Then xDepartmentSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally                    
                     Cleanup()
                 End Try
@@ -121,7 +121,7 @@ Partial Public Class vwDepartmentByNameDataReader
         
     
     Protected Sub Cleanup()
-    	dsDefault.Dispose()
+    	If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
     
     Public Class OrderAttribute

@@ -114,10 +114,10 @@ Public Class vwGetItemOfPendingPODataReader
       ' The nested Finally blocks make the connection close and the store disposal run even when
       ' an earlier step throws.
       Try
-        iPurchaseOrderItemSelect3.Close()
+        If iPurchaseOrderItemSelect3 IsNot Nothing Then iPurchaseOrderItemSelect3.Close()
       Finally
         Try
-          connDefault.Close()
+          If connDefault IsNot Nothing Then connDefault.Close()
         Finally
           Cleanup()
         End Try
@@ -192,7 +192,7 @@ Public Class vwGetItemOfPendingPODataReader
 		Return attributeNames(CType(attribute, Integer))
 	End Function
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If dsDefault IsNot Nothing Then dsDefault.Dispose()
   End Sub
 
   Private Sub Initialize()

@@ -150,10 +150,10 @@ Public Class vwInventoryItemTrackingByInventoryIDDataReader
 			' The nested Finally blocks close the connection and dispose the store even if
 			' closing the reader throws.
 			Try
-				iInventoryItemTrackingSelect3.Close()
+				If iInventoryItemTrackingSelect3 IsNot Nothing Then iInventoryItemTrackingSelect3.Close()
 			Finally
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -228,7 +228,7 @@ Public Class vwInventoryItemTrackingByInventoryIDDataReader
 #Region "Private methods"
 	' Cleanup method: releases the allocated resources
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 
 	' Initialization private method: sets member variables to

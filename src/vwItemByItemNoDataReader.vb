@@ -140,11 +140,11 @@ Public Class vwItemByItemNoDataReader
             m_Disposed = True
 		      Try
                 
-				iItemSelect3.Close()
+				If iItemSelect3 IsNot Nothing Then iItemSelect3.Close()
             Finally
                 Try
                  
-						connDefault.Close()
+						If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                    
 						Cleanup()
@@ -237,7 +237,7 @@ Public Class vwItemByItemNoDataReader
 	
 	#Region " Initializations "
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 	
 	Private Sub Initialize()

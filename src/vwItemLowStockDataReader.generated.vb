@@ -109,10 +109,10 @@ Public Class vwItemLowStockDataReader
 
             'First close the DataReader (if needed), second close the connection (also if needed)
             Try
-                iInventorySelect3.Close()
+                If iInventorySelect3 IsNot Nothing Then iInventorySelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -244,7 +244,7 @@ Public Class vwItemLowStockDataReader
 
     Protected Sub Cleanup()
 
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
     End Sub
     Private Sub Initialize()

@@ -106,10 +106,10 @@ Public Class vwJobItemByJobIDAndItemIDDataReader
 		If Not m_Disposed Then
 			m_Disposed = True
 			Try
-				iJobItemSelect3.Close()
+				If iJobItemSelect3 IsNot Nothing Then iJobItemSelect3.Close()
 			Finally
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					Me.Cleanup()
 				End Try
@@ -168,7 +168,7 @@ Public Class vwJobItemByJobIDAndItemIDDataReader
 
 	' cleanup
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 
 	' Support for Initialize

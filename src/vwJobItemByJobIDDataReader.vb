@@ -160,11 +160,11 @@ Public Class vwJobItemByJobIDDataReader
            Me.m_Disposed = True
            Try
                ' Close reader and connection (vwjobitem)
-               iJobItemSelect3.Close()
+               If iJobItemSelect3 IsNot Nothing Then iJobItemSelect3.Close()
            Finally
                Try
                    ' Close connection
-                   connDefault.Close()
+                   If connDefault IsNot Nothing Then connDefault.Close()
                Finally
                    ' Call cleanup
                    Me.Cleanup()
@@ -237,7 +237,7 @@ End Sub
    End Function
 
    Protected Sub Cleanup()
-       Me.dsDefault.Dispose()
+       If Me.dsDefault IsNot Nothing Then Me.dsDefault.Dispose()
    End Sub
 
    ' Reset the working variables and pick up the current transaction

@@ -553,11 +553,11 @@ Public Class vwJobItemByJobItemIDDataReader
 
                 ' The nested Finally blocks still close the connection and dispose the store
                 ' if closing the reader throws.
-                iJobItemSelect3.Close()
+                If Not iJobItemSelect3 Is Nothing Then iJobItemSelect3.Close()
 
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -653,7 +653,7 @@ Public Class vwJobItemByJobItemIDDataReader
     End Function
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

@@ -550,10 +550,10 @@ Public Class vwLocationByLocationIDDataReader
             ' Nested Finally blocks make sure the connection is closed and the store disposed even
             ' if closing the data reader throws.
             Try
-                iLocationSelect3.Close()
+                If Not iLocationSelect3 Is Nothing Then iLocationSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If Not connDefault Is Nothing Then connDefault.Close()
                 Finally
                     Me.Cleanup()
                 End Try
@@ -644,7 +644,7 @@ Public Class vwLocationByLocationIDDataReader
     Dim cmiLocationSelect3 As ReadWriteCommand
     Dim iLocationSelect3 As IDataReader
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If Not dsDefault Is Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

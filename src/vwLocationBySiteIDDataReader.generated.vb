@@ -83,8 +83,7 @@ Public Class vwLocationBySiteIDDataReader
 	End Property	
 	
 	''' <summary>
-	''' Open must run before Dispose, because the reader and connection closed there are assigned
-	''' here.
+	''' Assigns the reader and connection that Dispose closes.
 	''' </summary>
 	Public Function Open(longSiteID as Long) as IDataReader 
 		init_reader()
@@ -125,12 +124,12 @@ Public Class vwLocationBySiteIDDataReader
 		if not m_Disposed then
 			m_Disposed = true
 			try
-				iLocationSelect3.Close()
+				If iLocationSelect3 IsNot Nothing Then iLocationSelect3.Close()
 			finally
 				' Nested Finally blocks make the connection close and Cleanup still run if closing
 				' the reader throws.
 				try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				finally
 					Cleanup()
 				End try
@@ -224,7 +223,7 @@ Public Class vwLocationBySiteIDDataReader
 	
 	Protected Sub Cleanup()
 	
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	
 	End Sub
 	

@@ -101,10 +101,10 @@ Public Class vwLocationDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iLocationSelect3.Close()
+                If iLocationSelect3 IsNot Nothing Then iLocationSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                     
@@ -171,7 +171,7 @@ Public Class vwLocationDataReader
     End Function
 
     Protected Sub Cleanup()
-        dsDefault.Dispose() 
+        If dsDefault IsNot Nothing Then dsDefault.Dispose() 
     End Sub
 
     Class OrderAttribute

@@ -126,10 +126,10 @@ Public Overloads Sub Dispose() Implements IDisposable.Dispose
   If Not m_Disposed Then
     m_Disposed = True
     Try
-      iLotSelect3.Close()
+      If iLotSelect3 IsNot Nothing Then iLotSelect3.Close()
     Finally
       Try
-          connDefault.Close()
+          If connDefault IsNot Nothing Then connDefault.Close()
       Finally
          Cleanup()
       End Try
@@ -201,7 +201,7 @@ End Sub
   End Function
 
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If dsDefault IsNot Nothing Then dsDefault.Dispose()
   End Sub
 
 

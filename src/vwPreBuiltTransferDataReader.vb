@@ -86,10 +86,10 @@ Public Class vwPreBuiltTransferDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-				iPreBuiltTransferSelect3.Close()
+				If iPreBuiltTransferSelect3 IsNot Nothing Then iPreBuiltTransferSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -149,7 +149,7 @@ Public Class vwPreBuiltTransferDataReader
     End Function
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

@@ -113,10 +113,10 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataReader
         ' The nested Finally blocks still close the connection and dispose the DataStore if
         ' closing the reader throws.
         Try
-            iPurchaseOrderSelect3.Close()
+            If iPurchaseOrderSelect3 IsNot Nothing Then iPurchaseOrderSelect3.Close()
         Finally
             Try
-                connDefault.Close()
+                If connDefault IsNot Nothing Then connDefault.Close()
             Finally
                 Cleanup()
             End Try
@@ -191,7 +191,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataReader
 #Region " Private Support Procedures "
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

@@ -130,10 +130,10 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataReader
             ' The nested Finally blocks still close the connection and run Cleanup when an earlier
             ' close throws.
             Try
-                iPurchaseOrderSelect3.Close()
+                If iPurchaseOrderSelect3 IsNot Nothing Then iPurchaseOrderSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -193,7 +193,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataReader
     End Function
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

@@ -174,10 +174,10 @@ Public Class vwPurchaseOrderDataReader
             ' The nested Finally blocks mean the connection close and Cleanup still run when
             ' closing the reader throws.
             Try
-                iPurchaseOrderSelect3.Close()
+                If iPurchaseOrderSelect3 IsNot Nothing Then iPurchaseOrderSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     'Release used resources
                     Cleanup()
@@ -354,7 +354,7 @@ Public Class vwPurchaseOrderDataReader
     '
     ' Release used resources
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
     '
     '====================================================================

@@ -121,10 +121,10 @@ Public Class vwPurchaseOrderItemByItemIDDataReader
         ' The nested Finally blocks make the connection close and the store disposal run even
         ' if closing the reader or the connection throws.
         Try
-            iPurchaseOrderItemSelect3.Close()
+            If iPurchaseOrderItemSelect3 IsNot Nothing Then iPurchaseOrderItemSelect3.Close()
         Finally
             Try
-                Me.connDefault.Close()
+                If Me.connDefault IsNot Nothing Then Me.connDefault.Close()
             Finally
                 Me.Cleanup()
             End Try
@@ -238,7 +238,7 @@ Public Class vwPurchaseOrderItemByItemIDDataReader
     End Function
 
     Protected Sub Cleanup()
-        Me.dsDefault.Dispose()
+        If Me.dsDefault IsNot Nothing Then Me.dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

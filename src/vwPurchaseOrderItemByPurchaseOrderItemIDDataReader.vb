@@ -127,10 +127,10 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataReader
             m_Disposed = True
 
             Try
-                iPurchaseOrderItemSelect3.Close()
+                If iPurchaseOrderItemSelect3 IsNot Nothing Then iPurchaseOrderItemSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -209,7 +209,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataReader
     End Function
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     ''' <summary>

@@ -112,10 +112,10 @@ Private daTransactionFromSlot As Boolean
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iPurchaseOrderItemSelect3.Close()
+                If iPurchaseOrderItemSelect3 IsNot Nothing Then iPurchaseOrderItemSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -192,7 +192,7 @@ Private daTransactionFromSlot As Boolean
         Return attributeNames(attribute)
     End Function
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
     Private Sub Initialize()
         m_Disposed = False

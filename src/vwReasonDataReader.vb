@@ -114,10 +114,10 @@ Public Class vwReasonDataReader
             Try
                 ' The nested Finally blocks run each close step even when an earlier one
                 ' throws: first the reader, then the connection, then the store.
-                eaReasonSelect3.Close()
+                If eaReasonSelect3 IsNot Nothing Then eaReasonSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     'start of code inserted manually
                     Cleanup()
@@ -180,7 +180,7 @@ Public Class vwReasonDataReader
 
     'start of code inserted manually
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

@@ -144,13 +144,13 @@ Public Class vwReportInventoryReceiveDataReader
 			Try
 
 				' Assure that the Command is closed
-				iInventoryReceiveSelect3.Close()
+				If iInventoryReceiveSelect3 IsNot Nothing Then iInventoryReceiveSelect3.Close()
 
 			Finally
 				Try
 
 					' Assure that the Connection used for query is closed.
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 
 				Finally
 					' Cleanup others unmanaged resources.
@@ -286,7 +286,7 @@ Public Class vwReportInventoryReceiveDataReader
 
 	Protected Sub Cleanup()
 
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
 	End Sub
 

@@ -141,10 +141,10 @@ Public Class vwReportItemDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iItemPriceSelect3.Close()
+                If iItemPriceSelect3 IsNot Nothing Then iItemPriceSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -219,7 +219,7 @@ Public Class vwReportItemDataReader
         Return attributeNames(attribute)
     End Function
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
     Private Sub Initialize()
         m_Disposed = False

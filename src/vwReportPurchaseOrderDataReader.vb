@@ -171,10 +171,10 @@ Public Class vwReportPurchaseOrderDataReader
       ' The nested Finally blocks still close the connection and dispose the DataStore when
       ' closing the reader throws.
       Try
-        iPurchaseOrderItemSelect3.Close()
+        If iPurchaseOrderItemSelect3 IsNot Nothing Then iPurchaseOrderItemSelect3.Close()
       Finally
         Try
-          connDefault.Close()
+          If connDefault IsNot Nothing Then connDefault.Close()
         Finally
           Cleanup()
         End Try
@@ -253,7 +253,7 @@ Public Class vwReportPurchaseOrderDataReader
   ' Dereference any Deklarit DataStore objects which are referenced
   ' by this DataReader.
   Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If dsDefault IsNot Nothing Then dsDefault.Dispose()
   End Sub
 
   ' Initialize the state of a Creator/Reader freshly instantiated

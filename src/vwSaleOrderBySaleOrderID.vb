@@ -590,10 +590,10 @@ Public Class vwSaleOrderBySaleOrderIDDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iSaleOrderSelect3.Close()
+                If iSaleOrderSelect3 IsNot Nothing Then iSaleOrderSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Call Cleanup()
                 End Try
@@ -683,7 +683,7 @@ Public Class vwSaleOrderBySaleOrderIDDataReader
 
     
     Protected Sub Cleanup()        
-        dsDefault.Dispose()    
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()    
     End Sub
     
     Private Sub Initialize()

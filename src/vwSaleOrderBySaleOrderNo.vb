@@ -658,10 +658,10 @@ Public Class vwSaleOrderBySaleOrderNoDataReader
 			' The nested Finally blocks still close the connection and dispose the store when
 			' an earlier close throws.
 			Try
-				iSaleOrderSelect3.Close()
+				If Not iSaleOrderSelect3 Is Nothing Then iSaleOrderSelect3.Close()
 			Finally
 				Try
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -726,7 +726,7 @@ Public Class vwSaleOrderBySaleOrderNoDataReader
 
 	' Cleans-Up Class
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If Not dsDefault Is Nothing Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize()

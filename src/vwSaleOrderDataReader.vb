@@ -162,10 +162,10 @@ Public Class vwSaleOrderDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iSaleOrderSelect3.Close()
+                If iSaleOrderSelect3 IsNot Nothing Then iSaleOrderSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -239,7 +239,7 @@ Public Class vwSaleOrderDataReader
     'Cleanup
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
     Private Sub Initialize()

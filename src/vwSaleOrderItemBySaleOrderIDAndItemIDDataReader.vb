@@ -151,12 +151,12 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataReader
 			Try
 				' Close the 'data reader'. 
 				
-				iSaleOrderItemSelect3.Close()
+				If iSaleOrderItemSelect3 IsNot Nothing Then iSaleOrderItemSelect3.Close()
 				
 			Finally
 				Try
 					
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 
 				Finally
 					Cleanup()
@@ -261,7 +261,7 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataReader
 		
 
 		
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 		
 		
 	End Sub

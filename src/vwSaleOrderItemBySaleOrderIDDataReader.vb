@@ -143,10 +143,10 @@ Public Class vwSaleOrderItemBySaleOrderIDDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iSaleOrderItemSelect3.Close()
+                If iSaleOrderItemSelect3 IsNot Nothing Then iSaleOrderItemSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -212,7 +212,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataReader
 
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
     End Sub
     Private Sub Initialize()

@@ -92,10 +92,10 @@ Public Class vwSaleOrderItemDataReader
             ' The nested Finally blocks let the connection close and Cleanup run even when an
             ' earlier step throws.
             Try
-                iSaleOrderItemSelect3.Close()
+                If iSaleOrderItemSelect3 IsNot Nothing Then iSaleOrderItemSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -184,7 +184,7 @@ Public Class vwSaleOrderItemDataReader
 #End Region
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
     Private Sub Initialize()
         m_Disposed = False

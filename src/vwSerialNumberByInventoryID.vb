@@ -819,12 +819,12 @@ Dim lV9strSeri As String
 	m_Disposed = True
 	Try
 	  ' Clean up resources
-		Me.iInventoryItemTrackingSelect3.Close()
+		If Not Me.iInventoryItemTrackingSelect3 Is Nothing Then Me.iInventoryItemTrackingSelect3.Close()
 	Finally
 		' The nested Finally blocks close the connection and dispose the DataStore even when
 		' closing the reader throws.
 		Try
-			Me.connDefault.Close()
+			If Not Me.connDefault Is Nothing Then Me.connDefault.Close()
 		Finally
 			cleanup()
 		End Try
@@ -959,7 +959,7 @@ Dim lV9strSeri As String
 
 	Protected Sub Cleanup()
 		' Dispose of dataStore object
-		Me.dsDefault.Dispose()
+		If Not Me.dsDefault Is Nothing Then Me.dsDefault.Dispose()
 
 	End Sub
 

@@ -97,10 +97,10 @@ Public Class vwSerialNumberDataReader
 		If Not m_Disposed Then
 			m_Disposed = True
 			Try
-				iInventoryItemTrackingSelect3.Close()
+				If iInventoryItemTrackingSelect3 IsNot Nothing Then iInventoryItemTrackingSelect3.Close()
 			Finally
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -187,7 +187,7 @@ Public Class vwSerialNumberDataReader
 #End Region
 
 	Protected Sub Cleanup()
-		dsDefault.Dispose() ' this will dispose all connection objects.
+		If dsDefault IsNot Nothing Then dsDefault.Dispose() ' this will dispose all connection objects.
 	End Sub
 
 	Private Sub Initialize()

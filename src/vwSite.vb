@@ -698,10 +698,10 @@ Public Class vwSiteDataReader
             ' The nested Finally blocks close the connection and dispose the data store even
             ' if closing the reader throws.
             Try
-                iSiteSelect3.Close()
+                If Not (iSiteSelect3 Is Nothing) Then iSiteSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If Not (connDefault Is Nothing) Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -773,7 +773,7 @@ Public Class vwSiteDataReader
 
     Protected Sub Cleanup()
 
-        dsDefault.Dispose()
+        If Not (dsDefault Is Nothing) Then dsDefault.Dispose()
 
     End Sub
 

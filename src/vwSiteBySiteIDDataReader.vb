@@ -99,10 +99,10 @@ Public Class vwSiteBySiteIDDataReader
         If Not (m_Disposed) Then
             m_Disposed = True
             Try
-                iSiteSelect3.Close()
+                If iSiteSelect3 IsNot Nothing Then iSiteSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -264,7 +264,7 @@ Public Class vwSiteBySiteIDDataReader
     End Function
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
 

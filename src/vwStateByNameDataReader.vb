@@ -154,12 +154,12 @@ End Sub
             ' The flag is set first, so a second Dispose or Close does nothing.
             m_Disposed = True
             Try
-                xStatesSelect3.Close()
+                If xStatesSelect3 IsNot Nothing Then xStatesSelect3.Close()
             Finally
                 ' The nested Finally blocks close the connection and dispose the store even if
                 ' closing the reader throws.
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -288,7 +288,7 @@ Private Shared attributeNames() as String = { _
    End Property
    
 Protected Sub Cleanup()
-    dsDefault.Dispose()
+    If dsDefault IsNot Nothing Then dsDefault.Dispose()
 End Sub
 
 Private Sub Initialize()

@@ -107,10 +107,10 @@ Public Class vwTaxDataReader
 			m_Disposed = True
 			
 			Try
-				iTaxSelect3.Close
+				If iTaxSelect3 IsNot Nothing Then iTaxSelect3.Close
 			Finally
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -178,7 +178,7 @@ Public Class vwTaxDataReader
 #End Region
 #Region " Initialize "
     Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 	
 	Private Sub Initialize()

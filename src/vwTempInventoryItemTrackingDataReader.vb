@@ -70,10 +70,10 @@ Public Class vwTempInventoryItemTrackingDataReader
             ' The nested Finally blocks still close the connection and dispose the data store if
             ' closing the reader throws.
             Try
-                iTempInventoryItemTrackingSelect3.Close()
+                If iTempInventoryItemTrackingSelect3 IsNot Nothing Then iTempInventoryItemTrackingSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -184,7 +184,7 @@ Public Class vwTempInventoryItemTrackingDataReader
         GetAttributeName = attributeNames(attribute)
     End Function
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
     Private Sub Initialize()
         m_Disposed = FALSE

@@ -103,12 +103,12 @@ Public Class vwTempItemDataReader
 		If Not m_Disposed Then
 			m_Disposed = True
 			Try
-				iTempItemSelect3.Close()
+				If iTempItemSelect3 IsNot Nothing Then iTempItemSelect3.Close()
 			Finally
 				' The nested Finally blocks still close the connection and dispose the store
 				' if closing the reader throws.
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -202,7 +202,7 @@ Public Class vwTempItemDataReader
 	End Function
 
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize()

@@ -78,10 +78,10 @@ Public Class vwTransferDataReader
 		If Not m_Disposed Then
 			m_Disposed = True
 			Try
-				iTransferSelect3.Close()
+				If iTransferSelect3 IsNot Nothing Then iTransferSelect3.Close()
 			Finally
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -132,7 +132,7 @@ Public Class vwTransferDataReader
 	End Function
 
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize()

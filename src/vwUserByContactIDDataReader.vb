@@ -86,10 +86,10 @@ Public Class vwUserByContactIDDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                xUsersSelect3.Close()
+                If xUsersSelect3 IsNot Nothing Then xUsersSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     Cleanup()
                 End Try
@@ -212,7 +212,7 @@ Public Class vwUserByContactIDDataReader
 
 
     Protected Sub Cleanup()
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
     End Sub
 
 

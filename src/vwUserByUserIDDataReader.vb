@@ -130,10 +130,10 @@ Public Class vwUserByUserIDDataReader
          m_Disposed = True
          Try
             ' Close the DataReader
-            xUsersSelect3.Close()
+            If xUsersSelect3 IsNot Nothing Then xUsersSelect3.Close()
          Finally
             Try
-               connDefault.Close
+               If connDefault IsNot Nothing Then connDefault.Close
             Finally
                Cleanup()
             End Try
@@ -194,7 +194,7 @@ Public Class vwUserByUserIDDataReader
 
 
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 
    

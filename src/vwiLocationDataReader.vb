@@ -100,12 +100,12 @@ Public Class vwiLocationDataReader
 		If Not m_Disposed Then
 			m_Disposed = True
 			Try
-				iLocationSelect3.Close()
+				If iLocationSelect3 IsNot Nothing Then iLocationSelect3.Close()
 			Finally
 				' The nested Finally blocks make the connection close and Cleanup run even if
 				' closing the reader throws.
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -205,7 +205,7 @@ Public Class vwiLocationDataReader
 	End Function
 #End Region
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 
 	Private Sub Initialize()

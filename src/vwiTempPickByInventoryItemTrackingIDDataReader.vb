@@ -210,10 +210,10 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataReader
         If Not m_Disposed Then
             m_Disposed = True
             Try
-                iTempPickSelect3.Close()
+                If iTempPickSelect3 IsNot Nothing Then iTempPickSelect3.Close()
             Finally
                 Try
-                    connDefault.Close()
+                    If connDefault IsNot Nothing Then connDefault.Close()
                 Finally
                     ' dispose data store
                     Cleanup()
@@ -259,7 +259,7 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataReader
     Protected Sub Cleanup()
 
         ' dispose data store
-        dsDefault.Dispose()
+        If dsDefault IsNot Nothing Then dsDefault.Dispose()
 
     End Sub
 

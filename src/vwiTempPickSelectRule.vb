@@ -563,10 +563,10 @@ Public Overloads Sub Dispose() Implements Idisposable.Dispose
 If not m_Disposed Then
 m_Disposed = True
 Try
-	iTempPickSelect3.Close()
+	If iTempPickSelect3 IsNot Nothing Then iTempPickSelect3.Close()
 Finally
 	Try
-		connDefault.Close()
+		If connDefault IsNot Nothing Then connDefault.Close()
 	Finally
 		Cleanup()
 	End Try
@@ -668,7 +668,7 @@ End Sub
 End Class
 
 Protected Sub Cleanup()
-dsDefault.Dispose()
+If dsDefault IsNot Nothing Then dsDefault.Dispose()
 End Sub
 
 Private Sub Initialize()

@@ -160,7 +160,7 @@ Public Class xContactAttachmentDataReader
 				' The nested Finally blocks still close the connection and dispose the data store
 				' if closing the reader throws.
 				Try
-					connDefault.Close()
+					If connDefault IsNot Nothing Then connDefault.Close()
 				Finally
 					Cleanup
 				End Try
@@ -173,7 +173,7 @@ Public Class xContactAttachmentDataReader
 	End Sub
 	
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If dsDefault IsNot Nothing Then dsDefault.Dispose()
 	End Sub
 	
 	

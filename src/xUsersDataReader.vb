@@ -197,7 +197,7 @@ Public Class xUsersDataReader
 				' The nested Finally blocks still dispose the data store if closing the reader or
 				' the connection throws.
 				Try
-					connDefault.Close()
+					If Not connDefault Is Nothing Then connDefault.Close()
 				Finally
 					Cleanup()
 				End Try
@@ -210,7 +210,7 @@ Public Class xUsersDataReader
 	End Sub
 
 	Protected Sub Cleanup()
-		dsDefault.Dispose()
+		If Not dsDefault Is Nothing Then dsDefault.Dispose()
 	End Sub
 	' End of dispose implementation
 
