@@ -23,6 +23,7 @@ Implements IDisposable
     End Sub
 
     Private Sub init_reader()
+        If Not (dsDefault Is Nothing) Then Dispose()
         Me.Initialize()
         ' This uses the same slot name that Initialize reads, so the store can find the thread's
         ' transaction.

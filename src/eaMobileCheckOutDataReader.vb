@@ -26,6 +26,7 @@ Public Class eaMobileCheckOutDataReader
  Dim cmeaMobileCheckOutDelete2 As Deklarit.Data.ReadWriteCommand
 
  Private Sub init_reader()
+  If Not dsDefault Is Nothing Then Dispose()
 
   Call Initialize()
 

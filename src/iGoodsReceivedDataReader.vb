@@ -33,6 +33,7 @@ Public Class iGoodsReceivedDataReader
     Private m_Closed As Boolean
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         dsDefault = New DataStore(New Deklarit.Data.SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, NordaRex.DeklaritTransaction.TransactionSlotName)
         ' Clearing the flag means the object can be opened or used for deletes again after Close.

@@ -23,6 +23,7 @@ Public Class iInventoryRemoveDataReader
 	End Sub
 	
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		Initialize()
 		
 		' Uses the same slot name as Initialize so the connection can join that thread's

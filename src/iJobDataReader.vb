@@ -22,6 +22,7 @@ Public Class iJobDataReader
 	
 	
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		
 		Initialize()
 		

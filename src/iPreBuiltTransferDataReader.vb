@@ -18,6 +18,7 @@ Public Class iPreBuiltTransferDataReader
     Private cmiPreBuiltTransferDelete2 As ReadWriteCommand
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         dsDefault = New DataStore(New SqlServer2005Handler, "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
         m_Disposed = False

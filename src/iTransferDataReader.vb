@@ -19,6 +19,7 @@ Public Class iTransferDataReader
     
 
     Private Sub init_reader()
+        If Not dsDefault Is Nothing Then Dispose()
         Initialize()
         ' The data store uses the same thread slot name that Initialize reads the ambient
         ' transaction from.

@@ -50,6 +50,7 @@ Public Class vwGetItemOfPendingPODataReader
   ''' so Order changes take effect.
   ''' </summary>
   Private Sub init_reader()
+    If dsDefault IsNot Nothing Then Dispose()
     Initialize()
     OrderString = GetOrderString(Order, True)
     reverseOrderString = GetOrderString(Order, False)

@@ -92,6 +92,7 @@ Public Class vwInventoryItemTrackingByInventoryIDDataReader
 
 #Region "Methods proper to the class"
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		Initialize()
 		' The order strings are rebuilt on each open, so changes made to Order after
 		' construction take effect.

@@ -84,6 +84,7 @@ Public Class vwItemByItemNoDataReader
 	
 #Region " Init Method "
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		Initialize()
 		
 		orderString = GetOrderString(Order, True)

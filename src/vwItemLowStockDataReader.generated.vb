@@ -34,6 +34,7 @@ Public Class vwItemLowStockDataReader
 
     End Sub
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
 
         Initialize()
 

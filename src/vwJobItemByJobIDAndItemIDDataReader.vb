@@ -38,6 +38,7 @@ Public Class vwJobItemByJobIDAndItemIDDataReader
 	' constructors
 
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		' Order strings are rebuilt here so that changes to Order after construction are used.
 		Me.Initialize()
 		orderString = GetOrderString(Me.Order, True)

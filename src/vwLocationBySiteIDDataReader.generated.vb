@@ -61,6 +61,7 @@ Public Class vwLocationBySiteIDDataReader
 	''' Filter changes made before Open apply.
 	''' </summary>
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 	
 		Initialize()
 

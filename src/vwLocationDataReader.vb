@@ -42,6 +42,7 @@ Public Class vwLocationDataReader
 
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         
         Initialize()
         orderString = GetOrderString(Order, True)

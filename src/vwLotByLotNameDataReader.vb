@@ -53,6 +53,7 @@ Public Class vwLotByLotNameDataReader
   ''' m_Disposed lets Dispose act again after a new Open.
   ''' </summary>
   Private Sub init_reader()
+    If dsDefault IsNot Nothing Then Dispose()
     Initialize()
     orderString = GetOrderString(Order, True)
     reverseOrderString = GetOrderString(Order, False)

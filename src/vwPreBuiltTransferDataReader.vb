@@ -48,6 +48,7 @@ Public Class vwPreBuiltTransferDataReader
 	End Sub
 
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		Initialize()
 
 		orderString = GetOrderString(Me.Order, True)

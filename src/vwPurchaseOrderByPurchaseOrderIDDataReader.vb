@@ -45,6 +45,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataReader
     Private iPurchaseOrderSelect3 As IDataReader
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
 
         ' Recomputed on each Open so an Order set after construction takes effect.

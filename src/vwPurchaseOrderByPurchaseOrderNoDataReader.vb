@@ -71,6 +71,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataReader
     ''' Runs on every Open and creates a new DataStore, so each Open uses its own store.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)

@@ -57,6 +57,7 @@ Public Class vwPurchaseOrderDataReader
     '====================================================================
     '
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         'Construct the order string out of the list of order attributes
         '===============================================================

@@ -68,6 +68,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataReader
     ''' Each Open gets a new DataStore and resets m_Disposed, so every Open needs its own Dispose.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
 
         Me.orderString = GetOrderString(Me.Order, True)

@@ -48,6 +48,7 @@ Private daTransactionFromSlot As Boolean
         reverseOrderString = GetOrderString(Order, False)
     End Sub
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)

@@ -57,6 +57,7 @@ Public Class vwReasonDataReader
         reverseOrderString = GetOrderString(Order, False)
     End Sub
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)

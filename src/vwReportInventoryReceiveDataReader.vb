@@ -57,6 +57,7 @@ Public Class vwReportInventoryReceiveDataReader
 	' Init_reader
 	'
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 
 		Me.Initialize()
 

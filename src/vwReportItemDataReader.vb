@@ -55,6 +55,7 @@ Public Class vwReportItemDataReader
         reverseOrderString = GetOrderString(Order, False)
     End Sub
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         ' The order strings are rebuilt at each Open, so changes to Order made after construction
         ' take effect.

@@ -107,6 +107,7 @@ Public Class vwReportPurchaseOrderDataReader
   ' Clean up the internal state of DataReader object before preparing
   ' to select again.
   Private Sub init_reader()
+    If dsDefault IsNot Nothing Then Dispose()
     Initialize()
     ' The sort text is rebuilt on every Open, so changes made to Order after construction take
     ' effect.

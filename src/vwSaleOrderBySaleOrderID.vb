@@ -535,6 +535,7 @@ Public Class vwSaleOrderBySaleOrderIDDataReader
     ''' m_Closed starts True here, and Open sets it to False right after.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)

@@ -591,6 +591,7 @@ Public Class vwSaleOrderBySaleOrderNoDataReader
 	End Sub
 
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		Initialize()
 
 		' Set orderString to string used in order by with respect to page sorting

@@ -26,6 +26,7 @@ Public Class vwSaleOrderDataReader
     End Sub
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
 
         ' Recomputed on each Open, so changes to Order made after construction take effect.

@@ -61,6 +61,7 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataReader
 	End Sub
 
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		Me.Initialize()
 		orderString = GetOrderString(Me.Order, True)
 		reverseOrderString = GetOrderString(Me.Order, False)

@@ -76,6 +76,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataReader
 
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
 
         Initialize()
 

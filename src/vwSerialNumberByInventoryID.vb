@@ -731,6 +731,7 @@ Dim lV9strSeri As String
 	''' after it was closed.
 	''' </summary>
 	Private Sub init_reader()
+		If Not dsDefault Is Nothing Then Dispose()
 		Initialize()
 		
 		Me.orderString = GetOrderString(Me.Order, True)

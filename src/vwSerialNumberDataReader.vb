@@ -51,6 +51,7 @@ Public Class vwSerialNumberDataReader
 	End Sub
 
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 
 		Initialize()
 

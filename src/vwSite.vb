@@ -631,6 +631,7 @@ Public Class vwSiteDataReader
     End Sub
 
     Private Sub init_reader()
+        If Not (dsDefault Is Nothing) Then Dispose()
 
         Initialize()
 

@@ -37,6 +37,7 @@ Public Class vwSiteBySiteIDDataReader
     End Sub
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Me.Initialize()
 
         ' These are recomputed on each Open, so changes made to Order after construction reach the

@@ -79,6 +79,7 @@ Private daTransactionFromSlot As Boolean
 ''' Runs on every Open, so the reader can be opened again after Dispose.
 ''' </summary>
 Private Sub init_reader()
+    If dsDefault IsNot Nothing Then Dispose()
 
     ' initialize the data readers
     Initialize()

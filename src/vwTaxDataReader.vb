@@ -72,6 +72,7 @@ Public Class vwTaxDataReader
     End Sub
 	
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		Initialize()
 		orderString = GetOrderString(Order, True)
 		reverseOrderString = GetOrderString(Order, False)

@@ -29,6 +29,7 @@ Public Class vwTempInventoryItemTrackingDataReader
     End Sub 'New
 
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         ' Order strings are rebuilt on every Open, so an Order set after construction still
         ' applies.

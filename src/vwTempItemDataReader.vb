@@ -50,6 +50,7 @@ Public Class vwTempItemDataReader
 	End Sub
 
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 
 		Initialize()
 

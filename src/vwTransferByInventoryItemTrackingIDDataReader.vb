@@ -69,6 +69,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataReader : Implements IDisposa
     ''' made before Open take effect.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)

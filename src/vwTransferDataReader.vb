@@ -38,6 +38,7 @@ Public Class vwTransferDataReader
 	End Sub
 
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		Initialize()
 
 		orderString = GetOrderString(Me.Order, True)

@@ -69,6 +69,7 @@ Public Class vwUserByUserIDDataReader
     ''' can be opened again after Close.
     ''' </summary>
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)

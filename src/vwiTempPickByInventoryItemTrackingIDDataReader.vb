@@ -140,6 +140,7 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataReader
 
 #Region "Reader functions"
     Private Sub init_reader()
+        If dsDefault IsNot Nothing Then Dispose()
         Initialize()
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)

@@ -522,6 +522,7 @@ End Sub
 ''' Filter must be set before Open.
 ''' </summary>
 Private sub init_reader()
+If dsDefault IsNot Nothing Then Dispose()
 Initialize()
 orderString = GetOrderString(Me.Order, True)
 reverseOrderString = GetOrderString(Me.Order, False)

@@ -36,6 +36,7 @@ Public Class xContactAttachmentDataReader
     End Sub
 	
 	Private Sub init_reader()
+		If dsDefault IsNot Nothing Then Dispose()
 		' Must run before the connection is fetched, because it may pick up the thread's
 		' transaction.
 		Me.Initialize()
