@@ -102,4 +102,15 @@ Public Class J02CategoryTests
         Assert.Throws(Of ArgumentException)(Sub() Factory.GetiCategoryDataAdapter().Update(Nothing))
     End Sub
 
+    <Fact>
+    Public Sub AReaderNeverOpenedDisposesAndOneOpenedAgainClosesItsFirstReader()
+        Call New iCategoryDataReader().Dispose()
+        SaveCategories("Tools", "Parts")
+        Dim reader As New iCategoryDataReader()
+        Dim first = reader.Open()
+        Assert.Equal("Parts", CStr(ReadAll(reader.OpenByCategoryID(2)).Single()(1)))
+        Assert.True(first.IsClosed)
+        reader.Dispose()
+    End Sub
+
 End Class
