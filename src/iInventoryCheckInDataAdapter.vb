@@ -224,7 +224,7 @@ Public Class iInventoryCheckInDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiInventoryCheckInDataAdapter.Fill
-		Me.iInventoryCheckInSet = dataSet
+		Me.iInventoryCheckInSet = TryCast(dataSet, iInventoryCheckInDataSet)
 		If Not Me.iInventoryCheckInSet Is Nothing Then
 			Return Me.Fill(Me.iInventoryCheckInSet)
 		End If

@@ -392,7 +392,7 @@ Public Class iItemDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IiItemDataAdapter.Fill
-		Me.iItemSet = dataSet
+		Me.iItemSet = TryCast(dataSet, iItemDataSet)
 		If Not Me.iItemSet Is Nothing Then
 			Return Me.Fill(Me.iItemSet)
 		End If

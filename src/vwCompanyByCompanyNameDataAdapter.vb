@@ -298,11 +298,11 @@ Public Class vwCompanyByCompanyNameDataAdapter
     End Function
 
     ''' <summary>
-    ''' Assigning to the typed field throws InvalidCastException when dataSet is not a
-    ''' vwCompanyByCompanyNameDataSet.
+    ''' When dataSet is not a vwCompanyByCompanyNameDataSet, a new typed set is filled and merged
+    ''' into it.
     ''' </summary>
     Overridable Overloads Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwCompanyByCompanyNameDataAdapter.Fill
-        vwCompanyByCompanyNameSet = dataSet
+        vwCompanyByCompanyNameSet = TryCast(dataSet, vwCompanyByCompanyNameDataSet)
         If vwCompanyByCompanyNameSet Is Nothing Then
             vwCompanyByCompanyNameSet = New vwCompanyByCompanyNameDataSet
             Call Fill(vwCompanyByCompanyNameSet)
@@ -314,7 +314,7 @@ Public Class vwCompanyByCompanyNameDataAdapter
 
 
     Overridable Overloads Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCompanyByCompanyNameDataAdapter.FillPage
-        vwCompanyByCompanyNameSet = dataSet
+        vwCompanyByCompanyNameSet = TryCast(dataSet, vwCompanyByCompanyNameDataSet)
         If vwCompanyByCompanyNameSet Is Nothing Then
             vwCompanyByCompanyNameSet = New vwCompanyByCompanyNameDataSet
             Call FillPage(vwCompanyByCompanyNameSet, startRow, maxRows)

@@ -447,7 +447,7 @@ Public Class vwInventoryItemTrackingDataAdapter
 
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer _
      Implements System.Data.IDataAdapter.Fill, IvwInventoryItemTrackingDataAdapter.Fill
-        vwInventoryItemTrackingSet = CType(dataSet, vwInventoryItemTrackingDataSet)
+        vwInventoryItemTrackingSet = TryCast(dataSet, vwInventoryItemTrackingDataSet)
         If Not (vwInventoryItemTrackingSet Is Nothing) Then
             Return Fill(vwInventoryItemTrackingSet)
         Else
@@ -460,7 +460,7 @@ Public Class vwInventoryItemTrackingDataAdapter
 
     Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer _
      Implements IvwInventoryItemTrackingDataAdapter.FillPage
-        vwInventoryItemTrackingSet = CType(dataSet, vwInventoryItemTrackingDataSet)
+        vwInventoryItemTrackingSet = TryCast(dataSet, vwInventoryItemTrackingDataSet)
         If Not (vwInventoryItemTrackingSet Is Nothing) Then
             Return FillPage(vwInventoryItemTrackingSet, startRow, maxRows)
         Else

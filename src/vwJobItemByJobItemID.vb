@@ -88,9 +88,9 @@ Public Class vwJobItemByJobItemIDDataAdapter
 
 #Region "IDataAdapter Implementation"
     Public Overridable Overloads Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements IDataAdapter.Fill, IvwJobItemByJobItemIDDataAdapter.Fill
-        ' The DataSet is assigned to a typed field, so anything other than a
-        ' vwJobItemByJobItemIDDataSet fails the cast here.
-        vwJobItemByJobItemIDSet = dataSet
+        ' Anything other than a vwJobItemByJobItemIDDataSet gives Nothing here and is filled
+        ' through a new typed set merged into it.
+        vwJobItemByJobItemIDSet = TryCast(dataSet, vwJobItemByJobItemIDDataSet)
         If Not vwJobItemByJobItemIDSet Is Nothing Then
             Return Fill(vwJobItemByJobItemIDSet)
         Else
@@ -102,7 +102,7 @@ Public Class vwJobItemByJobItemIDDataAdapter
     End Function
 
     Public Overridable Overloads Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwJobItemByJobItemIDDataAdapter.FillPage
-        vwJobItemByJobItemIDSet = dataSet
+        vwJobItemByJobItemIDSet = TryCast(dataSet, vwJobItemByJobItemIDDataSet)
         If Not vwJobItemByJobItemIDSet Is Nothing Then
             Return FillPage(vwJobItemByJobItemIDSet, startRow, maxRows)
         Else

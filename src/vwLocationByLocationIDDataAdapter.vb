@@ -245,7 +245,7 @@ Public Class vwLocationByLocationIDDataAdapter
 
 
     Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IvwLocationByLocationIDDataAdapter.Fill
-        vwLocationByLocationIDSet = dataSet
+        vwLocationByLocationIDSet = TryCast(dataSet, vwLocationByLocationIDDataSet)
 
         If (Not vwLocationByLocationIDSet Is Nothing) Then
             Return (Fill(vwLocationByLocationIDSet))
@@ -263,7 +263,7 @@ Public Class vwLocationByLocationIDDataAdapter
     ''' parameter.
     ''' </summary>
     Public Overridable Overloads Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Int32, ByVal maxRows As Int32) As Integer Implements IvwLocationByLocationIDDataAdapter.FillPage
-        vwLocationByLocationIDSet = dataSet
+        vwLocationByLocationIDSet = TryCast(dataSet, vwLocationByLocationIDDataSet)
 
         If (Not vwLocationByLocationIDSet Is Nothing) Then
             Return (FillPage(vwLocationByLocationIDSet, startRow, maxRows))

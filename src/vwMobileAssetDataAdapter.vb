@@ -315,10 +315,10 @@ Public Class vwMobileAssetDataAdapter
     End Function
 
     ''' <summary>
-    ''' A dataset of another type fails the CType cast with InvalidCastException.
+    ''' A dataset of another type is filled through a new vwMobileAssetDataSet merged into it.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwMobileAssetDataAdapter.Fill
-        vwMobileAssetSet = CType(dataSet, vwMobileAssetDataSet)
+        vwMobileAssetSet = TryCast(dataSet, vwMobileAssetDataSet)
         If Not vwMobileAssetSet is Nothing Then
             Return Fill(vwMobileAssetSet)
         Else
@@ -331,7 +331,7 @@ Public Class vwMobileAssetDataAdapter
 
 
     Public Overridable Overloads Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwMobileAssetDataAdapter.FillPage
-        vwMobileAssetSet = CType(dataSet, vwMobileAssetDataSet)
+        vwMobileAssetSet = TryCast(dataSet, vwMobileAssetDataSet)
         If Not vwMobileAssetSet is Nothing Then
             Return FillPage(vwMobileAssetSet,  startRow, maxRows)
         Else

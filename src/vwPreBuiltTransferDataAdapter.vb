@@ -170,7 +170,7 @@ Public Class vwPreBuiltTransferDataAdapter
     End Function
 
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwPreBuiltTransferDataAdapter.Fill
-		vwPreBuiltTransferSet = CType(dataSet, vwPreBuiltTransferDataSet)
+		vwPreBuiltTransferSet = TryCast(dataSet, vwPreBuiltTransferDataSet)
 		If (vwPreBuiltTransferSet Is Nothing) = False Then
 			Return Fill(vwPreBuiltTransferSet)
 		Else
@@ -182,7 +182,7 @@ Public Class vwPreBuiltTransferDataAdapter
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPreBuiltTransferDataAdapter.FillPage
-		vwPreBuiltTransferSet = CType(dataSet, vwPreBuiltTransferDataSet)
+		vwPreBuiltTransferSet = TryCast(dataSet, vwPreBuiltTransferDataSet)
 		If (vwPreBuiltTransferSet Is Nothing) = False Then
 			Return FillPage(vwPreBuiltTransferSet, startRow, maxRows)
 		Else

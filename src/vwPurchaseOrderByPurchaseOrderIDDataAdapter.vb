@@ -348,11 +348,11 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
 
 
     ''' <summary>
-    ''' dataSet must be a vwPurchaseOrderByPurchaseOrderIDDataSet; CType throws
-    ''' InvalidCastException for any other DataSet.
+    ''' Any DataSet other than a vwPurchaseOrderByPurchaseOrderIDDataSet is filled through a new
+    ''' typed set merged into it.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer
-        Me.vwPurchaseOrderByPurchaseOrderIDSet = CType(dataSet, vwPurchaseOrderByPurchaseOrderIDDataSet)
+        Me.vwPurchaseOrderByPurchaseOrderIDSet = TryCast(dataSet, vwPurchaseOrderByPurchaseOrderIDDataSet)
         If Me.vwPurchaseOrderByPurchaseOrderIDSet Is Nothing Then
             Me.vwPurchaseOrderByPurchaseOrderIDSet = New vwPurchaseOrderByPurchaseOrderIDDataSet
             Me.Fill(Me.vwPurchaseOrderByPurchaseOrderIDSet)
@@ -378,7 +378,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
     ''' Same casting rule as Fill(DataSet); paging arguments pass through unchanged.
     ''' </summary>
     Public Overridable Overloads Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderByPurchaseOrderIDDataAdapter.FillPage
-        Me.vwPurchaseOrderByPurchaseOrderIDSet = CType(dataSet, vwPurchaseOrderByPurchaseOrderIDDataSet)
+        Me.vwPurchaseOrderByPurchaseOrderIDSet = TryCast(dataSet, vwPurchaseOrderByPurchaseOrderIDDataSet)
         If Me.vwPurchaseOrderByPurchaseOrderIDSet Is Nothing Then
             Me.vwPurchaseOrderByPurchaseOrderIDSet = New vwPurchaseOrderByPurchaseOrderIDDataSet
             Me.FillPage(Me.vwPurchaseOrderByPurchaseOrderIDSet, startRow, maxRows)

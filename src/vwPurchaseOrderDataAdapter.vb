@@ -321,7 +321,7 @@ End Property
 #Region "Fill methods - returning Strongly Typed DataSet"
 
    Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwPurchaseOrderDataAdapter.Fill
-       Me.vwPurchaseOrderSet = CType(dataSet, vwPurchaseOrderDataSet)
+       Me.vwPurchaseOrderSet = TryCast(dataSet, vwPurchaseOrderDataSet)
 
        If (Not (Me.vwPurchaseOrderSet) Is Nothing) Then
            Return Me.Fill(vwPurchaseOrderSet)
@@ -335,7 +335,7 @@ End Property
    End Function 'Fill
 
 	Public Overridable Function FillPage (ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderDataAdapter.FillPage
-       Me.vwPurchaseOrderSet = CType(dataSet, vwPurchaseOrderDataSet)
+       Me.vwPurchaseOrderSet = TryCast(dataSet, vwPurchaseOrderDataSet)
 
        If (Not (Me.vwPurchaseOrderSet) Is Nothing) Then
            Return FillPage(Me.vwPurchaseOrderSet, startRow, maxRows)

@@ -376,8 +376,8 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
     ''' </summary>
     '''<returns>0 for success.</returns>
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwPurchaseOrderItemByItemIDDataAdapter.Fill
-        ' CType throws InvalidCastException for a DataSet of another type.
-        vwPurchaseOrderItemByItemIDSet = CType(dataSet, vwPurchaseOrderItemByItemIDDataSet)
+        ' A DataSet of another type gives Nothing here and is filled through a merge.
+        vwPurchaseOrderItemByItemIDSet = TryCast(dataSet, vwPurchaseOrderItemByItemIDDataSet)
         If Not vwPurchaseOrderItemByItemIDSet Is Nothing Then
             Return Me.Fill(vwPurchaseOrderItemByItemIDSet)
         Else
@@ -389,7 +389,7 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderItemByItemIDDataAdapter.FillPage
-        vwPurchaseOrderItemByItemIDSet = CType(dataSet, vwPurchaseOrderItemByItemIDDataSet)
+        vwPurchaseOrderItemByItemIDSet = TryCast(dataSet, vwPurchaseOrderItemByItemIDDataSet)
         If Not vwPurchaseOrderItemByItemIDSet Is Nothing Then
             Return Me.FillPage(vwPurchaseOrderItemByItemIDSet, startRow, maxRows)
         Else

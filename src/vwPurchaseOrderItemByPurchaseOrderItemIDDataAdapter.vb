@@ -317,7 +317,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
     ''' an argument.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As System.Data.DataSet) As Integer
-        vwPurchaseOrderItemByPurchaseOrderItemIDSet = CType(dataSet, vwPurchaseOrderItemByPurchaseOrderItemIDDataSet)
+        vwPurchaseOrderItemByPurchaseOrderItemIDSet = TryCast(dataSet, vwPurchaseOrderItemByPurchaseOrderItemIDDataSet)
         If Not (vwPurchaseOrderItemByPurchaseOrderItemIDSet Is Nothing) Then
             Return Fill(vwPurchaseOrderItemByPurchaseOrderItemIDSet)
         Else
@@ -336,7 +336,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
         Return Me.Fill(dataSet)
     End Function
     Public Overridable Overloads Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter.FillPage
-        vwPurchaseOrderItemByPurchaseOrderItemIDSet = CType(dataSet, vwPurchaseOrderItemByPurchaseOrderItemIDDataSet)
+        vwPurchaseOrderItemByPurchaseOrderItemIDSet = TryCast(dataSet, vwPurchaseOrderItemByPurchaseOrderItemIDDataSet)
         If Not (vwPurchaseOrderItemByPurchaseOrderItemIDSet Is Nothing) Then
             Return FillPage(vwPurchaseOrderItemByPurchaseOrderItemIDSet, startRow, maxRows)
         Else

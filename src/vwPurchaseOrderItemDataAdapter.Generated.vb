@@ -259,7 +259,7 @@ Public Class vwPurchaseOrderItemDataAdapter
   End Function
 
   Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwPurchaseOrderItemDataAdapter.Fill
-    vwPurchaseOrderItemSet = dataSet
+    vwPurchaseOrderItemSet = TryCast(dataSet, vwPurchaseOrderItemDataSet)
     If vwPurchaseOrderItemSet IsNot Nothing Then
       Return (Fill(vwPurchaseOrderItemSet))
     Else
@@ -271,7 +271,7 @@ Public Class vwPurchaseOrderItemDataAdapter
   End Function
 
   Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderItemDataAdapter.FillPage
-    vwPurchaseOrderItemSet = dataSet
+    vwPurchaseOrderItemSet = TryCast(dataSet, vwPurchaseOrderItemDataSet)
     If vwPurchaseOrderItemSet IsNot Nothing Then
       Return (FillPage(vwPurchaseOrderItemSet, startRow, maxRows))
     Else

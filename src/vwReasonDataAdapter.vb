@@ -303,7 +303,7 @@ Public Class vwReasonDataAdapter
     '''	Implements the Fill method of the IDataAdapter interface
     '''</summary>
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwReasonDataAdapter.Fill
-        Me.vwReasonSet = CType(dataSet, vwReasonDataSet)
+        Me.vwReasonSet = TryCast(dataSet, vwReasonDataSet)
         If Not Me.vwReasonSet Is Nothing Then
             Return Me.Fill(Me.vwReasonSet)
         Else
@@ -317,7 +317,7 @@ Public Class vwReasonDataAdapter
     '''	Implements the FillPage method of the IvwReasonDataAdapter interface
     '''</summary>
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwReasonDataAdapter.FillPage
-        Me.vwReasonSet = CType(dataSet, vwReasonDataSet)
+        Me.vwReasonSet = TryCast(dataSet, vwReasonDataSet)
         If Not Me.vwReasonSet Is Nothing Then
             Return Me.FillPage(Me.vwReasonSet, startRow, maxRows)
         Else

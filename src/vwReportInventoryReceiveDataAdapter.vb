@@ -363,7 +363,7 @@ Public Class vwReportInventoryReceiveDataAdapter
     ''' Hands the work to the typed overload, which takes its query values from fillDataParameters.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IvwReportInventoryReceiveDataAdapter.Fill
-        Me.vwReportInventoryReceiveSet = CType(dataSet, vwReportInventoryReceiveDataSet)
+        Me.vwReportInventoryReceiveSet = TryCast(dataSet, vwReportInventoryReceiveDataSet)
         If Not Me.vwReportInventoryReceiveSet Is Nothing Then
             Return Fill(Me.vwReportInventoryReceiveSet)
         Else
@@ -375,7 +375,7 @@ Public Class vwReportInventoryReceiveDataAdapter
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwReportInventoryReceiveDataAdapter.FillPage
-        Me.vwReportInventoryReceiveSet = CType(dataSet, vwReportInventoryReceiveDataSet)
+        Me.vwReportInventoryReceiveSet = TryCast(dataSet, vwReportInventoryReceiveDataSet)
         If Not Me.vwReportInventoryReceiveSet Is Nothing Then
             Return FillPage(Me.vwReportInventoryReceiveSet, startRow, maxRows)
         Else

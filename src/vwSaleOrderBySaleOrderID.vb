@@ -269,11 +269,11 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
     End Function
     
     ''' <summary>
-    ''' The argument must be a vwSaleOrderBySaleOrderIDDataSet. CType throws InvalidCastException
-    ''' for any other DataSet type.
+    ''' Any DataSet type other than vwSaleOrderBySaleOrderIDDataSet is filled through a new typed
+    ''' set merged into it.
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IvwSaleOrderBySaleOrderIDDataAdapter.Fill
-        vwSaleOrderBySaleOrderIDSet = CType(dataSet, vwSaleOrderBySaleOrderIDDataSet)
+        vwSaleOrderBySaleOrderIDSet = TryCast(dataSet, vwSaleOrderBySaleOrderIDDataSet)
         
         If vwSaleOrderBySaleOrderIDSet IsNot Nothing Then
             Return Fill(vwSaleOrderBySaleOrderIDSet)
@@ -286,7 +286,7 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
     End Function
     
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSaleOrderBySaleOrderIDDataAdapter.FillPage
-        vwSaleOrderBySaleOrderIDSet = CType(dataSet, vwSaleOrderBySaleOrderIDDataSet)
+        vwSaleOrderBySaleOrderIDSet = TryCast(dataSet, vwSaleOrderBySaleOrderIDDataSet)
         
         If vwSaleOrderBySaleOrderIDSet IsNot Nothing Then
             Return FillPage(vwSaleOrderBySaleOrderIDSet, startRow, maxRows)

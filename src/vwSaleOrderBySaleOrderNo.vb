@@ -303,8 +303,8 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 
 	' Adapts ADO.NET Fill to new client - Standalone Datasets
 	Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwSaleOrderBySaleOrderNoDataAdapter.Fill
-		' A DataSet of another type fails this cast.
-		vwSaleOrderBySaleOrderNoSet = CType(dataSet, vwSaleOrderBySaleOrderNoDataSet)
+		' A DataSet of another type gives Nothing here.
+		vwSaleOrderBySaleOrderNoSet = TryCast(dataSet, vwSaleOrderBySaleOrderNoDataSet)
 
 		' this is used when multiple tables are being filled at the same time.
 		If (vwSaleOrderBySaleOrderNoSet Is Nothing) Then
@@ -321,7 +321,7 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSaleOrderBySaleOrderNoDataAdapter.FillPage
-		vwSaleOrderBySaleOrderNoSet = CType(dataSet, vwSaleOrderBySaleOrderNoDataSet)
+		vwSaleOrderBySaleOrderNoSet = TryCast(dataSet, vwSaleOrderBySaleOrderNoDataSet)
 
 		' this is used when multiple tables are being filled at the same time.
 		If (vwSaleOrderBySaleOrderNoSet Is Nothing) Then

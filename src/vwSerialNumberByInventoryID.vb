@@ -402,9 +402,9 @@ Private sCleanupOrder As String
 #End Region
 
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Int32
-        ' DirectCast throws InvalidCastException unless the dataset is a
-        ' vwSerialNumberByInventoryIDDataSet or Nothing.
-        Me.vwSerialNumberByInventoryIDSet = DirectCast(dataSet, vwSerialNumberByInventoryIDDataSet)
+        ' TryCast gives Nothing unless the dataset is a vwSerialNumberByInventoryIDDataSet; any
+        ' other dataset is filled through a merge.
+        Me.vwSerialNumberByInventoryIDSet = TryCast(dataSet, vwSerialNumberByInventoryIDDataSet)
 
         If Not Me.vwSerialNumberByInventoryIDSet Is Nothing Then
             Return Me.Fill(Me.vwSerialNumberByInventoryIDSet)
@@ -426,7 +426,7 @@ Private sCleanupOrder As String
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Int32 Implements IvwSerialNumberByInventoryIDDataAdapter.FillPage
-        Me.vwSerialNumberByInventoryIDSet = DirectCast(dataSet, vwSerialNumberByInventoryIDDataSet)
+        Me.vwSerialNumberByInventoryIDSet = TryCast(dataSet, vwSerialNumberByInventoryIDDataSet)
 
         If Not Me.vwSerialNumberByInventoryIDSet Is Nothing Then
             Return Me.FillPage(Me.vwSerialNumberByInventoryIDSet, startRow, maxRows)

@@ -309,10 +309,10 @@ Public Class vwSiteBySiteIDDataAdapter
     ''' <returns>The total number of rows filled in the given data set.</returns>
     ''' 
     Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwSiteBySiteIDDataAdapter.Fill
-        ' DirectCast accepts only a vwSiteBySiteIDDataSet or Nothing. Any other DataSet type
-        ' throws InvalidCastException here.
+        ' Any DataSet type other than vwSiteBySiteIDDataSet gives Nothing here and is filled
+        ' through a merge.
         vwSiteBySiteIDSet = _
-            DirectCast(dataSet, vwSiteBySiteIDDataSet)
+            TryCast(dataSet, vwSiteBySiteIDDataSet)
 
         If Not vwSiteBySiteIDSet Is Nothing Then
             Return Fill(vwSiteBySiteIDSet)
@@ -338,7 +338,7 @@ Public Class vwSiteBySiteIDDataAdapter
     ''' if that number of rows is larger than the MaxRows property, that number.</returns>
     Public Overridable Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSiteBySiteIDDataAdapter.FillPage
         vwSiteBySiteIDSet = _
-         DirectCast(dataSet, vwSiteBySiteIDDataSet)
+         TryCast(dataSet, vwSiteBySiteIDDataSet)
 
         If Not vwSiteBySiteIDSet Is Nothing Then
             Return FillPage(vwSiteBySiteIDSet, startRow, maxRows)

@@ -434,8 +434,8 @@ End Function
     ''' </summary>
            
                     Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IvwStateByNameDataAdapter.Fill
-        ' CType throws unless dataSet is a vwStateByNameDataSet or Nothing.
-        vwStateByNameSet = CType(dataSet, vwStateByNameDataSet)
+        ' TryCast gives Nothing unless dataSet is a vwStateByNameDataSet.
+        vwStateByNameSet = TryCast(dataSet, vwStateByNameDataSet)
         If Not vwStateByNameSet Is Nothing Then
             Return Fill(vwStateByNameSet)
         Else
@@ -450,7 +450,7 @@ End Function
     End Function
        
                 Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwStateByNameDataAdapter.FillPage
-        vwStateByNameSet = CType(dataSet, vwStateByNameDataSet)
+        vwStateByNameSet = TryCast(dataSet, vwStateByNameDataSet)
         If Not vwStateByNameSet Is Nothing Then
             Return FillPage(vwStateByNameSet, startRow, maxRows)
         Else

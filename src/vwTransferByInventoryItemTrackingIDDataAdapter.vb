@@ -283,11 +283,11 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
         Return m_RecordCount
     End Function
     ''' <summary>
-    ''' The argument must be a vwTransferByInventoryItemTrackingIDDataSet. Under Option Strict Off
-    ''' the implicit conversion throws InvalidCastException for any other DataSet.
+    ''' Any DataSet other than a vwTransferByInventoryItemTrackingIDDataSet is filled through a new
+    ''' typed set merged into it.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements IDataAdapter.Fill, IvwTransferByInventoryItemTrackingIDDataAdapter.Fill
-        vwTransferByInventoryItemTrackingIDSet = dataSet
+        vwTransferByInventoryItemTrackingIDSet = TryCast(dataSet, vwTransferByInventoryItemTrackingIDDataSet)
         If Not vwTransferByInventoryItemTrackingIDSet Is Nothing Then
             Return Fill(vwTransferByInventoryItemTrackingIDSet)
         End If
@@ -298,7 +298,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
     End Function
 
     Public Overridable Overloads Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwTransferByInventoryItemTrackingIDDataAdapter.FillPage
-        vwTransferByInventoryItemTrackingIDSet = dataSet
+        vwTransferByInventoryItemTrackingIDSet = TryCast(dataSet, vwTransferByInventoryItemTrackingIDDataSet)
 
         If Not vwTransferByInventoryItemTrackingIDSet Is Nothing Then
             Return FillPage(vwTransferByInventoryItemTrackingIDSet, startRow, maxRows)

@@ -235,7 +235,7 @@ Public Class vwUserByUserIDDataAdapter
    ''' Delegates to the typed overload, which reuses the user ID held in the cached fill parameter.
    ''' </summary>
    Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwUserByUserIDDataAdapter.Fill
-      vwUserByUserIDSet = dataSet
+      vwUserByUserIDSet = TryCast(dataSet, vwUserByUserIDDataSet)
       If Not (vwUserByUserIDSet Is Nothing) Then
          Return Fill(vwUserByUserIDSet)
       Else
@@ -247,7 +247,7 @@ Public Class vwUserByUserIDDataAdapter
    End Function
 
    Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwUserByUserIDDataAdapter.FillPage
-      vwUserByUserIDSet = dataSet
+      vwUserByUserIDSet = TryCast(dataSet, vwUserByUserIDDataSet)
       If Not (vwUserByUserIDSet Is Nothing) Then
          Return FillPage(vwUserByUserIDSet, startRow, maxRows)
       Else

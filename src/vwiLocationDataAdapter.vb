@@ -299,7 +299,7 @@ Public Class vwiLocationDataAdapter
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer _
 		Implements IDataAdapter.Fill, IvwiLocationDataAdapter.Fill
-		vwiLocationSet = CType(dataSet, vwiLocationDataSet)
+		vwiLocationSet = TryCast(dataSet, vwiLocationDataSet)
 		If Not vwiLocationSet Is Nothing Then
 			Return Fill(vwiLocationSet)
 		Else
@@ -312,7 +312,7 @@ Public Class vwiLocationDataAdapter
 
 	Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Int32, ByVal maxRows As Int32) As Integer _
 		Implements IvwiLocationDataAdapter.FillPage
-		vwiLocationSet = CType(dataSet, vwiLocationDataSet)
+		vwiLocationSet = TryCast(dataSet, vwiLocationDataSet)
 		If Not vwiLocationSet Is Nothing Then
 			Return FillPage(vwiLocationSet, startRow, maxRows)
 		Else

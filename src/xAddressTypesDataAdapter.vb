@@ -168,7 +168,7 @@ Public Class xAddressTypesDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxAddressTypesDataAdapter.Fill
-		Me.xAddressTypesSet = dataSet
+		Me.xAddressTypesSet = TryCast(dataSet, xAddressTypesDataSet)
 		If Not Me.xAddressTypesSet Is Nothing Then
 			Return Me.Fill(Me.xAddressTypesSet)
 		End If

@@ -504,7 +504,7 @@ Public Class xAddressesDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxAddressesDataAdapter.Fill
-		Me.xAddressesSet = dataSet
+		Me.xAddressesSet = TryCast(dataSet, xAddressesDataSet)
 		If Not Me.xAddressesSet Is Nothing Then
 			Return Me.Fill(Me.xAddressesSet)
 		End If

@@ -224,7 +224,7 @@ Public Class xCompaniesDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxCompaniesDataAdapter.Fill
-		Me.xCompaniesSet = dataSet
+		Me.xCompaniesSet = TryCast(dataSet, xCompaniesDataSet)
 		If Not Me.xCompaniesSet Is Nothing Then
 			Return Me.Fill(Me.xCompaniesSet)
 		End If

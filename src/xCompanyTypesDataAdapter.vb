@@ -168,7 +168,7 @@ Public Class xCompanyTypesDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxCompanyTypesDataAdapter.Fill
-		Me.xCompanyTypesSet = dataSet
+		Me.xCompanyTypesSet = TryCast(dataSet, xCompanyTypesDataSet)
 		If Not Me.xCompanyTypesSet Is Nothing Then
 			Return Me.Fill(Me.xCompanyTypesSet)
 		End If

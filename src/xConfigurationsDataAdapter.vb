@@ -168,7 +168,7 @@ Public Class xConfigurationsDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxConfigurationsDataAdapter.Fill
-		Me.xConfigurationsSet = dataSet
+		Me.xConfigurationsSet = TryCast(dataSet, xConfigurationsDataSet)
 		If Not Me.xConfigurationsSet Is Nothing Then
 			Return Me.Fill(Me.xConfigurationsSet)
 		End If

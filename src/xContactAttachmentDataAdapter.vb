@@ -280,7 +280,7 @@ Public Class xContactAttachmentDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxContactAttachmentDataAdapter.Fill
-		Me.xContactAttachmentSet = dataSet
+		Me.xContactAttachmentSet = TryCast(dataSet, xContactAttachmentDataSet)
 		If Not Me.xContactAttachmentSet Is Nothing Then
 			Return Me.Fill(Me.xContactAttachmentSet)
 		End If

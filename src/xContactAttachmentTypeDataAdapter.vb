@@ -168,7 +168,7 @@ Public Class xContactAttachmentTypeDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxContactAttachmentTypeDataAdapter.Fill
-		Me.xContactAttachmentTypeSet = dataSet
+		Me.xContactAttachmentTypeSet = TryCast(dataSet, xContactAttachmentTypeDataSet)
 		If Not Me.xContactAttachmentTypeSet Is Nothing Then
 			Return Me.Fill(Me.xContactAttachmentTypeSet)
 		End If

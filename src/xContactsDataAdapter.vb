@@ -336,7 +336,7 @@ Public Class xContactsDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxContactsDataAdapter.Fill
-		Me.xContactsSet = dataSet
+		Me.xContactsSet = TryCast(dataSet, xContactsDataSet)
 		If Not Me.xContactsSet Is Nothing Then
 			Return Me.Fill(Me.xContactsSet)
 		End If

@@ -168,7 +168,7 @@ Public Class xCountriesDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxCountriesDataAdapter.Fill
-		Me.xCountriesSet = dataSet
+		Me.xCountriesSet = TryCast(dataSet, xCountriesDataSet)
 		If Not Me.xCountriesSet Is Nothing Then
 			Return Me.Fill(Me.xCountriesSet)
 		End If

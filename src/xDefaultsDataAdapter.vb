@@ -168,7 +168,7 @@ Public Class xDefaultsDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxDefaultsDataAdapter.Fill
-		Me.xDefaultsSet = dataSet
+		Me.xDefaultsSet = TryCast(dataSet, xDefaultsDataSet)
 		If Not Me.xDefaultsSet Is Nothing Then
 			Return Me.Fill(Me.xDefaultsSet)
 		End If

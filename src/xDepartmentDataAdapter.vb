@@ -168,7 +168,7 @@ Public Class xDepartmentDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxDepartmentDataAdapter.Fill
-		Me.xDepartmentSet = dataSet
+		Me.xDepartmentSet = TryCast(dataSet, xDepartmentDataSet)
 		If Not Me.xDepartmentSet Is Nothing Then
 			Return Me.Fill(Me.xDepartmentSet)
 		End If

@@ -224,7 +224,7 @@ Public Class xErrorLoggingDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxErrorLoggingDataAdapter.Fill
-		Me.xErrorLoggingSet = dataSet
+		Me.xErrorLoggingSet = TryCast(dataSet, xErrorLoggingDataSet)
 		If Not Me.xErrorLoggingSet Is Nothing Then
 			Return Me.Fill(Me.xErrorLoggingSet)
 		End If

@@ -168,7 +168,7 @@ Public Class xLicenseServerDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxLicenseServerDataAdapter.Fill
-		Me.xLicenseServerSet = dataSet
+		Me.xLicenseServerSet = TryCast(dataSet, xLicenseServerDataSet)
 		If Not Me.xLicenseServerSet Is Nothing Then
 			Return Me.Fill(Me.xLicenseServerSet)
 		End If

@@ -168,7 +168,7 @@ Public Class xLicensesDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxLicensesDataAdapter.Fill
-		Me.xLicensesSet = dataSet
+		Me.xLicensesSet = TryCast(dataSet, xLicensesDataSet)
 		If Not Me.xLicensesSet Is Nothing Then
 			Return Me.Fill(Me.xLicensesSet)
 		End If

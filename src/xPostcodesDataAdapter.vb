@@ -168,7 +168,7 @@ Public Class xPostcodesDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxPostcodesDataAdapter.Fill
-		Me.xPostcodesSet = dataSet
+		Me.xPostcodesSet = TryCast(dataSet, xPostcodesDataSet)
 		If Not Me.xPostcodesSet Is Nothing Then
 			Return Me.Fill(Me.xPostcodesSet)
 		End If

@@ -168,7 +168,7 @@ Public Class xPrivilegesDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxPrivilegesDataAdapter.Fill
-		Me.xPrivilegesSet = dataSet
+		Me.xPrivilegesSet = TryCast(dataSet, xPrivilegesDataSet)
 		If Not Me.xPrivilegesSet Is Nothing Then
 			Return Me.Fill(Me.xPrivilegesSet)
 		End If

@@ -168,7 +168,7 @@ Public Class xSalutationDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxSalutationDataAdapter.Fill
-		Me.xSalutationSet = dataSet
+		Me.xSalutationSet = TryCast(dataSet, xSalutationDataSet)
 		If Not Me.xSalutationSet Is Nothing Then
 			Return Me.Fill(Me.xSalutationSet)
 		End If

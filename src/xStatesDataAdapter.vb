@@ -168,7 +168,7 @@ Public Class xStatesDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxStatesDataAdapter.Fill
-		Me.xStatesSet = dataSet
+		Me.xStatesSet = TryCast(dataSet, xStatesDataSet)
 		If Not Me.xStatesSet Is Nothing Then
 			Return Me.Fill(Me.xStatesSet)
 		End If

@@ -168,7 +168,7 @@ Public Class xStatusDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxStatusDataAdapter.Fill
-		Me.xStatusSet = dataSet
+		Me.xStatusSet = TryCast(dataSet, xStatusDataSet)
 		If Not Me.xStatusSet Is Nothing Then
 			Return Me.Fill(Me.xStatusSet)
 		End If

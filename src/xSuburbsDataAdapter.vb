@@ -168,7 +168,7 @@ Public Class xSuburbsDataAdapter
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxSuburbsDataAdapter.Fill
-		Me.xSuburbsSet = dataSet
+		Me.xSuburbsSet = TryCast(dataSet, xSuburbsDataSet)
 		If Not Me.xSuburbsSet Is Nothing Then
 			Return Me.Fill(Me.xSuburbsSet)
 		End If

@@ -330,7 +330,7 @@ Public Class xUsersDataAdapter
 
 
        Public Overridable Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IxUsersDataAdapter.Fill
-           xUsersSet = DirectCast(dataSet, xUsersDataSet)
+           xUsersSet = TryCast(dataSet, xUsersDataSet)
            If (Not xUsersSet Is Nothing) Then
                Return Fill(xUsersSet)
            Else
