@@ -117,8 +117,8 @@ Public Class iPurchaseOrderDataAdapter
     #Region "IDataAdapter Methods"
     Public Overridable Function FillSchema(ByVal dataSet As Global.System.Data.DataSet, ByVal schemaType As Global.System.Data.SchemaType) As Global.System.Data.DataTable() Implements Global.System.Data.IDataAdapter.FillSchema
 
-        Dim arr As Global.System.Data.DataTable() = New DataTable(dataSet.Tables.Count) {}
-            dataSet.Tables.CopyTo(arr, dataSet.Tables.Count)
+        Dim arr As Global.System.Data.DataTable() = New DataTable(dataSet.Tables.Count - 1) {}
+            dataSet.Tables.CopyTo(arr, 0)
             Return arr
 
     End Function

@@ -171,8 +171,8 @@ Public Class vwCompanyByCompanyNameDataAdapter
     End Property
 
     Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim schema(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(schema, dataSet.Tables.Count)
+        Dim schema(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(schema, 0)
         Return schema
     End Function
 

@@ -150,8 +150,8 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
     End Property
 
     Public Overridable Overloads Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements Idataadapter.FillSchema
-    	Dim dt(dataSet.Tables.Count) As System.Data.DataTable	' Create dummy return type
-    	dataSet.Tables.CopyTo(dt, dataSet.Tables.Count) 		' copy to dummy table
+    	Dim dt(dataSet.Tables.Count - 1) As System.Data.DataTable	' Create dummy return type
+    	dataSet.Tables.CopyTo(dt, 0) 		' copy to dummy table
     	return dt
     End Function
 

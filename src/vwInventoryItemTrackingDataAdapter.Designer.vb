@@ -214,8 +214,8 @@ Public Class vwInventoryItemTrackingDataAdapter
                                            ByVal schemaType As System.Data.SchemaType) _
                                  As System.Data.DataTable() _
                                  Implements IDataAdapter.FillSchema
-        Dim retArray(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(retArray, dataSet.Tables.Count)
+        Dim retArray(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(retArray, 0)
         Return retArray
     End Function
 

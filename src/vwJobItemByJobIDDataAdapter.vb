@@ -230,8 +230,8 @@ Imports System.Reflection
 		Public Overridable Overloads Function FillSchema(ByVal dataSet As DataSet, _
 																			ByVal schemaType As SchemaType) _
 				As DataTable() Implements IDataAdapter.FillSchema
-			Dim dataTables(dataSet.Tables.Count) As DataTable
-			dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+			Dim dataTables(dataSet.Tables.Count - 1) As DataTable
+			dataSet.Tables.CopyTo(dataTables, 0)
 			Return dataTables
 		End Function
 

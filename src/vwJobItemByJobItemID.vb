@@ -147,8 +147,8 @@ Public Class vwJobItemByJobItemIDDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements IDataAdapter.FillSchema
         'create new table
-        Dim new_datatable_array(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(new_datatable_array, dataSet.Tables.Count) 'copy existing tables
+        Dim new_datatable_array(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(new_datatable_array, 0) 'copy existing tables
         Return new_datatable_array
     End Function
 

@@ -148,8 +148,8 @@ Public Class vwLocationBySiteIDDataAdapter
 	End Property
 	
 	Public Overridable Function FillSchema(dataSet as DataSet, schemaType as SchemaType) as DataTable() Implements IDataAdapter.FillSchema
-		Dim retTables() as DataTable = new DataTable(dataSet.Tables.Count) {}
-		dataSet.Tables.CopyTo(retTables,dataSet.Tables.Count)
+		Dim retTables() as DataTable = new DataTable(dataSet.Tables.Count - 1) {}
+		dataSet.Tables.CopyTo(retTables, 0)
 		return retTables
 	End Function
 

@@ -135,8 +135,8 @@ End Get
 End Property
 
 Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-Dim dt(dataSet.Tables.Count) As DataTable
-dataSet.Tables.CopyTo(dt, dataSet.Tables.Count)
+Dim dt(dataSet.Tables.Count - 1) As DataTable
+dataSet.Tables.CopyTo(dt, 0)
 Return dt
 End Function
 

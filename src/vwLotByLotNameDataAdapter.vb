@@ -168,9 +168,8 @@ Public Class vwLotByLotNameDataAdapter
   End Property
 
   Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-    ' A VB array bound is the upper index, so this has Count + 1 slots. CopyTo fills the first
-    ' Count and the last stays Nothing.
-    Dim schemaArray(dataSet.Tables.Count) As DataTable
+    ' A VB array bound is the upper index, so this has Count slots, one per table.
+    Dim schemaArray(dataSet.Tables.Count - 1) As DataTable
     dataSet.Tables.CopyTo(schemaArray, 0)
     Return schemaArray
   End Function

@@ -140,8 +140,8 @@ Public Class vwPreBuiltTransferDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
 
-        Dim DataTables(dataSet.Tables.Count) As System.Data.DataTable
-        dataSet.Tables.CopyTo(DataTables, dataSet.Tables.Count)
+        Dim DataTables(dataSet.Tables.Count - 1) As System.Data.DataTable
+        dataSet.Tables.CopyTo(DataTables, 0)
 
         Return DataTables
 

@@ -216,8 +216,8 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
 
-        Dim schemaTable(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(schemaTable, dataSet.Tables.Count)
+        Dim schemaTable(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(schemaTable, 0)
         Return schemaTable
 
     End Function

@@ -215,8 +215,8 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
     ''' <param name="schemaType">A schema type.</param>
     ''' <returns>An array of DataTable objects.</returns>
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim dt(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(dt, dataSet.Tables.Count)
+        Dim dt(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(dt, 0)
         Return dt
     End Function
 

@@ -180,8 +180,8 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
         'it is useless but needed
-        Dim dtTableArray((dataSet.Tables.Count + 0)) As DataTable
-        dataSet.Tables.CopyTo(dtTableArray, dataSet.Tables.Count)
+        Dim dtTableArray((dataSet.Tables.Count - 1)) As DataTable
+        dataSet.Tables.CopyTo(dtTableArray, 0)
         Return dtTableArray
     End Function
 

@@ -164,8 +164,8 @@ Public Class vwReasonDataAdapter
     '''</summary>
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
         ' The actual data is added to the dataset in the Fill method
-        Dim dta As DataTable() = New DataTable(dataSet.Tables.Count) {}
-        dataSet.Tables.CopyTo(dta, dataSet.Tables.Count)
+        Dim dta As DataTable() = New DataTable(dataSet.Tables.Count - 1) {}
+        dataSet.Tables.CopyTo(dta, 0)
         Return dta
     End Function
     '''<summary>

@@ -146,9 +146,9 @@ Public Class vwReportInventoryReceiveDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim dataTable(dataSet.Tables.Count) As DataTable
+        Dim dataTable(dataSet.Tables.Count - 1) As DataTable
 
-        dataSet.Tables.CopyTo(dataTable, dataSet.Tables.Count)
+        dataSet.Tables.CopyTo(dataTable, 0)
 
         Return dataTable
     End Function

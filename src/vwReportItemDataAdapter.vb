@@ -125,8 +125,8 @@ Public Class vwReportItemDataAdapter
 
 	Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
 		'--- Generated stub code, as we do not fill a single table. Use DataSetDataAdapter instead.
-		Dim Table(dataSet.Tables.Count) As DataTable
-		dataSet.Tables.CopyTo(Table, dataSet.Tables.Count)
+		Dim Table(dataSet.Tables.Count - 1) As DataTable
+		dataSet.Tables.CopyTo(Table, 0)
 		Return Table
 	End Function
 

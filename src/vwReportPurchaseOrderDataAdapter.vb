@@ -304,9 +304,9 @@ Public Class vwReportPurchaseOrderDataAdapter
     End Property
 
     Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements IDataAdapter.FillSchema
-        Dim dataTables(dataSet.Tables.Count) As DataTable
+        Dim dataTables(dataSet.Tables.Count - 1) As DataTable
 
-        dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+        dataSet.Tables.CopyTo(dataTables, 0)
 
         Return dataTables
     End Function

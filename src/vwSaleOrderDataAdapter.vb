@@ -176,7 +176,7 @@ Public Class vwSaleOrderDataAdapter
     End Property
      
     Public Function FillSchema(ByVal dataSet as System.Data.DataSet, ByVal schemaType as SchemaType) As System.Data.DataTable() Implements IDataAdapter.FillSchema
-        Dim returnTables(dataSet.Tables.Count) As DataTable
+        Dim returnTables(dataSet.Tables.Count - 1) As DataTable
         dataSet.Tables.CopyTo(returnTables, 0)
         Return returnTables
     End Function

@@ -183,8 +183,8 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
     ''' Returns an array of DataTables based on the DataSet.
 	''' </summary>
     Public Overridable Function FillSchema(dataSet As DataSet, schemaType As SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-        Dim result As DataTable() = New DataTable(dataSet.Tables.Count) {}
-        dataSet.Tables.CopyTo(result, dataSet.Tables.Count)
+        Dim result As DataTable() = New DataTable(dataSet.Tables.Count - 1) {}
+        dataSet.Tables.CopyTo(result, 0)
         Return result
     End Function
 

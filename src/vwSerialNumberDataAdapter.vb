@@ -147,8 +147,8 @@ Public Class vwSerialNumberDataAdapter
 	End Property
 
 	Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-		Dim dta(dataSet.Tables.Count) As DataTable
-		dataSet.Tables.CopyTo(dta, dataSet.Tables.Count)
+		Dim dta(dataSet.Tables.Count - 1) As DataTable
+		dataSet.Tables.CopyTo(dta, 0)
 		Return dta
 	End Function
 

@@ -244,8 +244,8 @@ End Function
                                             ByVal schemaType As System.Data.SchemaType) As _
 System.Data.DataTable() Implements IDataAdapter.FillSchema
 
-        Dim dt(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(dt, dataSet.Tables.Count)
+        Dim dt(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(dt, 0)
         Return dt
     End Function
 

@@ -193,8 +193,8 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 
 	Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
 		Dim tables As DataTable()
-		tables = New DataTable(dataSet.Tables.Count) {}
-		dataSet.Tables.CopyTo(tables, dataSet.Tables.Count)
+		tables = New DataTable(dataSet.Tables.Count - 1) {}
+		dataSet.Tables.CopyTo(tables, 0)
 		Return tables
 	End Function
 

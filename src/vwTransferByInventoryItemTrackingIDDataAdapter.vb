@@ -159,8 +159,8 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
         End Get
     End Property
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() Implements IDataAdapter.FillSchema
-        Dim t(dataSet.Tables.Count) As DataTable
-        dataSet.Tables.CopyTo(t, dataSet.Tables.Count)
+        Dim t(dataSet.Tables.Count - 1) As DataTable
+        dataSet.Tables.CopyTo(t, 0)
         Return t
     End Function
 

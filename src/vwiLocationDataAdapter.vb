@@ -160,8 +160,8 @@ Public Class vwiLocationDataAdapter
 
 	Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As DataTable() _
 			Implements IDataAdapter.FillSchema
-		Dim ds(dataSet.Tables.Count) As DataTable
-		dataSet.Tables.CopyTo(ds, dataSet.Tables.Count)
+		Dim ds(dataSet.Tables.Count - 1) As DataTable
+		dataSet.Tables.CopyTo(ds, 0)
 		Return ds
 	End Function
 

@@ -147,8 +147,8 @@ end get
 end property
 
 public Overloads Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As DataTable() Implements System.Data.IDataAdapter.FillSchema
-dim d(dataset.Tables.Count) as DataTable
-dataset.Tables.CopyTo(d, dataset.Tables.Count)
+dim d(dataset.Tables.Count - 1) as DataTable
+dataset.Tables.CopyTo(d, 0)
 return d
 end Function
 

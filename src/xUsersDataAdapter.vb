@@ -118,8 +118,8 @@ Public Class xUsersDataAdapter
        ''' FillSchema
        ''' </summary>
        Public Overridable Function FillSchema(ByVal dataSet As System.Data.DataSet, ByVal schemaType As System.Data.SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
-           Dim dataTables(dataSet.Tables.Count) As DataTable
-           dataSet.Tables.CopyTo(dataTables, dataSet.Tables.Count)
+           Dim dataTables(dataSet.Tables.Count - 1) As DataTable
+           dataSet.Tables.CopyTo(dataTables, 0)
 
            Return dataTables
        End Function
