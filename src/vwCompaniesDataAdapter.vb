@@ -126,12 +126,12 @@ Public Class vwCompaniesDataAdapter
     Private Sub SetFillParameters(ByVal strCode As String, ByVal strName As String, ByVal strCompanyType As String, ByVal blnIsActive As Boolean, ByVal blnShow As Boolean)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strCode
-            fillDataParameters(1).Value = strName
-            fillDataParameters(2).Value = strCompanyType
-            fillDataParameters(3).Value = blnIsActive
-            fillDataParameters(4).Value = blnShow
         End If
+        fillDataParameters(0).Value = strCode
+        fillDataParameters(1).Value = strName
+        fillDataParameters(2).Value = strCompanyType
+        fillDataParameters(3).Value = blnIsActive
+        fillDataParameters(4).Value = blnShow
     End Sub
 
     ''' <summary>

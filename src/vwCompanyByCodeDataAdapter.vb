@@ -114,8 +114,8 @@ Public Class vwCompanyByCodeDataAdapter
     Private Sub SetFillParameters(ByVal strCode As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strCode
         End If
+        fillDataParameters(0).Value = strCode
     End Sub
 
     ''' <summary>

@@ -198,8 +198,8 @@ Public Class vwCompanyByCompanyNameDataAdapter
                 ByVal strCompanyName As String)
         If fillDataParameters Is Nothing Then
             MyClass.GetFillParameters()
-            fillDataParameters(0).Value = strCompanyName
         End If
+        fillDataParameters(0).Value = strCompanyName
     End Sub
 
 

@@ -117,9 +117,9 @@ Public Class vwCompanyInfoContactsDataAdapter
     Private Sub SetFillParameters(ByVal intCompanyID As Integer, ByVal blnActive As Boolean)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = intCompanyID
-            fillDataParameters(1).Value = blnActive
         End If
+        fillDataParameters(0).Value = intCompanyID
+        fillDataParameters(1).Value = blnActive
     End Sub
 
     ''' <summary>

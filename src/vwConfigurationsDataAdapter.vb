@@ -120,10 +120,10 @@ Public Class vwConfigurationsDataAdapter
     Private Sub SetFillParameters(ByVal strKey As String, ByVal strValue As String, ByVal strPC As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strKey
-            fillDataParameters(1).Value = strValue
-            fillDataParameters(2).Value = strPC
         End If
+        fillDataParameters(0).Value = strKey
+        fillDataParameters(1).Value = strValue
+        fillDataParameters(2).Value = strPC
     End Sub
 
     ''' <summary>

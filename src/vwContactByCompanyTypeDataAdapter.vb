@@ -114,8 +114,8 @@ Public Class vwContactByCompanyTypeDataAdapter
     Private Sub SetFillParameters(ByVal strCompanyType As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strCompanyType
         End If
+        fillDataParameters(0).Value = strCompanyType
     End Sub
 
     ''' <summary>

@@ -114,8 +114,8 @@ Public Class vwContactByContactIDDataAdapter
     Private Sub SetFillParameters(ByVal longContactID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longContactID
         End If
+        fillDataParameters(0).Value = longContactID
     End Sub
 
     ''' <summary>

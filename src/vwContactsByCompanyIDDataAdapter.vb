@@ -120,10 +120,10 @@ Public Class vwContactsByCompanyIDDataAdapter
     Private Sub SetFillParameters(ByVal lngCompID As Long, ByVal strFirstName As String, ByVal strLastName As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = lngCompID
-            fillDataParameters(1).Value = strFirstName
-            fillDataParameters(2).Value = strLastName
         End If
+        fillDataParameters(0).Value = lngCompID
+        fillDataParameters(1).Value = strFirstName
+        fillDataParameters(2).Value = strLastName
     End Sub
 
     ''' <summary>

@@ -123,11 +123,11 @@ Public Class vwContactsDataAdapter
     Private Sub SetFillParameters(ByVal strCode As String, ByVal strFirstName As String, ByVal strLastName As String, ByVal intCompanyID As Integer)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strCode
-            fillDataParameters(1).Value = strFirstName
-            fillDataParameters(2).Value = strLastName
-            fillDataParameters(3).Value = intCompanyID
         End If
+        fillDataParameters(0).Value = strCode
+        fillDataParameters(1).Value = strFirstName
+        fillDataParameters(2).Value = strLastName
+        fillDataParameters(3).Value = intCompanyID
     End Sub
 
     ''' <summary>

@@ -117,9 +117,9 @@ Public Class vwCountriesDataAdapter
     Private Sub SetFillParameters(ByVal strCode As String, ByVal strName As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strCode
-            fillDataParameters(1).Value = strName
         End If
+        fillDataParameters(0).Value = strCode
+        fillDataParameters(1).Value = strName
     End Sub
 
     ''' <summary>

@@ -123,11 +123,11 @@ Public Class vwCustomerContactsDataAdapter
     Private Sub SetFillParameters(ByVal strFirstName As String, ByVal strLastName As String, ByVal strCompanyName As String, ByVal strCompanyType As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strFirstName
-            fillDataParameters(1).Value = strLastName
-            fillDataParameters(2).Value = strCompanyName
-            fillDataParameters(3).Value = strCompanyType
         End If
+        fillDataParameters(0).Value = strFirstName
+        fillDataParameters(1).Value = strLastName
+        fillDataParameters(2).Value = strCompanyName
+        fillDataParameters(3).Value = strCompanyType
     End Sub
 
     ''' <summary>

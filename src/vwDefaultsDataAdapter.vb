@@ -114,8 +114,8 @@ Public Class vwDefaultsDataAdapter
     Private Sub SetFillParameters(ByVal strKey As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strKey
         End If
+        fillDataParameters(0).Value = strKey
     End Sub
 
     ''' <summary>

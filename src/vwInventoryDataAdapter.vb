@@ -120,10 +120,10 @@ Public Class vwInventoryDataAdapter
     Private Sub SetFillParameters(ByVal strItemNo As String, ByVal longSiteID As Long, ByVal longLocationID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strItemNo
-            fillDataParameters(1).Value = longSiteID
-            fillDataParameters(2).Value = longLocationID
         End If
+        fillDataParameters(0).Value = strItemNo
+        fillDataParameters(1).Value = longSiteID
+        fillDataParameters(2).Value = longLocationID
     End Sub
 
     ''' <summary>

@@ -180,9 +180,9 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
     Private Sub SetFillParameters(ByVal longInventoryID As Long, ByVal strSerialNumber As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longInventoryID
-            fillDataParameters(1).Value = strSerialNumber
         End If
+        fillDataParameters(0).Value = longInventoryID
+        fillDataParameters(1).Value = strSerialNumber
     End Sub
 
     ''' <summary>

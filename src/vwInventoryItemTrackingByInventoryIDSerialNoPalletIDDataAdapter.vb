@@ -120,10 +120,10 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter
     Private Sub SetFillParameters(ByVal longInventoryID As Long, ByVal strSerialNumber As String, ByVal longPalletID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longInventoryID
-            fillDataParameters(1).Value = strSerialNumber
-            fillDataParameters(2).Value = longPalletID
         End If
+        fillDataParameters(0).Value = longInventoryID
+        fillDataParameters(1).Value = strSerialNumber
+        fillDataParameters(2).Value = longPalletID
     End Sub
 
     ''' <summary>

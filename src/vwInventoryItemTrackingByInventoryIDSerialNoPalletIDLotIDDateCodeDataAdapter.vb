@@ -126,12 +126,12 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDa
     Private Sub SetFillParameters(ByVal longInventoryID As Long, ByVal strSerialNumber As String, ByVal longPalletID As Long, ByVal longLotID As Long, ByVal strDateCode As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longInventoryID
-            fillDataParameters(1).Value = strSerialNumber
-            fillDataParameters(2).Value = longPalletID
-            fillDataParameters(3).Value = longLotID
-            fillDataParameters(4).Value = strDateCode
         End If
+        fillDataParameters(0).Value = longInventoryID
+        fillDataParameters(1).Value = strSerialNumber
+        fillDataParameters(2).Value = longPalletID
+        fillDataParameters(3).Value = longLotID
+        fillDataParameters(4).Value = strDateCode
     End Sub
 
     ''' <summary>

@@ -253,8 +253,8 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
    Private Sub SetFillParameters(longInventoryItemTrackingID As Int64) 
       If (fillDataParameters Is Nothing) Then
          GetFillParameters()
-         fillDataParameters(0).Value = longInventoryItemTrackingID
       End If
+      fillDataParameters(0).Value = longInventoryItemTrackingID
    End Sub
 
    ' ===========================================================================

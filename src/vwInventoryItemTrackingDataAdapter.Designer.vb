@@ -289,21 +289,21 @@ Public Class vwInventoryItemTrackingDataAdapter
     End Function
 
     ''' <summary>
-    ''' Sets the Fill Parameters the first time they are needed
+    ''' Sets the Fill Parameters, creating them the first time they are needed
     ''' </summary>
     ''' <remarks></remarks>
 
     Private Sub SetFillParameters(ByVal strItemNo As String, ByVal strSerialNumber As String, ByVal strPallet As String, ByVal strLot As String, ByVal strDateCode As String, ByVal longSiteID As Long, ByVal longLocationID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strItemNo
-            fillDataParameters(1).Value = strSerialNumber
-            fillDataParameters(2).Value = strPallet
-            fillDataParameters(3).Value = strLot
-            fillDataParameters(4).Value = strDateCode
-            fillDataParameters(5).Value = longSiteID
-            fillDataParameters(6).Value = longLocationID
         End If
+        fillDataParameters(0).Value = strItemNo
+        fillDataParameters(1).Value = strSerialNumber
+        fillDataParameters(2).Value = strPallet
+        fillDataParameters(3).Value = strLot
+        fillDataParameters(4).Value = strDateCode
+        fillDataParameters(5).Value = longSiteID
+        fillDataParameters(6).Value = longLocationID
     End Sub
 
     Private scmdbuf As String

@@ -114,8 +114,8 @@ Public Class vwInventoryNewPOItemByPONoDataAdapter
     Private Sub SetFillParameters(ByVal pONo As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = pONo
         End If
+        fillDataParameters(0).Value = pONo
     End Sub
 
     ''' <summary>

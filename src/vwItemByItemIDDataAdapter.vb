@@ -114,8 +114,8 @@ Public Class vwItemByItemIDDataAdapter
     Private Sub SetFillParameters(ByVal longItemID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longItemID
         End If
+        fillDataParameters(0).Value = longItemID
     End Sub
 
     ''' <summary>

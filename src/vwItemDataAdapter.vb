@@ -132,14 +132,14 @@ Public Class vwItemDataAdapter
     Private Sub SetFillParameters(ByVal strItemNo As String, ByVal strCategory As String, ByVal strType As String, ByVal strAltNo As String, ByVal strDescription As String, ByVal strCategoryNo As String, ByVal blnInactive As Boolean)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strItemNo
-            fillDataParameters(1).Value = strCategory
-            fillDataParameters(2).Value = strType
-            fillDataParameters(3).Value = strAltNo
-            fillDataParameters(4).Value = strDescription
-            fillDataParameters(5).Value = strCategoryNo
-            fillDataParameters(6).Value = blnInactive
         End If
+        fillDataParameters(0).Value = strItemNo
+        fillDataParameters(1).Value = strCategory
+        fillDataParameters(2).Value = strType
+        fillDataParameters(3).Value = strAltNo
+        fillDataParameters(4).Value = strDescription
+        fillDataParameters(5).Value = strCategoryNo
+        fillDataParameters(6).Value = blnInactive
     End Sub
 
     ''' <summary>

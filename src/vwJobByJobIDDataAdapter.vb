@@ -160,8 +160,8 @@ Public Class vwJobByJobIDDataAdapter
     Private Sub SetFillParameters(ByVal longJobID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longJobID
         End If
+        fillDataParameters(0).Value = longJobID
     End Sub
 
     ''' <summary>

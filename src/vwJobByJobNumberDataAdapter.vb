@@ -160,8 +160,8 @@ Public Class vwJobByJobNumberDataAdapter
     Private Sub SetFillParameters(ByVal strJobNumber As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strJobNumber
         End If
+        fillDataParameters(0).Value = strJobNumber
     End Sub
 
     ''' <summary>

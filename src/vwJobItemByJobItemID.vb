@@ -177,9 +177,9 @@ Public Class vwJobItemByJobItemIDDataAdapter
         'set parameter values for paramarray
         If fillDataParameters Is Nothing Then
             Me.GetFillParameters()
-            'sets values in fillDataParameters array
-            fillDataParameters(0).Value = longJobItemID
         End If
+        'sets values in fillDataParameters array
+        fillDataParameters(0).Value = longJobItemID
     End Sub
 
     Public Overridable Overloads Function Fill(ByVal dataSet As vwJobItemByJobItemIDDataSet, ByVal longJobItemID As Int64) As Integer Implements IvwJobItemByJobItemIDDataAdapter.Fill

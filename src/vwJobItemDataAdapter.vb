@@ -120,10 +120,10 @@ Public Class vwJobItemDataAdapter
     Private Sub SetFillParameters(ByVal strJobNo As String, ByVal blnComplete As Boolean, ByVal blnInactive As Boolean)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strJobNo
-            fillDataParameters(1).Value = blnComplete
-            fillDataParameters(2).Value = blnInactive
         End If
+        fillDataParameters(0).Value = strJobNo
+        fillDataParameters(1).Value = blnComplete
+        fillDataParameters(2).Value = blnInactive
     End Sub
 
     ''' <summary>

@@ -178,12 +178,11 @@ Public Class vwLocationBySiteIDDataAdapter
 	
 	' Set up the parameters for the PageFill method
 	Private Sub SetFillParameters(longSiteID as Long)
-		' The site ID is stored only when the cache is empty. Once the array exists, later calls
-		' leave its Value unchanged.
+		' The cache is created when empty, and every call stores the site ID in it.
 		If fillDataParameters is Nothing then
 			GetFillParameters
-			fillDataParameters(0).Value = longSiteID
 		End If
+		fillDataParameters(0).Value = longSiteID
 	End Sub
 	
 	' Fill the dataset

@@ -161,8 +161,8 @@ End Function
     Private Sub SetFillParameters(ByVal strLocationName As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strLocationName
         End If
+        fillDataParameters(0).Value = strLocationName
     End Sub
 
     Public Overridable Function Fill(ByVal dataSet As vwLocationDataSet, ByVal strLocationName As String) As Integer Implements IvwLocationDataAdapter.Fill

@@ -196,14 +196,14 @@ Public Class vwLotByLotNameDataAdapter
   End Function
 
   ''' <summary>
-  ''' The value is stored only when the array did not exist yet; later calls leave it unchanged.
+  ''' The array is created when it does not exist yet, and every call stores the value.
   ''' The fill queries take the lot name from AV8strLotN, not from this array.
   ''' </summary>
   Private Sub SetFillParameters(ByVal strLotName As System.String)
     If (fillDataParameters Is Nothing) Then
       GetFillParameters()
-      fillDataParameters(0).Value = strLotName
     End If
+    fillDataParameters(0).Value = strLotName
   End Sub
 
   ''' <summary>

@@ -205,8 +205,8 @@ Public Class vwMobileAssetDataAdapter
     Private Overloads Sub SetFillParameters(ByVal strAssetNo as String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-             fillDataParameters(0).Value = strAssetNo
         End If
+        fillDataParameters(0).Value = strAssetNo
     End Sub
 
 

@@ -138,8 +138,8 @@ Public Class vwPalletByPalletNameDataAdapter
     Private Sub SetFillParameters(ByVal strPalletName As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strPalletName
         End If
+        fillDataParameters(0).Value = strPalletName
     End Sub
 
     ''' <summary>

@@ -138,8 +138,8 @@ Public Class vwPostcodeByNumberDataAdapter
     Private Sub SetFillParameters(ByVal strNumber As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strNumber
         End If
+        fillDataParameters(0).Value = strNumber
     End Sub
 
     ''' <summary>

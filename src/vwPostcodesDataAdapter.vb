@@ -114,8 +114,8 @@ Public Class vwPostcodesDataAdapter
     Private Sub SetFillParameters(ByVal strPostcodeNumber As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strPostcodeNumber
         End If
+        fillDataParameters(0).Value = strPostcodeNumber
     End Sub
 
     ''' <summary>

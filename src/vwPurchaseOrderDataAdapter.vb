@@ -233,10 +233,9 @@ End Property
    Private Sub SetFillParameters(ByVal strPurchaseOrderNo As String, ByVal blnIsClosed As Boolean)
        If (fillDataParameters Is Nothing) Then
            GetFillParameters()
-
-	 fillDataParameters(0).Value = strPurchaseOrderNo
-	 fillDataParameters(1).Value = blnIsClosed
        End If
+       fillDataParameters(0).Value = strPurchaseOrderNo
+       fillDataParameters(1).Value = blnIsClosed
    End Sub 'SetFillParameters
 
 

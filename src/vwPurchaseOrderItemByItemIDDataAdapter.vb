@@ -256,8 +256,8 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
     Private Sub SetFillParameters(ByVal longItemID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longItemID
         End If
+        fillDataParameters(0).Value = longItemID
     End Sub
 
     '''<summary>

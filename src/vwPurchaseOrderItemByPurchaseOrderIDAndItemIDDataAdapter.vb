@@ -148,9 +148,9 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
     Private Sub SetFillParameters(ByVal longPurchaseOrderID As Long, ByVal longItemID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longPurchaseOrderID
-            fillDataParameters(1).Value = longItemID
         End If
+        fillDataParameters(0).Value = longPurchaseOrderID
+        fillDataParameters(1).Value = longItemID
     End Sub
 
     ''' <summary>

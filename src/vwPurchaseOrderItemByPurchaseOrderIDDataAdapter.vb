@@ -150,8 +150,8 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDDataAdapter
     Private Sub SetFillParameters(ByVal longPurchaseOrderID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longPurchaseOrderID
         End If
+        fillDataParameters(0).Value = longPurchaseOrderID
     End Sub
 
     ''' <summary>

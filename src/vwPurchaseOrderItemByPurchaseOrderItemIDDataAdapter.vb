@@ -213,15 +213,15 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
     End Function
 
     ''' <summary>
-    ''' The value is written only when the array is first created here. If GetFillParameters was
-    ''' already called, the stored value is left as it was.
+    ''' The array is created here unless GetFillParameters already did, and every call writes the
+    ''' value.
     ''' </summary>
     Private Sub SetFillParameters( _
      ByVal longPurchaseOrderItemID As Long)
         If fillDataParameters Is Nothing Then
             Me.GetFillParameters()
-            fillDataParameters(0).Value = longPurchaseOrderItemID
         End If
+        fillDataParameters(0).Value = longPurchaseOrderItemID
 
     End Sub
 

@@ -181,9 +181,9 @@ Public Class vwPurchaseOrderItemDataAdapter
   Private Sub SetFillParameters(ByVal strPurchaseOrderNo As String, ByVal blnIsClosed As Boolean)
     If fillDataParameters Is Nothing Then
       GetFillParameters()
-      fillDataParameters(0).Value = strPurchaseOrderNo
-      fillDataParameters(1).Value = blnIsClosed
     End If
+    fillDataParameters(0).Value = strPurchaseOrderNo
+    fillDataParameters(1).Value = blnIsClosed
   End Sub
 
   Public Overridable Function Fill(ByVal dataSet As vwPurchaseOrderItemDataSet, ByVal strPurchaseOrderNo As String, ByVal blnIsClosed As Boolean) As Integer Implements IvwPurchaseOrderItemDataAdapter.Fill

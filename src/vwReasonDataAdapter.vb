@@ -194,8 +194,8 @@ Public Class vwReasonDataAdapter
     Private Sub SetFillParameters(ByVal strReasonDescription As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strReasonDescription
         End If
+        fillDataParameters(0).Value = strReasonDescription
     End Sub
 #End Region
 

@@ -164,9 +164,9 @@ Public Class vwReportInventoryDataAdapter
     Private Sub SetFillParameters(ByVal longSiteID As Long, ByVal longLocationID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longSiteID
-            fillDataParameters(1).Value = longLocationID
         End If
+        fillDataParameters(0).Value = longSiteID
+        fillDataParameters(1).Value = longLocationID
     End Sub
 
     ''' <summary>

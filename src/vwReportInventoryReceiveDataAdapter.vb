@@ -181,10 +181,10 @@ Public Class vwReportInventoryReceiveDataAdapter
     Private Sub SetFillParameters(ByVal strContact As String, ByVal dFromDate As DateTime, ByVal dToDate As DateTime)
         If Me.fillDataParameters Is Nothing Then
             GetFillParameters()
-            Me.fillDataParameters(0).Value = strContact
-            Me.fillDataParameters(1).Value = dFromDate
-            Me.fillDataParameters(2).Value = dToDate
         End If
+        Me.fillDataParameters(0).Value = strContact
+        Me.fillDataParameters(1).Value = dFromDate
+        Me.fillDataParameters(2).Value = dToDate
     End Sub
 #End Region
 

@@ -342,9 +342,8 @@ Public Class vwReportPurchaseOrderDataAdapter
         If (fillDataParameters Is Nothing) Then
 
             GetFillParameters()
-            fillDataParameters(0).Value() = longPurchaseOrderID
-
         End If
+        fillDataParameters(0).Value() = longPurchaseOrderID
 
     End Sub
 

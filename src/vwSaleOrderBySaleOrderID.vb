@@ -175,8 +175,8 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
     Private Sub SetFillParameters(ByVal longSaleOrderID As Long)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longSaleOrderID
         End If
+        fillDataParameters(0).Value = longSaleOrderID
     End Sub
     
     

@@ -189,11 +189,9 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 	Private Sub SetFillParameters(ByVal strSaleOrderNo As String)
 		If (fillDataParameters Is Nothing) Then
 			GetFillParameters()
-			' set the value here
-			fillDataParameters(0).Value = strSaleOrderNo
-		Else
-			' do nothing
 		End If
+		' set the value here
+		fillDataParameters(0).Value = strSaleOrderNo
 	End Sub
 
 	''' <summary>

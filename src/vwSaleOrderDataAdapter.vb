@@ -205,9 +205,9 @@ Public Class vwSaleOrderDataAdapter
     Private Sub SetFillParameters(ByVal blnInactive as Boolean, ByVal strSaleOrderNo as String)
         if fillDataParameters is Nothing then
             GetFillParameters
-            fillDataParameters(0).Value = blnInactive
-            fillDataParameters(1).Value = strSaleOrderNo
         end if
+        fillDataParameters(0).Value = blnInactive
+        fillDataParameters(1).Value = strSaleOrderNo
     End Sub
 
     ' Define the Select Statement 

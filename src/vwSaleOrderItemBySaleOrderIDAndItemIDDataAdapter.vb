@@ -355,13 +355,12 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
 
 #Region "FillCommon methods"
   Private Sub SetFillParameters(ByVal longSaleOrderID As Int64, ByVal longItemID As Int64)
-    ' Values are written only when the array is first created. Later calls keep the earlier
-    ' values, and the parameterless Fill and FillPage read those.
+    ' Values are written on every call, and the parameterless Fill and FillPage read those.
     If fillDataParameters Is Nothing Then
       GetFillParameters()
-      fillDataParameters(0).Value = longSaleOrderID
-      fillDataParameters(1).Value = longItemID
     End If
+    fillDataParameters(0).Value = longSaleOrderID
+    fillDataParameters(1).Value = longItemID
   End Sub
   Public Overloads Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
     'iSaleOrderItem

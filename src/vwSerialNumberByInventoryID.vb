@@ -265,10 +265,9 @@ Private sCleanupOrder As String
     Private Sub SetFillParameters(ByVal longInventoryID As Int64, ByVal strSerialNumber As String)
         If Me.fillDataParameters Is Nothing Then
             Me.GetFillParameters()
-            Me.fillDataParameters(0).Value = longInventoryID
-            Me.fillDataParameters(1).Value = strSerialNumber
-
         End If
+        Me.fillDataParameters(0).Value = longInventoryID
+        Me.fillDataParameters(1).Value = strSerialNumber
     End Sub
 
 	

@@ -209,13 +209,8 @@ Public Class vwSiteDataAdapter
     Private Sub SetFillParameters(ByVal strSiteName As String)
         Dim objFillParameters() As IDataParameter
 
-        If (fillDataParameters Is Nothing) Then
-            objFillParameters = GetFillParameters()
-
-
-            objFillParameters(0).Value = strSiteName
-
-        End If
+        objFillParameters = GetFillParameters()
+        objFillParameters(0).Value = strSiteName
 
     End Sub
 

@@ -295,12 +295,11 @@ System.Data.DataTable() Implements IDataAdapter.FillSchema
     ''' Used to set the fill parameters
     ''' </summary>
            private sub SetFillParameters(ByVal strName as String)
-        ' The name is stored only when the parameters are first created. Later calls leave the
-        ' stored value as it is, while the queries get strName directly.
+        ' The name is stored on every call, while the queries get strName directly.
         If fillDataParameters Is Nothing Then
             GetFillParameters
-            fillDataParameters(0).Value = strName
         End If
+        fillDataParameters(0).Value = strName
     End Sub
 
 

@@ -114,8 +114,8 @@ Public Class vwStatusDataAdapter
     Private Sub SetFillParameters(ByVal strStatus As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strStatus
         End If
+        fillDataParameters(0).Value = strStatus
     End Sub
 
     ''' <summary>

@@ -138,8 +138,8 @@ Public Class vwSuburbByNameDataAdapter
     Private Sub SetFillParameters(ByVal strName As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strName
         End If
+        fillDataParameters(0).Value = strName
     End Sub
 
     ''' <summary>

@@ -114,8 +114,8 @@ Public Class vwSuburbsDataAdapter
     Private Sub SetFillParameters(ByVal strSuburb As String)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strSuburb
         End If
+        fillDataParameters(0).Value = strSuburb
     End Sub
 
     ''' <summary>

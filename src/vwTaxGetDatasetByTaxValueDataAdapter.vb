@@ -138,8 +138,8 @@ Public Class vwTaxGetDatasetByTaxValueDataAdapter
     Private Sub SetFillParameters(ByVal dblValue As Decimal)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = dblValue
         End If
+        fillDataParameters(0).Value = dblValue
     End Sub
 
     ''' <summary>

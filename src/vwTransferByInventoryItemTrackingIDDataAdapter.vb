@@ -194,8 +194,8 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
 
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = longInventoryItemTrackingID
         End If
+        fillDataParameters(0).Value = longInventoryItemTrackingID
 
     End Sub
 

@@ -174,8 +174,8 @@ Public Class vwUserByContactIDDataAdapter
     Private Sub SetFillParameters(ByVal longContactID As Int64)
         If (fillDataParameters Is Nothing) Then
             GetFillParameters()
-            fillDataParameters(0).Value = longContactID
         End If
+        fillDataParameters(0).Value = longContactID
     End Sub
 
 #End Region

@@ -148,8 +148,8 @@ Public Class vwUserByUserIDDataAdapter
    Private Sub SetFillParameters(ByVal longUserID As Int64)
       If fillDataParameters Is Nothing Then
          GetFillParameters()
-         fillDataParameters(0).Value = longUserID
       End If
+      fillDataParameters(0).Value = longUserID
    End Sub
 
    'Fill 

@@ -120,10 +120,10 @@ Public Class vwUsersDataAdapter
     Private Sub SetFillParameters(ByVal strName As String, ByVal strDescription As String, ByVal blnIsActive As Boolean)
         If fillDataParameters Is Nothing Then
             GetFillParameters()
-            fillDataParameters(0).Value = strName
-            fillDataParameters(1).Value = strDescription
-            fillDataParameters(2).Value = blnIsActive
         End If
+        fillDataParameters(0).Value = strName
+        fillDataParameters(1).Value = strDescription
+        fillDataParameters(2).Value = blnIsActive
     End Sub
 
     ''' <summary>

@@ -189,8 +189,8 @@ Public Class vwiLocationDataAdapter
 	Private Sub SetFillParameters(ByVal striLocationDescription As System.String)
 		If fillDataParameters Is Nothing Then
 			GetFillParameters()
-			fillDataParameters(0).Value = striLocationDescription
 		End If
+		fillDataParameters(0).Value = striLocationDescription
 	End Sub
 
 #End Region
