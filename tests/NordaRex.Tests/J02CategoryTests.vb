@@ -113,4 +113,18 @@ Public Class J02CategoryTests
         reader.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub AViewFillsAPlainDataSetAndRefillsTheLastNameGiven()
+        SaveCategories("Tools", "Parts", "Tools")
+        Dim plain As New DataSet
+        Assert.Equal(3, Factory.GetvwCategoryDataAdapter().Fill(plain))
+        Assert.Equal({"Tools", "Parts", "Tools"}, Names(plain.Tables("iCategory")))
+        Dim byName = Factory.GetvwCategoryByNameDataAdapter()
+        byName.Fill(New vwCategoryByNameDataSet, "Tools")
+        byName.Fill(New vwCategoryByNameDataSet, "Parts")
+        Dim again As New vwCategoryByNameDataSet
+        byName.Fill(again)
+        Assert.Equal({2L}, again.iCategory.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("CategoryID"))))
+    End Sub
+
 End Class
