@@ -296,4 +296,16 @@ Public Class J07TrackingTests
         Assert.Throws(Of ArgumentException)(Sub() Factory.GetiItemTrackingDataAdapter().Update(Nothing))
     End Sub
 
+    <Fact>
+    Public Sub AFilteredViewCountsOnlyTheRowsItFills()
+        SaveDependencies()
+        Dim tracking As New iInventoryItemTrackingDataSet
+        NewTracking(tracking, "SN-001", "2024-01", 1, pallet1, lot1)
+        NewTracking(tracking, "SN-002", "2024-02", 1, pallet2, lot2)
+        Factory.GetiInventoryItemTrackingDataAdapter().Update(tracking)
+        Dim byInv = Factory.GetvwInventoryItemTrackingByInventoryIDDataAdapter()
+        byInv.Filter = "TM1.[SerialNumber] = 'SN-002'"
+        Assert.Equal(1, byInv.GetRecordCount(inventoryID))
+    End Sub
+
 End Class
