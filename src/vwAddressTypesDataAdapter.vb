@@ -172,7 +172,7 @@ Public Class vwAddressTypesDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strAddressType As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xAddressTypes] WHERE ([AddressTypeName] like '%' + @strAddressType + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xAddressTypes] TM1 WHERE " + filterString + "  ([AddressTypeName] like '%' + @strAddressType + '%')  "
         cmxAddressTypesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxAddressTypesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxAddressTypesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strAddressType", DbType.String, 50))

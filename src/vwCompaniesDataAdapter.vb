@@ -196,7 +196,7 @@ Public Class vwCompaniesDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strCode As String, ByVal strName As String, ByVal strCompanyType As String, ByVal blnIsActive As Boolean, ByVal blnShow As Boolean) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM ([xCompanies] T1 INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = T1.[CompanyTypeID]) WHERE (T1.[CompanyCode] like '%' + @strCode + '%') AND (T1.[CompanyName] like '%' + @strName + '%') AND (T2.[CompanyTypeName] like '%' + @strCompanyType + '%') AND (T1.[CompanyIsActive] = @blnIsActive) AND (T1.[CompanyShow] = @blnShow)  "
+        scmdbuf = "SELECT COUNT(*) FROM ([xCompanies] TM1 INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = TM1.[CompanyTypeID]) WHERE " + filterString + "  (TM1.[CompanyCode] like '%' + @strCode + '%') AND (TM1.[CompanyName] like '%' + @strName + '%') AND (T2.[CompanyTypeName] like '%' + @strCompanyType + '%') AND (TM1.[CompanyIsActive] = @blnIsActive) AND (TM1.[CompanyShow] = @blnShow)  "
         cmxCompaniesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxCompaniesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxCompaniesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCode", DbType.String, 50))

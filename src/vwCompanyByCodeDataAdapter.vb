@@ -172,7 +172,7 @@ Public Class vwCompanyByCodeDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strCode As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xCompanies] WHERE ([CompanyCode] = @strCode)  "
+        scmdbuf = "SELECT COUNT(*) FROM [xCompanies] TM1 WHERE " + filterString + "  ([CompanyCode] = @strCode)  "
         cmxCompaniesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxCompaniesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxCompaniesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCode", DbType.String, 50))

@@ -257,7 +257,7 @@ Public Class vwCompanyByCompanyNameDataAdapter
     End Function  'End FillPage
 
     ''' <summary>
-    ''' The count uses only the fixed active-and-name conditions. Filter is not applied.
+    ''' The count uses Filter and the fixed active-and-name conditions.
     ''' </summary>
     Overridable Overloads Function GetRecordCount( _
                ByVal strCompanyName As String _
@@ -274,9 +274,8 @@ Public Class vwCompanyByCompanyNameDataAdapter
                ByVal strCompanyName As String _
                                ) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        ' This query has no TM1 alias, so its conditions name the columns directly.
-        Dim sMainFilter As String = " WHERE ([CompanyIsActive] = 1) AND ([CompanyName] = @strCompanyName)"
-        scmdbuf = "SELECT COUNT(*) FROM [xCompanies]" & sMainFilter & "  "
+        Dim sMainFilter As String = " WHERE " & filterString & "  ([CompanyIsActive] = 1) AND ([CompanyName] = @strCompanyName)"
+        scmdbuf = "SELECT COUNT(*) FROM [xCompanies] TM1" & sMainFilter & "  "
         cmxCompaniesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If (cmxCompaniesSelect1.IDbCommand.Parameters.Count = 0) Then
             cmxCompaniesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCompanyName", DbType.String, 50))

@@ -178,7 +178,7 @@ Public Class vwCompanyInfoContactsDataAdapter
 
     Private Function GetInternalRecordCount(ByVal intCompanyID As Integer, ByVal blnActive As Boolean) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xContacts] WHERE ([CompanyID] = @intCompanyID) AND ([ContactIsActive] = @blnActive)  "
+        scmdbuf = "SELECT COUNT(*) FROM [xContacts] TM1 WHERE " + filterString + "  ([CompanyID] = @intCompanyID) AND ([ContactIsActive] = @blnActive)  "
         cmxContactsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxContactsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxContactsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@intCompanyID", DbType.Int32))

@@ -172,7 +172,7 @@ Public Class vwCompanyTypeByNameDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xCompanyTypes] WHERE ([CompanyTypeName] = @strName)  "
+        scmdbuf = "SELECT COUNT(*) FROM [xCompanyTypes] TM1 WHERE " + filterString + "  ([CompanyTypeName] = @strName)  "
         cmxCompanyTypesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxCompanyTypesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxCompanyTypesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strName", DbType.String, 50))

@@ -234,7 +234,7 @@ Public Class vwCompanyTypesDataAdapter
 			
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 			sFromClause = ""
-			scmdbuf = "SELECT COUNT(*) FROM [xCompanyTypes]" & sFromClause & "  " 
+			scmdbuf = "SELECT COUNT(*) FROM [xCompanyTypes] TM1" & filterString & sFromClause & "  " 
 			cmxCompanyTypesSelect1 = connDefault.GetCommand(scmdbuf, False)
 			cmxCompanyTypesSelect1.ErrorMask = cmxCompanyTypesSelect1.ErrorMask Or ErrorMask.RecordNotFound
 			xCompanyTypesSelect1 = cmxCompanyTypesSelect1.FetchData

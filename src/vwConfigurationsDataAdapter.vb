@@ -184,7 +184,7 @@ Public Class vwConfigurationsDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strKey As String, ByVal strValue As String, ByVal strPC As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xConfigurations] WHERE ([ConfigurationKey] like '%' + @strKey + '%') AND ([ConfigurationValue] like '%' + @strValue + '%') AND ([ConfigurationPC] like '%' + @strPC + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xConfigurations] TM1 WHERE " + filterString + "  ([ConfigurationKey] like '%' + @strKey + '%') AND ([ConfigurationValue] like '%' + @strValue + '%') AND ([ConfigurationPC] like '%' + @strPC + '%')  "
         cmxConfigurationsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxConfigurationsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxConfigurationsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strKey", DbType.String, 50))

@@ -172,7 +172,7 @@ Public Class vwContactByCompanyTypeDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strCompanyType As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM (([xContacts] T1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = T1.[CompanyID]) INNER JOIN [xCompanyTypes] T3 ON T3.[CompanyTypeID] = T2.[CompanyTypeID]) WHERE (T3.[CompanyTypeName] = @strCompanyType)  "
+        scmdbuf = "SELECT COUNT(*) FROM (([xContacts] TM1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = TM1.[CompanyID]) INNER JOIN [xCompanyTypes] T3 ON T3.[CompanyTypeID] = T2.[CompanyTypeID]) WHERE " + filterString + "  (T3.[CompanyTypeName] = @strCompanyType)  "
         cmxContactsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxContactsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxContactsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCompanyType", DbType.String, 50))

@@ -172,7 +172,7 @@ Public Class vwContactByContactIDDataAdapter
 
     Private Function GetInternalRecordCount(ByVal longContactID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xContacts] WHERE ([ContactID] = @longContactID)  "
+        scmdbuf = "SELECT COUNT(*) FROM [xContacts] TM1 WHERE " + filterString + "  ([ContactID] = @longContactID)  "
         cmxContactsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxContactsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxContactsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longContactID", DbType.Int64))

@@ -184,7 +184,7 @@ Public Class vwContactsByCompanyIDDataAdapter
 
     Private Function GetInternalRecordCount(ByVal lngCompID As Long, ByVal strFirstName As String, ByVal strLastName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xContacts] WHERE ([CompanyID] = @lngCompID) AND ([ContactFirstName] like '%' + @strFirstName + '%') AND ([ContactLastName] like '%' + @strLastName + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xContacts] TM1 WHERE " + filterString + "  ([CompanyID] = @lngCompID) AND ([ContactFirstName] like '%' + @strFirstName + '%') AND ([ContactLastName] like '%' + @strLastName + '%')  "
         cmxContactsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxContactsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxContactsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@lngCompID", DbType.Int64))

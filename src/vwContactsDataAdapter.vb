@@ -190,7 +190,7 @@ Public Class vwContactsDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strCode As String, ByVal strFirstName As String, ByVal strLastName As String, ByVal intCompanyID As Integer) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xContacts] WHERE ([ContactCode] like '%' + @strCode + '%') AND ([ContactFirstName] like '%' + @strFirstName + '%') AND ([ContactLastName] like '%' + @strLastName + '%') AND ([CompanyID] = @intCompanyID)  "
+        scmdbuf = "SELECT COUNT(*) FROM [xContacts] TM1 WHERE " + filterString + "  ([ContactCode] like '%' + @strCode + '%') AND ([ContactFirstName] like '%' + @strFirstName + '%') AND ([ContactLastName] like '%' + @strLastName + '%') AND ([CompanyID] = @intCompanyID)  "
         cmxContactsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxContactsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxContactsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCode", DbType.String, 50))

@@ -178,7 +178,7 @@ Public Class vwCountriesDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strCode As String, ByVal strName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xCountries] WHERE ([CountryCode] like '%' + @strCode + '%') AND ([CountryName] like '%' + @strName + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xCountries] TM1 WHERE " + filterString + "  ([CountryCode] like '%' + @strCode + '%') AND ([CountryName] like '%' + @strName + '%')  "
         cmxCountriesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxCountriesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxCountriesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strCode", DbType.String, 50))

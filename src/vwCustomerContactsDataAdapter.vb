@@ -190,7 +190,7 @@ Public Class vwCustomerContactsDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strFirstName As String, ByVal strLastName As String, ByVal strCompanyName As String, ByVal strCompanyType As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM (([xContacts] T1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = T1.[CompanyID]) INNER JOIN [xCompanyTypes] T3 ON T3.[CompanyTypeID] = T2.[CompanyTypeID]) WHERE (T1.[ContactFirstName] like '%' + @strFirstName + '%') AND (T1.[ContactLastName] like '%' + @strLastName + '%') AND (T2.[CompanyName] like '%' + @strCompanyName + '%') AND (T3.[CompanyTypeName] like '%' + @strCompanyType + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM (([xContacts] TM1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = TM1.[CompanyID]) INNER JOIN [xCompanyTypes] T3 ON T3.[CompanyTypeID] = T2.[CompanyTypeID]) WHERE " + filterString + "  (TM1.[ContactFirstName] like '%' + @strFirstName + '%') AND (TM1.[ContactLastName] like '%' + @strLastName + '%') AND (T2.[CompanyName] like '%' + @strCompanyName + '%') AND (T3.[CompanyTypeName] like '%' + @strCompanyType + '%')  "
         cmxContactsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxContactsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxContactsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strFirstName", DbType.String, 50))

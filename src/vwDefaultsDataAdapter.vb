@@ -172,7 +172,7 @@ Public Class vwDefaultsDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strKey As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xDefaults] WHERE ([DefaultKey] like '%' + @strKey + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xDefaults] TM1 WHERE " + filterString + "  ([DefaultKey] like '%' + @strKey + '%')  "
         cmxDefaultsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxDefaultsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxDefaultsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strKey", DbType.String, 50))

@@ -238,7 +238,7 @@ Public Class vwDepartmentDataAdapter
 			
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 			sFromClause = ""
-			scmdbuf = "SELECT COUNT(*) FROM [xDepartment]" & sFromClause & "  " 
+			scmdbuf = "SELECT COUNT(*) FROM [xDepartment] TM1" & filterString & sFromClause & "  " 
 			cmxDepartmentSelect1 = connDefault.GetCommand(scmdbuf, False)
 			cmxDepartmentSelect1.ErrorMask = cmxDepartmentSelect1.ErrorMask Or ErrorMask.RecordNotFound
 			xDepartmentSelect1 = cmxDepartmentSelect1.FetchData

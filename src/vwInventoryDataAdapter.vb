@@ -184,7 +184,7 @@ Public Class vwInventoryDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strItemNo As String, ByVal longSiteID As Long, ByVal longLocationID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM ((([iInventory] T1 INNER JOIN [iLocation] T2 ON T2.[LocationID] = T1.[LocationID]) INNER JOIN [iSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [iItem] T4 ON T4.[ItemID] = T1.[ItemID]) WHERE (T4.[ItemNo] like '%' + @strItemNo + '%') AND (T2.[SiteID] = @longSiteID) AND (T1.[LocationID] = @longLocationID)  "
+        scmdbuf = "SELECT COUNT(*) FROM ((([iInventory] TM1 INNER JOIN [iLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [iSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [iItem] T4 ON T4.[ItemID] = TM1.[ItemID]) WHERE " + filterString + "  (T4.[ItemNo] like '%' + @strItemNo + '%') AND (T2.[SiteID] = @longSiteID) AND (TM1.[LocationID] = @longLocationID)  "
         cmiInventorySelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiInventorySelect1.IDbCommand.Parameters.Count = 0 Then
             cmiInventorySelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strItemNo", DbType.String, 50))

@@ -233,16 +233,15 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
     End Function
 
     ''' <summary>
-    ''' The count applies only the inventory ID and serial number conditions. The Filter string is
-    ''' not part of this query, so the count can differ from the rows a filtered Fill loads.
+    ''' The count applies the Filter string and the inventory ID and serial number conditions.
     ''' </summary>
     Private Function GetInternalRecordCount(ByVal longInventoryID As Long, ByVal strSerialNumber As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         Dim strWhere As String
-        strWhere = " WHERE ([InventoryID] = @longInventoryID) AND ([SerialNumber] = @strSerialNumber)"
+        strWhere = " WHERE " & filterString & "  ([InventoryID] = @longInventoryID) AND ([SerialNumber] = @strSerialNumber)"
 
-        scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking]" & strWhere & "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking] TM1" & strWhere & "  "
 
         cmiInventoryItemTrackingSelect1 = connDefault.GetCommand(scmdbuf, False)
 

@@ -184,7 +184,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter
 
     Private Function GetInternalRecordCount(ByVal longInventoryID As Long, ByVal strSerialNumber As String, ByVal longPalletID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking] WHERE ([InventoryID] = @longInventoryID) AND ([SerialNumber] = @strSerialNumber) AND ([PalletID] = @longPalletID)  "
+        scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking] TM1 WHERE " + filterString + "  ([InventoryID] = @longInventoryID) AND ([SerialNumber] = @strSerialNumber) AND ([PalletID] = @longPalletID)  "
         cmiInventoryItemTrackingSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiInventoryItemTrackingSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiInventoryItemTrackingSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longInventoryID", DbType.Int64))

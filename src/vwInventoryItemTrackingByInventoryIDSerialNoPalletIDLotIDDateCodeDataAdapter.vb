@@ -196,7 +196,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDa
 
     Private Function GetInternalRecordCount(ByVal longInventoryID As Long, ByVal strSerialNumber As String, ByVal longPalletID As Long, ByVal longLotID As Long, ByVal strDateCode As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking] WHERE ([InventoryID] = @longInventoryID) AND ([SerialNumber] = @strSerialNumber) AND ([PalletID] = @longPalletID) AND ([LotID] = @longLotID) AND ([DateCode] = @strDateCode)  "
+        scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking] TM1 WHERE " + filterString + "  ([InventoryID] = @longInventoryID) AND ([SerialNumber] = @strSerialNumber) AND ([PalletID] = @longPalletID) AND ([LotID] = @longLotID) AND ([DateCode] = @strDateCode)  "
         cmiInventoryItemTrackingSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiInventoryItemTrackingSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiInventoryItemTrackingSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longInventoryID", DbType.Int64))

@@ -321,7 +321,7 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
    End Function
    
    ''' <summary>
-   ''' The count uses only the key. Filter, Order and paging have no effect on it.
+   ''' The count uses Filter and the key. Order and paging have no effect on it.
    ''' </summary>
    Public Overridable Function GetRecordCount(longInventoryItemTrackingID As Int64) As Integer Implements IvwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter.GetRecordCount
       Dim result As Integer
@@ -337,8 +337,8 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
    Private Function GetInternalRecordCount(longInventoryItemTrackingID As Int64) As Integer
       connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-      scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking]" +  _
-                     " WHERE [InventoryItemTrackingID] = @longInventoryItemTrackingID" + _
+      scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking] TM1" +  _
+                     " WHERE " + filterString + "  [InventoryItemTrackingID] = @longInventoryItemTrackingID" + _
                         "  "
 
       cmiInventoryItemTrackingSelect1 = connDefault.GetCommand( scmdbuf, False)

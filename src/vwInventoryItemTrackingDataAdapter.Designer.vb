@@ -408,10 +408,10 @@ Public Class vwInventoryItemTrackingDataAdapter
 
 
         Dim sWhere As String = " WHERE " &
-                              "(T6.[ItemNo] like '%' + @strItemNo + '%') AND (T1.[SerialNumber] like '%' + @strSerialNumber + '%') AND (T3.[PalletDescription] like '%' + @strPallet + '%') AND (T2.[LotDescription] like '%' + @strLot + '%') AND (T1.[DateCode] like '%' + @strDateCode + '%') AND (T1.[Quantity] > 0 or T1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)"
+                              filterString & "  (T6.[ItemNo] like '%' + @strItemNo + '%') AND (TM1.[SerialNumber] like '%' + @strSerialNumber + '%') AND (T3.[PalletDescription] like '%' + @strPallet + '%') AND (T2.[LotDescription] like '%' + @strLot + '%') AND (TM1.[DateCode] like '%' + @strDateCode + '%') AND (TM1.[Quantity] > 0 or TM1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)"
 
 
-        scmdbuf = "SELECT COUNT(*) FROM ((((([iInventoryItemTracking] T1 LEFT JOIN [iLot] T2 ON T2.[LotID] = T1.[LotID]) LEFT JOIN [iPallet] T3 ON T3.[PalletID] = T1.[PalletID]) INNER JOIN [iInventory] T4 ON T4.[InventoryID] = T1.[InventoryID]) INNER JOIN [iLocation] T5 ON T5.[LocationID] = T4.[LocationID]) INNER JOIN [iItem] T6 ON T6.[ItemID] = T4.[ItemID])" & sWhere & "  "
+        scmdbuf = "SELECT COUNT(*) FROM ((((([iInventoryItemTracking] TM1 LEFT JOIN [iLot] T2 ON T2.[LotID] = TM1.[LotID]) LEFT JOIN [iPallet] T3 ON T3.[PalletID] = TM1.[PalletID]) INNER JOIN [iInventory] T4 ON T4.[InventoryID] = TM1.[InventoryID]) INNER JOIN [iLocation] T5 ON T5.[LocationID] = T4.[LocationID]) INNER JOIN [iItem] T6 ON T6.[ItemID] = T4.[ItemID])" & sWhere & "  "
         cmiInventoryItemTrackingSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiInventoryItemTrackingSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiInventoryItemTrackingSelect1.IDbCommand.Parameters.Add(DsDefault.GetDbParameter("@strItemNo", DbType.String, 50))

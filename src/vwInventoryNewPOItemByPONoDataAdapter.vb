@@ -172,7 +172,7 @@ Public Class vwInventoryNewPOItemByPONoDataAdapter
 
     Private Function GetInternalRecordCount(ByVal pONo As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [iInventoryNewPOItem] WHERE ([NewPONo] = @pONo)  "
+        scmdbuf = "SELECT COUNT(*) FROM [iInventoryNewPOItem] TM1 WHERE " + filterString + "  ([NewPONo] = @pONo)  "
         cmiInventoryNewPOItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiInventoryNewPOItemSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiInventoryNewPOItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@pONo", DbType.String, 50))

@@ -172,7 +172,7 @@ Public Class vwItemByItemIDDataAdapter
 
     Private Function GetInternalRecordCount(ByVal longItemID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [iItem] WHERE ([ItemID] = @longItemID)  "
+        scmdbuf = "SELECT COUNT(*) FROM [iItem] TM1 WHERE " + filterString + "  ([ItemID] = @longItemID)  "
         cmiItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiItemSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longItemID", DbType.Int64))

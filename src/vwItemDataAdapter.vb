@@ -208,7 +208,7 @@ Public Class vwItemDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strItemNo As String, ByVal strCategory As String, ByVal strType As String, ByVal strAltNo As String, ByVal strDescription As String, ByVal strCategoryNo As String, ByVal blnInactive As Boolean) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM ([iItem] T1 INNER JOIN [iCategory] T2 ON T2.[CategoryID] = T1.[CategoryID]) WHERE (T1.[ItemNo] like '%' + @strItemNo + '%') AND (T2.[CategoryDescription] like '%' + @strCategory + '%') AND (T1.[ItemType] like '%' + @strType + '%') AND (T1.[ItemAltNo] like '%' + @strAltNo + '%') AND (T1.[ItemDescription] like '%' + @strDescription + '%') AND (T1.[ItemCategoryNo] like '%' + @strCategoryNo + '%') AND (T1.[ItemIsInactive] = @blnInactive)  "
+        scmdbuf = "SELECT COUNT(*) FROM ([iItem] TM1 INNER JOIN [iCategory] T2 ON T2.[CategoryID] = TM1.[CategoryID]) WHERE " + filterString + "  (TM1.[ItemNo] like '%' + @strItemNo + '%') AND (T2.[CategoryDescription] like '%' + @strCategory + '%') AND (TM1.[ItemType] like '%' + @strType + '%') AND (TM1.[ItemAltNo] like '%' + @strAltNo + '%') AND (TM1.[ItemDescription] like '%' + @strDescription + '%') AND (TM1.[ItemCategoryNo] like '%' + @strCategoryNo + '%') AND (TM1.[ItemIsInactive] = @blnInactive)  "
         cmiItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiItemSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strItemNo", DbType.String, 50))

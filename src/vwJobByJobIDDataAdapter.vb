@@ -218,7 +218,7 @@ Public Class vwJobByJobIDDataAdapter
 
     Private Function GetInternalRecordCount(ByVal longJobID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [iJob] WHERE [JobID] = @longJobID  "
+        scmdbuf = "SELECT COUNT(*) FROM [iJob] TM1 WHERE " + filterString + "  [JobID] = @longJobID  "
         cmiJobSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiJobSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiJobSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longJobID", DbType.Int64))

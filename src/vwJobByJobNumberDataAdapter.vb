@@ -218,7 +218,7 @@ Public Class vwJobByJobNumberDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strJobNumber As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [iJob] WHERE [JobNo] = @strJobNumber  "
+        scmdbuf = "SELECT COUNT(*) FROM [iJob] TM1 WHERE " + filterString + "  [JobNo] = @strJobNumber  "
         cmiJobSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiJobSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiJobSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strJobNumber", DbType.String, 50))

@@ -323,7 +323,7 @@ Imports System.Reflection
 
 
 		''' <summary>
-		''' Counts only by job ID and quantity above zero. Filter and Order play no part in this
+		''' Counts by Filter, job ID and quantity above zero. Order plays no part in this
 		''' count.
 		''' </summary>
 		Public Overridable Function GetRecordCount(ByVal longJobID As Int64) As Integer Implements IvwJobItemByJobIDDataAdapter.GetRecordCount
@@ -339,8 +339,8 @@ Imports System.Reflection
             ' Branch on database handler not necessary, since this is a simple select (using no functions)
             connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
             Dim stringWhereString As String
-            stringWhereString = " WHERE (T1.[JobID] = @longJobID) AND (T1.[JobItemQty] > 0)"
-            scmdbuf = "SELECT COUNT(*) FROM ([iJobItem] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID])" + stringWhereString + "  "
+            stringWhereString = " WHERE " + filterString + "  (TM1.[JobID] = @longJobID) AND (TM1.[JobItemQty] > 0)"
+            scmdbuf = "SELECT COUNT(*) FROM ([iJobItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" + stringWhereString + "  "
             cmiJobItemSelect1 = connDefault.GetCommand(scmdbuf, False)
 			' The parameter is added only when the command has none, then set by position 0.
 			If cmiJobItemSelect1.IDbCommand.Parameters.Count = 0 Then cmiJobItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longJobID", DbType.Int64))
@@ -500,7 +500,7 @@ Imports System.Reflection
 
 		''' <summary>
 		''' The getter returns the text exactly as given. The converted text is placed between WHERE
-		''' and the job condition in executePrivate. The record count does not use it.
+		''' and the job condition in executePrivate and in the record count.
 		''' </summary>
 		Public Property Filter As String Implements IvwJobItemByJobIDDataAdapter.Filter
 			Get

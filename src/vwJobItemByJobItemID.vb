@@ -223,8 +223,7 @@ Public Class vwJobItemByJobItemIDDataAdapter
     End Function
 
     ''' <summary>
-    ''' The count applies only the key condition. Filter is not part of this query, so the count
-    ''' can exceed the rows a filtered Fill loads.
+    ''' The count applies Filter and the key condition.
     ''' </summary>
     Public Overridable Overloads Function GetRecordCount(ByVal longJobItemID As Int64) As Integer Implements IvwJobItemByJobItemIDDataAdapter.GetRecordCount
         Dim recordCount As Integer
@@ -240,8 +239,8 @@ Public Class vwJobItemByJobItemIDDataAdapter
     Private Overloads Function GetInternalRecordCount(ByVal longJobItemID As Int64) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         Dim dkCountFromClause As String
-        dkCountFromClause = " WHERE [JobItemID] = @longJobItemID"
-        scmdbuf = "SELECT COUNT(*) FROM [iJobItem]" & dkCountFromClause & "  "
+        dkCountFromClause = " WHERE " + filterString + "  [JobItemID] = @longJobItemID"
+        scmdbuf = "SELECT COUNT(*) FROM [iJobItem] TM1" & dkCountFromClause & "  "
         cmiJobItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         'DK_NOUPDATE_START
         If cmiJobItemSelect1.IDbCommand.Parameters.Count = 0 Then

@@ -184,7 +184,7 @@ Public Class vwJobItemDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strJobNo As String, ByVal blnComplete As Boolean, ByVal blnInactive As Boolean) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM (([iJobItem] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID]) INNER JOIN [iJob] T3 ON T3.[JobID] = T1.[JobID]) WHERE (T3.[JobNo] like '%' + @strJobNo + '%') AND (T1.[JobItemQty] > 0) AND (T3.[JobIsComplete] = @blnComplete) AND (T3.[JobIsInactive] = @blnInactive)  "
+        scmdbuf = "SELECT COUNT(*) FROM (([iJobItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iJob] T3 ON T3.[JobID] = TM1.[JobID]) WHERE " + filterString + "  (T3.[JobNo] like '%' + @strJobNo + '%') AND (TM1.[JobItemQty] > 0) AND (T3.[JobIsComplete] = @blnComplete) AND (T3.[JobIsInactive] = @blnInactive)  "
         cmiJobItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiJobItemSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiJobItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strJobNo", DbType.String, 50))

@@ -178,7 +178,7 @@ Public Class vwLicensesDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strKey As String, ByVal strValue As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xLicenses] WHERE ([LicenseKey] like '%' + @strKey + '%') AND ([LicenseValue] like '%' + @strValue + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xLicenses] TM1 WHERE " + filterString + "  ([LicenseKey] like '%' + @strKey + '%') AND ([LicenseValue] like '%' + @strValue + '%')  "
         cmxLicensesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxLicensesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxLicensesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strKey", DbType.String, 50))

@@ -215,10 +215,8 @@ Public Class vwLocationByLocationIDDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
         Dim strWhere As String
-        strWhere = " WHERE [LocationID] = @longLocationID"
-        ' The count uses only the LocationID condition. Filter is not applied here, so the count
-        ' can differ from the rows a filtered Fill loads.
-        scmdbuf = "SELECT COUNT(*) FROM [iLocation]" & strWhere & "  "
+        strWhere = " WHERE " + filterString + "  [LocationID] = @longLocationID"
+        scmdbuf = "SELECT COUNT(*) FROM [iLocation] TM1" & strWhere & "  "
         cmiLocationSelect1 = connDefault.GetCommand(scmdbuf, False)
 
         ' The parameter is added only once per command, so a reused command keeps a single

@@ -250,10 +250,8 @@ Public Class vwLocationBySiteIDDataAdapter
 	Private Function GetInternalRecordCount(longSiteID as Long) as Integer 
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-		' The count uses only the site condition and ignores Filter. With a filter set, it can
-		' exceed the number of rows Fill loads.
-		Dim sWhere as String = " WHERE [SiteID] = @longSiteID"
-		scmdbuf = "SELECT COUNT(*) FROM [iLocation]" & sWhere & "  "
+		Dim sWhere as String = " WHERE " & filterString & "  [SiteID] = @longSiteID"
+		scmdbuf = "SELECT COUNT(*) FROM [iLocation] TM1" & sWhere & "  "
 		cmiLocationSelect1 = connDefault.GetCommand(scmdbuf, False)
 
 		' If the command already carries a parameter, it is reused. Its value is set by position

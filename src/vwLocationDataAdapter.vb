@@ -222,8 +222,8 @@ End Function
     Private Function GetInternalRecordCount(ByVal strLocationName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-        Dim sCmdWhere1 As String = " WHERE [LocationName] like '%' + @strLocationName + '%'"
-        scmdbuf = "SELECT COUNT(*) FROM [iLocation]" & sCmdWhere1 & "  "
+        Dim sCmdWhere1 As String = " WHERE " & filterString & "  [LocationName] like '%' + @strLocationName + '%'"
+        scmdbuf = "SELECT COUNT(*) FROM [iLocation] TM1" & sCmdWhere1 & "  "
         cmiLocationSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiLocationSelect1.IDbCommand.Parameters.Count = 0 Then
         cmiLocationSelect1.IDbCommand.Parameters.Add (dsDefault.GetDbParameter("@strLocationName", System.Data.DbType.String, 250))

@@ -269,9 +269,8 @@ Public Class vwLotByLotNameDataAdapter
     connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
            Dim whereStringRecordCount As String
-           ' Only the lot-name condition is counted; Filter is not applied here.
-           whereStringRecordCount = " WHERE [LotDescription] = @strLotName"
-           scmdbuf = "SELECT COUNT(*) FROM [iLot]" + whereStringRecordCount + "  "
+           whereStringRecordCount = " WHERE " + filterString + "  [LotDescription] = @strLotName"
+           scmdbuf = "SELECT COUNT(*) FROM [iLot] TM1" + whereStringRecordCount + "  "
            cmiLotSelect1 = connDefault.GetCommand(scmdbuf, False)
 
             ' The parameter is added only when the command has none, so a command that already
@@ -377,7 +376,7 @@ Return m_RecordCount
     End If
 
            Dim llRecount As Integer
-           ' The recount ignores Filter. With 25 rows, startRow 20 and maxRows 10 the result is
+           ' The recount applies Filter. With 25 rows, startRow 20 and maxRows 10 the result is
            ' 5. With 15 rows it is 0, and no query runs.
            llRecount = GetInternalRecordCount(AV8strLotN)
            m_TopRowCount = IIf(llRecount >= (startRow + maxRows), maxRows, IIf(llRecount >= startRow, llRecount - startRow, 0))

@@ -234,7 +234,7 @@ Public Class vwLotDataAdapter
 			
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 			sFromClause = ""
-			scmdbuf = "SELECT COUNT(*) FROM [iLot]" & sFromClause & "  " 
+			scmdbuf = "SELECT COUNT(*) FROM [iLot] TM1" & filterString & sFromClause & "  " 
 			cmiLotSelect1 = connDefault.GetCommand(scmdbuf, False)
 			cmiLotSelect1.ErrorMask = cmiLotSelect1.ErrorMask Or ErrorMask.RecordNotFound
 			iLotSelect1 = cmiLotSelect1.FetchData

@@ -284,10 +284,10 @@ Public Class vwMobileAssetDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         ' INIT SQL FILTER AND COMMON ORDER
         Dim sWhereSep As String
-        sWhereSep = " WHERE [NewAssetNo] like '%' + @strAssetNo + '%'"
+        sWhereSep = " WHERE " + filterString + "  [NewAssetNo] like '%' + @strAssetNo + '%'"
         ' /INIT SQL FILTER AND COMMON ORDER
         ' SQL COUNT
-        scmdbuf = "SELECT COUNT(*) FROM [eaMobileNewAsset]" & sWhereSep & "  "
+        scmdbuf = "SELECT COUNT(*) FROM [eaMobileNewAsset] TM1" & sWhereSep & "  "
         cmeaMobileNewAssetSelect1 = connDefault.GetCommand(scmdbuf, False)
         ' The parameter is added only when the command has none, so a reused command does not end
         ' up with @strAssetNo twice.

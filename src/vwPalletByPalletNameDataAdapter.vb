@@ -196,7 +196,7 @@ Public Class vwPalletByPalletNameDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strPalletName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [iPallet] WHERE [PalletDescription] = @strPalletName  "
+        scmdbuf = "SELECT COUNT(*) FROM [iPallet] TM1 WHERE " + filterString + "  [PalletDescription] = @strPalletName  "
         cmiPalletSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiPalletSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiPalletSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strPalletName", DbType.String, 50))

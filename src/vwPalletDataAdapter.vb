@@ -234,7 +234,7 @@ Public Class vwPalletDataAdapter
 			
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 			sFromClause = ""
-			scmdbuf = "SELECT COUNT(*) FROM [iPallet]" & sFromClause & "  " 
+			scmdbuf = "SELECT COUNT(*) FROM [iPallet] TM1" & filterString & sFromClause & "  " 
 			cmiPalletSelect1 = connDefault.GetCommand(scmdbuf, False)
 			cmiPalletSelect1.ErrorMask = cmiPalletSelect1.ErrorMask Or ErrorMask.RecordNotFound
 			iPalletSelect1 = cmiPalletSelect1.FetchData

@@ -196,7 +196,7 @@ Public Class vwPostcodeByNumberDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strNumber As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xPostcodes] WHERE [PostcodeNumber] = @strNumber  "
+        scmdbuf = "SELECT COUNT(*) FROM [xPostcodes] TM1 WHERE " + filterString + "  [PostcodeNumber] = @strNumber  "
         cmxPostcodesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxPostcodesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxPostcodesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strNumber", DbType.String, 50))

@@ -172,7 +172,7 @@ Public Class vwPostcodesDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strPostcodeNumber As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xPostcodes] WHERE ([PostcodeNumber] like '%' + @strPostcodeNumber + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xPostcodes] TM1 WHERE " + filterString + "  ([PostcodeNumber] like '%' + @strPostcodeNumber + '%')  "
         cmxPostcodesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxPostcodesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxPostcodesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strPostcodeNumber", DbType.String, 50))

@@ -247,7 +247,7 @@ Public Class vwPreBuiltTransferDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		Dim str As String = ""
 		scmdbuf = _
-			"SELECT COUNT(*) FROM ([iPreBuiltTransfer] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID])" & str & "  "
+			"SELECT COUNT(*) FROM ([iPreBuiltTransfer] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & filterString & str & "  "
 
 		cmiPreBuiltTransferSelect1 = connDefault.GetCommand(scmdbuf, False)
         cmiPreBuiltTransferSelect1.ErrorMask = cmiPreBuiltTransferSelect1.ErrorMask Or ErrorMask.SetNullOnError

@@ -234,7 +234,7 @@ Public Class vwPrivilegesDataAdapter
 			
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 			sFromClause = ""
-			scmdbuf = "SELECT COUNT(*) FROM [xPrivileges]" & sFromClause & "  " 
+			scmdbuf = "SELECT COUNT(*) FROM [xPrivileges] TM1" & filterString & sFromClause & "  " 
 			cmxPrivilegesSelect1 = connDefault.GetCommand(scmdbuf, False)
 			cmxPrivilegesSelect1.ErrorMask = cmxPrivilegesSelect1.ErrorMask Or ErrorMask.RecordNotFound
 			xPrivilegesSelect1 = cmxPrivilegesSelect1.FetchData

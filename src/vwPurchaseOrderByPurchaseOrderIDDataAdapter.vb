@@ -301,7 +301,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
 
 
     ''' <summary>
-    ''' The count uses only the PurchaseOrderID test; Filter and Order do not apply to it.
+    ''' The count uses Filter and the PurchaseOrderID test; Order does not apply to it.
     ''' </summary>
     Public Overridable Function GetRecordCount(ByVal longPurchaseOrderID As Int64) As Integer Implements IvwPurchaseOrderByPurchaseOrderIDDataAdapter.GetRecordCount
         Dim returnValue As Integer
@@ -320,9 +320,9 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
     ''' </summary>
     Private Function GetInternalRecordCount(ByVal longPurchaseOrderID As Int64) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim sWhereString As String = " WHERE [PurchaseOrderID] = @longPurchaseOrderID"
+        Dim sWhereString As String = " WHERE " + Me.filterString + "  [PurchaseOrderID] = @longPurchaseOrderID"
 
-        scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrder]" + sWhereString + "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrder] TM1" + sWhereString + "  "
         cmiPurchaseOrderSelect1 = connDefault.GetCommand(scmdbuf, False)
         ' The parameter is added only when the command has none, so a command that already
         ' carries it is not given a second one.

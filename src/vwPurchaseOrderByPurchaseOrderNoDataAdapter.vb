@@ -256,10 +256,9 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
     Private Function GetInternalRecordCount(ByVal strPurchaseOrderNo As System.String, ByVal blnIsClosed As System.Boolean) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         Dim sWhereString As String
-        ' Only the order number and closed flag are applied here. Filter is not part of this
-        ' count.
-        sWhereString = " WHERE ([PurchaseOrderNo] = @strPurchaseOrderNo) AND ([PurchaseOrderIsClosed] = @blnIsClosed)"
-        scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrder]" + sWhereString + "  "
+        ' Filter, the order number and the closed flag are applied here.
+        sWhereString = " WHERE " + filterString + "  ([PurchaseOrderNo] = @strPurchaseOrderNo) AND ([PurchaseOrderIsClosed] = @blnIsClosed)"
+        scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrder] TM1" + sWhereString + "  "
         cmiPurchaseOrderSelect1 = connDefault.GetCommand(scmdbuf, False)
         If (cmiPurchaseOrderSelect1.IDbCommand.Parameters.Count = 0) Then
             cmiPurchaseOrderSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strPurchaseOrderNo", DbType.String, 50))

@@ -291,9 +291,9 @@ End Property
    Private Function GetInternalRecordCount(ByVal strPurchaseOrderNo As String, ByVal blnIsClosed As Boolean) As Integer
        connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-	Dim whereString as String = " WHERE ([PurchaseOrderNo] like '%' + @strPurchaseOrderNo + '%') AND ([PurchaseOrderIsClosed] = @blnIsClosed)"
+	Dim whereString as String = " WHERE " + filterString + "  ([PurchaseOrderNo] like '%' + @strPurchaseOrderNo + '%') AND ([PurchaseOrderIsClosed] = @blnIsClosed)"
 
-	scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrder]" + whereString + "  "
+	scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrder] TM1" + whereString + "  "
 	cmiPurchaseOrderSelect1 = connDefault.GetCommand(scmdbuf, false)
 	if (cmiPurchaseOrderSelect1.IDbCommand.Parameters.Count = 0) Then
 		cmiPurchaseOrderSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strPurchaseOrderNo", DbType.String, 50))

@@ -341,16 +341,15 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
     End Function
 
     ''' <summary>
-    ''' The count uses only the item condition; Filter and Order do not apply, so it can differ
-    ''' from the number of rows Fill returns when a filter is set. Initialize is not run here,
-    ''' so Transaction is only what the caller or an earlier Fill set.
+    ''' The count uses Filter and the item condition; Order does not apply. Initialize is not run
+    ''' here, so Transaction is only what the caller or an earlier Fill set.
     ''' </summary>
     Private Function GetInternalRecordCount(ByVal longItemID As Long) As Integer
         Me.connDefault = Me.dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
-        Dim sWhereString As String = " WHERE T1.[ItemID] = @longItemID"
+        Dim sWhereString As String = " WHERE " & filterString & "  TM1.[ItemID] = @longItemID"
 
-        Me.scmdbuf = "SELECT COUNT(*) FROM (([iPurchaseOrderItem] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID]) INNER JOIN [iPurchaseOrder] T3 ON T3.[PurchaseOrderID] = T1.[PurchaseOrderID])" + sWhereString + "  "
+        Me.scmdbuf = "SELECT COUNT(*) FROM (([iPurchaseOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iPurchaseOrder] T3 ON T3.[PurchaseOrderID] = TM1.[PurchaseOrderID])" + sWhereString + "  "
         Me.cmiPurchaseOrderItemSelect1 = Me.connDefault.GetCommand(Me.scmdbuf, False)
         ' The parameter is added only when the command has none, so SetParameter(0) always
         ' addresses @longItemID.

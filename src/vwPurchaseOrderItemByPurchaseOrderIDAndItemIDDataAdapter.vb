@@ -209,7 +209,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
 
     Private Function GetInternalRecordCount(ByVal longPurchaseOrderID As Long, ByVal longItemID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrderItem] WHERE ([PurchaseOrderID] = @longPurchaseOrderID) AND ([ItemID] = @longItemID)  "
+        scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrderItem] TM1 WHERE " + filterString + "  ([PurchaseOrderID] = @longPurchaseOrderID) AND ([ItemID] = @longItemID)  "
         cmiPurchaseOrderItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiPurchaseOrderItemSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiPurchaseOrderItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longPurchaseOrderID", DbType.Int64))

@@ -208,7 +208,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDDataAdapter
 
     Private Function GetInternalRecordCount(ByVal longPurchaseOrderID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM (([iPurchaseOrderItem] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID]) INNER JOIN [iPurchaseOrder] T3 ON T3.[PurchaseOrderID] = T1.[PurchaseOrderID]) WHERE T1.[PurchaseOrderID] = @longPurchaseOrderID  "
+        scmdbuf = "SELECT COUNT(*) FROM (([iPurchaseOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iPurchaseOrder] T3 ON T3.[PurchaseOrderID] = TM1.[PurchaseOrderID]) WHERE " + filterString + "  TM1.[PurchaseOrderID] = @longPurchaseOrderID  "
         cmiPurchaseOrderItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiPurchaseOrderItemSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiPurchaseOrderItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longPurchaseOrderID", DbType.Int64))

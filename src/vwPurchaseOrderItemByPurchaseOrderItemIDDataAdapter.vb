@@ -271,7 +271,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
     End Function
 
     ''' <summary>
-    ''' Counts the rows with this id only. Filter and Order are not applied to the count.
+    ''' Counts the rows with this id and Filter. Order is not applied to the count.
     ''' </summary>
     Public Overridable Overloads Function GetRecordCount( _
        ByVal longPurchaseOrderItemID As Long) As Integer Implements IvwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter.GetRecordCount
@@ -289,9 +289,9 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
     Private Function GetInternalRecordCount(ByVal longPurchaseOrderItemID As Long) As Integer
 
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim sWhereString As String = " WHERE [PurchaseOrderItemID] = @longPurchaseOrderItemID"
+        Dim sWhereString As String = " WHERE " + filterString + "  [PurchaseOrderItemID] = @longPurchaseOrderItemID"
 
-        scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrderItem]" + sWhereString + "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iPurchaseOrderItem] TM1" + sWhereString + "  "
         cmiPurchaseOrderItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiPurchaseOrderItemSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiPurchaseOrderItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longPurchaseOrderItemID", DbType.Int64))

@@ -232,11 +232,10 @@ Public Class vwPurchaseOrderItemDataAdapter
   End Function
   Private Function GetInternalRecordCount(ByVal strPurchaseOrderNo As String, ByVal blnIsClosed As Boolean) As Integer
     connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-    ' This query uses alias T1, not TM1, and takes neither Filter nor Order. The TM1 column
-    ' names in attributeNames would not resolve here.
-    Dim sCondition As String = " WHERE (T3.[PurchaseOrderNo] like '%' + @strPurchaseOrderNo + '%') AND (T1.[PurchaseOrderItemQty] > 0) AND (T3.[PurchaseOrderIsClosed] = @blnIsClosed)"
-    scmdbuf = "SELECT COUNT(*) FROM (([iPurchaseOrderItem] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID]) " & _
-"INNER JOIN [iPurchaseOrder] T3 ON T3.[PurchaseOrderID] = T1.[PurchaseOrderID])" & sCondition & "  "
+    ' This query uses alias TM1 and takes Filter but not Order.
+    Dim sCondition As String = " WHERE " & filterString & "  (T3.[PurchaseOrderNo] like '%' + @strPurchaseOrderNo + '%') AND (TM1.[PurchaseOrderItemQty] > 0) AND (T3.[PurchaseOrderIsClosed] = @blnIsClosed)"
+    scmdbuf = "SELECT COUNT(*) FROM (([iPurchaseOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) " & _
+"INNER JOIN [iPurchaseOrder] T3 ON T3.[PurchaseOrderID] = TM1.[PurchaseOrderID])" & sCondition & "  "
     cmiPurchaseOrderItemSelect1 = connDefault.GetCommand(scmdbuf, False)
     If cmiPurchaseOrderItemSelect1.IDbCommand.Parameters.Count = 0 Then
       cmiPurchaseOrderItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strPurchaseOrderNo", System.Data.DbType.[String], 50))

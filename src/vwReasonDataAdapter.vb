@@ -263,7 +263,7 @@ Public Class vwReasonDataAdapter
         'start of code inserted manually
         Try
             SetFillParameters(strReasonDescription)
-            ' The count uses the same LIKE condition as the fill, but without the Filter text.
+            ' The count uses the same LIKE condition and Filter text as the fill.
             GetRecordCount = GetInternalRecordCount(strReasonDescription)
         Finally
             Cleanup()
@@ -275,8 +275,8 @@ Public Class vwReasonDataAdapter
         Dim slctWhere As String
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         ' Substring match: the search text is wrapped in '%' on both sides.
-        slctWhere = " WHERE [ReasonDescription] like '%' + @strReasonDescription + '%'"
-        scmdbuf = "SELECT COUNT(*) FROM [eaReason]" + slctWhere + "  "
+        slctWhere = " WHERE " + filterString + "  [ReasonDescription] like '%' + @strReasonDescription + '%'"
+        scmdbuf = "SELECT COUNT(*) FROM [eaReason] TM1" + slctWhere + "  "
         cmeaReasonSelect1 = connDefault.GetCommand(scmdbuf, False)
         If (cmeaReasonSelect1.IDbCommand.Parameters.Count = 0) Then
             cmeaReasonSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strReasonDescription", DbType.AnsiString, 50))

@@ -227,7 +227,7 @@ Public Class vwReportInventoryItemsDataAdapter
 
     Private Function GetInternalRecordCount(ByVal longSiteID As Long, ByVal longLocationID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM ((((([iInventoryItemTracking] T1 LEFT JOIN [iLot] T2 ON T2.[LotID] = T1.[LotID]) LEFT JOIN [iPallet] T3 ON T3.[PalletID] = T1.[PalletID]) INNER JOIN [iInventory] T4 ON T4.[InventoryID] = T1.[InventoryID]) INNER JOIN [iLocation] T5 ON T5.[LocationID] = T4.[LocationID]) INNER JOIN [iItem] T6 ON T6.[ItemID] = T4.[ItemID]) WHERE (T1.[Quantity] > 0 or T1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)  "
+        scmdbuf = "SELECT COUNT(*) FROM ((((([iInventoryItemTracking] TM1 LEFT JOIN [iLot] T2 ON T2.[LotID] = TM1.[LotID]) LEFT JOIN [iPallet] T3 ON T3.[PalletID] = TM1.[PalletID]) INNER JOIN [iInventory] T4 ON T4.[InventoryID] = TM1.[InventoryID]) INNER JOIN [iLocation] T5 ON T5.[LocationID] = T4.[LocationID]) INNER JOIN [iItem] T6 ON T6.[ItemID] = T4.[ItemID]) WHERE " + filterString + "  (TM1.[Quantity] > 0 or TM1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)  "
         cmiInventoryItemTrackingSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiInventoryItemTrackingSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiInventoryItemTrackingSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longSiteID", DbType.Int64))

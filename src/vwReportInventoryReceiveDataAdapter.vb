@@ -302,18 +302,18 @@ Public Class vwReportInventoryReceiveDataAdapter
         Me.connDefault = Me.dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
         Dim AV14where As String
-        ' Only the contact and date conditions appear here. The Filter text is not added to this
-        ' count query. The alias here is T1, while attributeNames and the row queries use TM1, so
-        ' orderString can't be appended to this statement.
+        ' The Filter text, the contact and the date conditions appear here, with the alias TM1 of
+        ' the row queries.
         AV14where = " WHERE " +
+                    filterString + "  " +
                     "(T2.[ContactLastName] like '%' + @strContact + '%')" + " AND " +
-                    "(T1.[InventoryReceiveDate] >= @dFromDate)" + " AND " +
-                    "(T1.[InventoryReceiveDate] <= @dToDate)"
+                    "(TM1.[InventoryReceiveDate] >= @dFromDate)" + " AND " +
+                    "(TM1.[InventoryReceiveDate] <= @dToDate)"
 
         Me.scmdbuf = "SELECT COUNT(*) FROM ((((((" +
-                    "[iInventoryReceive] T1 INNER JOIN [xContacts] T2 " +
-                    "ON T2.[ContactID] = T1.[ContactID]) INNER JOIN [iInventoryItemTracking] T3 " +
-                    "ON T3.[InventoryItemTrackingID] = T1.[InventoryItemTrackingID]) INNER JOIN [iInventory] T4 " +
+                    "[iInventoryReceive] TM1 INNER JOIN [xContacts] T2 " +
+                    "ON T2.[ContactID] = TM1.[ContactID]) INNER JOIN [iInventoryItemTracking] T3 " +
+                    "ON T3.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID]) INNER JOIN [iInventory] T4 " +
                     "ON T4.[InventoryID] = T3.[InventoryID]) INNER JOIN [iItem] T5 " +
                     "ON T5.[ItemID] = T4.[ItemID]) LEFT JOIN [iPallet] T6 " +
                     "ON T6.[PalletID] = T3.[PalletID]) LEFT JOIN [iLot] T7 " +

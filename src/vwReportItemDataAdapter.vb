@@ -251,9 +251,9 @@ Public Class vwReportItemDataAdapter
 
 		Dim sWhereCC As String
 
-		sWhereCC = " WHERE (T2.[ItemNo] like '%' + @strItemNo + '%') AND (T4.[CategoryDescription] like '%' + @strCategory + '%') AND (T2.[ItemType] like '%' + @strType + '%') AND (T2.[ItemAltNo] like '%' + @strAltNo + '%') AND (T2.[ItemDescription] like '%' + @strDescription + '%') AND (T2.[ItemCategoryNo] like '%' + @strCategoryNo + '%') AND (T1.[ItemPriceEffective] = 1) AND (T2.[ItemIsInactive] = @blnInactive)"
+		sWhereCC = " WHERE " & filterString & "  (T2.[ItemNo] like '%' + @strItemNo + '%') AND (T4.[CategoryDescription] like '%' + @strCategory + '%') AND (T2.[ItemType] like '%' + @strType + '%') AND (T2.[ItemAltNo] like '%' + @strAltNo + '%') AND (T2.[ItemDescription] like '%' + @strDescription + '%') AND (T2.[ItemCategoryNo] like '%' + @strCategoryNo + '%') AND (TM1.[ItemPriceEffective] = 1) AND (T2.[ItemIsInactive] = @blnInactive)"
 
-		scmdbuf = "SELECT COUNT(*) FROM ((([iItemPrice] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID]) INNER JOIN [iTax] T3 ON T3.[TaxID] = T2.[TaxID]) INNER JOIN [iCategory] T4 ON T4.[CategoryID] = T2.[CategoryID])" & sWhereCC & "  "
+		scmdbuf = "SELECT COUNT(*) FROM ((([iItemPrice] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iTax] T3 ON T3.[TaxID] = T2.[TaxID]) INNER JOIN [iCategory] T4 ON T4.[CategoryID] = T2.[CategoryID])" & sWhereCC & "  "
 
 		cmiItemPriceSelect1 = connDefault.GetCommand(scmdbuf, False)
 

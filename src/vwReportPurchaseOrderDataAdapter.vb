@@ -425,12 +425,12 @@ Public Class vwReportPurchaseOrderDataAdapter
 
         connDefault = dsDefault.GetReadWriteConnection(Me.Transaction)
 
-        Dim whereString As String = " WHERE (T1.[PurchaseOrderID] = @longPurchaseOrderID) AND (T1.[PurchaseOrderItemQty] > 0)"
+        Dim whereString As String = " WHERE " + filterString + "  (TM1.[PurchaseOrderID] = @longPurchaseOrderID) AND (TM1.[PurchaseOrderItemQty] > 0)"
 
-        scmdbuf = "SELECT COUNT(*) FROM ((([iPurchaseOrderItem] T1 INNER JOIN [iPurchaseOrder] T2 " + _
-        "ON T2.[PurchaseOrderID] = T1.[PurchaseOrderID]) INNER JOIN [xCompanies] T3 " + _
+        scmdbuf = "SELECT COUNT(*) FROM ((([iPurchaseOrderItem] TM1 INNER JOIN [iPurchaseOrder] T2 " + _
+        "ON T2.[PurchaseOrderID] = TM1.[PurchaseOrderID]) INNER JOIN [xCompanies] T3 " + _
         "ON T3.[CompanyID] = T2.[iSupplierCompanyID]) INNER JOIN [iItem] T4 " + _
-        "ON T4.[ItemID] = T1.[ItemID])" + _
+        "ON T4.[ItemID] = TM1.[ItemID])" + _
         whereString + "  "
 
         cmiPurchaseOrderItemSelect1 = connDefault.GetCommand(scmdbuf, False)

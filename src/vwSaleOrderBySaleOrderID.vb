@@ -236,14 +236,14 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
     End Function
     
     ''' <summary>
-    ''' Counts rows by key only. The Filter condition is not part of this query. Initialize is not
+    ''' Counts rows by key and Filter condition. Initialize is not
     ''' called, so the transaction is whatever Transaction already holds.
     ''' </summary>
     Private Function GetInternalRecordCount(ByVal longSaleOrderID As Long) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim recordCountWhereString As String = " WHERE [SaleOrderID] = @longSaleOrderID"
+        Dim recordCountWhereString As String = " WHERE " + filterString + "  [SaleOrderID] = @longSaleOrderID"
         
-        scmdbuf = "SELECT COUNT(*) FROM [iSaleOrder]" + recordCountWhereString + "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iSaleOrder] TM1" + recordCountWhereString + "  "
         cmiSaleOrderSelect1 = connDefault.GetCommand(scmdbuf, False)
         
         ' The parameter is added only when the command has none. SetParameter(0) then binds the

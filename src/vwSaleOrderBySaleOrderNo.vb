@@ -272,8 +272,8 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 	Private Function GetInternalRecordCount(ByVal strSaleOrderNoG As String) As Integer
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-		Dim sWhereString As String = " WHERE [SaleOrderNo] = @strSaleOrderNo"
-		scmdbuf = "SELECT COUNT(*) FROM [iSaleOrder]" & sWhereString & "  "
+		Dim sWhereString As String = " WHERE " & filterString & "  [SaleOrderNo] = @strSaleOrderNo"
+		scmdbuf = "SELECT COUNT(*) FROM [iSaleOrder] TM1" & sWhereString & "  "
 		cmiSaleOrderSelect1 = connDefault.GetCommand(scmdbuf, False)
 
 		' The parameter is added only when the command has none; SetParameter(0, ...) then

@@ -47,7 +47,7 @@ Public Class vwSaleOrderDataAdapter
     Private m_iCustomerCompanyID As Long
     ''' <summary>
     ''' Indexed by the Attribute enum, so the order of entries must match the enum. The TM1 and T2
-    ''' aliases exist only in the executePrivate queries, not in the T1 count query.
+    ''' aliases are those of the executePrivate queries.
     ''' </summary>
     Private Shared attributeNames() as String = New String() _
     { _
@@ -283,10 +283,9 @@ Public Class vwSaleOrderDataAdapter
     Private Function GetInternalRecordCount(ByVal blnInactive as Boolean, ByVal strSaleOrderNo as String) as Integer
 
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim sbWhere as String = " WHERE (T1.[SaleOrderNo] like '%' + @strSaleOrderNo + '%') AND (T1.[SaleOrderIsInactive] = @blnInactive)"
+        Dim sbWhere as String = " WHERE " + filterString + "  (TM1.[SaleOrderNo] like '%' + @strSaleOrderNo + '%') AND (TM1.[SaleOrderIsInactive] = @blnInactive)"
 
-        ' The count query uses the T1 alias, so attribute names based on TM1 cannot be used in it.
-        scmdbuf = "SELECT COUNT(*) FROM ([iSaleOrder] T1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = T1.[iCustomerCompanyID])" + sbWhere + "  "
+        scmdbuf = "SELECT COUNT(*) FROM ([iSaleOrder] TM1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = TM1.[iCustomerCompanyID])" + sbWhere + "  "
 
         cmiSaleOrderSelect1 = connDefault.GetCommand(scmdbuf, False)
 

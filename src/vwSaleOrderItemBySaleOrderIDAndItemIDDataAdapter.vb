@@ -300,11 +300,10 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
   End Function
   Private Function GetInternalRecordCount(ByVal longSaleOrderID As Int64, ByVal longItemID As Int64) As Integer
     connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-    ' The count uses its own fixed WHERE and does not apply Filter. Under a filter it can differ
-    ' from the number of rows Fill loads. The inner join counts only lines whose item exists in
-    ' iItem.
-    Dim whereString As String = " WHERE (T1.[ItemID] = @longItemID) AND (T1.[SaleOrderID] = @longSaleOrderID)"
-    scmdbuf = "SELECT COUNT(*) FROM ([iSaleOrderItem] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID])" & whereString & "  "
+    ' The count applies Filter and the key conditions. The inner join counts only lines whose
+    ' item exists in iItem.
+    Dim whereString As String = " WHERE " & filterString & "  (TM1.[ItemID] = @longItemID) AND (TM1.[SaleOrderID] = @longSaleOrderID)"
+    scmdbuf = "SELECT COUNT(*) FROM ([iSaleOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & whereString & "  "
     cmiSaleOrderItemSelect1 = connDefault.GetCommand( _
      scmdbuf, False)
     ' Parameters are added only when the command has none, so a command that already carries

@@ -280,9 +280,9 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
 
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		
-		Dim sSelectWhereString As String = " WHERE T1.[SaleOrderID] = @longSaleOrderID"
+		Dim sSelectWhereString As String = " WHERE " & filterString & "  TM1.[SaleOrderID] = @longSaleOrderID"
 		
-		scmdbuf = "SELECT COUNT(*) FROM ([iSaleOrderItem] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID])" & sSelectWhereString & "  "
+		scmdbuf = "SELECT COUNT(*) FROM ([iSaleOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & sSelectWhereString & "  "
 
 
 		cmiSaleOrderItemSelect1 = connDefault.GetCommand(scmdbuf, False)

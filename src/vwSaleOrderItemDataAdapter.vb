@@ -275,7 +275,7 @@ Public Class vwSaleOrderItemDataAdapter
     Dim FromString As String
     FromString = ""
     scmdbuf = "SELECT COUNT(*) " & _
-"FROM ([iSaleOrderItem] T1 INNER JOIN [iItem] T2 ON T2.[ItemID] = T1.[ItemID])" & FromString & "  "
+"FROM ([iSaleOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & filterString & FromString & "  "
     cmiSaleOrderItemSelect1 = connDefault.GetCommand(scmdbuf, False)
     cmiSaleOrderItemSelect1.ErrorMask = CType((cmiSaleOrderItemSelect1.ErrorMask Or ErrorMask.ErrIfNoRowFound), Deklarit.Data.ErrorMask)
     iSaleOrderItemSelect1 = cmiSaleOrderItemSelect1.FetchData

@@ -196,7 +196,7 @@ Public Class vwSaluteByNameDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xSalutation] WHERE [SalutationName] = @strName  "
+        scmdbuf = "SELECT COUNT(*) FROM [xSalutation] TM1 WHERE " + filterString + "  [SalutationName] = @strName  "
         cmxSalutationSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxSalutationSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxSalutationSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strName", DbType.String, 50))

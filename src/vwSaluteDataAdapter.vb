@@ -234,7 +234,7 @@ Public Class vwSaluteDataAdapter
 			
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 			sFromClause = ""
-			scmdbuf = "SELECT COUNT(*) FROM [xSalutation]" & sFromClause & "  " 
+			scmdbuf = "SELECT COUNT(*) FROM [xSalutation] TM1" & filterString & sFromClause & "  " 
 			cmxSalutationSelect1 = connDefault.GetCommand(scmdbuf, False)
 			cmxSalutationSelect1.ErrorMask = cmxSalutationSelect1.ErrorMask Or ErrorMask.RecordNotFound
 			xSalutationSelect1 = cmxSalutationSelect1.FetchData

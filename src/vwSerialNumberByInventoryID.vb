@@ -355,12 +355,12 @@ Private sCleanupOrder As String
 	' Initialize the connections to the datastore
 	Me.connDefault = Me.dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
 
-	Dim Whereclause As String = " WHERE ([InventoryID] = @longInventoryID) AND ([SerialNumber] like '%' + @strSerialNumber + '%')"
+	Dim Whereclause As String = " WHERE " + Me.filterString + "  ([InventoryID] = @longInventoryID) AND ([SerialNumber] like '%' + @strSerialNumber + '%')"
 	
 		
 		' Build the SQL statement for iInventoryItemTracking
 
-		Me.scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking]" + Whereclause + "  "
+		Me.scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking] TM1" + Whereclause + "  "
 	
 		' Declare the command object and parameters
 		Me.cmiInventoryItemTrackingSelect1 = connDefault.GetCommand(scmdbuf, False)
@@ -372,8 +372,7 @@ Private sCleanupOrder As String
 
 
 		' This is the same padding as executePrivate. So the count covers the same rows a full
-		' Fill returns for the same item and text, but only while Filter is empty, because this
-		' count ignores it.
+		' Fill returns for the same item, text and Filter.
 		lV9strSeri = StringUtil.PadRight(StringUtil.RTrim(strSerialNumber), 50, "%")
 
 
@@ -606,8 +605,8 @@ Private sCleanupOrder As String
 	Set(ByVal value As String)
 
 		Me.filterCondition = value
-		' The converted text is placed as is right after " WHERE " in later Fill queries. It has
-		' no effect on GetRecordCount.
+		' The converted text is placed as is right after " WHERE " in later Fill and
+		' GetRecordCount queries.
 		Me.filterString = QueryHelper.AddFilterString(filterCondition)
 	
 	End Set

@@ -231,8 +231,8 @@ Public Class vwSerialNumberDataAdapter
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
 		Dim fs As String
-		fs = " WHERE [SerialNumber] <> ''"
-		scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking]" & fs & "  "
+		fs = " WHERE " + filterString + "  [SerialNumber] <> ''"
+		scmdbuf = "SELECT COUNT(*) FROM [iInventoryItemTracking] TM1" & fs & "  "
 		cmiInventoryItemTrackingSelect1 = connDefault.GetCommand(scmdbuf, False)
 		cmiInventoryItemTrackingSelect1.ErrorMask = cmiInventoryItemTrackingSelect1.ErrorMask Or ErrorMask.IgnoreNoRecCountErr
 		iInventoryItemTrackingSelect1 = cmiInventoryItemTrackingSelect1.FetchData()

@@ -287,10 +287,10 @@ Public Class vwSiteDataAdapter
 
         connDefault = dsDefault.GetReadWriteConnection(Transaction)
 
-        sWhere = " WHERE [SiteName] like '%' + @strSiteName + '%'"
+        sWhere = " WHERE " + filterString + "  [SiteName] like '%' + @strSiteName + '%'"
 
 
-        scmdbuf = "SELECT COUNT(*) FROM [iSite]" + sWhere + "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iSite] TM1" + sWhere + "  "
 
         cmiSiteSelect1 = connDefault.GetCommand(scmdbuf, False)
 
@@ -411,7 +411,7 @@ Public Class vwSiteDataAdapter
                 Else
                     sWhereSep = " AND "
                 End If
-                ' This count applies only the SiteName condition, not Filter.
+                ' This count applies Filter and the SiteName condition.
                 rowCount = GetInternalRecordCount(AV8strSite)
                 ' Rows left for this page. With 95 matches and maxRows 10, startRow 80 gives
                 ' 10, startRow 90 gives 5, and startRow 100 gives 0. Only the zero case is

@@ -270,7 +270,7 @@ Public Class vwSiteBySiteIDDataAdapter
     Public Overridable Function GetRecordCount(ByVal longSiteID As Int64) As Integer Implements IvwSiteBySiteIDDataAdapter.GetRecordCount
         Try
             SetFillParameters(longSiteID)
-            ' The count query tests only SiteID; Filter and Order do not change it.
+            ' The count query tests Filter and SiteID; Order does not change it.
             Return GetInternalRecordCount(longSiteID)
         Finally
             Cleanup()
@@ -281,8 +281,8 @@ Public Class vwSiteBySiteIDDataAdapter
         ' Initialize is not called on this path, so the thread's transaction slot is used only if
         ' an earlier fill already set Transaction.
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim WhereClause As String = " WHERE [SiteID] = @longSiteID"
-        scmdbuf = "SELECT COUNT(*) FROM [iSite]" + WhereClause + "  "
+        Dim WhereClause As String = " WHERE " & filterString & "  [SiteID] = @longSiteID"
+        scmdbuf = "SELECT COUNT(*) FROM [iSite] TM1" + WhereClause + "  "
         cmiSiteSelect1 = connDefault.GetCommand(scmdbuf, False)
 
         If cmiSiteSelect1.IDbCommand.Parameters.Count = 0 Then

@@ -400,9 +400,9 @@ System.Data.DataTable() Implements IDataAdapter.FillSchema
 
     connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-        ' The count filters on the name only. The Filter string is not part of this query.
-        Dim CountWhereString as String = " WHERE [StateName] = @strName"
-           scmdbuf = "SELECT COUNT(*) FROM [xStates]" + CountWhereString +  "  "
+        ' The count filters on the Filter string and the name.
+        Dim CountWhereString as String = " WHERE " & filterString & "  [StateName] = @strName"
+           scmdbuf = "SELECT COUNT(*) FROM [xStates] TM1" + CountWhereString +  "  "
         cmxStatesSelect1 = connDefault.GetCommand(scmdbuf, false)
         ' @strName is added only when the command has no parameters yet, so it is never added
         ' twice.
@@ -519,7 +519,7 @@ End Function
 Else
     sWhereSep = " AND "
 End If
-                ' totalRecords comes from a name-only count, so it does not reflect Filter.
+                ' totalRecords comes from a count on the name and Filter.
                 Dim totalRecords As Int32 = GetInternalRecordCount(AV8strName)
                 ' Rows left on the page. With 25 records and maxRows 10, startRow 20 gives 5
                 ' and startRow 30 gives 0.

@@ -172,7 +172,7 @@ Public Class vwStatesDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xStates] WHERE ([StateName] like '%' + @strName + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xStates] TM1 WHERE " + filterString + "  ([StateName] like '%' + @strName + '%')  "
         cmxStatesSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxStatesSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxStatesSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strName", DbType.String, 50))

@@ -172,7 +172,7 @@ Public Class vwStatusDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strStatus As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xStatus] WHERE ([StatusDescription] like '%' + @strStatus + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xStatus] TM1 WHERE " + filterString + "  ([StatusDescription] like '%' + @strStatus + '%')  "
         cmxStatusSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxStatusSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxStatusSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strStatus", DbType.String, 50))

@@ -196,7 +196,7 @@ Public Class vwSuburbByNameDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strName As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xSuburbs] WHERE [SuburbName] = @strName  "
+        scmdbuf = "SELECT COUNT(*) FROM [xSuburbs] TM1 WHERE " + filterString + "  [SuburbName] = @strName  "
         cmxSuburbsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxSuburbsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxSuburbsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strName", DbType.String, 50))

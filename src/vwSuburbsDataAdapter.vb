@@ -172,7 +172,7 @@ Public Class vwSuburbsDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strSuburb As String) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [xSuburbs] WHERE ([SuburbName] like '%' + @strSuburb + '%')  "
+        scmdbuf = "SELECT COUNT(*) FROM [xSuburbs] TM1 WHERE " + filterString + "  ([SuburbName] like '%' + @strSuburb + '%')  "
         cmxSuburbsSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxSuburbsSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxSuburbsSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strSuburb", DbType.String, 50))

@@ -239,7 +239,7 @@ Public Class vwTaxDataAdapter
 			
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 			sFromClause = ""
-			scmdbuf = "SELECT COUNT(*) FROM [iTax]" & sFromClause & "  " 
+			scmdbuf = "SELECT COUNT(*) FROM [iTax] TM1" & filterString & sFromClause & "  " 
 			cmiTaxSelect1 = connDefault.GetCommand(scmdbuf, False)
 			cmiTaxSelect1.ErrorMask = cmiTaxSelect1.ErrorMask Or ErrorMask.RecordNotFound
 			iTaxSelect1 = cmiTaxSelect1.FetchData

@@ -196,7 +196,7 @@ Public Class vwTaxGetDatasetByTaxValueDataAdapter
 
     Private Function GetInternalRecordCount(ByVal dblValue As Decimal) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM [iTax] WHERE [TaxAmount] = @dblValue  "
+        scmdbuf = "SELECT COUNT(*) FROM [iTax] TM1 WHERE " + filterString + "  [TaxAmount] = @dblValue  "
         cmiTaxSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmiTaxSelect1.IDbCommand.Parameters.Count = 0 Then
             cmiTaxSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@dblValue", DbType.Currency))

@@ -250,7 +250,7 @@ Public Class vwTempInventoryDataAdapter
 			
 			connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 			sFromClause = ""
-			scmdbuf = "SELECT COUNT(*) FROM (([iTempInventory] T1 INNER JOIN [iInventory] T2 ON T2.[InventoryID] = T1.[InventoryID]) INNER JOIN [iItem] T3 ON T3.[ItemID] = T2.[ItemID])" & sFromClause & "  " 
+			scmdbuf = "SELECT COUNT(*) FROM (([iTempInventory] TM1 INNER JOIN [iInventory] T2 ON T2.[InventoryID] = TM1.[InventoryID]) INNER JOIN [iItem] T3 ON T3.[ItemID] = T2.[ItemID])" & filterString & sFromClause & "  " 
 			cmiTempInventorySelect1 = connDefault.GetCommand(scmdbuf, False)
 			cmiTempInventorySelect1.ErrorMask = cmiTempInventorySelect1.ErrorMask Or ErrorMask.RecordNotFound
 			iTempInventorySelect1 = cmiTempInventorySelect1.FetchData

@@ -309,11 +309,11 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 		Dim sWhereClause As String
 
 
-		' Only the quantity test applies here. Filter is not part of this count, and paging below
-		' uses this number to size the last page.
-		sWhereClause = " WHERE T2.[Quantity] > 0 or T2.[CheckOutQuantity] > 0"
+		' Filter and the quantity test apply here, and paging below uses this number to size
+		' the last page.
+		sWhereClause = " WHERE " & filterString & "  (T2.[Quantity] > 0 or T2.[CheckOutQuantity] > 0)"
 
-		scmdbuf = "SELECT COUNT(*) FROM (((([iTempInventoryItemTracking] T1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = T1.[InventoryItemTrackingID]) LEFT JOIN [iLot] T3 ON T3.[LotID] = T2.[LotID]) LEFT JOIN [iPallet] T4 ON T4.[PalletID] = T2.[PalletID]) INNER JOIN [iInventory] T5 ON T5.[InventoryID] = T2.[InventoryID])" & sWhereClause & "  "
+		scmdbuf = "SELECT COUNT(*) FROM (((([iTempInventoryItemTracking] TM1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID]) LEFT JOIN [iLot] T3 ON T3.[LotID] = T2.[LotID]) LEFT JOIN [iPallet] T4 ON T4.[PalletID] = T2.[PalletID]) INNER JOIN [iInventory] T5 ON T5.[InventoryID] = T2.[InventoryID])" & sWhereClause & "  "
 
 		cmiTempInventoryItemTrackingSelect1 = connDefault.GetCommand(scmdbuf, False)
 		cmiTempInventoryItemTrackingSelect1.ErrorMask = cmiTempInventoryItemTrackingSelect1.ErrorMask Or Deklarit.Data.ErrorMask.NoDataFound

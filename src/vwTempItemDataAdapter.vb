@@ -258,7 +258,7 @@ Public Class vwTempItemDataAdapter
 	End Function
 
 	''' <summary>
-	''' Counts every row of the join; the current Filter is not part of this query.
+	''' Counts every row of the join that the current Filter lets through.
 	''' </summary>
 	Public Overridable Function GetRecordCount() As Integer Implements IvwTempItemDataAdapter.GetRecordCount
 		Try
@@ -274,7 +274,7 @@ Public Class vwTempItemDataAdapter
 
 		Dim sLimitString As String = ""
 
-		scmdbuf = "SELECT COUNT(*) FROM ([iTempItem] T1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = T1.[InventoryItemTrackingID])" & sLimitString & "  "
+		scmdbuf = "SELECT COUNT(*) FROM ([iTempItem] TM1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID])" & filterString & sLimitString & "  "
 		cmiTempItemSelect1 = connDefault.GetCommand(scmdbuf, False)
 		cmiTempItemSelect1.ErrorMask = (cmiTempItemSelect1.ErrorMask Or Deklarit.Data.ErrorMask.NotFound)
 		iTempItemSelect1 = cmiTempItemSelect1.FetchData
@@ -371,8 +371,7 @@ Public Class vwTempItemDataAdapter
 	End Sub
 
 	''' <summary>
-	''' The derived filterString is appended directly to the SQL text of every query except the
-	''' count.
+	''' The derived filterString is appended directly to the SQL text of every query.
 	''' </summary>
 	Public Property Filter() As String Implements IvwTempItemDataAdapter.Filter
 		Get

@@ -259,9 +259,9 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
     Private Function GetInternalRecordCount(ByVal longInventoryItemTrackingID As Int32) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
         Dim tmpWhereString As String
-        tmpWhereString = " WHERE [InventoryItemTrackingID] = @longInventoryItemTrackingID"
-        ' Only the id restricts this count; Filter is not part of this query.
-        scmdbuf = "SELECT COUNT(*) FROM [iTransfer]" & tmpWhereString & "  "
+        tmpWhereString = " WHERE " & filterString & "  [InventoryItemTrackingID] = @longInventoryItemTrackingID"
+        ' Filter and the id restrict this count.
+        scmdbuf = "SELECT COUNT(*) FROM [iTransfer] TM1" & tmpWhereString & "  "
         cmiTransferSelect1 = connDefault.GetCommand(scmdbuf, False)
         ' Get record count
         If cmiTransferSelect1.IDbCommand.Parameters.Count = 0 Then

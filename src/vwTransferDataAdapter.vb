@@ -299,10 +299,10 @@ Public Class vwTransferDataAdapter
 
         Dim SQLFilterString As String = ""
         scmdbuf = "SELECT COUNT(*) FROM " & _
-                  "((((([iTransfer] T1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = T1.[InventoryItemTrackingID])" & _
+                  "((((([iTransfer] TM1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID])" & _
                   " LEFT JOIN [iLot] T3 ON T3.[LotID] = T2.[LotID])" & _
                   " LEFT JOIN [iPallet] T4 ON T4.[PalletID] = T2.[PalletID]) INNER JOIN [iInventory] T5 ON T5.[InventoryID] = T2.[InventoryID])" & _
-                  " INNER JOIN [iItem] T6 ON T6.[ItemID] = T5.[ItemID])" + SQLFilterString + "  "
+                  " INNER JOIN [iItem] T6 ON T6.[ItemID] = T5.[ItemID])" + Me.filterString + SQLFilterString + "  "
 
         cmiTransferSelect1 = connDefault.GetCommand(scmdbuf, False)
         cmiTransferSelect1.ErrorMask = cmiTransferSelect1.ErrorMask Or ErrorMask.DataBaseErrorHandled

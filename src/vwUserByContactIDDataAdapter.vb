@@ -227,8 +227,8 @@ Public Class vwUserByContactIDDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         Dim whereString As String
-        whereString = " WHERE [ContactID] = @longContactID"
-        scmdbuf = "SELECT COUNT(*) FROM [xUsers]" & whereString & "  "
+        whereString = " WHERE " & filterString & "  [ContactID] = @longContactID"
+        scmdbuf = "SELECT COUNT(*) FROM [xUsers] TM1" & whereString & "  "
         cmxUsersSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxUsersSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxUsersSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@longContactID", DbType.Int64))

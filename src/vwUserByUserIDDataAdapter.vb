@@ -211,8 +211,8 @@ Public Class vwUserByUserIDDataAdapter
    Private Function GetInternalRecordCount(ByVal longUserID As Int64) As Integer
       ' GetRecordCount command
       connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-      Dim sWhere As String = " WHERE T1.[UserID] = @longUserID"
-	   scmdbuf = "SELECT COUNT(*) FROM ([xUsers] T1 INNER JOIN [xPrivileges] T2 ON T2.[PrivilegeID] = T1.[PrivilegeID])" & sWhere & "  "
+      Dim sWhere As String = " WHERE " & filterString & "  TM1.[UserID] = @longUserID"
+	   scmdbuf = "SELECT COUNT(*) FROM ([xUsers] TM1 INNER JOIN [xPrivileges] T2 ON T2.[PrivilegeID] = TM1.[PrivilegeID])" & sWhere & "  "
 		cmxUsersSelect1 = connDefault.GetCommand(scmdbuf, False)
       ' @longUserID is added only when the command has no parameters. SetParameter(0) then binds
       ' by position.

@@ -184,7 +184,7 @@ Public Class vwUsersDataAdapter
 
     Private Function GetInternalRecordCount(ByVal strName As String, ByVal strDescription As String, ByVal blnIsActive As Boolean) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        scmdbuf = "SELECT COUNT(*) FROM ([xUsers] T1 INNER JOIN [xPrivileges] T2 ON T2.[PrivilegeID] = T1.[PrivilegeID]) WHERE (T1.[UserName] like '%' + @strName + '%') AND (T2.[PrivilegeDescription] like '%' + @strDescription + '%') AND (T1.[UserIsActive] = @blnIsActive)  "
+        scmdbuf = "SELECT COUNT(*) FROM ([xUsers] TM1 INNER JOIN [xPrivileges] T2 ON T2.[PrivilegeID] = TM1.[PrivilegeID]) WHERE " + filterString + "  (TM1.[UserName] like '%' + @strName + '%') AND (T2.[PrivilegeDescription] like '%' + @strDescription + '%') AND (TM1.[UserIsActive] = @blnIsActive)  "
         cmxUsersSelect1 = connDefault.GetCommand(scmdbuf, False)
         If cmxUsersSelect1.IDbCommand.Parameters.Count = 0 Then
             cmxUsersSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@strName", DbType.String, 50))

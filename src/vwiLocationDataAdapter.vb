@@ -266,9 +266,9 @@ Public Class vwiLocationDataAdapter
 	Private Function GetInternalRecordCount(ByVal striLocationDescription As System.String) As Integer
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		Dim m_WhereString As String _
-		   = " WHERE ([iLocationDescription] like '%' + @striLocationDescription + '%') AND ([iLocationIsInactive] = 0)"
-		' Counts with the fixed conditions only; the Filter text is not part of this query.
-		scmdbuf = "SELECT COUNT(*) FROM [iLocation]" & m_WhereString & "  "
+		   = " WHERE " & Me.filterString & "  ([iLocationDescription] like '%' + @striLocationDescription + '%') AND ([iLocationIsInactive] = 0)"
+		' Counts with the Filter text and the fixed conditions.
+		scmdbuf = "SELECT COUNT(*) FROM [iLocation] TM1" & m_WhereString & "  "
 		cmiLocationSelect1 = connDefault.GetCommand(scmdbuf, False)
 		If cmiLocationSelect1.IDbCommand.Parameters.Count = 0 Then
 			cmiLocationSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@striLocationDescription", System.Data.DbType.AnsiString, 250))

@@ -348,8 +348,8 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
     End Function ' FillPage ()
 
     ''' <summary>
-    ''' Counts every row for the id. Filter and Order are not applied, so the count can exceed what
-    ''' a filtered Fill adds. The id is also stored for the parameterless Fill overloads.
+    ''' Counts every row for the id and Filter. Order is not applied. The id is also stored for
+    ''' the parameterless Fill overloads.
     ''' </summary>
     Public Overridable Function GetRecordCount(
         ByVal longInventoryItemTrackingID As Long) As Integer _
@@ -372,9 +372,8 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
         Dim sWhereString As String
-        sWhereString = " WHERE [InventoryItemTrackingID] = @longInventoryItemTrackingID"
-        ' The bare column name matches the FROM clause, which has no alias here.
-        scmdbuf = "SELECT COUNT(*) FROM [iTempPick]" & sWhereString & "  "
+        sWhereString = " WHERE " & filterString & "  [InventoryItemTrackingID] = @longInventoryItemTrackingID"
+        scmdbuf = "SELECT COUNT(*) FROM [iTempPick] TM1" & sWhereString & "  "
         cmiTempPickSelect1 = connDefault.GetCommand(scmdbuf, False)
 
         ' create parameters

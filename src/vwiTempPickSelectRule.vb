@@ -254,7 +254,7 @@ Dim whereString as string = ""
 
 ' The count uses the same three inner joins as the select, so only pick lines that
 ' have a tracking record, a stock entry and an item are counted.
-scmdbuf = "SELECT COUNT(*) FROM ((([iTempPick] T1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = T1.[InventoryItemTrackingID]) INNER JOIN [iInventory] T3 ON T3.[InventoryID] = T2.[InventoryID]) INNER JOIN [iItem] T4 ON T4.[ItemID] = T3.[ItemID])" & whereString & "  "
+scmdbuf = "SELECT COUNT(*) FROM ((([iTempPick] TM1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID]) INNER JOIN [iInventory] T3 ON T3.[InventoryID] = T2.[InventoryID]) INNER JOIN [iItem] T4 ON T4.[ItemID] = T3.[ItemID])" & filterString & whereString & "  "
 cmiTempPickSelect1 = connDefault.GetCommand(scmdbuf, False)
 cmiTempPickSelect1.ErrorMask = cmiTempPickSelect1.ErrorMask or ErrorMask.Lock
 
