@@ -127,4 +127,12 @@ Public Class J02CategoryTests
         Assert.Equal({2L}, again.iCategory.Rows.Cast(Of DataRow).Select(Function(r) CLng(r("CategoryID"))))
     End Sub
 
+    <Fact>
+    Public Sub AFilteredViewWithNoConditionsOfItsOwnCountsOnlyTheRowsItFills()
+        SaveCategories("Tools", "Parts", "Tools")
+        Dim view = Factory.GetvwCategoryDataAdapter()
+        view.Filter = "TM1.[CategoryDescription] <> 'Tools'"
+        Assert.Equal(1, view.GetRecordCount())
+    End Sub
+
 End Class
