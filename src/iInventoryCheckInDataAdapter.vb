@@ -125,15 +125,17 @@ Public Class iInventoryCheckInDataAdapter
 #Region " IiInventoryCheckInDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As iInventoryCheckInDataSet, ByVal inventoryCheckInID As Long) As Integer Implements IiInventoryCheckInDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.iInventoryCheckIn.Rows.Count
 		If FillByInventoryCheckInID(dataSet, inventoryCheckInID) = False Then
 			Throw New iInventoryCheckInNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryCheckIn")))
 		End If
-		Return 0
+		Return dataSet.iInventoryCheckIn.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As iInventoryCheckInDataSet) As Integer Implements IiInventoryCheckInDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.iInventoryCheckIn.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class iInventoryCheckInDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.iInventoryCheckIn.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByInventoryCheckInID(ByVal dataSet As iInventoryCheckInDataSet, ByVal inventoryCheckInID As Long) As Boolean Implements IiInventoryCheckInDataAdapter.FillByInventoryCheckInID
@@ -231,7 +233,7 @@ Public Class iInventoryCheckInDataAdapter
 		Me.iInventoryCheckInSet = New iInventoryCheckInDataSet
 		Me.Fill(Me.iInventoryCheckInSet)
 		dataSet.Merge(Me.iInventoryCheckInSet)
-		Return 0
+		Return iInventoryCheckInSet.iInventoryCheckIn.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As iInventoryCheckInDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiInventoryCheckInDataAdapter.FillPage

@@ -97,18 +97,19 @@ Public Class iInventoryNewPOItemDataAdapter
 
     Public Overridable Function Fill(ByVal dataSet As iInventoryNewPOItemDataSet, _
                                      ByVal inventoryNewPOItemID As Integer) As Integer Implements IiInventoryNewPOItemDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iInventoryNewPOItem.Rows.Count
         If FillByInventoryNewPOItemID(dataSet, inventoryNewPOItemID) Then
         Else
-            ' A missing ID is reported as an exception rather than a return value. On success
-            ' the method always returns 0, not a row count.
+            ' A missing ID is reported as an exception rather than a return value.
             Throw New iInventoryNewPOItemNotFoundException(String.Format(Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iInventoryNewPOItem")))
         End If
 
-        Return 0
+        Return dataSet.iInventoryNewPOItem.Rows.Count - rowsBefore
     End Function
 
 
     Public Overridable Function Fill(ByVal dataSet As iInventoryNewPOItemDataSet) As Integer Implements IiInventoryNewPOItemDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iInventoryNewPOItem.Rows.Count
         If fillDataParameters Is Nothing Then
             Try
                 InitializeMembers()
@@ -123,10 +124,10 @@ Public Class iInventoryNewPOItemDataAdapter
             ' Once GetFillParameters has been called, a plain Fill loads only the row whose ID
             ' is in the first parameter. A parameter whose value is still unset fails in
             ' Integer.Parse.
-            Fill(dataSet, Integer.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Integer.Parse(fillDataParameters(0).Value.ToString()))
         End If
 
-        Return 0
+        Return dataSet.iInventoryNewPOItem.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillByInventoryNewPOItemID(ByVal dataSet As iInventoryNewPOItemDataSet, ByVal inventoryNewPOItemID As Integer) As Boolean Implements IiInventoryNewPOItemDataAdapter.FillByInventoryNewPOItemID
@@ -160,7 +161,7 @@ Public Class iInventoryNewPOItemDataAdapter
             iInventoryNewPOItemSet = New iInventoryNewPOItemDataSet
             Fill(iInventoryNewPOItemSet)
             dataSet.Merge(iInventoryNewPOItemSet)
-            Return 0
+            Return iInventoryNewPOItemSet.iInventoryNewPOItem.Rows.Count
         End If
     End Function
 

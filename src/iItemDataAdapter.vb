@@ -125,15 +125,17 @@ Public Class iItemDataAdapter
 #Region " IiItemDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As iItemDataSet, ByVal itemID As Long) As Integer Implements IiItemDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.iItem.Rows.Count
 		If FillByItemID(dataSet, itemID) = False Then
 			Throw New iItemNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iItem")))
 		End If
-		Return 0
+		Return dataSet.iItem.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As iItemDataSet) As Integer Implements IiItemDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.iItem.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class iItemDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.iItem.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByItemID(ByVal dataSet As iItemDataSet, ByVal itemID As Long) As Boolean Implements IiItemDataAdapter.FillByItemID
@@ -399,7 +401,7 @@ Public Class iItemDataAdapter
 		Me.iItemSet = New iItemDataSet
 		Me.Fill(Me.iItemSet)
 		dataSet.Merge(Me.iItemSet)
-		Return 0
+		Return iItemSet.iItem.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As iItemDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiItemDataAdapter.FillPage

@@ -136,10 +136,11 @@ Public Class iPurchaseOrderDataAdapter
     ''' DataSet.
     ''' </summary>
     Public Overloads Overridable Function Fill(ByVal dataSet As iPurchaseOrderDataSet, ByVal purchaseOrderID As Int64) As Integer Implements IiPurchaseOrderDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrder.Rows.Count
         If Not Me.FillByPurchaseOrderID(dataSet, purchaseOrderID) Then
             Throw New iPurchaseOrderNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iPurchaseOrder")))
         End If
-        Return 0
+        Return dataSet.iPurchaseOrder.Rows.Count - rowsBefore
     End Function
     Public Overloads Overridable Function Fill(ByVal dataSet As iPurchaseOrderDataSet) As Integer Implements IiPurchaseOrderDataAdapter.Fill
          ' Once GetFillParameters has been called, this overload no longer loads all orders. It
@@ -147,6 +148,7 @@ Public Class iPurchaseOrderDataAdapter
          If Not Me.fillDataParameters Is Nothing Then
             Return Me.Fill(dataSet, Int64.Parse(Me.fillDataParameters(0).Value.ToString()))
         End If
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrder.Rows.Count
         Try
             InitializeMembers()
 
@@ -158,7 +160,7 @@ Public Class iPurchaseOrderDataAdapter
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iPurchaseOrder.Rows.Count - rowsBefore
     End Function
     Public Overloads Overridable Function FillByPurchaseOrderID(ByVal dataSet As iPurchaseOrderDataSet, ByVal purchaseOrderID As Int64) As Boolean Implements IiPurchaseOrderDataAdapter.FillByPurchaseOrderID
         InitializeMembers()
@@ -257,7 +259,7 @@ Public Class iPurchaseOrderDataAdapter
             Me.iPurchaseOrderSet = New iPurchaseOrderDataSet()
             Me.Fill(Me.iPurchaseOrderSet)
             dataSet.Merge(Me.iPurchaseOrderSet)
-            Return 0
+            Return iPurchaseOrderSet.iPurchaseOrder.Rows.Count
         End If
     End Function
 

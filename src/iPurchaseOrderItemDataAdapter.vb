@@ -124,14 +124,16 @@ Public Class iPurchaseOrderItemDataAdapter
         Return Fill(dataSet, CLng(dataRecord("PurchaseOrderItemID")))
     End Function
     Public Overridable Function Fill(ByVal dataSet As iPurchaseOrderItemDataSet, ByVal purchaseOrderItemID As Long) As Integer Implements IiPurchaseOrderItemDataAdapter.Fill
-        ' A missing key raises iPurchaseOrderItemNotFoundException; the return value is always 0.
+        ' A missing key raises iPurchaseOrderItemNotFoundException.
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrderItem.Rows.Count
         If Not FillByPurchaseOrderItemID(dataSet, purchaseOrderItemID) Then
             Throw New iPurchaseOrderItemNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iPurchaseOrderItem")))
         End If
-        Return 0
+        Return dataSet.iPurchaseOrderItem.Rows.Count - rowsBefore
     End Function
     Public Overridable Function Fill(ByVal dataSet As iPurchaseOrderItemDataSet) As Integer Implements IiPurchaseOrderItemDataAdapter.Fill
         'if no parameters have been passed, fill with all records
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrderItem.Rows.Count
         If fillDataParameters Is Nothing Then
             Try
                 InitializeMembers()
@@ -150,9 +152,9 @@ Public Class iPurchaseOrderItemDataAdapter
         Else 'fill with the single record specified by the unique parameters
             ' GetFillParameters creates this single parameter. Its Value is parsed from its text,
             ' so it must be set to a whole number within the Long range before Fill is called.
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         End If
-        Return 0
+        Return dataSet.iPurchaseOrderItem.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillByPurchaseOrderItemID(ByVal dataSet As iPurchaseOrderItemDataSet, ByVal purchaseOrderItemID As Long) As Boolean Implements IiPurchaseOrderItemDataAdapter.FillByPurchaseOrderItemID
@@ -314,7 +316,7 @@ Public Class iPurchaseOrderItemDataAdapter
             iPurchaseOrderItemSet = New iPurchaseOrderItemDataSet
             Fill(iPurchaseOrderItemSet)
             dataSet.Merge(iPurchaseOrderItemSet)
-            Return 0
+            Return iPurchaseOrderItemSet.iPurchaseOrderItem.Rows.Count
         End If
     End Function
 

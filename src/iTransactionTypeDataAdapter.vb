@@ -197,6 +197,7 @@ Public Class iTransactionTypeDataAdapter
     ''' <param name="iTransactionTypeID">is an Int64.</param>
     ''' <remarks>Fill an iTransactionTypeDataSet with values from database.</remarks>
     Public Overridable Function Fill(ByVal dataSet As iTransactionTypeDataSet, ByVal iTransactionTypeID As Int64) As Integer Implements IiTransactionTypeDataAdapter.Fill
+        Dim rowsBefore As Integer = dataSet.iTransactionType.Rows.Count
         If Not FillByiTransactionTypeID(dataSet, iTransactionTypeID) Then
 
                 Throw New iTransactionTypeNotFoundException(String.Format(CultureInfo.InvariantCulture, _
@@ -204,8 +205,7 @@ Public Class iTransactionTypeDataAdapter
 
 		End If
 
-		' Returns 0 whatever was loaded, so the result is not a row count.
-		Return 0
+		Return dataSet.iTransactionType.Rows.Count - rowsBefore
 
     End Function
 
@@ -214,8 +214,9 @@ Public Class iTransactionTypeDataAdapter
         ' Once GetFillParameters has been called, Fill loads the single row whose ID is the first
         ' parameter's Value. That Value must be set to integer text or a number, or Int64.Parse
         ' fails.
+        Dim rowsBefore As Integer = dataSet.iTransactionType.Rows.Count
         If Not (fillDataParameters Is Nothing) Then
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
         Else
 
             Try
@@ -233,7 +234,7 @@ Public Class iTransactionTypeDataAdapter
             End Try
 
         End If
-        Return 0
+        Return dataSet.iTransactionType.Rows.Count - rowsBefore
 
     End Function
 
@@ -286,7 +287,7 @@ Public Class iTransactionTypeDataAdapter
         iTransactionTypeSet = New iTransactionTypeDataSet
         Fill(iTransactionTypeSet)
         dataSet.Merge(iTransactionTypeSet)
-        Return 0
+        Return iTransactionTypeSet.iTransactionType.Rows.Count
 
     End Function
 

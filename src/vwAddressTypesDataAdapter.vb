@@ -129,12 +129,13 @@ Public Class vwAddressTypesDataAdapter
         AV8strAddr = strAddressType
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xAddressTypes.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xAddressTypes.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -202,7 +203,7 @@ Public Class vwAddressTypesDataAdapter
             Fill(vwAddressTypesSet)
             dataSet.Merge(vwAddressTypesSet)
         End If
-        Return 0
+        Return vwAddressTypesSet.xAddressTypes.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwAddressTypesDataAdapter.FillPage
@@ -222,7 +223,7 @@ Public Class vwAddressTypesDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwAddressTypesDataSet) As Integer Implements IvwAddressTypesDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -149,12 +149,13 @@ Public Class vwCompaniesDataAdapter
         AV12blnSho = blnShow
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xCompanies.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xCompanies.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -236,7 +237,7 @@ Public Class vwCompaniesDataAdapter
             Fill(vwCompaniesSet)
             dataSet.Merge(vwCompaniesSet)
         End If
-        Return 0
+        Return vwCompaniesSet.xCompanies.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCompaniesDataAdapter.FillPage
@@ -256,7 +257,7 @@ Public Class vwCompaniesDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwCompaniesDataSet) As Integer Implements IvwCompaniesDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), Boolean.Parse(fillDataParameters(3).Value.ToString()), Boolean.Parse(fillDataParameters(4).Value.ToString()))
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), Boolean.Parse(fillDataParameters(3).Value.ToString()), Boolean.Parse(fillDataParameters(4).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -129,12 +129,13 @@ Public Class vwCompanyByCodeDataAdapter
         AV8strCode = strCode
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xCompanies.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xCompanies.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -201,7 +202,7 @@ Public Class vwCompanyByCodeDataAdapter
             Fill(vwCompanyByCodeSet)
             dataSet.Merge(vwCompanyByCodeSet)
         End If
-        Return 0
+        Return vwCompanyByCodeSet.xCompanies.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCompanyByCodeDataAdapter.FillPage
@@ -221,7 +222,7 @@ Public Class vwCompanyByCodeDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwCompanyByCodeDataSet) As Integer Implements IvwCompanyByCodeDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -221,14 +221,14 @@ Public Class vwCompanyByCompanyNameDataAdapter
         ' construction apply.
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xCompanies.Rows.Count
         Try
             ' A startRow of 0 with a maxRows of -1 selects every matching row.
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        ' This always returns 0, whatever the number of rows added.
-        Return 0
+        Return dataSet.xCompanies.Rows.Count - rowsBefore
     End Function  'End Fill
 
     ''' <summary>
@@ -306,6 +306,7 @@ Public Class vwCompanyByCompanyNameDataAdapter
             vwCompanyByCompanyNameSet = New vwCompanyByCompanyNameDataSet
             Call Fill(vwCompanyByCompanyNameSet)
             dataSet.Merge(vwCompanyByCompanyNameSet)
+            Return vwCompanyByCompanyNameSet.xCompanies.Rows.Count
         Else
             Return Fill(vwCompanyByCompanyNameSet)
         End If
@@ -329,7 +330,7 @@ Public Class vwCompanyByCompanyNameDataAdapter
     ''' </summary>
     Overridable Overloads Function Fill(ByVal dataSet As vwCompanyByCompanyNameDataSet) As Integer Implements IvwCompanyByCompanyNameDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Call Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
         Else
             Throw New ArgumentException
         End If

@@ -134,12 +134,13 @@ Public Class vwCompanyInfoContactsDataAdapter
         AV9blnActi = blnActive
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xContacts.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xContacts.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -209,7 +210,7 @@ Public Class vwCompanyInfoContactsDataAdapter
             Fill(vwCompanyInfoContactsSet)
             dataSet.Merge(vwCompanyInfoContactsSet)
         End If
-        Return 0
+        Return vwCompanyInfoContactsSet.xContacts.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCompanyInfoContactsDataAdapter.FillPage
@@ -229,7 +230,7 @@ Public Class vwCompanyInfoContactsDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwCompanyInfoContactsDataSet) As Integer Implements IvwCompanyInfoContactsDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Integer.Parse(fillDataParameters(0).Value.ToString()), Boolean.Parse(fillDataParameters(1).Value.ToString()))
+            Return Fill(dataSet, Integer.Parse(fillDataParameters(0).Value.ToString()), Boolean.Parse(fillDataParameters(1).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -129,12 +129,13 @@ Public Class vwCompanyTypeByNameDataAdapter
         AV8strName = strName
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xCompanyTypes.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xCompanyTypes.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -201,7 +202,7 @@ Public Class vwCompanyTypeByNameDataAdapter
             Fill(vwCompanyTypeByNameSet)
             dataSet.Merge(vwCompanyTypeByNameSet)
         End If
-        Return 0
+        Return vwCompanyTypeByNameSet.xCompanyTypes.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCompanyTypeByNameDataAdapter.FillPage
@@ -221,7 +222,7 @@ Public Class vwCompanyTypeByNameDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwCompanyTypeByNameDataSet) As Integer Implements IvwCompanyTypeByNameDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

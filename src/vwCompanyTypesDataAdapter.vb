@@ -165,7 +165,7 @@ Public Class vwCompanyTypesDataAdapter
         vwCompanyTypesSet = New vwCompanyTypesDataSet
         Fill(vwCompanyTypesSet)
         dataSet.Merge(vwCompanyTypesSet)
-        Return 0
+        Return vwCompanyTypesSet.xCompanyTypes.Rows.Count
 	End Function
 	#End Region
 	#Region " Paging "
@@ -188,6 +188,7 @@ Public Class vwCompanyTypesDataAdapter
 			orderString = GetOrderString(Order, True)
 			reverseOrderString = GetOrderString(Order, False)
 			
+			Dim rowsBefore As Integer = dataSet.xCompanyTypes.Rows.Count
 			Try
 				Me.executePrivate(0, -1)
 			
@@ -195,7 +196,7 @@ Public Class vwCompanyTypesDataAdapter
 				Cleanup()
 			End Try
 
-			Return 0
+			Return dataSet.xCompanyTypes.Rows.Count - rowsBefore
 		End Function
 
 		Public Overridable Function FillPage(ByVal dataSet As vwCompanyTypesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCompanyTypesDataAdapter.FillPage

@@ -139,12 +139,13 @@ Public Class vwConfigurationsDataAdapter
         AV10strPC = strPC
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xConfigurations.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xConfigurations.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -220,7 +221,7 @@ Public Class vwConfigurationsDataAdapter
             Fill(vwConfigurationsSet)
             dataSet.Merge(vwConfigurationsSet)
         End If
-        Return 0
+        Return vwConfigurationsSet.xConfigurations.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwConfigurationsDataAdapter.FillPage
@@ -240,7 +241,7 @@ Public Class vwConfigurationsDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwConfigurationsDataSet) As Integer Implements IvwConfigurationsDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString())
         Else
             Throw New ArgumentException
         End If

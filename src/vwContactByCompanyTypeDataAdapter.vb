@@ -129,12 +129,13 @@ Public Class vwContactByCompanyTypeDataAdapter
         AV8strComp = strCompanyType
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xContacts.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xContacts.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -201,7 +202,7 @@ Public Class vwContactByCompanyTypeDataAdapter
             Fill(vwContactByCompanyTypeSet)
             dataSet.Merge(vwContactByCompanyTypeSet)
         End If
-        Return 0
+        Return vwContactByCompanyTypeSet.xContacts.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwContactByCompanyTypeDataAdapter.FillPage
@@ -221,7 +222,7 @@ Public Class vwContactByCompanyTypeDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwContactByCompanyTypeDataSet) As Integer Implements IvwContactByCompanyTypeDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -129,12 +129,13 @@ Public Class vwContactByContactIDDataAdapter
         AV8longCon = longContactID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xContacts.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xContacts.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -201,7 +202,7 @@ Public Class vwContactByContactIDDataAdapter
             Fill(vwContactByContactIDSet)
             dataSet.Merge(vwContactByContactIDSet)
         End If
-        Return 0
+        Return vwContactByContactIDSet.xContacts.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwContactByContactIDDataAdapter.FillPage
@@ -221,7 +222,7 @@ Public Class vwContactByContactIDDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwContactByContactIDDataSet) As Integer Implements IvwContactByContactIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -139,12 +139,13 @@ Public Class vwContactsByCompanyIDDataAdapter
         AV10strLas = strLastName
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xContacts.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xContacts.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -219,7 +220,7 @@ Public Class vwContactsByCompanyIDDataAdapter
             Fill(vwContactsByCompanyIDSet)
             dataSet.Merge(vwContactsByCompanyIDSet)
         End If
-        Return 0
+        Return vwContactsByCompanyIDSet.xContacts.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwContactsByCompanyIDDataAdapter.FillPage
@@ -239,7 +240,7 @@ Public Class vwContactsByCompanyIDDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwContactsByCompanyIDDataSet) As Integer Implements IvwContactsByCompanyIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString())
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString())
         Else
             Throw New ArgumentException
         End If

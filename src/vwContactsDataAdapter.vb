@@ -144,12 +144,13 @@ Public Class vwContactsDataAdapter
         AV11intCom = intCompanyID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xContacts.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xContacts.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -228,7 +229,7 @@ Public Class vwContactsDataAdapter
             Fill(vwContactsSet)
             dataSet.Merge(vwContactsSet)
         End If
-        Return 0
+        Return vwContactsSet.xContacts.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwContactsDataAdapter.FillPage
@@ -248,7 +249,7 @@ Public Class vwContactsDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwContactsDataSet) As Integer Implements IvwContactsDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), Integer.Parse(fillDataParameters(3).Value.ToString()))
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), Integer.Parse(fillDataParameters(3).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -134,12 +134,13 @@ Public Class vwCountriesDataAdapter
         AV9strName = strName
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xCountries.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xCountries.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -211,7 +212,7 @@ Public Class vwCountriesDataAdapter
             Fill(vwCountriesSet)
             dataSet.Merge(vwCountriesSet)
         End If
-        Return 0
+        Return vwCountriesSet.xCountries.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCountriesDataAdapter.FillPage
@@ -231,7 +232,7 @@ Public Class vwCountriesDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwCountriesDataSet) As Integer Implements IvwCountriesDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -144,12 +144,13 @@ Public Class vwCustomerContactsDataAdapter
         AV11strCom = strCompanyType
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xContacts.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xContacts.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -229,7 +230,7 @@ Public Class vwCustomerContactsDataAdapter
             Fill(vwCustomerContactsSet)
             dataSet.Merge(vwCustomerContactsSet)
         End If
-        Return 0
+        Return vwCustomerContactsSet.xContacts.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwCustomerContactsDataAdapter.FillPage
@@ -249,7 +250,7 @@ Public Class vwCustomerContactsDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwCustomerContactsDataSet) As Integer Implements IvwCustomerContactsDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), fillDataParameters(3).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), fillDataParameters(3).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -129,12 +129,13 @@ Public Class vwDefaultsDataAdapter
         AV8strKey = strKey
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xDefaults.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xDefaults.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -202,7 +203,7 @@ Public Class vwDefaultsDataAdapter
             Fill(vwDefaultsSet)
             dataSet.Merge(vwDefaultsSet)
         End If
-        Return 0
+        Return vwDefaultsSet.xDefaults.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwDefaultsDataAdapter.FillPage
@@ -222,7 +223,7 @@ Public Class vwDefaultsDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwDefaultsDataSet) As Integer Implements IvwDefaultsDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -169,7 +169,7 @@ Public Class vwDepartmentDataAdapter
         vwDepartmentSet = New vwDepartmentDataSet
         Fill(vwDepartmentSet)
         dataSet.Merge(vwDepartmentSet)
-        Return 0
+        Return vwDepartmentSet.xDepartment.Rows.Count
 	End Function
 	#End Region
 	#Region " Paging "
@@ -192,6 +192,7 @@ Public Class vwDepartmentDataAdapter
 			orderString = GetOrderString(Order, True)
 			reverseOrderString = GetOrderString(Order, False)
 			
+			Dim rowsBefore As Integer = dataSet.xDepartment.Rows.Count
 			Try
 				Me.executePrivate(0, -1)
 			
@@ -199,7 +200,7 @@ Public Class vwDepartmentDataAdapter
 				Cleanup()
 			End Try
 
-			Return 0
+			Return dataSet.xDepartment.Rows.Count - rowsBefore
 		End Function
 
 		Public Overridable Function FillPage(ByVal dataSet As vwDepartmentDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwDepartmentDataAdapter.FillPage

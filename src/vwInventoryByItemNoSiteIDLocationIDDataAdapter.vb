@@ -139,12 +139,13 @@ Public Class vwInventoryByItemNoSiteIDLocationIDDataAdapter
         AV10longLo = longLocationID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iInventory.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iInventory.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -217,7 +218,7 @@ Public Class vwInventoryByItemNoSiteIDLocationIDDataAdapter
             Fill(vwInventoryByItemNoSiteIDLocationIDSet)
             dataSet.Merge(vwInventoryByItemNoSiteIDLocationIDSet)
         End If
-        Return 0
+        Return vwInventoryByItemNoSiteIDLocationIDSet.iInventory.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwInventoryByItemNoSiteIDLocationIDDataAdapter.FillPage
@@ -237,7 +238,7 @@ Public Class vwInventoryByItemNoSiteIDLocationIDDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwInventoryByItemNoSiteIDLocationIDDataSet) As Integer Implements IvwInventoryByItemNoSiteIDLocationIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), Long.Parse(fillDataParameters(1).Value.ToString()), Long.Parse(fillDataParameters(2).Value.ToString()))
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), Long.Parse(fillDataParameters(1).Value.ToString()), Long.Parse(fillDataParameters(2).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

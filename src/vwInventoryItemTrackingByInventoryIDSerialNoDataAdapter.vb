@@ -186,7 +186,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
     End Sub
 
     ''' <summary>
-    ''' Returns 0 whatever number of rows was loaded; GetRecordCount gives the count. Rows are
+    ''' Rows are
     ''' appended to the table, which is not cleared first.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As vwInventoryItemTrackingByInventoryIDSerialNoDataSet, ByVal longInventoryID As Long, ByVal strSerialNumber As String) As Integer Implements IvwInventoryItemTrackingByInventoryIDSerialNoDataAdapter.Fill
@@ -198,9 +198,10 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
 		AV9strSeri = strSerialNumber
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
         Try
             executePrivate(0, -1)
-            Return 0
+            Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
         Finally
             Cleanup()
         End Try
@@ -280,7 +281,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
             vwInventoryItemTrackingByInventoryIDSerialNoSet = New vwInventoryItemTrackingByInventoryIDSerialNoDataSet()
             Fill(vwInventoryItemTrackingByInventoryIDSerialNoSet)
             dataSet.Merge(vwInventoryItemTrackingByInventoryIDSerialNoSet)
-            Return 0
+            Return vwInventoryItemTrackingByInventoryIDSerialNoSet.iInventoryItemTracking.Rows.Count
         End If
     End Function
     
@@ -305,7 +306,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
         ' Use the parameter values that were set through GetFillParameters() to get the
         ' return resultset
         If Not fillDataParameters Is Nothing Then
-		    Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString), fillDataParameters(1).Value.ToString)
+		    Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString), fillDataParameters(1).Value.ToString)
         Else
             Throw New ArgumentException()
         End If

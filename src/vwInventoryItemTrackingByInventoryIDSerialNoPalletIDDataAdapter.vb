@@ -139,12 +139,13 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter
         AV10longPa = longPalletID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -217,7 +218,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter
             Fill(vwInventoryItemTrackingByInventoryIDSerialNoPalletIDSet)
             dataSet.Merge(vwInventoryItemTrackingByInventoryIDSerialNoPalletIDSet)
         End If
-        Return 0
+        Return vwInventoryItemTrackingByInventoryIDSerialNoPalletIDSet.iInventoryItemTracking.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter.FillPage
@@ -237,7 +238,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataSet) As Integer Implements IvwInventoryItemTrackingByInventoryIDSerialNoPalletIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), fillDataParameters(1).Value.ToString(), Long.Parse(fillDataParameters(2).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), fillDataParameters(1).Value.ToString(), Long.Parse(fillDataParameters(2).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -149,12 +149,13 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDa
         AV12strDat = strDateCode
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -233,7 +234,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDa
             Fill(vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeSet)
             dataSet.Merge(vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeSet)
         End If
-        Return 0
+        Return vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeSet.iInventoryItemTracking.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDataAdapter.FillPage
@@ -253,7 +254,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDa
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDataSet) As Integer Implements IvwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), fillDataParameters(1).Value.ToString(), Long.Parse(fillDataParameters(2).Value.ToString()), Long.Parse(fillDataParameters(3).Value.ToString()), fillDataParameters(4).Value.ToString())
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()), fillDataParameters(1).Value.ToString(), Long.Parse(fillDataParameters(2).Value.ToString()), Long.Parse(fillDataParameters(3).Value.ToString()), fillDataParameters(4).Value.ToString())
         Else
             Throw New ArgumentException
         End If

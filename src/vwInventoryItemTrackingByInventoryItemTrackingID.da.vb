@@ -282,14 +282,14 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
       orderString = GetOrderString(Order, true)
       reverseOrderString = GetOrderString(Order, false)
       
+      Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
       Try
          ' Start 0 with -1 rows means the whole result, without TOP or ROW_NUMBER.
          executePrivate(0, -1)
       Finally
          Cleanup()
       End Try
-      ' The return value is always 0, not the number of rows loaded.
-      Return 0
+      Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
    End Function
    
    Public Overridable Overloads Function FillPage(dataSet As vwInventoryItemTrackingByInventoryItemTrackingIDDataSet, longInventoryItemTrackingID As Int64, startRow As Integer, maxRows As Integer) As Integer Implements IvwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter.FillPage
@@ -376,7 +376,7 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
       '**********************************************************************
       vwInventoryItemTrackingByInventoryItemTrackingIDSet = TryCast(dataSet, vwInventoryItemTrackingByInventoryItemTrackingIDDataSet)
       ' A typed dataset is filled in place. Any other DataSet is filled through a temporary typed
-      ' dataset whose tables are then merged in. Both paths return 0, whatever the row count.
+      ' dataset whose tables are then merged in.
       If (Not vwInventoryItemTrackingByInventoryItemTrackingIDSet Is Nothing) Then
          Return Fill(vwInventoryItemTrackingByInventoryItemTrackingIDSet)
       Else 
@@ -387,7 +387,7 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
          Fill(vwInventoryItemTrackingByInventoryItemTrackingIDSet)
          ' Merge the contents
          dataSet.Merge(vwInventoryItemTrackingByInventoryItemTrackingIDSet)
-         Return 0
+         Return vwInventoryItemTrackingByInventoryItemTrackingIDSet.iInventoryItemTracking.Rows.Count
       End If
    End Function
    
@@ -431,7 +431,7 @@ Public Class vwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter
    ''' </summary>
    Public Overridable Overloads Function Fill(dataSet As vwInventoryItemTrackingByInventoryItemTrackingIDDataSet) As Integer Implements IvwInventoryItemTrackingByInventoryItemTrackingIDDataAdapter.Fill
       If ( Not fillDataParameters Is Nothing ) Then
-         Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+         Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
       Else 
          Throw New ArgumentException()
       End If

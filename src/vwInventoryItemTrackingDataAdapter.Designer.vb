@@ -333,6 +333,7 @@ Public Class vwInventoryItemTrackingDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
         Try
             executePrivate(0, -1)
 
@@ -341,7 +342,7 @@ Public Class vwInventoryItemTrackingDataAdapter
         End Try
 
 
-        Return 0
+        Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -454,7 +455,7 @@ Public Class vwInventoryItemTrackingDataAdapter
             vwInventoryItemTrackingSet = New vwInventoryItemTrackingDataSet()
             Fill(vwInventoryItemTrackingSet)
             dataSet.Merge(vwInventoryItemTrackingSet)
-            Return 0
+            Return vwInventoryItemTrackingSet.iInventoryItemTracking.Rows.Count
         End If
     End Function
 

@@ -129,12 +129,13 @@ Public Class vwInventoryNewPOItemByPONoDataAdapter
         AV8pONo = pONo
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iInventoryNewPOItem.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iInventoryNewPOItem.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -201,7 +202,7 @@ Public Class vwInventoryNewPOItemByPONoDataAdapter
             Fill(vwInventoryNewPOItemByPONoSet)
             dataSet.Merge(vwInventoryNewPOItemByPONoSet)
         End If
-        Return 0
+        Return vwInventoryNewPOItemByPONoSet.iInventoryNewPOItem.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwInventoryNewPOItemByPONoDataAdapter.FillPage
@@ -221,7 +222,7 @@ Public Class vwInventoryNewPOItemByPONoDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwInventoryNewPOItemByPONoDataSet) As Integer Implements IvwInventoryNewPOItemByPONoDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -129,12 +129,13 @@ Public Class vwItemByItemIDDataAdapter
         AV8longIte = longItemID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iItem.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iItem.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -201,7 +202,7 @@ Public Class vwItemByItemIDDataAdapter
             Fill(vwItemByItemIDSet)
             dataSet.Merge(vwItemByItemIDSet)
         End If
-        Return 0
+        Return vwItemByItemIDSet.iItem.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwItemByItemIDDataAdapter.FillPage
@@ -221,7 +222,7 @@ Public Class vwItemByItemIDDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwItemByItemIDDataSet) As Integer Implements IvwItemByItemIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

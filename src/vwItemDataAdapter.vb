@@ -159,12 +159,13 @@ Public Class vwItemDataAdapter
         AV14blnIna = blnInactive
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iItem.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iItem.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -255,7 +256,7 @@ Public Class vwItemDataAdapter
             Fill(vwItemSet)
             dataSet.Merge(vwItemSet)
         End If
-        Return 0
+        Return vwItemSet.iItem.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwItemDataAdapter.FillPage
@@ -275,7 +276,7 @@ Public Class vwItemDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwItemDataSet) As Integer Implements IvwItemDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), fillDataParameters(3).Value.ToString(), fillDataParameters(4).Value.ToString(), fillDataParameters(5).Value.ToString(), Boolean.Parse(fillDataParameters(6).Value.ToString()))
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), fillDataParameters(2).Value.ToString(), fillDataParameters(3).Value.ToString(), fillDataParameters(4).Value.ToString(), fillDataParameters(5).Value.ToString(), Boolean.Parse(fillDataParameters(6).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

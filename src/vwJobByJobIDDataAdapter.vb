@@ -175,12 +175,13 @@ Public Class vwJobByJobIDDataAdapter
         AV8longJob = longJobID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iJob.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iJob.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -247,7 +248,7 @@ Public Class vwJobByJobIDDataAdapter
             Fill(vwJobByJobIDSet)
             dataSet.Merge(vwJobByJobIDSet)
         End If
-        Return 0
+        Return vwJobByJobIDSet.iJob.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwJobByJobIDDataAdapter.FillPage
@@ -267,7 +268,7 @@ Public Class vwJobByJobIDDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwJobByJobIDDataSet) As Integer Implements IvwJobByJobIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

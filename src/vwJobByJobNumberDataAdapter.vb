@@ -175,12 +175,13 @@ Public Class vwJobByJobNumberDataAdapter
         AV8strJobN = strJobNumber
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iJob.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iJob.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -247,7 +248,7 @@ Public Class vwJobByJobNumberDataAdapter
             Fill(vwJobByJobNumberSet)
             dataSet.Merge(vwJobByJobNumberSet)
         End If
-        Return 0
+        Return vwJobByJobNumberSet.iJob.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwJobByJobNumberDataAdapter.FillPage
@@ -267,7 +268,7 @@ Public Class vwJobByJobNumberDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwJobByJobNumberDataSet) As Integer Implements IvwJobByJobNumberDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -285,6 +285,7 @@ Imports System.Reflection
             ' Rebuilt on every call, so changes made to Order after construction take effect.
             Me.reverseOrderString = Me.GetOrderString(Me.Order, False)
 
+            Dim rowsBefore As Integer = dataSet.iJobItem.Rows.Count
             Try
 				' A startRow of 0 with maxRows of -1 reads the whole result. The row counter never
 				' equals -1, so the read loop runs to the end.
@@ -294,8 +295,7 @@ Imports System.Reflection
                 Cleanup()
             End Try
 
-            ' Returns 0 whatever the number of rows read.
-            Return 0
+            Return dataSet.iJobItem.Rows.Count - rowsBefore
 		End Function
 
 
@@ -365,7 +365,7 @@ Imports System.Reflection
                 Me.vwJobItemByJobIDSet = New vwJobItemByJobIDDataSet
                 Me.Fill(Me.vwJobItemByJobIDSet)
                 dataSet.Merge(Me.vwJobItemByJobIDSet)
-                Return 0
+                Return vwJobItemByJobIDSet.iJobItem.Rows.Count
             End If
 		End Function
 
@@ -391,7 +391,7 @@ Imports System.Reflection
 		''' </summary>
 		Public Overridable Overloads Function Fill(ByVal dataSet As vwJobItemByJobIDDataSet) As Integer Implements IvwJobItemByJobIDDataAdapter.Fill
 			If (Not Me.fillDataParameters Is Nothing) Then
-                Me.Fill(dataSet, Int64.Parse(CType(Me.fillDataParameters(0).Value.ToString, String)))
+                Return Me.Fill(dataSet, Int64.Parse(CType(Me.fillDataParameters(0).Value.ToString, String)))
             Else
                 Throw New ArgumentException
             End If

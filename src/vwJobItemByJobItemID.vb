@@ -97,7 +97,7 @@ Public Class vwJobItemByJobItemIDDataAdapter
             vwJobItemByJobItemIDSet = New vwJobItemByJobItemIDDataSet
             Fill(vwJobItemByJobItemIDSet)
             dataSet.Merge(vwJobItemByJobItemIDSet)
-            Return 0
+            Return vwJobItemByJobItemIDSet.iJobItem.Rows.Count
         End If
     End Function
 
@@ -192,6 +192,7 @@ Public Class vwJobItemByJobItemIDDataAdapter
         AV8longJob = longJobItemID
         orderString = GetOrderString(Me.Order, True)
         reverseOrderString = GetOrderString(Me.Order, False)
+        Dim rowsBefore As Integer = dataSet.iJobItem.Rows.Count
         Try
 
             Me.executePrivate(0, -1)
@@ -199,9 +200,7 @@ Public Class vwJobItemByJobItemIDDataAdapter
         Finally
             Cleanup()
         End Try
-        ' Always returns 0, whatever the number of rows loaded. Use GetRecordCount or the
-        ' table's row count instead.
-        Return 0
+        Return dataSet.iJobItem.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Overloads Function FillPage(ByVal dataSet As vwJobItemByJobItemIDDataSet, ByVal longJobItemID As Int64, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwJobItemByJobItemIDDataAdapter.FillPage
@@ -297,7 +296,7 @@ Public Class vwJobItemByJobItemIDDataAdapter
         ' Long.Parse, so Nothing or non-numeric text throws.
         If Not fillDataParameters Is Nothing Then
             'call fill method with parameters read from FillParameterArray
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -139,12 +139,13 @@ Public Class vwJobItemDataAdapter
         AV10blnIna = blnInactive
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iJobItem.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iJobItem.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -218,7 +219,7 @@ Public Class vwJobItemDataAdapter
             Fill(vwJobItemSet)
             dataSet.Merge(vwJobItemSet)
         End If
-        Return 0
+        Return vwJobItemSet.iJobItem.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwJobItemDataAdapter.FillPage
@@ -238,7 +239,7 @@ Public Class vwJobItemDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwJobItemDataSet) As Integer Implements IvwJobItemDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()), Boolean.Parse(fillDataParameters(2).Value.ToString()))
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()), Boolean.Parse(fillDataParameters(2).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -134,12 +134,13 @@ Public Class vwLicensesDataAdapter
         AV9strValu = strValue
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xLicenses.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xLicenses.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -211,7 +212,7 @@ Public Class vwLicensesDataAdapter
             Fill(vwLicensesSet)
             dataSet.Merge(vwLicensesSet)
         End If
-        Return 0
+        Return vwLicensesSet.xLicenses.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwLicensesDataAdapter.FillPage
@@ -231,7 +232,7 @@ Public Class vwLicensesDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwLicensesDataSet) As Integer Implements IvwLicensesDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -165,14 +165,14 @@ Public Class vwLocationByLocationIDDataAdapter
         Me.reverseOrderString = GetOrderString(Me.Order, False)
 
 
+        Dim rowsBefore As Integer = dataSet.iLocation.Rows.Count
         Try
             Me.executePrivate(0, -1)
         Finally
             Me.Cleanup()
         End Try
 
-        ' Always returns 0, not the number of rows loaded.
-        Return (0)
+        Return (dataSet.iLocation.Rows.Count - rowsBefore)
     End Function
 
     Public Overridable Overloads Function FillPage(ByVal dataSet As vwLocationByLocationIDDataSet, ByVal longLocationID As Int64, ByVal startRow As Int32, ByVal maxRows As Int32) As Integer Implements IvwLocationByLocationIDDataAdapter.FillPage
@@ -253,7 +253,7 @@ Public Class vwLocationByLocationIDDataAdapter
         Fill(vwLocationByLocationIDSet)
         dataSet.Merge(vwLocationByLocationIDSet)
 
-        Return (0)
+        Return (vwLocationByLocationIDSet.iLocation.Rows.Count)
     End Function
 
     ''' <summary>
@@ -281,7 +281,7 @@ Public Class vwLocationByLocationIDDataAdapter
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As vwLocationByLocationIDDataSet) As Integer Implements IvwLocationByLocationIDDataAdapter.Fill
         If (Not fillDataParameters Is Nothing) Then
-            Me.Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
+            Return Me.Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw (New ArgumentException())
         End If

@@ -198,15 +198,15 @@ Public Class vwLocationBySiteIDDataAdapter
 
 		orderString = GetOrderString(Order, True)
 		reverseOrderString = GetOrderString(Order, False)
+		Dim rowsBefore As Integer = dataSet.iLocation.Rows.Count
 		Try
-			' A negative maxRows means no TOP clause and no early stop in the read loop. The
-			' return value is always 0, not a row count.
+			' A negative maxRows means no TOP clause and no early stop in the read loop.
 			executePrivate(0, -1)  ' no page limits
 		Finally
 			' Runs even if the query throws, so the data store is disposed on failure too.
 			Cleanup()
 		End Try
-		Return 0
+		Return dataSet.iLocation.Rows.Count - rowsBefore
 	End Function
 
 	''' <summary>
@@ -292,7 +292,7 @@ Public Class vwLocationBySiteIDDataAdapter
 	    	vwLocationBySiteIDSet = new vwLocationBySiteIDDataSet()
 	    	Me.Fill(vwLocationBySiteIDSet)
 	    	dataSet.Merge(vwLocationBySiteIDSet)
-	    	Return 0
+	    	Return vwLocationBySiteIDSet.iLocation.Rows.Count
 		End If
 	End Function
 
@@ -318,7 +318,7 @@ Public Class vwLocationBySiteIDDataAdapter
 	''' </summary>
 	Public Overridable Function Fill(dataSet as vwLocationBySiteIDDataSet) as Integer Implements IvwLocationBySiteIDDataAdapter.Fill
 		If fillDataParameters IsNot Nothing Then	
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
 		Else
 			Throw New ArgumentException
 		End If

@@ -178,6 +178,7 @@ End Function
         ' Recomputed on each call so that changes made to Order after construction apply.
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iLocation.Rows.Count
         Try
             ' With startRow 0 and maxRows -1 the query has no TOP clause and the read loop has
             ' no row limit.
@@ -186,7 +187,7 @@ End Function
             ' Runs even when the query throws, so the DataStore is disposed on every path.
             Cleanup()
         End Try
-    Return 0
+    Return dataSet.iLocation.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As vwLocationDataSet, ByVal strLocationName As String, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwLocationDataAdapter.FillPage
@@ -256,7 +257,7 @@ End Function
             vwLocationSet = New vwLocationDataSet()
             Fill(vwLocationSet)
             dataSet.Merge(vwLocationSet)
-            Return 0
+            Return vwLocationSet.iLocation.Rows.Count
         End If
     End Function
 
@@ -276,7 +277,7 @@ End Function
         ' Reuses the stored parameter value and throws ArgumentException when no value has
         ' been stored yet.
         If Not (fillDataParameters Is Nothing) Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
         Else
             Throw New ArgumentException()
         End If

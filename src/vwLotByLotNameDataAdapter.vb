@@ -208,8 +208,7 @@ Public Class vwLotByLotNameDataAdapter
 
   ''' <summary>
   ''' Initialize runs before the connection is taken so the thread's transaction can be picked up.
-  ''' The order strings are rebuilt so changes to Order since construction apply. The method
-  ''' returns 0, not the row count.
+  ''' The order strings are rebuilt so changes to Order since construction apply.
   ''' </summary>
   Public Overridable Overloads Function Fill(ByVal dataSet As vwLotByLotNameDataSet, ByVal strLotName As System.String) As Integer Implements IvwLotByLotNameDataAdapter.Fill
     Me.Initialize()
@@ -220,6 +219,7 @@ Public Class vwLotByLotNameDataAdapter
     orderString = GetOrderString(Order, True)
     reverseOrderString = GetOrderString(Order, False)
 
+    Dim rowsBefore As Integer = dataSet.iLot.Rows.Count
     Try
       ' maxRows -1 selects the unpaged query, and the read loop's count never reaches -1, so all
       ' rows are read.
@@ -227,7 +227,7 @@ Public Class vwLotByLotNameDataAdapter
     Finally
       Me.Cleanup()
     End Try
-    Return 0
+    Return dataSet.iLot.Rows.Count - rowsBefore
   End Function
 
 
@@ -309,7 +309,7 @@ Return m_RecordCount
       vwLotByLotNameSet = New vwLotByLotNameDataSet
       Fill(vwLotByLotNameSet)
       dataSet.Merge(vwLotByLotNameSet)
-      Return 0
+      Return vwLotByLotNameSet.iLot.Rows.Count
     End If
   End Function
 
@@ -332,7 +332,7 @@ Return m_RecordCount
   ''' </summary>
   Public Overridable Overloads Function Fill(ByVal dataSet As vwLotByLotNameDataSet) As Integer Implements IvwLotByLotNameDataAdapter.Fill
     If (Not (fillDataParameters) Is Nothing) Then
-      Fill(dataSet, fillDataParameters(0).Value.ToString)
+      Return Fill(dataSet, fillDataParameters(0).Value.ToString)
     Else
       Throw New ArgumentException()
     End If

@@ -165,7 +165,7 @@ Public Class vwLotDataAdapter
         vwLotSet = New vwLotDataSet
         Fill(vwLotSet)
         dataSet.Merge(vwLotSet)
-        Return 0
+        Return vwLotSet.iLot.Rows.Count
 	End Function
 	#End Region
 	#Region " Paging "
@@ -188,6 +188,7 @@ Public Class vwLotDataAdapter
 			orderString = GetOrderString(Order, True)
 			reverseOrderString = GetOrderString(Order, False)
 			
+			Dim rowsBefore As Integer = dataSet.iLot.Rows.Count
 			Try
 				Me.executePrivate(0, -1)
 			
@@ -195,7 +196,7 @@ Public Class vwLotDataAdapter
 				Cleanup()
 			End Try
 
-			Return 0
+			Return dataSet.iLot.Rows.Count - rowsBefore
 		End Function
 
 		Public Overridable Function FillPage(ByVal dataSet As vwLotDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwLotDataAdapter.FillPage

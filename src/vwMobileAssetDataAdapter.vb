@@ -228,10 +228,11 @@ Public Class vwMobileAssetDataAdapter
         orderString = vwMobileAssetDataAdapter.GetOrderString(Order, True)
         reverseOrderString = vwMobileAssetDataAdapter.GetOrderString(Order, False)
         ' /CALL ROUTINE
+        Dim rowsBefore As Integer = dataSet.eaMobileNewAsset.Rows.Count
         Try
             ' startRow 0 with maxRows -1 selects every matching row with no TOP clause.
             executePrivate(0,-1)
-            Return 0
+            Return dataSet.eaMobileNewAsset.Rows.Count - rowsBefore
         Finally
             Cleanup()
         End Try
@@ -325,7 +326,7 @@ Public Class vwMobileAssetDataAdapter
             vwMobileAssetSet = new vwMobileAssetDataSet()
             Fill(vwMobileAssetSet)
             dataSet.Merge(vwMobileAssetSet)
-            Return 0
+            Return vwMobileAssetSet.eaMobileNewAsset.Rows.Count
         End If
     End Function
 
@@ -347,7 +348,7 @@ Public Class vwMobileAssetDataAdapter
         ' The search term comes from the parameter array. If GetFillParameters has never been
         ' called, ArgumentException is thrown.
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else 
             throw new System.ArgumentException()
         End If

@@ -153,12 +153,13 @@ Public Class vwPalletByPalletNameDataAdapter
         AV8strPall = strPalletName
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iPallet.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iPallet.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -225,7 +226,7 @@ Public Class vwPalletByPalletNameDataAdapter
             Fill(vwPalletByPalletNameSet)
             dataSet.Merge(vwPalletByPalletNameSet)
         End If
-        Return 0
+        Return vwPalletByPalletNameSet.iPallet.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPalletByPalletNameDataAdapter.FillPage
@@ -245,7 +246,7 @@ Public Class vwPalletByPalletNameDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwPalletByPalletNameDataSet) As Integer Implements IvwPalletByPalletNameDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -165,7 +165,7 @@ Public Class vwPalletDataAdapter
         vwPalletSet = New vwPalletDataSet
         Fill(vwPalletSet)
         dataSet.Merge(vwPalletSet)
-        Return 0
+        Return vwPalletSet.iPallet.Rows.Count
 	End Function
 	#End Region
 	#Region " Paging "
@@ -188,6 +188,7 @@ Public Class vwPalletDataAdapter
 			orderString = GetOrderString(Order, True)
 			reverseOrderString = GetOrderString(Order, False)
 			
+			Dim rowsBefore As Integer = dataSet.iPallet.Rows.Count
 			Try
 				Me.executePrivate(0, -1)
 			
@@ -195,7 +196,7 @@ Public Class vwPalletDataAdapter
 				Cleanup()
 			End Try
 
-			Return 0
+			Return dataSet.iPallet.Rows.Count - rowsBefore
 		End Function
 
 		Public Overridable Function FillPage(ByVal dataSet As vwPalletDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPalletDataAdapter.FillPage

@@ -153,12 +153,13 @@ Public Class vwPostcodeByNumberDataAdapter
         AV8strNumb = strNumber
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xPostcodes.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xPostcodes.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -225,7 +226,7 @@ Public Class vwPostcodeByNumberDataAdapter
             Fill(vwPostcodeByNumberSet)
             dataSet.Merge(vwPostcodeByNumberSet)
         End If
-        Return 0
+        Return vwPostcodeByNumberSet.xPostcodes.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPostcodeByNumberDataAdapter.FillPage
@@ -245,7 +246,7 @@ Public Class vwPostcodeByNumberDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwPostcodeByNumberDataSet) As Integer Implements IvwPostcodeByNumberDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

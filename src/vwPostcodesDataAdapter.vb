@@ -129,12 +129,13 @@ Public Class vwPostcodesDataAdapter
         AV8strPost = strPostcodeNumber
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xPostcodes.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xPostcodes.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -202,7 +203,7 @@ Public Class vwPostcodesDataAdapter
             Fill(vwPostcodesSet)
             dataSet.Merge(vwPostcodesSet)
         End If
-        Return 0
+        Return vwPostcodesSet.xPostcodes.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPostcodesDataAdapter.FillPage
@@ -222,7 +223,7 @@ Public Class vwPostcodesDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwPostcodesDataSet) As Integer Implements IvwPostcodesDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -177,7 +177,7 @@ Public Class vwPreBuiltTransferDataAdapter
 			vwPreBuiltTransferSet = New vwPreBuiltTransferDataSet
 			Fill(vwPreBuiltTransferSet)
 			dataSet.Merge(vwPreBuiltTransferSet)
-			Return 0
+			Return vwPreBuiltTransferSet.iPreBuiltTransfer.Rows.Count
 		End If
     End Function
 
@@ -203,12 +203,13 @@ Public Class vwPreBuiltTransferDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iPreBuiltTransfer.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iPreBuiltTransfer.Rows.Count - rowsBefore
 
     End Function
 

@@ -165,7 +165,7 @@ Public Class vwPrivilegesDataAdapter
         vwPrivilegesSet = New vwPrivilegesDataSet
         Fill(vwPrivilegesSet)
         dataSet.Merge(vwPrivilegesSet)
-        Return 0
+        Return vwPrivilegesSet.xPrivileges.Rows.Count
 	End Function
 	#End Region
 	#Region " Paging "
@@ -188,6 +188,7 @@ Public Class vwPrivilegesDataAdapter
 			orderString = GetOrderString(Order, True)
 			reverseOrderString = GetOrderString(Order, False)
 			
+			Dim rowsBefore As Integer = dataSet.xPrivileges.Rows.Count
 			Try
 				Me.executePrivate(0, -1)
 			
@@ -195,7 +196,7 @@ Public Class vwPrivilegesDataAdapter
 				Cleanup()
 			End Try
 
-			Return 0
+			Return dataSet.xPrivileges.Rows.Count - rowsBefore
 		End Function
 
 		Public Overridable Function FillPage(ByVal dataSet As vwPrivilegesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPrivilegesDataAdapter.FillPage

@@ -257,7 +257,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
         fillDataParameters(0).Value = longPurchaseOrderID
     End Sub
     ''' <summary>
-    ''' Always returns 0, not the number of rows loaded; GetRecordCount gives the count.
+    ''' Returns the number of rows loaded.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As vwPurchaseOrderByPurchaseOrderIDDataSet, ByVal longPurchaseOrderID As Int64) As Integer Implements IvwPurchaseOrderByPurchaseOrderIDDataAdapter.Fill
         Initialize()
@@ -270,13 +270,14 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
         reverseOrderString = GetOrderString(Order, False)
 
         ' Cleanup sits in Finally so the store is disposed even when the query throws.
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrder.Rows.Count
         Try
             ' A maxRows of -1 means no row limit.
             executePrivate(0, -1)
         Finally
             Me.Cleanup()
         End Try
-        Return 0
+        Return dataSet.iPurchaseOrder.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -357,7 +358,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
             Me.vwPurchaseOrderByPurchaseOrderIDSet = New vwPurchaseOrderByPurchaseOrderIDDataSet
             Me.Fill(Me.vwPurchaseOrderByPurchaseOrderIDSet)
             dataSet.Merge(vwPurchaseOrderByPurchaseOrderIDSet)
-            Return 0
+            Return vwPurchaseOrderByPurchaseOrderIDSet.iPurchaseOrder.Rows.Count
         Else
             Return Me.Fill(Me.vwPurchaseOrderByPurchaseOrderIDSet)
         End If
@@ -395,7 +396,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As vwPurchaseOrderByPurchaseOrderIDDataSet) As Integer Implements IvwPurchaseOrderByPurchaseOrderIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
 
         Else
             Throw New ArgumentException()

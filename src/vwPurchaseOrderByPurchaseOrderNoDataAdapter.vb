@@ -196,8 +196,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
     End Sub
 
     ''' <summary>
-    ''' Loads every matching row. The return value is always 0 whatever was loaded, so use
-    ''' GetRecordCount for a count.
+    ''' Loads every matching row.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As vwPurchaseOrderByPurchaseOrderNoDataSet, ByVal strPurchaseOrderNo As System.String, ByVal blnIsClosed As System.Boolean) As Integer Implements IvwPurchaseOrderByPurchaseOrderNoDataAdapter.Fill
         Initialize()
@@ -209,13 +208,14 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
         ' Rebuilt here so that Order changes made since construction apply to this query.
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrder.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             ' Runs even when executePrivate throws.
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iPurchaseOrder.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -290,7 +290,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
             Me.vwPurchaseOrderByPurchaseOrderNoSet = New vwPurchaseOrderByPurchaseOrderNoDataSet()
             Me.Fill(Me.vwPurchaseOrderByPurchaseOrderNoSet)
             dataSet.Merge(Me.vwPurchaseOrderByPurchaseOrderNoSet)
-            Return 0
+            Return vwPurchaseOrderByPurchaseOrderNoSet.iPurchaseOrder.Rows.Count
         End If
     End Function
 
@@ -314,7 +314,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
     ''' </summary>
     Public Overridable Overloads Function Fill(Byval dataSet As vwPurchaseOrderByPurchaseOrderNoDataSet) As Integer Implements IvwPurchaseOrderByPurchaseOrderNoDataAdapter.Fill
         If (Not (fillDataParameters Is Nothing)) Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()))
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()))
         Else
             Throw New ArgumentException()
         End If

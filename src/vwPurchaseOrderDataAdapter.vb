@@ -250,13 +250,14 @@ End Property
        orderString = GetOrderString(Order, True)
        reverseOrderString = GetOrderString(Order, False)
 
+       Dim rowsBefore As Integer = dataSet.iPurchaseOrder.Rows.Count
        Try
            executePrivate(0,-1)
        Finally
            Cleanup()
        End Try
 
-       Return 0
+       Return dataSet.iPurchaseOrder.Rows.Count - rowsBefore
    End Function
 
    Public Overridable Function FillPage (ByVal dataSet As vwPurchaseOrderDataSet, ByVal strPurchaseOrderNo As String, ByVal blnIsClosed As Boolean, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderDataAdapter.FillPage
@@ -330,7 +331,7 @@ End Property
        Me.Fill(vwPurchaseOrderSet)
 
        dataSet.Merge(vwPurchaseOrderSet)
-       Return 0
+       Return vwPurchaseOrderSet.iPurchaseOrder.Rows.Count
    End Function 'Fill
 
 	Public Overridable Function FillPage (ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderDataAdapter.FillPage
@@ -349,7 +350,7 @@ End Property
 
    Public Overridable Function Fill(ByVal dataSet As vwPurchaseOrderDataSet) As Integer Implements IvwPurchaseOrderDataAdapter.Fill
        If (Not (fillDataParameters) Is Nothing) Then
-           Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()))
+           Return Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()))
        Else
            Throw New ArgumentException
        End If

@@ -282,6 +282,7 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
         Me.AV8longIte = longItemID
         Me.orderString = GetOrderString(Me.Order, True)
         Me.reverseOrderString = GetOrderString(Me.Order, False)
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrderItem.Rows.Count
         Try
             ' Start 0 with maxRows -1 selects the unpaged query, and the row loop never
             ' reaches the -1 limit, so all rows are read.
@@ -289,8 +290,7 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
         Finally
             Me.Cleanup()
         End Try
-        ' Returns 0 whatever the number of rows added.
-        Return 0
+        Return dataSet.iPurchaseOrderItem.Rows.Count - rowsBefore
     End Function
 
     '''<summary>
@@ -383,7 +383,7 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
             vwPurchaseOrderItemByItemIDSet = New vwPurchaseOrderItemByItemIDDataSet
             Me.Fill(vwPurchaseOrderItemByItemIDSet)
             dataSet.Merge(vwPurchaseOrderItemByItemIDSet)
-            Return 0
+            Return vwPurchaseOrderItemByItemIDSet.iPurchaseOrderItem.Rows.Count
         End If
     End Function
 
@@ -409,7 +409,7 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
         ' ID. Without the array an ArgumentException is thrown, and a Value of Nothing throws
         ' NullReferenceException in ToString.
         If Not Me.fillDataParameters Is Nothing Then
-            Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString))
+            Return Me.Fill(dataSet, Long.Parse(Me.fillDataParameters(0).Value.ToString))
         Else
             Throw New System.ArgumentException
         End If

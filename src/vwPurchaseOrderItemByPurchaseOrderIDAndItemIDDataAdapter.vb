@@ -165,12 +165,13 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
         AV9longIte = longItemID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrderItem.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iPurchaseOrderItem.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -240,7 +241,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
             Fill(vwPurchaseOrderItemByPurchaseOrderIDAndItemIDSet)
             dataSet.Merge(vwPurchaseOrderItemByPurchaseOrderIDAndItemIDSet)
         End If
-        Return 0
+        Return vwPurchaseOrderItemByPurchaseOrderIDAndItemIDSet.iPurchaseOrderItem.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter.FillPage
@@ -260,7 +261,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataSet) As Integer Implements IvwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()), Int64.Parse(fillDataParameters(1).Value.ToString()))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()), Int64.Parse(fillDataParameters(1).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

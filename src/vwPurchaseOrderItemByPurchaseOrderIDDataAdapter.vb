@@ -165,12 +165,13 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDDataAdapter
         AV8longPur = longPurchaseOrderID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrderItem.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iPurchaseOrderItem.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -237,7 +238,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDDataAdapter
             Fill(vwPurchaseOrderItemByPurchaseOrderIDSet)
             dataSet.Merge(vwPurchaseOrderItemByPurchaseOrderIDSet)
         End If
-        Return 0
+        Return vwPurchaseOrderItemByPurchaseOrderIDSet.iPurchaseOrderItem.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderItemByPurchaseOrderIDDataAdapter.FillPage
@@ -257,7 +258,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwPurchaseOrderItemByPurchaseOrderIDDataSet) As Integer Implements IvwPurchaseOrderItemByPurchaseOrderIDDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -227,8 +227,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
 
     ''' <summary>
     ''' Initialize resets per-call state and takes the thread's transaction if none is set. A
-    ''' maxRows of -1 means no row limit. The return value is always 0, not the number of rows
-    ''' loaded.
+    ''' maxRows of -1 means no row limit.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As vwPurchaseOrderItemByPurchaseOrderItemIDDataSet, ByVal longPurchaseOrderItemID As Long) As Integer Implements IvwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter.Fill
         Initialize()
@@ -240,13 +239,14 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
         AV8longPur = longPurchaseOrderItemID
         orderString = GetOrderString(Me.Order, True)
         reverseOrderString = GetOrderString(Me.Order, False)
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrderItem.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             ' Runs even when the query throws, so the data store is always disposed.
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iPurchaseOrderItem.Rows.Count - rowsBefore
     End Function
     ''' <summary>
     ''' startRow is the number of rows to skip, counted from zero. maxRows is the most rows to load;
@@ -324,7 +324,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
             vwPurchaseOrderItemByPurchaseOrderItemIDSet = New vwPurchaseOrderItemByPurchaseOrderItemIDDataSet()
             Fill(vwPurchaseOrderItemByPurchaseOrderItemIDSet)
             dataSet.Merge(vwPurchaseOrderItemByPurchaseOrderItemIDSet)
-            Return 0
+            Return vwPurchaseOrderItemByPurchaseOrderItemIDSet.iPurchaseOrderItem.Rows.Count
         End If
     End Function
 
@@ -353,7 +353,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As vwPurchaseOrderItemByPurchaseOrderItemIDDataSet) As Integer Implements IvwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter.Fill
         If Not (fillDataParameters Is Nothing) Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

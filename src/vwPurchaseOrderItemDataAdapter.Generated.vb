@@ -196,13 +196,13 @@ Public Class vwPurchaseOrderItemDataAdapter
     ' Recomputed on every call, so changes to Order after construction apply to the next fill.
     Me.orderString = GetOrderString(Me.Order, True)
     Me.reverseOrderString = GetOrderString(Me.Order, False)
+    Dim rowsBefore As Integer = dataSet.iPurchaseOrderItem.Rows.Count
     Try
       executePrivate(0, -1)
     Finally
       Cleanup()
     End Try
-    ' Always returns 0. The rows are delivered through dataSet, not the return value.
-    Return 0
+    Return dataSet.iPurchaseOrderItem.Rows.Count - rowsBefore
   End Function
 
   Public Overridable Function FillPage(ByVal dataSet As vwPurchaseOrderItemDataSet, ByVal strPurchaseOrderNo As String, ByVal blnIsClosed As Boolean, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwPurchaseOrderItemDataAdapter.FillPage
@@ -265,7 +265,7 @@ Public Class vwPurchaseOrderItemDataAdapter
       vwPurchaseOrderItemSet = New vwPurchaseOrderItemDataSet
       Fill(vwPurchaseOrderItemSet)
       dataSet.Merge(vwPurchaseOrderItemSet)
-      Return Nothing
+      Return vwPurchaseOrderItemSet.iPurchaseOrderItem.Rows.Count
     End If
   End Function
 
@@ -288,7 +288,7 @@ Public Class vwPurchaseOrderItemDataAdapter
   ''' </summary>
   Public Overridable Function Fill(ByVal dataSet As vwPurchaseOrderItemDataSet) As Integer Implements IvwPurchaseOrderItemDataAdapter.Fill
     If fillDataParameters IsNot Nothing Then
-      Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()))
+      Return Fill(dataSet, fillDataParameters(0).Value.ToString(), Boolean.Parse(fillDataParameters(1).Value.ToString()))
     Else
       Throw New ArgumentException
     End If

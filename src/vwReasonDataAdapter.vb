@@ -220,6 +220,7 @@ Public Class vwReasonDataAdapter
         reverseOrderString = GetOrderString(Order, False)
         'end of code added manually
         'start of code inserted manually
+        Dim rowsBefore As Integer = dataSet.eaReason.Rows.Count
         Try
             ' startRow 0 and maxRows -1 select every matching row, with no TOP clause.
             executePrivate(0, -1)
@@ -228,8 +229,7 @@ Public Class vwReasonDataAdapter
             Cleanup()
             'end of code inserted manually
         End Try
-        ' Always returns 0, not the number of rows added.
-        Return 0
+        Return dataSet.eaReason.Rows.Count - rowsBefore
     End Function
     Public Overridable Function FillPage(ByVal dataSet As vwReasonDataSet, ByVal strReasonDescription As String, _
                                 ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwReasonDataAdapter.FillPage
@@ -310,7 +310,7 @@ Public Class vwReasonDataAdapter
             Me.vwReasonSet = New vwReasonDataSet
             Me.Fill(Me.vwReasonSet)
             dataSet.Merge(Me.vwReasonSet)
-            Return 0
+            Return vwReasonSet.eaReason.Rows.Count
         End If
     End Function
     '''<summary>
@@ -333,7 +333,7 @@ Public Class vwReasonDataAdapter
     Public Overridable Function Fill(ByVal dataSet As vwReasonDataSet) As Integer Implements IvwReasonDataAdapter.Fill
         'start of code inserted manually
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
         Else
             Throw New ArgumentException
         End If

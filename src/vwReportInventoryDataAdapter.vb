@@ -181,12 +181,13 @@ Public Class vwReportInventoryDataAdapter
         AV9longLoc = longLocationID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iInventory.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iInventory.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -256,7 +257,7 @@ Public Class vwReportInventoryDataAdapter
             Fill(vwReportInventorySet)
             dataSet.Merge(vwReportInventorySet)
         End If
-        Return 0
+        Return vwReportInventorySet.iInventory.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwReportInventoryDataAdapter.FillPage
@@ -276,7 +277,7 @@ Public Class vwReportInventoryDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwReportInventoryDataSet) As Integer Implements IvwReportInventoryDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()), Int64.Parse(fillDataParameters(1).Value.ToString()))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()), Int64.Parse(fillDataParameters(1).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -183,12 +183,13 @@ Public Class vwReportInventoryItemsDataAdapter
         AV9longLoc = longLocationID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -258,7 +259,7 @@ Public Class vwReportInventoryItemsDataAdapter
             Fill(vwReportInventoryItemsSet)
             dataSet.Merge(vwReportInventoryItemsSet)
         End If
-        Return 0
+        Return vwReportInventoryItemsSet.iInventoryItemTracking.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwReportInventoryItemsDataAdapter.FillPage
@@ -278,7 +279,7 @@ Public Class vwReportInventoryItemsDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwReportInventoryItemsDataSet) As Integer Implements IvwReportInventoryItemsDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()), Int64.Parse(fillDataParameters(1).Value.ToString()))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()), Int64.Parse(fillDataParameters(1).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -218,6 +218,7 @@ Public Class vwReportInventoryReceiveDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iInventoryReceive.Rows.Count
         Try
             ' execute the data extraction
             executePrivate(0, -1)
@@ -226,8 +227,7 @@ Public Class vwReportInventoryReceiveDataAdapter
             Cleanup()
         End Try
 
-        ' Always returns 0, not the number of rows loaded.
-        Return 0
+        Return dataSet.iInventoryReceive.Rows.Count - rowsBefore
 
     End Function
 
@@ -370,7 +370,7 @@ Public Class vwReportInventoryReceiveDataAdapter
             Me.vwReportInventoryReceiveSet = New vwReportInventoryReceiveDataSet
             Fill(Me.vwReportInventoryReceiveSet)
             dataSet.Merge(Me.vwReportInventoryReceiveSet)
-            Return 0
+            Return vwReportInventoryReceiveSet.iInventoryReceive.Rows.Count
         End If
     End Function
 
@@ -393,7 +393,7 @@ Public Class vwReportInventoryReceiveDataAdapter
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As vwReportInventoryReceiveDataSet) As Integer Implements IvwReportInventoryReceiveDataAdapter.Fill
         If Not Me.fillDataParameters Is Nothing Then
-            Fill(
+            Return Fill(
                 dataSet,
                 Me.fillDataParameters(0).Value.ToString(),
                 DateTime.Parse(Me.fillDataParameters(1).Value.ToString()),

@@ -198,13 +198,14 @@ Public Class vwReportItemDataAdapter
            Me.orderString = GetOrderString(Me.Order, True)
            Me.reverseOrderString = GetOrderString(Me.Order, False)
 
+		Dim rowsBefore As Integer = dataSet.iItemPrice.Rows.Count
 		Try
 			executePrivate(0, -1)
 		Finally
 			Cleanup()
 		End Try
 
-		Return 0
+		Return dataSet.iItemPrice.Rows.Count - rowsBefore
 	End Function
 
        Public Overridable Function FillPage(ByVal dataSet As vwReportItemDataSet, ByVal strItemNo As String, ByVal strCategory As String, ByVal strType As String, ByVal strAltNo As String, ByVal strDescription As String, ByVal strCategoryNo As String, ByVal blnInactive As Boolean, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwReportItemDataAdapter.FillPage
@@ -299,7 +300,7 @@ Public Class vwReportItemDataAdapter
 			vwReportItemSet = New vwReportItemDataSet()
 			Fill(vwReportItemSet)
 			dataSet.Merge(vwReportItemSet)
-			Return 0
+			Return vwReportItemSet.iItemPrice.Rows.Count
 		End If
 	End Function
 
@@ -321,7 +322,7 @@ Public Class vwReportItemDataAdapter
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As vwReportItemDataSet) As Integer Implements IvwReportItemDataAdapter.Fill
 		If (Not fillDataParameters Is Nothing) Then
-			Fill(dataSet, CType(fillDataParameters(0).Value.ToString, String), CType(fillDataParameters(1).Value.ToString, String), CType(fillDataParameters(2).Value.ToString, String), CType(fillDataParameters(3).Value.ToString, String), CType(fillDataParameters(4).Value.ToString, String), CType(fillDataParameters(5).Value.ToString, String), Boolean.Parse(fillDataParameters(6).Value.ToString))
+			Return Fill(dataSet, CType(fillDataParameters(0).Value.ToString, String), CType(fillDataParameters(1).Value.ToString, String), CType(fillDataParameters(2).Value.ToString, String), CType(fillDataParameters(3).Value.ToString, String), CType(fillDataParameters(4).Value.ToString, String), CType(fillDataParameters(5).Value.ToString, String), Boolean.Parse(fillDataParameters(6).Value.ToString))
 		Else
 			Throw New ArgumentException()
 		End If

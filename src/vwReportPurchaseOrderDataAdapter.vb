@@ -362,6 +362,7 @@ Public Class vwReportPurchaseOrderDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iPurchaseOrderItem.Rows.Count
         Try ' Finally to dispose dsDefault
 
             ' No paging parameter specified: call execute with default values
@@ -374,7 +375,7 @@ Public Class vwReportPurchaseOrderDataAdapter
 
         End Try
 
-        Return 0
+        Return dataSet.iPurchaseOrderItem.Rows.Count - rowsBefore
 
     End Function
 
@@ -477,7 +478,7 @@ Public Class vwReportPurchaseOrderDataAdapter
 
             dataSet.Merge(vwReportPurchaseOrderSet)
 
-            Return 0
+            Return vwReportPurchaseOrderSet.iPurchaseOrderItem.Rows.Count
 
         End If
 
@@ -508,7 +509,7 @@ Public Class vwReportPurchaseOrderDataAdapter
 
         If (Not (fillDataParameters Is Nothing)) Then
 
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
 
         Else
             Throw New ArgumentException()

@@ -193,6 +193,7 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
         ' Recomputed on every fill, so changes to Order made after construction take effect here.
         orderString = GetOrderString([Order], True)
         reverseOrderString = GetOrderString([Order], False)
+        Dim rowsBefore As Integer = dataSet.iSaleOrder.Rows.Count
         Try
             ' startRow 0 with maxRows -1 returns every matching row with no TOP.
             executePrivate(0, -1)
@@ -200,8 +201,7 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
         Finally
             Cleanup()
         End Try
-        ' The return value is always 0, not the number of rows loaded.
-        Return 0
+        Return dataSet.iSaleOrder.Rows.Count - rowsBefore
     End Function
     
     Public Overridable Function FillPage(ByVal dataSet As vwSaleOrderBySaleOrderIDDataSet, ByVal longSaleOrderID As Long, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSaleOrderBySaleOrderIDDataAdapter.FillPage
@@ -281,7 +281,7 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
             vwSaleOrderBySaleOrderIDSet = New vwSaleOrderBySaleOrderIDDataSet
             Fill(vwSaleOrderBySaleOrderIDSet)
             dataSet.Merge(vwSaleOrderBySaleOrderIDSet)
-            Return 0
+            Return vwSaleOrderBySaleOrderIDSet.iSaleOrder.Rows.Count
         End If
     End Function
     
@@ -304,7 +304,7 @@ Public Class vwSaleOrderBySaleOrderIDDataAdapter
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As vwSaleOrderBySaleOrderIDDataSet) As Integer Implements IvwSaleOrderBySaleOrderIDDataAdapter.Fill
         If Not (fillDataParameters Is Nothing) Then
-            Call Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         Else
             Throw New ArgumentException
         End If

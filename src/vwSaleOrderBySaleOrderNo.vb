@@ -195,7 +195,7 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 	End Sub
 
 	''' <summary>
-	''' Returns 0, not the number of rows read.
+	''' Returns the number of rows read.
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As vwSaleOrderBySaleOrderNoDataSet, ByVal strSaleOrderNo As String) As Integer Implements IvwSaleOrderBySaleOrderNoDataAdapter.Fill
 		' Initialization.
@@ -216,13 +216,13 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 		' Set reverseOrderString to reverse of above page
 		reverseOrderString = GetOrderString(Order, False)
 
+		Dim rowsBefore As Integer = dataSet.iSaleOrder.Rows.Count
 		Try
 			executePrivate(0, -1)
 		Finally
 			Me.Cleanup()
 		End Try
-		' Returns 0, not the number of rows read.
-		Return 0
+		Return dataSet.iSaleOrder.Rows.Count - rowsBefore
 
 	End Function
 
@@ -309,7 +309,7 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 			vwSaleOrderBySaleOrderNoSet = New vwSaleOrderBySaleOrderNoDataSet
 			Fill(vwSaleOrderBySaleOrderNoSet)
 			dataSet.Merge(vwSaleOrderBySaleOrderNoSet)
-			Return 0
+			Return vwSaleOrderBySaleOrderNoSet.iSaleOrder.Rows.Count
 		Else
 			' The field is typed as the typed dataset, so this call binds to the typed
 			' overload and does not recurse.
@@ -339,7 +339,7 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 	Public Overridable Function Fill(ByVal dataSet As vwSaleOrderBySaleOrderNoDataSet) As Integer Implements IvwSaleOrderBySaleOrderNoDataAdapter.Fill
 		If (Not fillDataParameters Is Nothing) Then
 			' re-working the function from the pattern for improvement
-			Fill(dataSet, fillDataParameters(0).Value.ToString)
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString)
 		Else
 			Throw New ArgumentException()
 		End If

@@ -230,6 +230,7 @@ Public Class vwSaleOrderDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iSaleOrder.Rows.Count
         Try
             executePrivate(0, -1)
 
@@ -237,7 +238,7 @@ Public Class vwSaleOrderDataAdapter
             Cleanup
         End Try
 
-        Return 0
+        Return dataSet.iSaleOrder.Rows.Count - rowsBefore
     End Function
 
     ' Define the Paging Select Statement 
@@ -323,13 +324,13 @@ Public Class vwSaleOrderDataAdapter
         vwSaleOrderSet = TryCast(dataSet, vwSaleOrderDataSet)
         If vwSaleOrderSet IsNot Nothing Then
             ' A typed set is filled directly. Any other DataSet is filled through a new typed set
-            ' and then merged. The return value is always 0, not a row count.
+            ' and then merged.
             Return Fill(vwSaleOrderSet)
         Else
             vwSaleOrderSet = new vwSaleOrderDataSet()
             Fill(vwSaleOrderSet)
             dataSet.Merge(vwSaleOrderSet)
-            Return 0
+            Return vwSaleOrderSet.iSaleOrder.Rows.Count
         End If
     End Function
 
@@ -349,7 +350,7 @@ Public Class vwSaleOrderDataAdapter
         If fillDataParameters IsNot Nothing Then
             ' Needs GetFillParameters or an earlier filtered call to have created the array,
             ' otherwise ArgumentException. If a Value was never set, ToString on Nothing throws.
-            Fill(dataSet, Boolean.Parse(fillDataParameters(0).Value.ToString), fillDataParameters(1).Value.ToString)
+            Return Fill(dataSet, Boolean.Parse(fillDataParameters(0).Value.ToString), fillDataParameters(1).Value.ToString)
         Else
             Throw new ArgumentException()
         End If

@@ -191,7 +191,7 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
   ' Dispatch method for DataSet Fill
   Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer
     ' A data set of another type is filled through a temporary typed set and then merged into
-    ' it. Both paths return 0, not a row count.
+    ' it.
     vwSaleOrderItemBySaleOrderIDAndItemIDSet = TryCast(dataSet, vwSaleOrderItemBySaleOrderIDAndItemIDDataSet)
     If Not vwSaleOrderItemBySaleOrderIDAndItemIDSet Is Nothing Then
       Return Fill(vwSaleOrderItemBySaleOrderIDAndItemIDSet)
@@ -199,7 +199,7 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
       vwSaleOrderItemBySaleOrderIDAndItemIDSet = New vwSaleOrderItemBySaleOrderIDAndItemIDDataSet
       Fill(vwSaleOrderItemBySaleOrderIDAndItemIDSet)
       dataSet.Merge(vwSaleOrderItemBySaleOrderIDAndItemIDSet)
-      Return 0
+      Return vwSaleOrderItemBySaleOrderIDAndItemIDSet.iSaleOrderItem.Rows.Count
     End If
   End Function
   ' Dispatch method for IDataAdapter Fill
@@ -230,7 +230,7 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
     If Not fillDataParameters Is Nothing Then
       ' Needs GetFillParameters to have been called and both values set: index 0 is the sale
       ' order, index 1 is the item. Int64.Parse throws if a value's text is not a whole number.
-      Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()), Int64.Parse(fillDataParameters(1).Value.ToString()))
+      Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()), Int64.Parse(fillDataParameters(1).Value.ToString()))
     Else
       Throw New ArgumentException
     End If
@@ -258,6 +258,7 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
     ' effect.
     orderString = GetOrderString(Order, True)
     reverseOrderString = GetOrderString(Order, False)
+    Dim rowsBefore As Integer = dataSet.iSaleOrderItem.Rows.Count
     Try
       ' A maxRows of -1 selects the unpaged query and an unbounded read loop.
       executePrivate(0, -1)
@@ -265,7 +266,7 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
       ' Runs even if the query fails, so the data store is disposed on every path.
       Cleanup()
     End Try
-    Return 0
+    Return dataSet.iSaleOrderItem.Rows.Count - rowsBefore
   End Function
 
   Public Overridable Overloads Function FillPage(ByVal dataSet As vwSaleOrderItemBySaleOrderIDAndItemIDDataSet, ByVal longSaleOrderID As Int64, ByVal longItemID As Int64, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter.FillPage

@@ -232,13 +232,14 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
 		orderString = GetOrderString(Order, True)
 		reverseOrderString = GetOrderString(Order, False)
 		
+		Dim rowsBefore As Integer = dataSet.iSaleOrderItem.Rows.Count
 		Try
 			executePrivate(0,-1)
 		Finally
 			Cleanup()
 		End Try
 		
-		Return 0
+		Return dataSet.iSaleOrderItem.Rows.Count - rowsBefore
 	End Function
 	
     Public Overridable Function FillPage(dataSet As vwSaleOrderItemBySaleOrderIDDataSet, longSaleOrderID As Long, startRow As Integer, maxRows As Integer) As Integer Implements IvwSaleOrderItemBySaleOrderIDDataAdapter.FillPage
@@ -319,7 +320,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
 			Me.Fill(vwSaleOrderItemBySaleOrderIDSet)
 			dataSet.Merge(vwSaleOrderItemBySaleOrderIDSet)
 
-			Return 0
+			Return vwSaleOrderItemBySaleOrderIDSet.iSaleOrderItem.Rows.Count
 		Else
 			Return Me.Fill(vwSaleOrderItemBySaleOrderIDSet)
 		End If 
@@ -346,7 +347,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
 	''' </summary>
 	Public Overridable Function Fill(dataSet As vwSaleOrderItemBySaleOrderIDDataSet) As Integer Implements IvwSaleOrderItemBySaleOrderIDDataAdapter.Fill
 		If Not fillDataParameters Is Nothing
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
 		Else
 			Throw New ArgumentException()
 		End If

@@ -185,7 +185,7 @@ Public Class vwSaleOrderItemDataAdapter
 
     ''' <summary>
     ''' A typed dataset is filled directly. Any other dataset gets a fresh typed set that is filled
-    ''' and then merged in. Both branches return 0, because Nothing converts to 0 for Integer.
+    ''' and then merged in.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As System.Data.DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwSaleOrderItemDataAdapter.Fill
         vwSaleOrderItemSet = TryCast(dataSet, vwSaleOrderItemDataSet)
@@ -198,7 +198,7 @@ Public Class vwSaleOrderItemDataAdapter
             Fill(vwSaleOrderItemSet)
 
             dataSet.Merge(vwSaleOrderItemSet)
-            Return Nothing
+            Return vwSaleOrderItemSet.iSaleOrderItem.Rows.Count
         End If
     End Function
 
@@ -229,6 +229,7 @@ Public Class vwSaleOrderItemDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+    Dim rowsBefore As Integer = dataSet.iSaleOrderItem.Rows.Count
     Try
       ' A negative maxRows means no paging, so every matching row is read. Cleanup in the Finally
       ' still runs if the query throws.
@@ -236,7 +237,7 @@ Public Class vwSaleOrderItemDataAdapter
     Finally
       Cleanup()
     End Try
-    Return Nothing
+    Return dataSet.iSaleOrderItem.Rows.Count - rowsBefore
   End Function
 
     ''' <summary>

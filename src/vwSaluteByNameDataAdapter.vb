@@ -153,12 +153,13 @@ Public Class vwSaluteByNameDataAdapter
         AV8strName = strName
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xSalutation.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xSalutation.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -225,7 +226,7 @@ Public Class vwSaluteByNameDataAdapter
             Fill(vwSaluteByNameSet)
             dataSet.Merge(vwSaluteByNameSet)
         End If
-        Return 0
+        Return vwSaluteByNameSet.xSalutation.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSaluteByNameDataAdapter.FillPage
@@ -245,7 +246,7 @@ Public Class vwSaluteByNameDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwSaluteByNameDataSet) As Integer Implements IvwSaluteByNameDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -165,7 +165,7 @@ Public Class vwSaluteDataAdapter
         vwSaluteSet = New vwSaluteDataSet
         Fill(vwSaluteSet)
         dataSet.Merge(vwSaluteSet)
-        Return 0
+        Return vwSaluteSet.xSalutation.Rows.Count
 	End Function
 	#End Region
 	#Region " Paging "
@@ -188,6 +188,7 @@ Public Class vwSaluteDataAdapter
 			orderString = GetOrderString(Order, True)
 			reverseOrderString = GetOrderString(Order, False)
 			
+			Dim rowsBefore As Integer = dataSet.xSalutation.Rows.Count
 			Try
 				Me.executePrivate(0, -1)
 			
@@ -195,7 +196,7 @@ Public Class vwSaluteDataAdapter
 				Cleanup()
 			End Try
 
-			Return 0
+			Return dataSet.xSalutation.Rows.Count - rowsBefore
 		End Function
 
 		Public Overridable Function FillPage(ByVal dataSet As vwSaluteDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSaluteDataAdapter.FillPage

@@ -294,14 +294,14 @@ Private sCleanupOrder As String
     Me.orderString = GetOrderString(Me.Order, True)
     Me.reverseOrderString = GetOrderString(Me.Order, False)
 
+    Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
     Try
         Me.executePrivate(0, -1)
     Finally
         cleanup()
     End Try
 
-    ' Always returns 0, not the number of rows loaded. Use GetRecordCount for a count.
-    Return 0
+    Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
 	End Function
 
 	
@@ -410,7 +410,7 @@ Private sCleanupOrder As String
             Me.vwSerialNumberByInventoryIDSet = New vwSerialNumberByInventoryIDDataSet()
             Me.Fill(Me.vwSerialNumberByInventoryIDSet)
             dataSet.Merge(Me.vwSerialNumberByInventoryIDSet)
-            Return 0
+            Return vwSerialNumberByInventoryIDSet.iInventoryItemTracking.Rows.Count
         End If
 
     End Function
@@ -444,7 +444,7 @@ Private sCleanupOrder As String
     Public Overridable Function Fill(ByVal dataSet As vwSerialNumberByInventoryIDDataSet) As Int32 Implements IvwSerialNumberByInventoryIDDataAdapter.Fill
 
         If Not Me.fillDataParameters Is Nothing Then
-            Me.Fill(dataSet, Int64.Parse(Me.fillDataParameters(0).Value.ToString()), Me.fillDataParameters(1).Value.ToString())
+            Return Me.Fill(dataSet, Int64.Parse(Me.fillDataParameters(0).Value.ToString()), Me.fillDataParameters(1).Value.ToString())
         Else
             Throw New ArgumentException()
         End If

@@ -173,7 +173,7 @@ Public Class vwSerialNumberDataAdapter
 			vwSerialNumberSet = New vwSerialNumberDataSet()
 			Fill(vwSerialNumberSet)
 			dataSet.Merge(vwSerialNumberSet)
-			Return 0
+			Return vwSerialNumberSet.iInventoryItemTracking.Rows.Count
 		End If
 	End Function
 
@@ -196,12 +196,13 @@ Public Class vwSerialNumberDataAdapter
 		rowiInventoryItemTracking = vwSerialNumberSet.iInventoryItemTracking.NewiInventoryItemTrackingRow()
 		orderString = GetOrderString(Order, True)
 		reverseOrderString = GetOrderString(Order, False)
+		Dim rowsBefore As Integer = dataSet.iInventoryItemTracking.Rows.Count
 		Try
 			Me.executePrivate(0, -1)
 		Finally
 			Cleanup()
 		End Try
-		Return 0
+		Return dataSet.iInventoryItemTracking.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Overloads Function FillPage(ByVal dataSet As vwSerialNumberDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSerialNumberDataAdapter.FillPage

@@ -231,6 +231,7 @@ Public Class vwSiteDataAdapter
         Me.reverseOrderString = GetOrderString(Me.Order, False)
 
         ' The Finally block disposes the data store even when the query fails.
+        Dim rowsBefore As Integer = dataSet.iSite.Rows.Count
         Try
             executePrivate(0, -1)
 
@@ -238,8 +239,7 @@ Public Class vwSiteDataAdapter
             Cleanup()
         End Try
 
-        ' Always returns 0, not the number of rows loaded.
-        Return 0
+        Return dataSet.iSite.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As vwSiteDataSet, ByVal strSiteName As String, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSiteDataAdapter.FillPage
@@ -336,7 +336,7 @@ Public Class vwSiteDataAdapter
             vwSiteSet = New vwSiteDataSet
             Fill(vwSiteSet)
             dataSet.Merge(vwSiteSet)
-            Return 0
+            Return vwSiteSet.iSite.Rows.Count
         End If
 
     End Function
@@ -364,7 +364,7 @@ Public Class vwSiteDataAdapter
     ''' </summary>
     Public Overridable Function Fill(ByVal dataSet As vwSiteDataSet) As Integer Implements IvwSiteDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
         Else
             Throw New ArgumentException
         End If

@@ -218,6 +218,7 @@ Public Class vwSiteBySiteIDDataAdapter
         orderString = GetOrderString(Me.Order, True) 
         reverseOrderString = GetOrderString(Me.Order, False) 
 
+        Dim rowsBefore As Integer = dataSet.iSite.Rows.Count
         Try
             ' startRow 0 with maxRows -1 selects every matching row, with no TOP and no row limit.
             Me.executePrivate(0, -1)
@@ -225,8 +226,7 @@ Public Class vwSiteBySiteIDDataAdapter
             Cleanup()
         End Try 
 
-        ' Always returns 0. The filled rows are in dataSet.iSite.
-        Return 0
+        Return dataSet.iSite.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -320,7 +320,7 @@ Public Class vwSiteBySiteIDDataAdapter
             vwSiteBySiteIDSet = New vwSiteBySiteIDDataSet
             Fill(vwSiteBySiteIDSet)
             dataSet.Merge(vwSiteBySiteIDSet)
-            Return (0)
+            Return (vwSiteBySiteIDSet.iSite.Rows.Count)
         End If
 
     End Function
@@ -359,7 +359,7 @@ Public Class vwSiteBySiteIDDataAdapter
         ' array was never created, ArgumentException is thrown. The value round-trips through
         ' ToString and Int64.Parse.
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
         Else
             Throw New System.ArgumentException
         End If

@@ -337,6 +337,7 @@ System.Data.DataTable() Implements IDataAdapter.FillSchema
         orderString = GetOrderString(Order, true)
                            reverseOrderString = GetOrderString(Order, false)
 
+        Dim rowsBefore As Integer = dataSet.xStates.Rows.Count
         Try
             ' A maxRows of -1 turns off paging and loads every matching row.
             executePrivate(0, -1)
@@ -344,8 +345,7 @@ System.Data.DataTable() Implements IDataAdapter.FillSchema
             ' The data store is disposed even when the query throws.
             Cleanup()
         End Try
-        ' The return value is always 0, not the number of rows loaded.
-        Return 0
+        Return dataSet.xStates.Rows.Count - rowsBefore
 
         End Function
 
@@ -443,7 +443,7 @@ End Function
             Fill(vwStateByNameSet)
             ' Merge data values with the original data set
             dataSet.Merge(vwStateByNameSet)
-            Return 0
+            Return vwStateByNameSet.xStates.Rows.Count
         End If
 
     End Function
@@ -468,7 +468,7 @@ End Function
         ' This overload takes the name stored in the fill parameters by an earlier call. It
         ' throws ArgumentException when the parameters were never created.
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString)
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString)
         Else
             throw New ArgumentException()
         End If

@@ -129,12 +129,13 @@ Public Class vwStatesDataAdapter
         AV8strName = strName
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xStates.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xStates.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -202,7 +203,7 @@ Public Class vwStatesDataAdapter
             Fill(vwStatesSet)
             dataSet.Merge(vwStatesSet)
         End If
-        Return 0
+        Return vwStatesSet.xStates.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwStatesDataAdapter.FillPage
@@ -222,7 +223,7 @@ Public Class vwStatesDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwStatesDataSet) As Integer Implements IvwStatesDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

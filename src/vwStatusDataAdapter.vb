@@ -129,12 +129,13 @@ Public Class vwStatusDataAdapter
         AV8strStat = strStatus
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xStatus.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xStatus.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -202,7 +203,7 @@ Public Class vwStatusDataAdapter
             Fill(vwStatusSet)
             dataSet.Merge(vwStatusSet)
         End If
-        Return 0
+        Return vwStatusSet.xStatus.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwStatusDataAdapter.FillPage
@@ -222,7 +223,7 @@ Public Class vwStatusDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwStatusDataSet) As Integer Implements IvwStatusDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

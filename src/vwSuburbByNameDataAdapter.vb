@@ -153,12 +153,13 @@ Public Class vwSuburbByNameDataAdapter
         AV8strName = strName
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xSuburbs.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xSuburbs.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -225,7 +226,7 @@ Public Class vwSuburbByNameDataAdapter
             Fill(vwSuburbByNameSet)
             dataSet.Merge(vwSuburbByNameSet)
         End If
-        Return 0
+        Return vwSuburbByNameSet.xSuburbs.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSuburbByNameDataAdapter.FillPage
@@ -245,7 +246,7 @@ Public Class vwSuburbByNameDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwSuburbByNameDataSet) As Integer Implements IvwSuburbByNameDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -129,12 +129,13 @@ Public Class vwSuburbsDataAdapter
         AV8strSubu = strSuburb
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xSuburbs.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xSuburbs.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -202,7 +203,7 @@ Public Class vwSuburbsDataAdapter
             Fill(vwSuburbsSet)
             dataSet.Merge(vwSuburbsSet)
         End If
-        Return 0
+        Return vwSuburbsSet.xSuburbs.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwSuburbsDataAdapter.FillPage
@@ -222,7 +223,7 @@ Public Class vwSuburbsDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwSuburbsDataSet) As Integer Implements IvwSuburbsDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString())
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString())
         Else
             Throw New ArgumentException
         End If

@@ -170,7 +170,7 @@ Public Class vwTaxDataAdapter
         vwTaxSet = New vwTaxDataSet
         Fill(vwTaxSet)
         dataSet.Merge(vwTaxSet)
-        Return 0
+        Return vwTaxSet.iTax.Rows.Count
 	End Function
 	#End Region
 	#Region " Paging "
@@ -193,6 +193,7 @@ Public Class vwTaxDataAdapter
 			orderString = GetOrderString(Order, True)
 			reverseOrderString = GetOrderString(Order, False)
 			
+			Dim rowsBefore As Integer = dataSet.iTax.Rows.Count
 			Try
 				Me.executePrivate(0, -1)
 			
@@ -200,7 +201,7 @@ Public Class vwTaxDataAdapter
 				Cleanup()
 			End Try
 
-			Return 0
+			Return dataSet.iTax.Rows.Count - rowsBefore
 		End Function
 
 		Public Overridable Function FillPage(ByVal dataSet As vwTaxDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwTaxDataAdapter.FillPage

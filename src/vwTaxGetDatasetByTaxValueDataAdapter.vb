@@ -153,12 +153,13 @@ Public Class vwTaxGetDatasetByTaxValueDataAdapter
         AV8dblValu = dblValue
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iTax.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iTax.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -225,7 +226,7 @@ Public Class vwTaxGetDatasetByTaxValueDataAdapter
             Fill(vwTaxGetDatasetByTaxValueSet)
             dataSet.Merge(vwTaxGetDatasetByTaxValueSet)
         End If
-        Return 0
+        Return vwTaxGetDatasetByTaxValueSet.iTax.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwTaxGetDatasetByTaxValueDataAdapter.FillPage
@@ -245,7 +246,7 @@ Public Class vwTaxGetDatasetByTaxValueDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwTaxGetDatasetByTaxValueDataSet) As Integer Implements IvwTaxGetDatasetByTaxValueDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Decimal.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Decimal.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

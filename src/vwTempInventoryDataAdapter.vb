@@ -181,7 +181,7 @@ Public Class vwTempInventoryDataAdapter
         vwTempInventorySet = New vwTempInventoryDataSet
         Fill(vwTempInventorySet)
         dataSet.Merge(vwTempInventorySet)
-        Return 0
+        Return vwTempInventorySet.iTempInventory.Rows.Count
 	End Function
 	#End Region
 	#Region " Paging "
@@ -204,6 +204,7 @@ Public Class vwTempInventoryDataAdapter
 			orderString = GetOrderString(Order, True)
 			reverseOrderString = GetOrderString(Order, False)
 			
+			Dim rowsBefore As Integer = dataSet.iTempInventory.Rows.Count
 			Try
 				Me.executePrivate(0, -1)
 			
@@ -211,7 +212,7 @@ Public Class vwTempInventoryDataAdapter
 				Cleanup()
 			End Try
 
-			Return 0
+			Return dataSet.iTempInventory.Rows.Count - rowsBefore
 		End Function
 
 		Public Overridable Function FillPage(ByVal dataSet As vwTempInventoryDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwTempInventoryDataAdapter.FillPage

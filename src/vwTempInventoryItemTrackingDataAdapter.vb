@@ -215,7 +215,7 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As DataSet) As Integer
 		' A typed dataset is filled directly. Any other dataset gets a new typed set merged into
-		' it. Both paths return 0, not the number of rows.
+		' it.
 		vwTempInventoryItemTrackingSet = TryCast(dataSet, vwTempInventoryItemTrackingDataSet)
 		If vwTempInventoryItemTrackingSet IsNot Nothing Then
 			Return Fill(vwTempInventoryItemTrackingSet)
@@ -223,7 +223,7 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 			vwTempInventoryItemTrackingSet = New vwTempInventoryItemTrackingDataSet()
 			Fill(vwTempInventoryItemTrackingSet)
 			dataSet.Merge(vwTempInventoryItemTrackingSet)
-			Return 0
+			Return vwTempInventoryItemTrackingSet.iTempInventoryItemTracking.Rows.Count
 		End If
 	End Function
 
@@ -263,13 +263,14 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 		Me.orderString = GetOrderString(Me.Order, True)
 		Me.reverseOrderString = GetOrderString(Me.Order, False)
 
+		Dim rowsBefore As Integer = dataSet.iTempInventoryItemTracking.Rows.Count
 		Try
 			' startRow 0 with maxRows -1 loads every matching row.
 			Me.executePrivate(0, -1)
 		Finally
 			Cleanup()
 		End Try
-		Return 0
+		Return dataSet.iTempInventoryItemTracking.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As vwTempInventoryItemTrackingDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwTempInventoryItemTrackingDataAdapter.FillPage

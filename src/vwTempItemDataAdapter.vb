@@ -174,8 +174,7 @@ Public Class vwTempItemDataAdapter
 	End Function
 
 	''' <summary>
-	''' If the caller passes a different DataSet, a typed set is filled and merged into it. The
-	''' return value is always 0, not a row count.
+	''' If the caller passes a different DataSet, a typed set is filled and merged into it.
 	''' </summary>
 	Public Overridable Overloads Function Fill(ByVal dataSet As DataSet) As Integer Implements IDataAdapter.Fill, IvwTempItemDataAdapter.Fill
 		vwTempItemSet = TryCast(dataSet, vwTempItemDataSet)
@@ -184,7 +183,7 @@ Public Class vwTempItemDataAdapter
 			Fill(vwTempItemSet)
 			dataSet.Merge(vwTempItemSet)
 			' adapter can be reused
-			Return 0
+			Return vwTempItemSet.iTempItem.Rows.Count
 		Else
 			Return (Fill(vwTempItemSet))
 		End If
@@ -226,12 +225,13 @@ Public Class vwTempItemDataAdapter
 		reverseOrderString = vwTempItemDataAdapter.GetOrderString(Me.Order, False)
 
 		' Finally disposes the data store even when the query throws.
+		Dim rowsBefore As Integer = dataSet.iTempItem.Rows.Count
 		Try
 			executePrivate(0, -1)
 		Finally
 			Me.Cleanup()
 		End Try
-		Return (0)
+		Return (dataSet.iTempItem.Rows.Count - rowsBefore)
 
 	End Function
 

@@ -200,8 +200,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
     End Sub
 
     ''' <summary>
-    ''' Fills every matching row. maxRows -1 means no limit. The return value is always 0, not the
-    ''' number of rows.
+    ''' Fills every matching row. maxRows -1 means no limit.
     ''' </summary>
     Public Overridable Overloads Function Fill(ByVal dataSet As vwTransferByInventoryItemTrackingIDDataSet, ByVal longInventoryItemTrackingID As Int32) As Integer Implements IvwTransferByInventoryItemTrackingIDDataAdapter.Fill
         Initialize()
@@ -213,6 +212,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
         ' Rebuilt on every call so that a change to Order after construction takes effect.
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iTransfer.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
@@ -220,7 +220,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
             ' Runs even when the query throws, so the data store is disposed on failure too.
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iTransfer.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -294,7 +294,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
         vwTransferByInventoryItemTrackingIDSet = New vwTransferByInventoryItemTrackingIDDataSet
         Me.Fill(vwTransferByInventoryItemTrackingIDSet)
         dataSet.Merge(vwTransferByInventoryItemTrackingIDSet)
-        Return 0
+        Return vwTransferByInventoryItemTrackingIDSet.iTransfer.Rows.Count
     End Function
 
     Public Overridable Overloads Function FillPage(ByVal dataSet As System.Data.DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwTransferByInventoryItemTrackingIDDataAdapter.FillPage
@@ -314,7 +314,7 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
         ' Reuses the id held in the cached fill parameter. If no parameters have been created yet,
         ' no id is known and ArgumentException is thrown.
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, Integer.Parse(fillDataParameters(0).Value.ToString()))
+            Return Fill(dataSet, Integer.Parse(fillDataParameters(0).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

@@ -213,7 +213,7 @@ Public Class vwTransferDataAdapter
             vwTransferSet = New vwTransferDataSet()
             Fill(vwTransferSet)
             dataSet.Merge(vwTransferSet)
-            Return 0
+            Return vwTransferSet.iTransfer.Rows.Count
         End If
     End Function
 
@@ -250,6 +250,7 @@ Public Class vwTransferDataAdapter
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
 
+        Dim rowsBefore As Integer = dataSet.iTransfer.Rows.Count
         Try
             ' Execute the query with no handler for the output.
             executePrivate(0, -1)
@@ -257,7 +258,7 @@ Public Class vwTransferDataAdapter
             Cleanup()
         End Try
 
-        Return 0
+        Return dataSet.iTransfer.Rows.Count - rowsBefore
     End Function
 
     Public Overloads Overridable Function FillPage(ByVal dataSet As vwTransferDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwTransferDataAdapter.FillPage

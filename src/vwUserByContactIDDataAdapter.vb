@@ -190,12 +190,13 @@ Public Class vwUserByContactIDDataAdapter
         AV8longCon = longContactID
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xUsers.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xUsers.Rows.Count - rowsBefore
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As vwUserByContactIDDataSet, ByVal longContactID As Int64, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwUserByContactIDDataAdapter.FillPage
@@ -257,7 +258,7 @@ Public Class vwUserByContactIDDataAdapter
             vwUserByContactIDSet = New vwUserByContactIDDataSet
             Fill(vwUserByContactIDSet)
             dataSet.Merge(vwUserByContactIDSet)
-            Return 0
+            Return vwUserByContactIDSet.xUsers.Rows.Count
         End If
     End Function
 
@@ -284,7 +285,7 @@ Public Class vwUserByContactIDDataAdapter
 
     Public Overridable Function Fill(ByVal dataSet As vwUserByContactIDDataSet) As Integer Implements IvwUserByContactIDDataAdapter.Fill
         If (Not fillDataParameters Is Nothing) Then
-            Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         Else
             Throw New System.ArgumentException()
         End If

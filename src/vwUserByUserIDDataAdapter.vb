@@ -165,6 +165,7 @@ Public Class vwUserByUserIDDataAdapter
       AV8longUse = longUserID
       orderString = GetOrderString(Order, True)
       reverseOrderString = GetOrderString(Order, False)
+      Dim rowsBefore As Integer = dataSet.xUsers.Rows.Count
       Try
          ' A maxRows of -1 selects the unpaged query, and the row loop never stops early.
          executePrivate(0, -1)
@@ -172,7 +173,7 @@ Public Class vwUserByUserIDDataAdapter
          ' The store is disposed even when the query throws.
          Me.Cleanup()
       End Try
-      Return 0
+      Return dataSet.xUsers.Rows.Count - rowsBefore
 	End Function
 
    ''' <summary>
@@ -242,7 +243,7 @@ Public Class vwUserByUserIDDataAdapter
          vwUserByUserIDSet = new vwUserByUserIDDataSet
          Fill(vwUserByUserIDSet)
          dataSet.Merge(vwUserByUserIDSet)
-         Return 0
+         Return vwUserByUserIDSet.xUsers.Rows.Count
       End If
    End Function
 
@@ -264,7 +265,7 @@ Public Class vwUserByUserIDDataAdapter
    ''' </summary>
    Public Overridable Function Fill(ByVal dataSet As vwUserByUserIDDataSet) As Integer Implements IvwUserByUserIDDataAdapter.Fill
       If Not (fillDataParameters Is Nothing) Then
-         Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
+         Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString()))
       Else
          Throw New ArgumentException
       End If

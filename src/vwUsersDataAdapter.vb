@@ -139,12 +139,13 @@ Public Class vwUsersDataAdapter
         AV10blnIsA = blnIsActive
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.xUsers.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.xUsers.Rows.Count - rowsBefore
     End Function
 
     ''' <summary>
@@ -219,7 +220,7 @@ Public Class vwUsersDataAdapter
             Fill(vwUsersSet)
             dataSet.Merge(vwUsersSet)
         End If
-        Return 0
+        Return vwUsersSet.xUsers.Rows.Count
     End Function
 
     Public Overridable Function FillPage(ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwUsersDataAdapter.FillPage
@@ -239,7 +240,7 @@ Public Class vwUsersDataAdapter
     ''' </remarks>
     Public Overridable Function Fill(ByVal dataSet As vwUsersDataSet) As Integer Implements IvwUsersDataAdapter.Fill
         If Not fillDataParameters Is Nothing Then
-            Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), Boolean.Parse(fillDataParameters(2).Value.ToString()))
+            Return Fill(dataSet, fillDataParameters(0).Value.ToString(), fillDataParameters(1).Value.ToString(), Boolean.Parse(fillDataParameters(2).Value.ToString()))
         Else
             Throw New ArgumentException
         End If

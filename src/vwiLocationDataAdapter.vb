@@ -213,14 +213,14 @@ Public Class vwiLocationDataAdapter
 		reverseOrderString = GetOrderString(Order, False)
 
 		'Perform the query
+		Dim rowsBefore As Integer = dataSet.iLocation.Rows.Count
 		Try
 			' startRow 0 with maxRows -1 selects every matching row without paging.
 			executePrivate(0, -1)
 		Finally
 			Cleanup()
 		End Try
-		' Always returns 0, not the number of rows loaded.
-		Return 0
+		Return dataSet.iLocation.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As vwiLocationDataSet _
@@ -306,7 +306,7 @@ Public Class vwiLocationDataAdapter
 			vwiLocationSet = New vwiLocationDataSet
 			Fill(vwiLocationSet)
 			dataSet.Merge(vwiLocationSet)
-			Return 0
+			Return vwiLocationSet.iLocation.Rows.Count
 		End If
 	End Function
 
@@ -328,7 +328,7 @@ Public Class vwiLocationDataAdapter
 		' Without an earlier call that supplied a search text there is no parameter to reuse,
 		' so this throws ArgumentException.
 		If Not Me.fillDataParameters Is Nothing Then
-			Fill(dataSet, fillDataParameters(0).Value.ToString())
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString())
 		Else
 			Throw New System.ArgumentException()
 		End If

@@ -315,12 +315,13 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
         ' apply.
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
+        Dim rowsBefore As Integer = dataSet.iTempPick.Rows.Count
         Try
             executePrivate(0, -1)
         Finally
             Cleanup()
         End Try
-        Return 0
+        Return dataSet.iTempPick.Rows.Count - rowsBefore
 
     End Function ' Fill ()
 
@@ -418,7 +419,7 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
             ' The SQL "SELECT" statement below that does the actual database select does not use
             '  the proper DataSet name. Change it to the one we want here.
             dataSet.Merge(vwiTempPickByInventoryItemTrackingIDSet)
-            Return 0
+            Return vwiTempPickByInventoryItemTrackingIDSet.iTempPick.Rows.Count
         End If
     End Function ' this.IDataAdapter.Fill ()
 
@@ -454,7 +455,7 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
         If Not fillDataParameters Is Nothing Then
             ' Reuses the id stored by the last keyed Fill, FillPage or GetRecordCount. With none
             ' stored, the array is Nothing and ArgumentException is thrown.
-            Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
+            Return Fill(dataSet, Int64.Parse(fillDataParameters(0).Value.ToString))
         Else
             Throw New ArgumentException()
         End If

@@ -125,15 +125,17 @@ Public Class xAddressTypesDataAdapter
 #Region " IxAddressTypesDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xAddressTypesDataSet, ByVal addressTypeID As Long) As Integer Implements IxAddressTypesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xAddressTypes.Rows.Count
 		If FillByAddressTypeID(dataSet, addressTypeID) = False Then
 			Throw New xAddressTypesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xAddressTypes")))
 		End If
-		Return 0
+		Return dataSet.xAddressTypes.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xAddressTypesDataSet) As Integer Implements IxAddressTypesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xAddressTypes.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xAddressTypesDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xAddressTypes.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByAddressTypeID(ByVal dataSet As xAddressTypesDataSet, ByVal addressTypeID As Long) As Boolean Implements IxAddressTypesDataAdapter.FillByAddressTypeID
@@ -175,7 +177,7 @@ Public Class xAddressTypesDataAdapter
 		Me.xAddressTypesSet = New xAddressTypesDataSet
 		Me.Fill(Me.xAddressTypesSet)
 		dataSet.Merge(Me.xAddressTypesSet)
-		Return 0
+		Return xAddressTypesSet.xAddressTypes.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xAddressTypesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxAddressTypesDataAdapter.FillPage

@@ -125,15 +125,17 @@ Public Class xAddressesDataAdapter
 #Region " IxAddressesDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xAddressesDataSet, ByVal addressID As Long) As Integer Implements IxAddressesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xAddresses.Rows.Count
 		If FillByAddressID(dataSet, addressID) = False Then
 			Throw New xAddressesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xAddresses")))
 		End If
-		Return 0
+		Return dataSet.xAddresses.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xAddressesDataSet) As Integer Implements IxAddressesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xAddresses.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xAddressesDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xAddresses.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByAddressID(ByVal dataSet As xAddressesDataSet, ByVal addressID As Long) As Boolean Implements IxAddressesDataAdapter.FillByAddressID
@@ -511,7 +513,7 @@ Public Class xAddressesDataAdapter
 		Me.xAddressesSet = New xAddressesDataSet
 		Me.Fill(Me.xAddressesSet)
 		dataSet.Merge(Me.xAddressesSet)
-		Return 0
+		Return xAddressesSet.xAddresses.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xAddressesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxAddressesDataAdapter.FillPage

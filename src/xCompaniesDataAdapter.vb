@@ -125,15 +125,17 @@ Public Class xCompaniesDataAdapter
 #Region " IxCompaniesDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xCompaniesDataSet, ByVal companyID As Long) As Integer Implements IxCompaniesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xCompanies.Rows.Count
 		If FillByCompanyID(dataSet, companyID) = False Then
 			Throw New xCompaniesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xCompanies")))
 		End If
-		Return 0
+		Return dataSet.xCompanies.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xCompaniesDataSet) As Integer Implements IxCompaniesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xCompanies.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xCompaniesDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xCompanies.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByCompanyID(ByVal dataSet As xCompaniesDataSet, ByVal companyID As Long) As Boolean Implements IxCompaniesDataAdapter.FillByCompanyID
@@ -231,7 +233,7 @@ Public Class xCompaniesDataAdapter
 		Me.xCompaniesSet = New xCompaniesDataSet
 		Me.Fill(Me.xCompaniesSet)
 		dataSet.Merge(Me.xCompaniesSet)
-		Return 0
+		Return xCompaniesSet.xCompanies.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xCompaniesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxCompaniesDataAdapter.FillPage

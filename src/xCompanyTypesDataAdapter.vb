@@ -125,15 +125,17 @@ Public Class xCompanyTypesDataAdapter
 #Region " IxCompanyTypesDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xCompanyTypesDataSet, ByVal companyTypeID As Long) As Integer Implements IxCompanyTypesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xCompanyTypes.Rows.Count
 		If FillByCompanyTypeID(dataSet, companyTypeID) = False Then
 			Throw New xCompanyTypesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xCompanyTypes")))
 		End If
-		Return 0
+		Return dataSet.xCompanyTypes.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xCompanyTypesDataSet) As Integer Implements IxCompanyTypesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xCompanyTypes.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xCompanyTypesDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xCompanyTypes.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByCompanyTypeID(ByVal dataSet As xCompanyTypesDataSet, ByVal companyTypeID As Long) As Boolean Implements IxCompanyTypesDataAdapter.FillByCompanyTypeID
@@ -175,7 +177,7 @@ Public Class xCompanyTypesDataAdapter
 		Me.xCompanyTypesSet = New xCompanyTypesDataSet
 		Me.Fill(Me.xCompanyTypesSet)
 		dataSet.Merge(Me.xCompanyTypesSet)
-		Return 0
+		Return xCompanyTypesSet.xCompanyTypes.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xCompanyTypesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxCompanyTypesDataAdapter.FillPage

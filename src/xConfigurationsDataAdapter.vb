@@ -125,15 +125,17 @@ Public Class xConfigurationsDataAdapter
 #Region " IxConfigurationsDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xConfigurationsDataSet, ByVal configurationKey As String) As Integer Implements IxConfigurationsDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xConfigurations.Rows.Count
 		If FillByConfigurationKey(dataSet, configurationKey) = False Then
 			Throw New xConfigurationsNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xConfigurations")))
 		End If
-		Return 0
+		Return dataSet.xConfigurations.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xConfigurationsDataSet) As Integer Implements IxConfigurationsDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xConfigurations.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, fillDataParameters(0).Value.ToString)
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString)
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xConfigurationsDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xConfigurations.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByConfigurationKey(ByVal dataSet As xConfigurationsDataSet, ByVal configurationKey As String) As Boolean Implements IxConfigurationsDataAdapter.FillByConfigurationKey
@@ -175,7 +177,7 @@ Public Class xConfigurationsDataAdapter
 		Me.xConfigurationsSet = New xConfigurationsDataSet
 		Me.Fill(Me.xConfigurationsSet)
 		dataSet.Merge(Me.xConfigurationsSet)
-		Return 0
+		Return xConfigurationsSet.xConfigurations.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xConfigurationsDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxConfigurationsDataAdapter.FillPage

@@ -125,15 +125,17 @@ Public Class xContactAttachmentDataAdapter
 #Region " IxContactAttachmentDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentDataSet, ByVal attachmentID As Long) As Integer Implements IxContactAttachmentDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xContactAttachment.Rows.Count
 		If FillByAttachmentID(dataSet, attachmentID) = False Then
 			Throw New xContactAttachmentNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xAttachment")))
 		End If
-		Return 0
+		Return dataSet.xContactAttachment.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentDataSet) As Integer Implements IxContactAttachmentDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xContactAttachment.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xContactAttachmentDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xContactAttachment.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByAttachmentID(ByVal dataSet As xContactAttachmentDataSet, ByVal attachmentID As Long) As Boolean Implements IxContactAttachmentDataAdapter.FillByAttachmentID
@@ -287,7 +289,7 @@ Public Class xContactAttachmentDataAdapter
 		Me.xContactAttachmentSet = New xContactAttachmentDataSet
 		Me.Fill(Me.xContactAttachmentSet)
 		dataSet.Merge(Me.xContactAttachmentSet)
-		Return 0
+		Return xContactAttachmentSet.xContactAttachment.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xContactAttachmentDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxContactAttachmentDataAdapter.FillPage

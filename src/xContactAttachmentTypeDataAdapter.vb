@@ -125,15 +125,17 @@ Public Class xContactAttachmentTypeDataAdapter
 #Region " IxContactAttachmentTypeDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentTypeDataSet, ByVal attachmentTypeID As Long) As Integer Implements IxContactAttachmentTypeDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xContactAttachmentType.Rows.Count
 		If FillByAttachmentTypeID(dataSet, attachmentTypeID) = False Then
 			Throw New xContactAttachmentTypeNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xContactAttachmentType")))
 		End If
-		Return 0
+		Return dataSet.xContactAttachmentType.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentTypeDataSet) As Integer Implements IxContactAttachmentTypeDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xContactAttachmentType.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xContactAttachmentTypeDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xContactAttachmentType.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByAttachmentTypeID(ByVal dataSet As xContactAttachmentTypeDataSet, ByVal attachmentTypeID As Long) As Boolean Implements IxContactAttachmentTypeDataAdapter.FillByAttachmentTypeID
@@ -175,7 +177,7 @@ Public Class xContactAttachmentTypeDataAdapter
 		Me.xContactAttachmentTypeSet = New xContactAttachmentTypeDataSet
 		Me.Fill(Me.xContactAttachmentTypeSet)
 		dataSet.Merge(Me.xContactAttachmentTypeSet)
-		Return 0
+		Return xContactAttachmentTypeSet.xContactAttachmentType.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xContactAttachmentTypeDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxContactAttachmentTypeDataAdapter.FillPage

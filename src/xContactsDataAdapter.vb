@@ -125,15 +125,17 @@ Public Class xContactsDataAdapter
 #Region " IxContactsDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xContactsDataSet, ByVal contactID As Long) As Integer Implements IxContactsDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xContacts.Rows.Count
 		If FillByContactID(dataSet, contactID) = False Then
 			Throw New xContactsNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xContacts")))
 		End If
-		Return 0
+		Return dataSet.xContacts.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xContactsDataSet) As Integer Implements IxContactsDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xContacts.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xContactsDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xContacts.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByContactID(ByVal dataSet As xContactsDataSet, ByVal contactID As Long) As Boolean Implements IxContactsDataAdapter.FillByContactID
@@ -343,7 +345,7 @@ Public Class xContactsDataAdapter
 		Me.xContactsSet = New xContactsDataSet
 		Me.Fill(Me.xContactsSet)
 		dataSet.Merge(Me.xContactsSet)
-		Return 0
+		Return xContactsSet.xContacts.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xContactsDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxContactsDataAdapter.FillPage

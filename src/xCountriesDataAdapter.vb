@@ -125,15 +125,17 @@ Public Class xCountriesDataAdapter
 #Region " IxCountriesDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xCountriesDataSet, ByVal countryID As Long) As Integer Implements IxCountriesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xCountries.Rows.Count
 		If FillByCountryID(dataSet, countryID) = False Then
 			Throw New xCountriesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xCountries")))
 		End If
-		Return 0
+		Return dataSet.xCountries.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xCountriesDataSet) As Integer Implements IxCountriesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xCountries.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xCountriesDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xCountries.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByCountryID(ByVal dataSet As xCountriesDataSet, ByVal countryID As Long) As Boolean Implements IxCountriesDataAdapter.FillByCountryID
@@ -175,7 +177,7 @@ Public Class xCountriesDataAdapter
 		Me.xCountriesSet = New xCountriesDataSet
 		Me.Fill(Me.xCountriesSet)
 		dataSet.Merge(Me.xCountriesSet)
-		Return 0
+		Return xCountriesSet.xCountries.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xCountriesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxCountriesDataAdapter.FillPage

@@ -125,15 +125,17 @@ Public Class xDefaultsDataAdapter
 #Region " IxDefaultsDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xDefaultsDataSet, ByVal defaultID As Long) As Integer Implements IxDefaultsDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xDefaults.Rows.Count
 		If FillByDefaultID(dataSet, defaultID) = False Then
 			Throw New xDefaultsNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xDefaults")))
 		End If
-		Return 0
+		Return dataSet.xDefaults.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xDefaultsDataSet) As Integer Implements IxDefaultsDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xDefaults.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xDefaultsDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xDefaults.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByDefaultID(ByVal dataSet As xDefaultsDataSet, ByVal defaultID As Long) As Boolean Implements IxDefaultsDataAdapter.FillByDefaultID
@@ -175,7 +177,7 @@ Public Class xDefaultsDataAdapter
 		Me.xDefaultsSet = New xDefaultsDataSet
 		Me.Fill(Me.xDefaultsSet)
 		dataSet.Merge(Me.xDefaultsSet)
-		Return 0
+		Return xDefaultsSet.xDefaults.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xDefaultsDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxDefaultsDataAdapter.FillPage

@@ -125,15 +125,17 @@ Public Class xDepartmentDataAdapter
 #Region " IxDepartmentDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xDepartmentDataSet, ByVal departmentID As Long) As Integer Implements IxDepartmentDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xDepartment.Rows.Count
 		If FillByDepartmentID(dataSet, departmentID) = False Then
 			Throw New xDepartmentNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xDepartment")))
 		End If
-		Return 0
+		Return dataSet.xDepartment.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xDepartmentDataSet) As Integer Implements IxDepartmentDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xDepartment.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xDepartmentDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xDepartment.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByDepartmentID(ByVal dataSet As xDepartmentDataSet, ByVal departmentID As Long) As Boolean Implements IxDepartmentDataAdapter.FillByDepartmentID
@@ -175,7 +177,7 @@ Public Class xDepartmentDataAdapter
 		Me.xDepartmentSet = New xDepartmentDataSet
 		Me.Fill(Me.xDepartmentSet)
 		dataSet.Merge(Me.xDepartmentSet)
-		Return 0
+		Return xDepartmentSet.xDepartment.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xDepartmentDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxDepartmentDataAdapter.FillPage

@@ -125,15 +125,17 @@ Public Class xErrorLoggingDataAdapter
 #Region " IxErrorLoggingDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xErrorLoggingDataSet, ByVal logId As Long) As Integer Implements IxErrorLoggingDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xErrorLogging.Rows.Count
 		If FillByLogId(dataSet, logId) = False Then
 			Throw New xErrorLoggingNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xErrorLogging")))
 		End If
-		Return 0
+		Return dataSet.xErrorLogging.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xErrorLoggingDataSet) As Integer Implements IxErrorLoggingDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xErrorLogging.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xErrorLoggingDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xErrorLogging.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByLogId(ByVal dataSet As xErrorLoggingDataSet, ByVal logId As Long) As Boolean Implements IxErrorLoggingDataAdapter.FillByLogId
@@ -231,7 +233,7 @@ Public Class xErrorLoggingDataAdapter
 		Me.xErrorLoggingSet = New xErrorLoggingDataSet
 		Me.Fill(Me.xErrorLoggingSet)
 		dataSet.Merge(Me.xErrorLoggingSet)
-		Return 0
+		Return xErrorLoggingSet.xErrorLogging.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xErrorLoggingDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxErrorLoggingDataAdapter.FillPage

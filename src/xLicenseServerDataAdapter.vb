@@ -125,15 +125,17 @@ Public Class xLicenseServerDataAdapter
 #Region " IxLicenseServerDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xLicenseServerDataSet, ByVal licenseServerKey As String) As Integer Implements IxLicenseServerDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xLicenseServer.Rows.Count
 		If FillByLicenseServerKey(dataSet, licenseServerKey) = False Then
 			Throw New xLicenseServerNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xLicenseServer")))
 		End If
-		Return 0
+		Return dataSet.xLicenseServer.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xLicenseServerDataSet) As Integer Implements IxLicenseServerDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xLicenseServer.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, fillDataParameters(0).Value.ToString)
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString)
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xLicenseServerDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xLicenseServer.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByLicenseServerKey(ByVal dataSet As xLicenseServerDataSet, ByVal licenseServerKey As String) As Boolean Implements IxLicenseServerDataAdapter.FillByLicenseServerKey
@@ -175,7 +177,7 @@ Public Class xLicenseServerDataAdapter
 		Me.xLicenseServerSet = New xLicenseServerDataSet
 		Me.Fill(Me.xLicenseServerSet)
 		dataSet.Merge(Me.xLicenseServerSet)
-		Return 0
+		Return xLicenseServerSet.xLicenseServer.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xLicenseServerDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxLicenseServerDataAdapter.FillPage

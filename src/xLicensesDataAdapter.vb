@@ -125,15 +125,17 @@ Public Class xLicensesDataAdapter
 #Region " IxLicensesDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xLicensesDataSet, ByVal licenseKey As String) As Integer Implements IxLicensesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xLicenses.Rows.Count
 		If FillByLicenseKey(dataSet, licenseKey) = False Then
 			Throw New xLicensesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xLicenses")))
 		End If
-		Return 0
+		Return dataSet.xLicenses.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xLicensesDataSet) As Integer Implements IxLicensesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xLicenses.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, fillDataParameters(0).Value.ToString)
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString)
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xLicensesDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xLicenses.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByLicenseKey(ByVal dataSet As xLicensesDataSet, ByVal licenseKey As String) As Boolean Implements IxLicensesDataAdapter.FillByLicenseKey
@@ -175,7 +177,7 @@ Public Class xLicensesDataAdapter
 		Me.xLicensesSet = New xLicensesDataSet
 		Me.Fill(Me.xLicensesSet)
 		dataSet.Merge(Me.xLicensesSet)
-		Return 0
+		Return xLicensesSet.xLicenses.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xLicensesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxLicensesDataAdapter.FillPage

@@ -125,15 +125,17 @@ Public Class xPostcodesDataAdapter
 #Region " IxPostcodesDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xPostcodesDataSet, ByVal postcodeID As Long) As Integer Implements IxPostcodesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xPostcodes.Rows.Count
 		If FillByPostcodeID(dataSet, postcodeID) = False Then
 			Throw New xPostcodesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xPostcodes")))
 		End If
-		Return 0
+		Return dataSet.xPostcodes.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xPostcodesDataSet) As Integer Implements IxPostcodesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xPostcodes.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xPostcodesDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xPostcodes.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByPostcodeID(ByVal dataSet As xPostcodesDataSet, ByVal postcodeID As Long) As Boolean Implements IxPostcodesDataAdapter.FillByPostcodeID
@@ -175,7 +177,7 @@ Public Class xPostcodesDataAdapter
 		Me.xPostcodesSet = New xPostcodesDataSet
 		Me.Fill(Me.xPostcodesSet)
 		dataSet.Merge(Me.xPostcodesSet)
-		Return 0
+		Return xPostcodesSet.xPostcodes.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xPostcodesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxPostcodesDataAdapter.FillPage

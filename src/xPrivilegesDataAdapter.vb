@@ -125,15 +125,17 @@ Public Class xPrivilegesDataAdapter
 #Region " IxPrivilegesDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xPrivilegesDataSet, ByVal privilegeID As Long) As Integer Implements IxPrivilegesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xPrivileges.Rows.Count
 		If FillByPrivilegeID(dataSet, privilegeID) = False Then
 			Throw New xPrivilegesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xPrivileges")))
 		End If
-		Return 0
+		Return dataSet.xPrivileges.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xPrivilegesDataSet) As Integer Implements IxPrivilegesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xPrivileges.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xPrivilegesDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xPrivileges.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByPrivilegeID(ByVal dataSet As xPrivilegesDataSet, ByVal privilegeID As Long) As Boolean Implements IxPrivilegesDataAdapter.FillByPrivilegeID
@@ -175,7 +177,7 @@ Public Class xPrivilegesDataAdapter
 		Me.xPrivilegesSet = New xPrivilegesDataSet
 		Me.Fill(Me.xPrivilegesSet)
 		dataSet.Merge(Me.xPrivilegesSet)
-		Return 0
+		Return xPrivilegesSet.xPrivileges.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xPrivilegesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxPrivilegesDataAdapter.FillPage

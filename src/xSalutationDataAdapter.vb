@@ -125,15 +125,17 @@ Public Class xSalutationDataAdapter
 #Region " IxSalutationDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xSalutationDataSet, ByVal salutationID As Long) As Integer Implements IxSalutationDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xSalutation.Rows.Count
 		If FillBySalutationID(dataSet, salutationID) = False Then
 			Throw New xSalutationNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xSalutation")))
 		End If
-		Return 0
+		Return dataSet.xSalutation.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xSalutationDataSet) As Integer Implements IxSalutationDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xSalutation.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xSalutationDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xSalutation.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillBySalutationID(ByVal dataSet As xSalutationDataSet, ByVal salutationID As Long) As Boolean Implements IxSalutationDataAdapter.FillBySalutationID
@@ -175,7 +177,7 @@ Public Class xSalutationDataAdapter
 		Me.xSalutationSet = New xSalutationDataSet
 		Me.Fill(Me.xSalutationSet)
 		dataSet.Merge(Me.xSalutationSet)
-		Return 0
+		Return xSalutationSet.xSalutation.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xSalutationDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxSalutationDataAdapter.FillPage

@@ -125,15 +125,17 @@ Public Class xStatesDataAdapter
 #Region " IxStatesDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xStatesDataSet, ByVal stateID As Long) As Integer Implements IxStatesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xStates.Rows.Count
 		If FillByStateID(dataSet, stateID) = False Then
 			Throw New xStatesNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xStates")))
 		End If
-		Return 0
+		Return dataSet.xStates.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xStatesDataSet) As Integer Implements IxStatesDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xStates.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xStatesDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xStates.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByStateID(ByVal dataSet As xStatesDataSet, ByVal stateID As Long) As Boolean Implements IxStatesDataAdapter.FillByStateID
@@ -175,7 +177,7 @@ Public Class xStatesDataAdapter
 		Me.xStatesSet = New xStatesDataSet
 		Me.Fill(Me.xStatesSet)
 		dataSet.Merge(Me.xStatesSet)
-		Return 0
+		Return xStatesSet.xStates.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xStatesDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxStatesDataAdapter.FillPage

@@ -125,15 +125,17 @@ Public Class xStatusDataAdapter
 #Region " IxStatusDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xStatusDataSet, ByVal statusID As Long) As Integer Implements IxStatusDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xStatus.Rows.Count
 		If FillByStatusID(dataSet, statusID) = False Then
 			Throw New xStatusNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xStatus")))
 		End If
-		Return 0
+		Return dataSet.xStatus.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xStatusDataSet) As Integer Implements IxStatusDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xStatus.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xStatusDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xStatus.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillByStatusID(ByVal dataSet As xStatusDataSet, ByVal statusID As Long) As Boolean Implements IxStatusDataAdapter.FillByStatusID
@@ -175,7 +177,7 @@ Public Class xStatusDataAdapter
 		Me.xStatusSet = New xStatusDataSet
 		Me.Fill(Me.xStatusSet)
 		dataSet.Merge(Me.xStatusSet)
-		Return 0
+		Return xStatusSet.xStatus.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xStatusDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxStatusDataAdapter.FillPage

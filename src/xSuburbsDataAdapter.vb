@@ -125,15 +125,17 @@ Public Class xSuburbsDataAdapter
 #Region " IxSuburbsDataAdapter Interface "
 
 	Public Overridable Function Fill(ByVal dataSet As xSuburbsDataSet, ByVal suburbID As Long) As Integer Implements IxSuburbsDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xSuburbs.Rows.Count
 		If FillBySuburbID(dataSet, suburbID) = False Then
 			Throw New xSuburbsNotFoundException(String.Format(System.Globalization.CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xSuburbs")))
 		End If
-		Return 0
+		Return dataSet.xSuburbs.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function Fill(ByVal dataSet As xSuburbsDataSet) As Integer Implements IxSuburbsDataAdapter.Fill
+		Dim rowsBefore As Integer = dataSet.xSuburbs.Rows.Count
 		If Not fillDataParameters Is Nothing Then
-			Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
+			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try
 				Me.InitializeMembers
@@ -145,7 +147,7 @@ Public Class xSuburbsDataAdapter
 				Me.Cleanup
 			End Try
 		End If
-		Return 0
+		Return dataSet.xSuburbs.Rows.Count - rowsBefore
 	End Function
 
 	Public Overridable Function FillBySuburbID(ByVal dataSet As xSuburbsDataSet, ByVal suburbID As Long) As Boolean Implements IxSuburbsDataAdapter.FillBySuburbID
@@ -175,7 +177,7 @@ Public Class xSuburbsDataAdapter
 		Me.xSuburbsSet = New xSuburbsDataSet
 		Me.Fill(Me.xSuburbsSet)
 		dataSet.Merge(Me.xSuburbsSet)
-		Return 0
+		Return xSuburbsSet.xSuburbs.Rows.Count
 	End Function
 
 	Public Overridable Function FillPage(ByVal dataSet As xSuburbsDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IxSuburbsDataAdapter.FillPage

@@ -151,10 +151,11 @@ Public Class xUsersDataAdapter
        Public Overridable Function Fill(ByVal dataSet As xUsersDataSet _
 					, ByVal userID As Long _
 								) As Integer Implements IxUsersDataAdapter.Fill
+           Dim rowsBefore As Integer = dataSet.xUsers.Rows.Count
            If (Not FillByUserID(dataSet, userID)) Then
                Throw New xUsersNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("xUsers")))
            End If
-           Return 0
+           Return dataSet.xUsers.Rows.Count - rowsBefore
 	End Function
 
        ''' <summary>
@@ -163,8 +164,9 @@ Public Class xUsersDataAdapter
        ''' <param name="dataSet">the DataSet where to load the rows</param>
 	Public Overridable Function Fill(ByVal dataSet As xUsersDataSet) As Integer Implements IxUsersDataAdapter.Fill
 
+           Dim rowsBefore As Integer = dataSet.xUsers.Rows.Count
            If (fillDataParameters IsNot Nothing) Then
-               Me.Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
+               Return Me.Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
            Else
 
                Try
@@ -177,7 +179,7 @@ Public Class xUsersDataAdapter
                    Cleanup()
                End Try
            End If
-		Return 0
+		Return dataSet.xUsers.Rows.Count - rowsBefore
 	End Function
 
        Public Overridable Function FillByUserID(ByVal dataSet As xUsersDataSet _
@@ -337,7 +339,7 @@ Public Class xUsersDataAdapter
                Me.xUsersSet = New xUsersDataSet
                Fill(xUsersSet)
                dataSet.Merge(xUsersSet)
-               Return 0
+               Return xUsersSet.xUsers.Rows.Count
            End If
        End Function
 
