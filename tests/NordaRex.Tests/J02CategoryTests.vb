@@ -135,4 +135,12 @@ Public Class J02CategoryTests
         Assert.Equal(1, view.GetRecordCount())
     End Sub
 
+    <Fact>
+    Public Sub ATableFillReturnsTheRowsItAdds()
+        SaveCategories("Tools", "Parts")
+        Dim categories = Factory.GetiCategoryDataAdapter()
+        Assert.Equal(2, categories.Fill(New iCategoryDataSet))
+        Assert.Equal(1, categories.Fill(New iCategoryDataSet, 2L))
+    End Sub
+
 End Class
