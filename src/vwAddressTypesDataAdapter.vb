@@ -245,6 +245,7 @@ Public Class vwAddressTypesDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[AddressTypeName] like '%' + @strAddressType + '%')"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[AddressTypeID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[AddressTypeID], TM1.[AddressTypeName] FROM [xAddressTypes] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -279,6 +279,7 @@ Public Class vwCompaniesDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[CompanyCode] like '%' + @strCode + '%') AND (TM1.[CompanyName] like '%' + @strName + '%') AND (T2.[CompanyTypeName] like '%' + @strCompanyType + '%') AND (TM1.[CompanyIsActive] = @blnIsActive) AND (TM1.[CompanyShow] = @blnShow)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[CompanyID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[CompanyID], TM1.[CompanyCode], TM1.[CompanyName], TM1.[CompanyTypeID], T2.[CompanyTypeName], TM1.[CompanyIsActive], TM1.[CompanyShow] FROM ([xCompanies] TM1 INNER JOIN [xCompanyTypes] T2 ON T2.[CompanyTypeID] = TM1.[CompanyTypeID])" + m_WhereString + "" + orderString + ""
             Else

@@ -244,6 +244,7 @@ Public Class vwCompanyByCodeDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[CompanyCode] = @strCode)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[CompanyID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[CompanyID], TM1.[CompanyCode], TM1.[CompanyName] FROM [xCompanies] TM1" + m_WhereString + "" + orderString + ""
             Else

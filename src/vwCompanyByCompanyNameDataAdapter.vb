@@ -354,9 +354,10 @@ Public Class vwCompanyByCompanyNameDataAdapter
     Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
 
         m_WhereString = " WHERE " & filterString & "  (TM1.[CompanyIsActive] = 1) AND (TM1.[CompanyName] = @strCompanyName)"
-        ' Pages stay consistent between calls only when Order has entries, because SQL Server
-        ' picks undefined rows for TOP without ORDER BY.
+        ' With an empty Order the pages follow CompanyID, because SQL Server picks undefined rows
+        ' for TOP without ORDER BY.
         If Not (maxRows < 0) Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[CompanyID]"
             'ROWS is limited
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[CompanyID], TM1.[CompanyIsActive], TM1.[CompanyName] FROM [xCompanies] TM1" & m_WhereString & "" & orderString & ""

@@ -252,6 +252,7 @@ Public Class vwCompanyInfoContactsDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[CompanyID] = @intCompanyID) AND (TM1.[ContactIsActive] = @blnActive)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[ContactID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[ContactID], TM1.[ContactFirstName], TM1.[ContactLastName], TM1.[CompanyID], TM1.[ContactIsActive] FROM [xContacts] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -244,6 +244,7 @@ Public Class vwCompanyTypeByNameDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[CompanyTypeName] = @strName)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[CompanyTypeID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[CompanyTypeID], TM1.[CompanyTypeName] FROM [xCompanyTypes] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -257,6 +257,7 @@ Public Class vwCompanyTypesDataAdapter
 				'NO paging
 				scmdbuf = "SELECT TM1.[CompanyTypeID], TM1.[CompanyTypeName] FROM [xCompanyTypes] TM1" & m_WhereString & "" & orderString & " "
 			Else
+				If orderString = "" Then orderString = " ORDER BY TM1.[CompanyTypeID]"
 				If startRow = 0 Then
 					'Retrieve the first page of data.
 					scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[CompanyTypeID], TM1.[CompanyTypeName] FROM [xCompanyTypes] TM1" & m_WhereString & "" & orderString & ""

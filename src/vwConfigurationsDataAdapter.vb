@@ -263,6 +263,7 @@ Public Class vwConfigurationsDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[ConfigurationKey] like '%' + @strKey + '%') AND (TM1.[ConfigurationValue] like '%' + @strValue + '%') AND (TM1.[ConfigurationPC] like '%' + @strPC + '%')"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[ConfigurationKey]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[ConfigurationKey], TM1.[ConfigurationValue], TM1.[ConfigurationPC] FROM [xConfigurations] TM1" + m_WhereString + "" + orderString + ""
             Else

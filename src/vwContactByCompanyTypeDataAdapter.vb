@@ -244,6 +244,7 @@ Public Class vwContactByCompanyTypeDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (T3.[CompanyTypeName] = @strCompanyType)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[ContactID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[ContactID], TM1.[ContactFirstName], TM1.[ContactLastName], TM1.[CompanyID], T2.[CompanyName], T3.[CompanyTypeName] FROM (([xContacts] TM1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = TM1.[CompanyID]) INNER JOIN [xCompanyTypes] T3 ON T3.[CompanyTypeID] = T2.[CompanyTypeID])" + m_WhereString + "" + orderString + ""
             Else

@@ -244,6 +244,7 @@ Public Class vwContactByContactIDDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[ContactID] = @longContactID)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[ContactID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[ContactID], TM1.[ContactCode], TM1.[ContactFirstName], TM1.[ContactLastName], TM1.[SalutationID], TM1.[CompanyID], TM1.[DepartmentID], TM1.[ContactIsActive] FROM [xContacts] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -262,6 +262,7 @@ Public Class vwContactsByCompanyIDDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[CompanyID] = @lngCompID) AND (TM1.[ContactFirstName] like '%' + @strFirstName + '%') AND (TM1.[ContactLastName] like '%' + @strLastName + '%')"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[ContactID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[ContactID], TM1.[ContactFirstName], TM1.[ContactLastName], TM1.[CompanyID] FROM [xContacts] TM1" + m_WhereString + "" + orderString + ""
             Else

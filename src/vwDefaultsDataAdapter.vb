@@ -245,6 +245,7 @@ Public Class vwDefaultsDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[DefaultKey] like '%' + @strKey + '%')"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[DefaultID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[DefaultID], TM1.[DefaultKey], TM1.[DefaultValue] FROM [xDefaults] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -261,6 +261,7 @@ Public Class vwDepartmentDataAdapter
 				'NO paging
 				scmdbuf = "SELECT TM1.[DepartmentID], TM1.[DepartmentName], TM1.[DepartmentCode] FROM [xDepartment] TM1" & m_WhereString & "" & orderString & " "
 			Else
+				If orderString = "" Then orderString = " ORDER BY TM1.[DepartmentID]"
 				If startRow = 0 Then
 					'Retrieve the first page of data.
 					scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[DepartmentID], TM1.[DepartmentName], TM1.[DepartmentCode] FROM [xDepartment] TM1" & m_WhereString & "" & orderString & ""

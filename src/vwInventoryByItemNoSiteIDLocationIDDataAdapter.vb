@@ -260,6 +260,7 @@ Public Class vwInventoryByItemNoSiteIDLocationIDDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (T3.[ItemNo] = @strItemNo) AND (T2.[SiteID] = @longSiteID) AND (TM1.[LocationID] = @longLocationID)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[InventoryID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[InventoryID], TM1.[InventoryInStockQty], TM1.[LocationID], T2.[SiteID], TM1.[ItemID], T3.[ItemNo] FROM (([iInventory] TM1 INNER JOIN [iLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [iItem] T3 ON T3.[ItemID] = TM1.[ItemID])" + m_WhereString + "" + orderString + ""
             Else

@@ -276,6 +276,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoPalletIDLotIDDateCodeDa
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[InventoryID] = @longInventoryID) AND (TM1.[SerialNumber] = @strSerialNumber) AND (TM1.[PalletID] = @longPalletID) AND (TM1.[LotID] = @longLotID) AND (TM1.[DateCode] = @strDateCode)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[InventoryItemTrackingID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[InventoryItemTrackingID], TM1.[InventoryID], TM1.[SerialNumber], TM1.[PalletID], TM1.[LotID], TM1.[DateCode], TM1.[Quantity], TM1.[CheckOutQuantity] FROM [iInventoryItemTracking] TM1" + m_WhereString + "" + orderString + ""
             Else

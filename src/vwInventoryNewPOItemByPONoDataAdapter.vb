@@ -244,6 +244,7 @@ Public Class vwInventoryNewPOItemByPONoDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[NewPONo] = @pONo)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[InventoryNewPOItemID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[InventoryNewPOItemID], TM1.[NewPOItemNo], TM1.[InventoryNewPOItemQty], TM1.[NewPONo] FROM [iInventoryNewPOItem] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -244,6 +244,7 @@ Public Class vwItemByItemIDDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[ItemID] = @longItemID)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[ItemID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[ItemID], TM1.[ItemNo], TM1.[ItemCheckoutLength], TM1.[ItemIsInactive] FROM [iItem] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -298,6 +298,7 @@ Public Class vwItemDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[ItemNo] like '%' + @strItemNo + '%') AND (T2.[CategoryDescription] like '%' + @strCategory + '%') AND (TM1.[ItemType] like '%' + @strType + '%') AND (TM1.[ItemAltNo] like '%' + @strAltNo + '%') AND (TM1.[ItemDescription] like '%' + @strDescription + '%') AND (TM1.[ItemCategoryNo] like '%' + @strCategoryNo + '%') AND (TM1.[ItemIsInactive] = @blnInactive)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[ItemID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[ItemID], TM1.[ItemNo], TM1.[CategoryID], T2.[CategoryDescription], TM1.[ItemType], TM1.[ItemAltNo], TM1.[ItemDescription], TM1.[ItemCategoryNo], TM1.[ItemIsInactive] FROM ([iItem] TM1 INNER JOIN [iCategory] T2 ON T2.[CategoryID] = TM1.[CategoryID])" + m_WhereString + "" + orderString + ""
             Else

@@ -290,6 +290,7 @@ Public Class vwJobByJobNumberDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  TM1.[JobNo] = @strJobNumber"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[JobID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[JobID], TM1.[JobNo], TM1.[iEmployeeContactContactID], TM1.[JobStartDate], TM1.[JobFinishDate], TM1.[JobDescription], TM1.[JobSite], TM1.[JobLocation], TM1.[JobCustomerName], TM1.[JobContact], TM1.[JobPercentageComplete], TM1.[JobIsComplete], TM1.[JobIsInactive] FROM [iJob] TM1" + m_WhereString + "" + orderString + ""
             Else

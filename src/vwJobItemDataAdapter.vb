@@ -261,6 +261,7 @@ Public Class vwJobItemDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (T3.[JobNo] like '%' + @strJobNo + '%') AND (TM1.[JobItemQty] > 0) AND (T3.[JobIsComplete] = @blnComplete) AND (T3.[JobIsInactive] = @blnInactive)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[JobItemID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[JobItemID], TM1.[JobID], T3.[JobNo], TM1.[ItemID], T2.[ItemNo], T2.[ItemAltNo], T2.[ItemDescription], TM1.[JobItemQty] FROM (([iJobItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iJob] T3 ON T3.[JobID] = TM1.[JobID])" + m_WhereString + "" + orderString + ""
             Else

@@ -305,6 +305,7 @@ End Function
         m_WhereString = " WHERE " & filterString & "  TM1.[LocationName] like '%' + @strLocationName + '%'"
         Dim Count As Integer
         If Not (maxRows < 0) Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[LocationID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[LocationID], TM1.[LocationName], TM1.[SiteID] FROM [iLocation] TM1" & m_WhereString & "" & orderString & ""
             Else
@@ -325,7 +326,7 @@ End Function
                 
                     ' The innermost subquery takes the first startRow IDs, the middle one
                     ' takes the next maxRows IDs outside them, and the outer query re-sorts
-                    ' that page. Pages are stable only when Order is set, since TOP without
+                    ' that page. With an empty Order the pages follow LocationID, since TOP without
                     ' ORDER BY has no defined order. LocationID must identify a row uniquely
                     ' for the IN filters to return exactly one page.
                     scmdbuf = "SELECT TM1.[LocationID], TM1.[LocationName], TM1.[SiteID] FROM [iLocation] TM1 WHERE TM1.[LocationID] IN ( SELECT TOP " & _
@@ -394,7 +395,7 @@ End Function
     End Property
 
     Private Sub Init_order_Ilocation()
-        ' An empty list means queries carry no ORDER BY.
+        ' An empty list means Fill's query carries no ORDER BY and pages follow LocationID.
         Order = New ArrayList
         
     End Sub

@@ -63,7 +63,8 @@ Public Class vwLotByLotNameDataAdapter
 
 
   ''' <summary>
-  ''' Order starts empty, so the queries carry no ORDER BY until Order is set.
+  ''' Order starts empty, so Fill's query carries no ORDER BY and pages follow LotID until
+  ''' Order is set.
   ''' </summary>
   Public Sub New()
     Init_order_Ilot()
@@ -360,6 +361,7 @@ Return m_RecordCount
            ' empty text.
            m_WhereString = " WHERE " + filterString + "  TM1.[LotDescription] = @strLotName"
         If maxRows >= 0 Then
+    If orderString = "" Then orderString = " ORDER BY TM1.[LotID]"
 
     If startRow = 0 Then
               scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[LotID], TM1.[LotDescription] FROM [iLot]" & " TM1" & m_WhereString + "" + orderString + ""
@@ -387,8 +389,7 @@ Return m_RecordCount
            End If
            ' The innermost select takes the first startRow ids in Order. The middle one takes
            ' the next maxRows ids, and the outer one reloads those rows and orders them. Without
-           ' an Order, TOP picks rows in no defined order, so pages are only repeatable when
-           ' Order is set.
+           ' an Order, TOP picks rows in no defined order, so the pages then follow LotID.
            scmdbuf = "SELECT TM1.[LotID], TM1.[LotDescription] FROM [iLot]" & " TM1" & " WHERE TM1.[LotID] IN ( SELECT TOP " & maxRows.ToString & " TM1.[LotID] " & " FROM [iLot]" & " TM1" & m_WhereString + "" + sWhereSep & "TM1.[LotID] NOT IN ( SELECT TOP " & startRow.ToString & " TM1.[LotID] " & " FROM [iLot]" & " TM1" & m_WhereString + "" + orderString & ")" & orderString & ")" & orderString + ""
     End If
     Else

@@ -257,6 +257,7 @@ Public Class vwLotDataAdapter
 				'NO paging
 				scmdbuf = "SELECT TM1.[LotID], TM1.[LotDescription] FROM [iLot] TM1" & m_WhereString & "" & orderString & " "
 			Else
+				If orderString = "" Then orderString = " ORDER BY TM1.[LotID]"
 				If startRow = 0 Then
 					'Retrieve the first page of data.
 					scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[LotID], TM1.[LotDescription] FROM [iLot] TM1" & m_WhereString & "" & orderString & ""

@@ -376,6 +376,7 @@ Public Class vwMobileAssetDataAdapter
 
         ' SQL SELECT
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[MobileNewAssetID]"
             If startRow = 0 Then
                 ' The first page needs no skip, so TOP maxRows with the requested order is enough.
                 scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[MobileNewAssetID], TM1.[NewAssetNo], TM1.[NewAssetTypeCode], " & _
@@ -499,7 +500,8 @@ Public Class vwMobileAssetDataAdapter
     End Property
 
     ''' <summary>
-    ''' An empty order list means no ORDER BY is emitted until Order is set.
+    ''' An empty order list means Fill emits no ORDER BY and pages follow MobileNewAssetID until
+    ''' Order is set.
     ''' </summary>
     Private Sub Init_order_Eamobilenewasset()
         Order = New ArrayList()

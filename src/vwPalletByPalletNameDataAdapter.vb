@@ -268,6 +268,7 @@ Public Class vwPalletByPalletNameDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  TM1.[PalletDescription] = @strPalletName"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[PalletID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[PalletID], TM1.[PalletDescription] FROM [iPallet] TM1" + m_WhereString + "" + orderString + ""
             Else

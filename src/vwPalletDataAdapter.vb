@@ -257,6 +257,7 @@ Public Class vwPalletDataAdapter
 				'NO paging
 				scmdbuf = "SELECT TM1.[PalletID], TM1.[PalletDescription] FROM [iPallet] TM1" & m_WhereString & "" & orderString & " "
 			Else
+				If orderString = "" Then orderString = " ORDER BY TM1.[PalletID]"
 				If startRow = 0 Then
 					'Retrieve the first page of data.
 					scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[PalletID], TM1.[PalletDescription] FROM [iPallet] TM1" & m_WhereString & "" & orderString & ""

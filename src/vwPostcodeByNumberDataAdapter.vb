@@ -268,6 +268,7 @@ Public Class vwPostcodeByNumberDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  TM1.[PostcodeNumber] = @strNumber"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[PostcodeID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[PostcodeID], TM1.[PostcodeNumber] FROM [xPostcodes] TM1" + m_WhereString + "" + orderString + ""
             Else

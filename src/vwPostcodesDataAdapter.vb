@@ -245,6 +245,7 @@ Public Class vwPostcodesDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[PostcodeNumber] like '%' + @strPostcodeNumber + '%')"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[PostcodeID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[PostcodeID], TM1.[PostcodeNumber] FROM [xPostcodes] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -265,6 +265,7 @@ Public Class vwPreBuiltTransferDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
 		m_WhereString = "" & filterString & "  "
 		If maxRows >= 0 Then
+			If orderString = "" Then orderString = " ORDER BY TM1.[PreBuiltTransferID]"
 			If startRow = 0 Then
 				scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[PreBuiltTransferID], TM1.[ItemID], T2.[ItemNo], TM1.[PreBuiltQuantity] FROM ([iPreBuiltTransfer] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & m_WhereString & "" & orderString & ""
 			Else

@@ -257,6 +257,7 @@ Public Class vwPrivilegesDataAdapter
 				'NO paging
 				scmdbuf = "SELECT TM1.[PrivilegeID], TM1.[PrivilegeDescription] FROM [xPrivileges] TM1" & m_WhereString & "" & orderString & " "
 			Else
+				If orderString = "" Then orderString = " ORDER BY TM1.[PrivilegeID]"
 				If startRow = 0 Then
 					'Retrieve the first page of data.
 					scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[PrivilegeID], TM1.[PrivilegeDescription] FROM [xPrivileges] TM1" & m_WhereString & "" & orderString & ""

@@ -340,6 +340,7 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
         ' Nothing and adds nothing to the string.
         m_WhereString = " WHERE " + filterString + "  (TM1.[PurchaseOrderNo] = @strPurchaseOrderNo) AND (TM1.[PurchaseOrderIsClosed] = @blnIsClosed)"
         If (maxRows >= 0) Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[PurchaseOrderID]"
             If (startRow = 0) Then
                 scmdbuf = "SELECT TOP " + _
                     maxRows.ToString + _

@@ -375,6 +375,7 @@ Public Overridable Function FillPage (ByVal dataSet As vwPurchaseOrderDataSet, B
 
    m_WhereString = " WHERE " + filterString + "  (TM1.[PurchaseOrderNo] like '%' + @strPurchaseOrderNo + '%') AND (TM1.[PurchaseOrderIsClosed] = @blnIsClosed)"
 	if ( maxRows >= 0 ) then
+		if orderString = "" then orderString = " ORDER BY TM1.[PurchaseOrderID]"
 		If ( startRow = 0 ) Then
 			scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[PurchaseOrderID], TM1.[PurchaseOrderNo], TM1.[PurchaseOrderDatePlaced], TM1.[PurchaseOrderDateRequired], TM1.[PurchaseOrderStatus], TM1.[PurchaseOrderRequisitioner], TM1.[PurchaseOrderConfirmingTo], TM1.[PurchaseOrderShipTo], TM1.[PurchaseOrderShipvia], TM1.[PurchaseOrderNote], TM1.[PurchaseOrderIsClosed] FROM [iPurchaseOrder] TM1" & m_WhereString & "" & orderString & ""
 		Else

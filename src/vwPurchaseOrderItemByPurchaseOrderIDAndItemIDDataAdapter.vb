@@ -283,6 +283,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDAndItemIDDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[PurchaseOrderID] = @longPurchaseOrderID) AND (TM1.[ItemID] = @longItemID)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[PurchaseOrderItemID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[PurchaseOrderID], TM1.[PurchaseOrderItemQty], TM1.[ItemID], TM1.[PurchaseOrderItemReceivedQty], TM1.[PurchaseOrderItemID] FROM [iPurchaseOrderItem] TM1" + m_WhereString + "" + orderString + ""
             Else

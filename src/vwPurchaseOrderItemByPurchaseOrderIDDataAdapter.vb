@@ -280,6 +280,7 @@ Public Class vwPurchaseOrderItemByPurchaseOrderIDDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  TM1.[PurchaseOrderID] = @longPurchaseOrderID"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[PurchaseOrderItemID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[PurchaseOrderItemID], TM1.[PurchaseOrderID], T3.[PurchaseOrderNo], TM1.[ItemID], T2.[ItemNo], T2.[ItemDescription], TM1.[PurchaseOrderItemQty], TM1.[PurchaseOrderItemReceivedQty] FROM (([iPurchaseOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iPurchaseOrder] T3 ON T3.[PurchaseOrderID] = TM1.[PurchaseOrderID])" + m_WhereString + "" + orderString + ""
             Else

@@ -364,6 +364,7 @@ Public Class vwReasonDataAdapter
         ' Three query shapes: a negative maxRows reads all rows, startRow 0 uses TOP maxRows,
         ' and any other startRow uses the nested page query below.
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[ReasonID]"
             If startRow = 0 Then
                 Me.scmdbuf = "SELECT TOP " + maxRows.ToString + "  " _
                               + "TM1.[ReasonID], TM1.[ReasonDescription], TM1.[ReasonNo] FROM [eaReason] TM1" _
@@ -387,8 +388,9 @@ Public Class vwReasonDataAdapter
                 End If
                 ' The innermost query picks the first startRow IDs in Order sequence. The
                 ' middle query takes the next maxRows IDs after those, and the outer query
-                ' sorts them again. Pages line up only when ReasonID is unique and Order gives
-                ' a stable sequence; with an empty Order, TOP picks rows in no defined order.
+                ' sorts them again. Pages line up only when ReasonID is unique and orderString gives
+                ' a stable sequence; with an empty Order it is ReasonID, since TOP alone picks rows
+                ' in no defined order.
                 Me.scmdbuf = "SELECT TM1.[ReasonID], TM1.[ReasonDescription], TM1.[ReasonNo] FROM [eaReason] TM1" _
                               + " WHERE TM1.[ReasonID] IN ( SELECT TOP " + maxRows.ToString + " TM1.[ReasonID] " _
                               + " FROM [eaReason] TM1" _

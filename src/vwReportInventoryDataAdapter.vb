@@ -299,6 +299,7 @@ Public Class vwReportInventoryDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (T2.[SiteID] = @longSiteID) AND (TM1.[LocationID] = @longLocationID)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[InventoryID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[InventoryID], TM1.[ItemID], T4.[ItemNo], T4.[ItemDescription], TM1.[InventoryInStockQty], TM1.[InventoryMinStockQty], TM1.[InventoryMaxStockQty], TM1.[InventoryReorderStockQty], TM1.[InventoryPackedQty], T2.[SiteID], T3.[SiteName], TM1.[LocationID], T2.[LocationName] FROM ((([iInventory] TM1 INNER JOIN [iLocation] T2 ON T2.[LocationID] = TM1.[LocationID]) INNER JOIN [iSite] T3 ON T3.[SiteID] = T2.[SiteID]) INNER JOIN [iItem] T4 ON T4.[ItemID] = TM1.[ItemID])" + m_WhereString + "" + orderString + ""
             Else

@@ -441,6 +441,7 @@ Public Class vwReportInventoryReceiveDataAdapter
 
         ' A negative maxRows means no TOP clause, so every matching row is returned. Fill passes
         ' -1.
+        If maxRows >= 0 AndAlso orderString = "" Then orderString = " ORDER BY TM1.[InventoryReceiveID]"
         If maxRows < 0 Then
             Me.scmdbuf = "SELECT " +
                     "TM1.[InventoryReceiveID], TM1.[InventoryReceiveDate], T5.[ItemNo], T5.[ItemAltNo], T3.[SerialNumber], T6.[PalletDescription], T7.[LotDescription], T3.[DateCode], TM1.[InventoryReceiveQty], TM1.[InventoryReceiveNote], TM1.[ContactID], TM1.[InventoryItemTrackingID], T3.[InventoryID], T4.[ItemID], T3.[PalletID], T3.[LotID], T2.[ContactLastName]" + " " +

@@ -371,6 +371,7 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 
 		' a negative maxRows reads all rows
 		If (maxRows >= 0) Then
+			If orderString = "" Then orderString = " ORDER BY TM1.[SaleOrderID]"
 			' base select on the startrow from active page pointer
 			If (startRow = 0) Then
 				' if start row is 0 use that base select
@@ -402,7 +403,7 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 				' Innermost query takes the first startRow IDs in page order, the middle one
 				' the next maxRows IDs not among them, and the outer one re-sorts that page.
 				' Example: startRow 20, maxRows 10 returns rows 21 to 30. With an empty Order
-				' there is no ORDER BY, so which rows fall on each page is not fixed.
+				' the pages follow SaleOrderID, so which rows fall on each page is fixed.
 				scmdbuf = "SELECT TM1.[SaleOrderID], TM1.[SaleOrderNo] " & _
 					"FROM [iSaleOrder] TM1 " & _
 					"WHERE TM1.[SaleOrderID] IN " & _

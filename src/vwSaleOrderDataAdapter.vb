@@ -380,6 +380,7 @@ Public Class vwSaleOrderDataAdapter
         ' A negative maxRows loads every matching row; Fill passes -1. With startRow 0 a plain TOP
         ' is enough.
         if maxRows >= 0 Then
+            if orderString = "" Then orderString = " ORDER BY TM1.[SaleOrderID]"
             
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString  & "  TM1.[SaleOrderID], TM1.[SaleOrderNo], T2.[CompanyName], TM1.[SaleOrderDate], TM1.[SaleOrderDeliveryNote], TM1.[SaleOrderGeneralNote], TM1.[iCustomerCompanyID] AS iCustomerCompanyID, TM1.[SaleOrderIsInactive] FROM ([iSaleOrder] TM1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = TM1.[iCustomerCompanyID])" & m_WhereString & "" & orderString & ""
@@ -402,7 +403,7 @@ Public Class vwSaleOrderDataAdapter
                 ' The innermost TOP startRow picks the IDs to skip, the middle TOP maxRows takes
                 ' the next IDs, and the outer query loads those rows. All three use the same
                 ' orderString, and SaleOrderID identifies a row, so the pages line up only when
-                ' Order gives a fixed sort.
+                ' orderString gives a fixed sort. An empty Order falls back to SaleOrderID.
                 scmdbuf = "SELECT TM1.[SaleOrderID], TM1.[SaleOrderNo], T2.[CompanyName], TM1.[SaleOrderDate], TM1.[SaleOrderDeliveryNote], TM1.[SaleOrderGeneralNote], TM1.[iCustomerCompanyID] AS iCustomerCompanyID, TM1.[SaleOrderIsInactive] FROM ([iSaleOrder] TM1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = TM1.[iCustomerCompanyID]) WHERE TM1.[SaleOrderID] IN ( SELECT TOP " & maxRows.ToString  & " TM1.[SaleOrderID]  FROM ([iSaleOrder] TM1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = TM1.[iCustomerCompanyID])" & m_WhereString & "" & sWhereSep & "TM1.[SaleOrderID] NOT IN ( SELECT TOP " & startRow.ToString & " TM1.[SaleOrderID]  FROM ([iSaleOrder] TM1 INNER JOIN [xCompanies] T2 ON T2.[CompanyID] = TM1.[iCustomerCompanyID])" & m_WhereString & "" & orderString & ")" & orderString & ")" & orderString & ""
             End If
         Else

@@ -298,6 +298,7 @@ Public Class vwSaleOrderItemDataAdapter
     Dim iLoop, rowsAllRecords As Integer
     m_WhereString = "" & filterString & "  "
     If Not (maxRows < 0) Then
+      If orderString = "" Then orderString = " ORDER BY TM1.[SaleOrderItemID]"
       If startRow = 0 Then
         scmdbuf = "SELECT TOP " + maxRows.ToString + "  TM1.[SaleOrderItemID], TM1.[SaleOrderID], TM1.[ItemID], T2.[ItemNo], T2.[ItemDescription], TM1.[SaleOrderItemPrice], TM1.[SaleOrderItemQty], TM1.[SaleOrderItemPickedQty] " & _
 "FROM ([iSaleOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & m_WhereString + "" & orderString + ""
@@ -320,8 +321,8 @@ Public Class vwSaleOrderItemDataAdapter
         End If
         ' Worked case, startRow 20 and maxRows 10: the innermost query takes the first 20 IDs in
         ' order, the middle one the next 10 IDs outside those, and the outer query returns those
-        ' rows sorted. This needs SaleOrderItemID to identify one row. Pages are only stable when
-        ' Order is set, since TOP without ORDER BY picks rows in no defined order.
+        ' rows sorted. This needs SaleOrderItemID to identify one row. With an empty Order the
+        ' pages follow SaleOrderItemID, since TOP without ORDER BY picks rows in no defined order.
         scmdbuf = "SELECT TM1.[SaleOrderItemID], TM1.[SaleOrderID], TM1.[ItemID], T2.[ItemNo], T2.[ItemDescription], TM1.[SaleOrderItemPrice], TM1.[SaleOrderItemQty], TM1.[SaleOrderItemPickedQty] " & _
 "FROM ([iSaleOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & _
 " WHERE " & _

@@ -268,6 +268,7 @@ Public Class vwSaluteByNameDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  TM1.[SalutationName] = @strName"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[SalutationID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[SalutationID], TM1.[SalutationName] FROM [xSalutation] TM1" + m_WhereString + "" + orderString + ""
             Else

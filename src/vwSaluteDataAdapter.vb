@@ -257,6 +257,7 @@ Public Class vwSaluteDataAdapter
 				'NO paging
 				scmdbuf = "SELECT TM1.[SalutationID], TM1.[SalutationName] FROM [xSalutation] TM1" & m_WhereString & "" & orderString & " "
 			Else
+				If orderString = "" Then orderString = " ORDER BY TM1.[SalutationID]"
 				If startRow = 0 Then
 					'Retrieve the first page of data.
 					scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[SalutationID], TM1.[SalutationName] FROM [xSalutation] TM1" & m_WhereString & "" & orderString & ""

@@ -251,6 +251,7 @@ Public Class vwSerialNumberDataAdapter
 
 		Dim nCount As Int32
 		If (maxRows >= 0) Then
+			If orderString = "" Then orderString = " ORDER BY TM1.[InventoryItemTrackingID]"
 			If (startRow = 0) Then
 				scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[InventoryItemTrackingID]" + ", TM1.[InventoryID]" + ", TM1.[SerialNumber] " & _
 				 		"FROM [iInventoryItemTracking] TM1" + m_WhereString + "" + orderString + ""

@@ -396,6 +396,7 @@ Public Class vwSiteDataAdapter
 
 
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[SiteID]"
 
             ' The first page needs no exclusion subquery, so plain TOP is enough.
             If startRow = 0 Then
@@ -426,7 +427,7 @@ Public Class vwSiteDataAdapter
                 ' the middle one takes the next maxRows IDs not among them, and the outer
                 ' query reloads those rows sorted. For example, startRow 20 and maxRows 10
                 ' give rows 21 to 30. When Order is empty, SQL Server gives TOP no defined
-                ' order, so pages are consistent only when Order is set.
+                ' order, so the pages then follow SiteID.
                 scmdbuf = "SELECT TM1.[SiteID], TM1.[SiteName] FROM [iSite] TM1 WHERE TM1.[SiteID] IN ( SELECT TOP " + maxRows.ToString() + " TM1.[SiteID]  FROM [iSite] TM1" + m_WhereString + "" + sWhereSep + "TM1.[SiteID] NOT IN ( SELECT TOP " + startRow.ToString() + " TM1.[SiteID]  FROM [iSite] TM1" + m_WhereString + "" + orderString + ")" + orderString + ")" + orderString + ""
 
             End If

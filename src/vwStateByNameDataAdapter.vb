@@ -508,6 +508,7 @@ End Function
 
         ' Any negative maxRows means no paging. With startRow 0, TOP alone is enough.
         if (maxRows >= 0) Then
+            if orderString = "" Then orderString = " ORDER BY TM1.[StateID]"
             if (startRow = 0) Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[StateID], TM1.[StateName] FROM [xStates] TM1" & m_WhereString &   "" & orderString & ""
             Else
@@ -620,7 +621,8 @@ End Property
 ''' Init_order_Xstates Method
 ''' </summary>
 Private Sub Init_order_Xstates()
-    ' An empty list means no ORDER BY until the caller adds OrderAttribute entries.
+    ' An empty list means Fill has no ORDER BY and pages follow StateID until the caller adds
+    ' OrderAttribute entries.
     Order = New ArrayList()
 End Sub
 

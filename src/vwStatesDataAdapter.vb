@@ -245,6 +245,7 @@ Public Class vwStatesDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[StateName] like '%' + @strName + '%')"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[StateID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[StateID], TM1.[StateName] FROM [xStates] TM1" + m_WhereString + "" + orderString + ""
             Else

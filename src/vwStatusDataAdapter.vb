@@ -245,6 +245,7 @@ Public Class vwStatusDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[StatusDescription] like '%' + @strStatus + '%')"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[StatusID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[StatusID], TM1.[StatusDescription] FROM [xStatus] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -268,6 +268,7 @@ Public Class vwSuburbByNameDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  TM1.[SuburbName] = @strName"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[SuburbID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[SuburbID], TM1.[SuburbName] FROM [xSuburbs] TM1" + m_WhereString + "" + orderString + ""
             Else

@@ -262,6 +262,7 @@ Public Class vwTaxDataAdapter
 				'NO paging
 				scmdbuf = "SELECT TM1.[TaxID], TM1.[TaxAmount] FROM [iTax] TM1" & m_WhereString & "" & orderString & " " 
 			Else
+				If orderString = "" Then orderString = " ORDER BY TM1.[TaxID]"
 				If startRow = 0 Then
 					'Retrieve the first page of data.
 					scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[TaxID], TM1.[TaxAmount] FROM [iTax] TM1" & m_WhereString & "" & orderString & ""

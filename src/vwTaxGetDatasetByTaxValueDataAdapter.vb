@@ -268,6 +268,7 @@ Public Class vwTaxGetDatasetByTaxValueDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  TM1.[TaxAmount] = @dblValue"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[TaxID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[TaxID], TM1.[TaxAmount] FROM [iTax] TM1" + m_WhereString + "" + orderString + ""
             Else

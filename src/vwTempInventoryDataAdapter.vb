@@ -273,6 +273,7 @@ Public Class vwTempInventoryDataAdapter
 				'NO paging
 				scmdbuf = "SELECT TM1.[TempInventorySelected], TM1.[TempInventoryID], TM1.[InventoryID], T2.[ItemID], T3.[ItemNo], T2.[InventoryInStockQty] FROM (([iTempInventory] TM1 INNER JOIN [iInventory] T2 ON T2.[InventoryID] = TM1.[InventoryID]) INNER JOIN [iItem] T3 ON T3.[ItemID] = T2.[ItemID])" & m_WhereString & "" & orderString & " "
 			Else
+				If orderString = "" Then orderString = " ORDER BY TM1.[TempInventoryID]"
 				If startRow = 0 Then
 					'Retrieve the first page of data.
 					scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[TempInventorySelected], TM1.[TempInventoryID], TM1.[InventoryID], T2.[ItemID], T3.[ItemNo], T2.[InventoryInStockQty] FROM (([iTempInventory] TM1 INNER JOIN [iInventory] T2 ON T2.[InventoryID] = TM1.[InventoryID]) INNER JOIN [iItem] T3 ON T3.[ItemID] = T2.[ItemID])" & m_WhereString & "" & orderString & ""

@@ -338,6 +338,7 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 
 		' A negative maxRows means no limit. A startRow of 0 needs only a plain TOP.
 		If maxRows >= 0 Then
+			If Me.orderString = "" Then Me.orderString = " ORDER BY TM1.[TempInventoryItemTrackingID]"
 			If startRow = 0 Then
 				Me.scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[TempInventoryItemTrackingSelected], T2.[InventoryID], TM1.[TempInventoryItemTrackingID], TM1.[InventoryItemTrackingID], T5.[ItemID], T2.[SerialNumber], T2.[PalletID], T4.[PalletDescription], T2.[LotID], T3.[LotDescription], T2.[DateCode], T2.[Quantity], T2.[CheckOutQuantity] FROM (((([iTempInventoryItemTracking] TM1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID]) LEFT JOIN [iLot] T3 ON T3.[LotID] = T2.[LotID]) LEFT JOIN [iPallet] T4 ON T4.[PalletID] = T2.[PalletID]) INNER JOIN [iInventory] T5 ON T5.[InventoryID] = T2.[InventoryID])" & Me.m_WhereString & "" & Me.orderString & ""
 			Else ' startrow<>0
@@ -464,8 +465,8 @@ Public Class vwTempInventoryItemTrackingDataAdapter
 	' Orders
 
 	Private Sub Init_order_Itempinventoryitemtracking()
-		' With no order entries, TOP and NOT IN pick rows in no defined order. Add at least one
-		' entry before paging to get stable pages.
+		' With no order entries, TOP and NOT IN pick rows in no defined order, so the pages
+		' then follow TempInventoryItemTrackingID.
 		Me.Order = New ArrayList()
 	End Sub
 

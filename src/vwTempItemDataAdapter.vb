@@ -299,6 +299,7 @@ Public Class vwTempItemDataAdapter
 		m_WhereString = "" & filterString & "  "
 
 		If maxRows >= 0 Then
+			If orderString = "" Then orderString = " ORDER BY TM1.[TempItemID]"
 			' The first page needs only TOP, so no count query is run.
 			If startRow = 0 Then
 				scmdbuf = "SELECT TOP " & maxRows.ToString & "  TM1.[TempItemID], T2.[InventoryID], TM1.[InventoryItemTrackingID], TM1.[QuantitySelected] FROM ([iTempItem] TM1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID])" & m_WhereString & "" & orderString & ""

@@ -330,6 +330,7 @@ Public Class vwTransferDataAdapter
 
         Dim i As Integer
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[TransferID]"
 
             If startRow = 0 Then
                 ' Get items with the TOP qualifier for MSSQL Server

@@ -262,6 +262,7 @@ Public Class vwUsersDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         m_WhereString = " WHERE " + filterString + "  (TM1.[UserName] like '%' + @strName + '%') AND (T2.[PrivilegeDescription] like '%' + @strDescription + '%') AND (TM1.[UserIsActive] = @blnIsActive)"
         If maxRows >= 0 Then
+            If orderString = "" Then orderString = " ORDER BY TM1.[UserID]"
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " + maxRows.ToString() + "  TM1.[UserID], TM1.[UserName], TM1.[ContactID], TM1.[PrivilegeID], T2.[PrivilegeDescription], TM1.[UserIsActive] FROM ([xUsers] TM1 INNER JOIN [xPrivileges] T2 ON T2.[PrivilegeID] = TM1.[PrivilegeID])" + m_WhereString + "" + orderString + ""
             Else

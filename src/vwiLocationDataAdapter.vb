@@ -355,6 +355,7 @@ Public Class vwiLocationDataAdapter
 		Dim iErr As Integer
 
 		If maxRows >= 0 Then
+			If orderString = "" Then orderString = " ORDER BY TM1.[iLocationID]"
 
 			' The first page needs only a plain TOP with the order clause.
 			If startRow = 0 Then

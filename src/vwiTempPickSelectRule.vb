@@ -281,6 +281,7 @@ m_WhereString = "" & filterString & "  "
 ' A negative maxRows means no limit; Fill passes -1. A first page (startRow 0) needs
 ' only TOP, with no row skipping.
 if maxRows >= 0 Then
+if orderString = "" Then orderString = " ORDER BY TM1.[TempPickID]"
 if startRow = 0 Then
 	scmdbuf = "SELECT TOP " & maxRows.ToString() & "  TM1.[TempPickID], TM1.[InventoryItemTrackingID], T3.[ItemID], T4.[ItemNo], TM1.[TempPickQty], TM1.[TempBackOrderQty], T2.[InventoryID] FROM ((([iTempPick] TM1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID]) INNER JOIN [iInventory] T3 ON T3.[InventoryID] = T2.[InventoryID]) INNER JOIN [iItem] T4 ON T4.[ItemID] = T3.[ItemID])" & m_WhereString & "" & orderString & ""
 else
