@@ -134,7 +134,7 @@ Public Class iInventoryCheckInDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As iInventoryCheckInDataSet) As Integer Implements IiInventoryCheckInDataAdapter.Fill
 		Dim rowsBefore As Integer = dataSet.iInventoryCheckIn.Rows.Count
-		If Not fillDataParameters Is Nothing Then
+		If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
 			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try

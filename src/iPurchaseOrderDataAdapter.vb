@@ -143,9 +143,9 @@ Public Class iPurchaseOrderDataAdapter
         Return dataSet.iPurchaseOrder.Rows.Count - rowsBefore
     End Function
     Public Overloads Overridable Function Fill(ByVal dataSet As iPurchaseOrderDataSet) As Integer Implements IiPurchaseOrderDataAdapter.Fill
-         ' Once GetFillParameters has been called, this overload no longer loads all orders. It
-         ' loads the single order whose id is in the first fill parameter.
-         If Not Me.fillDataParameters Is Nothing Then
+         ' Once GetFillParameters has been called and its value set, this overload no longer loads
+         ' all orders. It loads the single order whose id is in the first fill parameter.
+         If Not Me.fillDataParameters Is Nothing AndAlso Not Me.fillDataParameters(0).Value Is Nothing Then
             Return Me.Fill(dataSet, Int64.Parse(Me.fillDataParameters(0).Value.ToString()))
         End If
         Dim rowsBefore As Integer = dataSet.iPurchaseOrder.Rows.Count

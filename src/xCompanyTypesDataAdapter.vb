@@ -134,7 +134,7 @@ Public Class xCompanyTypesDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As xCompanyTypesDataSet) As Integer Implements IxCompanyTypesDataAdapter.Fill
 		Dim rowsBefore As Integer = dataSet.xCompanyTypes.Rows.Count
-		If Not fillDataParameters Is Nothing Then
+		If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
 			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try

@@ -134,7 +134,7 @@ Public Class xConfigurationsDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As xConfigurationsDataSet) As Integer Implements IxConfigurationsDataAdapter.Fill
 		Dim rowsBefore As Integer = dataSet.xConfigurations.Rows.Count
-		If Not fillDataParameters Is Nothing Then
+		If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
 			Return Fill(dataSet, fillDataParameters(0).Value.ToString)
 		Else
 			Try

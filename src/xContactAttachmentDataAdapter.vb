@@ -134,7 +134,7 @@ Public Class xContactAttachmentDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As xContactAttachmentDataSet) As Integer Implements IxContactAttachmentDataAdapter.Fill
 		Dim rowsBefore As Integer = dataSet.xContactAttachment.Rows.Count
-		If Not fillDataParameters Is Nothing Then
+		If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
 			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try

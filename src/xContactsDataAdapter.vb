@@ -134,7 +134,7 @@ Public Class xContactsDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As xContactsDataSet) As Integer Implements IxContactsDataAdapter.Fill
 		Dim rowsBefore As Integer = dataSet.xContacts.Rows.Count
-		If Not fillDataParameters Is Nothing Then
+		If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
 			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try

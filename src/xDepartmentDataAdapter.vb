@@ -134,7 +134,7 @@ Public Class xDepartmentDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As xDepartmentDataSet) As Integer Implements IxDepartmentDataAdapter.Fill
 		Dim rowsBefore As Integer = dataSet.xDepartment.Rows.Count
-		If Not fillDataParameters Is Nothing Then
+		If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
 			Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
 		Else
 			Try

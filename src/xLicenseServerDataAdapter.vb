@@ -134,7 +134,7 @@ Public Class xLicenseServerDataAdapter
 
 	Public Overridable Function Fill(ByVal dataSet As xLicenseServerDataSet) As Integer Implements IxLicenseServerDataAdapter.Fill
 		Dim rowsBefore As Integer = dataSet.xLicenseServer.Rows.Count
-		If Not fillDataParameters Is Nothing Then
+		If Not fillDataParameters Is Nothing AndAlso Not fillDataParameters(0).Value Is Nothing Then
 			Return Fill(dataSet, fillDataParameters(0).Value.ToString)
 		Else
 			Try

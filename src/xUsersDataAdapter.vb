@@ -165,7 +165,7 @@ Public Class xUsersDataAdapter
 	Public Overridable Function Fill(ByVal dataSet As xUsersDataSet) As Integer Implements IxUsersDataAdapter.Fill
 
            Dim rowsBefore As Integer = dataSet.xUsers.Rows.Count
-           If (fillDataParameters IsNot Nothing) Then
+           If (fillDataParameters IsNot Nothing AndAlso fillDataParameters(0).Value IsNot Nothing) Then
                Return Me.Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString()))
            Else
 
