@@ -254,4 +254,17 @@ Public Class J19UserTests
     End Sub
 
 
+    <Fact>
+    Public Sub LicencePagesWithNoOrderFollowTheKey()
+        Dim licenses As New xLicensesDataSet
+        AddRow(licenses.xLicenses, "LicenseKey", "SITE", "LicenseValue", "North")
+        AddRow(licenses.xLicenses, "LicenseKey", "SEATS", "LicenseValue", "5")
+        Factory.GetxLicensesDataAdapter().Update(licenses)
+        Dim first As New vwLicensesDataSet, second As New vwLicensesDataSet
+        Factory.GetvwLicensesDataAdapter().FillPage(first, "", "", 0, 1)
+        Factory.GetvwLicensesDataAdapter().FillPage(second, "", "", 1, 1)
+        Assert.Equal(Of Object)("SEATS", first.xLicenses.Rows.Cast(Of DataRow).Single()("LicenseKey"))
+        Assert.Equal(Of Object)("SITE", second.xLicenses.Rows.Cast(Of DataRow).Single()("LicenseKey"))
+    End Sub
+
 End Class
