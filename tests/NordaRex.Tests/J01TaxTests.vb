@@ -100,4 +100,14 @@ Public Class J01TaxTests
         Assert.Throws(Of ArgumentException)(Sub() Factory.GetiTaxDataAdapter().Update(Nothing))
     End Sub
 
+    <Fact>
+    Public Sub AFillWithTheKeyParameterUnsetLoadsEveryTax()
+        SaveTaxes(10D, 15D)
+        Dim taxes = Factory.GetiTaxDataAdapter()
+        DirectCast(taxes, IDataAdapter).GetFillParameters()
+        Dim all As New iTaxDataSet
+        taxes.Fill(all)
+        Assert.Equal(2, all.iTax.Count)
+    End Sub
+
 End Class
