@@ -163,7 +163,7 @@ Public Class vwTaxDataAdapter
 
 	Public Overridable Function [Fill](ByVal dataSet As DataSet) As Integer Implements System.Data.IDataAdapter.Fill, IvwTaxDataAdapter.Fill
         ' Covariance not supported in VB.NET
-        vwTaxSet = CType(dataSet, vwTaxDataSet)
+        vwTaxSet = TryCast(dataSet, vwTaxDataSet)
         If (Not vwTaxSet Is Nothing) Then
             Return Fill(vwTaxSet)
         End If
@@ -175,7 +175,7 @@ Public Class vwTaxDataAdapter
 	#End Region
 	#Region " Paging "
 		Public Overridable Function [FillPage](ByVal dataSet As DataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwTaxDataAdapter.FillPage
-            vwTaxSet = CType(dataSet, vwTaxDataSet)
+            vwTaxSet = TryCast(dataSet, vwTaxDataSet)
             If (Not vwTaxSet Is Nothing) Then
                 Return FillPage(vwTaxSet, startRow, maxRows)
             End If
