@@ -407,9 +407,9 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
     ByVal dataSet As System.Data.DataSet _
     ) As Integer _
     Implements System.Data.IDataAdapter.Fill, IvwiTempPickByInventoryItemTrackingIDDataAdapter.Fill
-        ' DirectCast throws InvalidCastException for any DataSet not of this type. Only a Nothing
-        ' argument yields Nothing here.
-        vwiTempPickByInventoryItemTrackingIDSet = DirectCast(dataSet, vwiTempPickByInventoryItemTrackingIDDataSet)
+        ' TryCast yields Nothing for any DataSet not of this type, which then takes the merge
+        ' path below.
+        vwiTempPickByInventoryItemTrackingIDSet = TryCast(dataSet, vwiTempPickByInventoryItemTrackingIDDataSet)
         If Not (vwiTempPickByInventoryItemTrackingIDSet Is Nothing) Then
             Return Fill(vwiTempPickByInventoryItemTrackingIDSet)
         Else
@@ -430,7 +430,7 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
     ) As Integer _
     Implements IvwiTempPickByInventoryItemTrackingIDDataAdapter.FillPage
 
-        vwiTempPickByInventoryItemTrackingIDSet = DirectCast(dataSet, vwiTempPickByInventoryItemTrackingIDDataSet)
+        vwiTempPickByInventoryItemTrackingIDSet = TryCast(dataSet, vwiTempPickByInventoryItemTrackingIDDataSet)
         If Not (vwiTempPickByInventoryItemTrackingIDSet Is Nothing) Then
             Return FillPage(vwiTempPickByInventoryItemTrackingIDSet, startRow, maxRows)
         Else
@@ -622,9 +622,10 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
 
     Private Sub Init_order_Itemppick()
         Order = New ArrayList()
-        ' The default order is tracking id ascending. Every row shares that id, so paging through
-        ' this key alone gives no fixed row sequence.
+        ' The default order is tracking id ascending, then TempPickID ascending. Every row shares
+        ' the id, so TempPickID gives paging a fixed row sequence.
         Order.Add(New OrderAttribute(Attribute.InventoryItemTrackingID, True))
+        Order.Add(New OrderAttribute(Attribute.TempPickID, True))
     End Sub
 
 #End Region
