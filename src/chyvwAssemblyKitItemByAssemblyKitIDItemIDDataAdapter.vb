@@ -531,9 +531,11 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
 #Region "Default Order Initialization"
 
     Private Sub Init_order_Iassemblykititem()
-        ' The default sort is ItemID ascending.
+        ' The default sort is ItemID ascending, then AssemblyKitItemID ascending. Every row shares
+        ' the item id, so AssemblyKitItemID gives paging a fixed row sequence.
         Order = New ArrayList()
         Order.Add(New OrderAttribute(Attribute.ItemID, True))
+        Order.Add(New OrderAttribute(Attribute.AssemblyKitItemID, True))
     End Sub
 
 #End Region

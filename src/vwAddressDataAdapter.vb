@@ -466,7 +466,9 @@ Public Class vwAddressDataAdapter
 
     Private Sub Init_order_Xaddresses()
         Order = New ArrayList
+        ' Every row shares the company id, so AddressID gives paging a fixed row sequence.
         Order.Add(New OrderAttribute(vwAddressDataAdapter.Attribute.CompanyID, True))
+        Order.Add(New OrderAttribute(vwAddressDataAdapter.Attribute.AddressID, True))
     End Sub
 
     Public Shared Function GetAttributeName(ByVal attribute As vwAddressDataAdapter.Attribute) As String

@@ -57,8 +57,9 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
 
   ''' <summary>
   ''' Builds the ORDER BY clause from the attribute list. AscendingOrder = False flips every
-  ''' attribute's direction. Example: the default list [ItemID ascending] gives " ORDER BY
-  ''' TM1.[ItemID]" for True and " ORDER BY  TM1.[ItemID] DESC" for False. An empty list gives "".
+  ''' attribute's direction. Example: the default list [ItemID ascending, AssemblyItemID
+  ''' ascending] gives " ORDER BY  TM1.[ItemID],  TM1.[AssemblyItemID]" for True and " ORDER BY
+  ''' TM1.[ItemID] DESC,  TM1.[AssemblyItemID] DESC" for False. An empty list gives "".
   ''' </summary>
   Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
     Dim sReturn As String, sSep As String
@@ -416,11 +417,13 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
   End Set
   End Property
   ''' <summary>
-  ''' Default sort is ItemID ascending.
+  ''' Default sort is ItemID ascending, then AssemblyItemID ascending. Every row shares the item
+  ''' id, so AssemblyItemID gives paging a fixed row sequence.
   ''' </summary>
   Private Sub Init_order_Iassemblyitems()
     Order = New ArrayList
     Order.Add(New vwAssemblyItemsByAssemblyIDItemIDDataAdapter.OrderAttribute(vwAssemblyItemsByAssemblyIDItemIDDataAdapter.Attribute.ItemID, True))
+    Order.Add(New vwAssemblyItemsByAssemblyIDItemIDDataAdapter.OrderAttribute(vwAssemblyItemsByAssemblyIDItemIDDataAdapter.Attribute.AssemblyItemID, True))
   End Sub
 
   ''' <summary>

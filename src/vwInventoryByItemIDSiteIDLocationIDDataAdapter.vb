@@ -101,7 +101,7 @@ Public Class vwInventoryByItemIDSiteIDLocationIDDataAdapter
         dsDefault = New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", NordaRex.Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 
 
-        ' The default order is ItemID ascending.
+        ' The default order is ItemID ascending, then InventoryID ascending.
         Init_order_Iinventory()
 
         orderString = GetOrderString(Order, True)
@@ -536,9 +536,11 @@ longLocationID)
     ' Add an OrderAttribute to the Order ArrayList.
     Private Sub Init_order_Iinventory()
         Order = New System.Collections.ArrayList()
+        ' Every row shares the item id, so InventoryID gives paging a fixed row sequence.
         Order.Add( _
             New OrderAttribute(Attribute.ItemID, True) _
             )
+        Order.Add(New OrderAttribute(Attribute.InventoryID, True))
     End Sub
 
     Public Shared Function GetAttributeName(ByVal attribute As Attribute) As String

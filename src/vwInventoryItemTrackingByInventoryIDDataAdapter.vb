@@ -411,7 +411,10 @@ Public Class vwInventoryItemTrackingByInventoryIDDataAdapter
     'iInventoryItemTracking 
     Private Sub Init_order_Iinventoryitemtracking()
         Order = New ArrayList
+        ' Every row shares the inventory id, so InventoryItemTrackingID gives paging a fixed row
+        ' sequence.
         Order.Add(New vwInventoryItemTrackingByInventoryIDDataAdapter.OrderAttribute(Attribute.InventoryID, True))
+        Order.Add(New vwInventoryItemTrackingByInventoryIDDataAdapter.OrderAttribute(Attribute.InventoryItemTrackingID, True))
     End Sub 'Init_order_Iinventoryitemtracking
 
     Public Overloads Shared Function GetAttributeName(ByVal attribute As Attribute) As String

@@ -66,8 +66,8 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
     Private iInventoryItemTrackingSelect2 As IDataReader
 
     ''' <summary>
-    ''' The default sort is InventoryID ascending. Order can be replaced before a fill, since Fill
-    ''' and FillPage rebuild both order strings each time.
+    ''' The default sort is InventoryID ascending, then InventoryItemTrackingID ascending. Order can
+    ''' be replaced before a fill, since Fill and FillPage rebuild both order strings each time.
     ''' </summary>
     Public Sub New()
         Init_order_Iinventoryitemtracking()
@@ -88,8 +88,9 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
     ''' <summary>
     ''' An attribute whose direction matches AscendingOrder is written plain and the rest get DESC,
     ''' so passing False reverses every column. With the default order, True gives " ORDER BY
-    ''' TM1.[InventoryID]" and False gives " ORDER BY  TM1.[InventoryID] DESC". An empty list yields
-    ''' an empty string.
+    ''' TM1.[InventoryID],  TM1.[InventoryItemTrackingID]" and False gives " ORDER BY
+    ''' TM1.[InventoryID] DESC,  TM1.[InventoryItemTrackingID] DESC". An empty list yields an empty
+    ''' string.
     ''' </summary>
     Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
         Dim OrderString As String = ""
@@ -423,7 +424,10 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataAdapter
 
     Private Sub Init_order_Iinventoryitemtracking()
         Order = New ArrayList()
+		' Every row shares the inventory id, so InventoryItemTrackingID gives paging a fixed row
+		' sequence.
 		Order.Add(New OrderAttribute(Attribute.InventoryID, true))
+		Order.Add(New OrderAttribute(Attribute.InventoryItemTrackingID, true))
     End Sub
     
 	Public Shared Function GetAttributeName(ByVal attribute As Attribute) As String

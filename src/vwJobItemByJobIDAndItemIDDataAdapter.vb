@@ -60,7 +60,7 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 		dsDefault = New DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
 
 		Me.Init_order_Ijobitem()
-		' With the default order this gives " ORDER BY  TM1.[ItemID]".
+		' With the default order this gives " ORDER BY  TM1.[ItemID],  TM1.[JobItemID]".
 		orderString = GetOrderString(Me.Order, True)
 		reverseOrderString = GetOrderString(Me.Order, False)
 	End Sub
@@ -412,9 +412,11 @@ Public Class vwJobItemByJobIDAndItemIDDataAdapter
 
 	'order initialization Ijobitem
 	Private Sub Init_order_Ijobitem()
-		' Default sort: ItemID ascending.
+		' Default sort: ItemID ascending, then JobItemID ascending. Every row shares the item id,
+		' so JobItemID gives paging a fixed row sequence.
 		Me.Order = New ArrayList
 		Me.Order.Add(New OrderAttribute(Attribute.ItemID, True))
+		Me.Order.Add(New OrderAttribute(Attribute.JobItemID, True))
 	End Sub
 
 

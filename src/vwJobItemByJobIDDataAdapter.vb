@@ -123,8 +123,9 @@ Imports System.Reflection
 			End Enum
 
 			''' <summary>
-			''' Sets the default order of JobID ascending, so orderString starts as " ORDER BY
-			''' TM1.[JobID]" and reverseOrderString as " ORDER BY  TM1.[JobID] DESC".
+			''' Sets the default order of JobID ascending, then JobItemID ascending, so orderString
+			''' starts as " ORDER BY  TM1.[JobID],  TM1.[JobItemID]" and reverseOrderString as
+			''' " ORDER BY  TM1.[JobID] DESC,  TM1.[JobItemID] DESC".
 			''' </summary>
 			Public Sub New()
 				dsDefault = New Deklarit.Data.DataStore(New Deklarit.Data.SqlServer2005Handler(), _
@@ -514,9 +515,11 @@ Imports System.Reflection
 
 		' Initalize the default order of the select query
 		Private Sub Init_order_Ijobitem()
-			' Default order is JobID ascending. Order is replaced, not appended to.
+			' Default order is JobID ascending, then JobItemID ascending. Every row shares the job
+			' id, so JobItemID gives paging a fixed row sequence. Order is replaced, not appended to.
 			Order = New ArrayList
 			Order.Add(New OrderAttribute(Attribute.JobID, True))
+			Order.Add(New OrderAttribute(Attribute.JobItemID, True))
         End Sub
 
         ''' <summary>

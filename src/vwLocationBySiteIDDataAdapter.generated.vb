@@ -57,8 +57,9 @@ Public Class vwLocationBySiteIDDataAdapter
 	Private orderArray as ArrayList
 	
 	''' <summary>
-	''' The default order is SiteID ascending. Fill and FillPage rebuild the order strings, so a
-	''' change to Order made after construction still takes effect.
+	''' The default order is SiteID ascending, then LocationID ascending. Fill and FillPage
+	''' rebuild the order strings, so a change to Order made after construction still takes
+	''' effect.
 	''' </summary>
 	Public Sub New()
 		dsDefault = new DataStore(New SqlServer2005Handler(), "System.Data.SqlClient", Configuration.ConnectionString, DeklaritTransaction.TransactionSlotName)
@@ -465,7 +466,9 @@ Public Class vwLocationBySiteIDDataAdapter
 	'
 	Private Sub Init_order_Ilocation()
 		Order = new ArrayList ()
+		' Every row shares the site id, so LocationID gives paging a fixed row sequence.
 		Order.Add (New OrderAttribute (Attribute.SiteID, True))
+		Order.Add (New OrderAttribute (Attribute.LocationID, True))
 	End Sub
 
 	''' <summary>

@@ -103,7 +103,8 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
   ''' <summary>
   ''' Entries whose direction matches AscendingOrder are written plain; the others get DESC.
   ''' Passing False therefore gives the reversed sort. With the default order, True gives " ORDER
-  ''' BY  TM1.[ItemID]" and False gives " ORDER BY  TM1.[ItemID] DESC". An empty list gives "".
+  ''' BY  TM1.[ItemID],  TM1.[SaleOrderItemID]" and False gives " ORDER BY  TM1.[ItemID] DESC,
+  ''' TM1.[SaleOrderItemID] DESC". An empty list gives "".
   ''' </summary>
   Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
     Dim strDBString As String = ""
@@ -468,8 +469,10 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
 
   Private Sub Init_order_Isaleorderitem()
     Order = New ArrayList
-    ' Default sort is by item, ascending.
+    ' Default sort is by item, ascending, then by SaleOrderItemID. Every row shares the item id,
+    ' so SaleOrderItemID gives paging a fixed row sequence.
     Order.Add(New OrderAttribute(Attribute.ItemID, True))
+    Order.Add(New OrderAttribute(Attribute.SaleOrderItemID, True))
   End Sub
   ''' <summary>
   ''' Indexed by the Attribute value, so the entries must stay in the same order as the enum

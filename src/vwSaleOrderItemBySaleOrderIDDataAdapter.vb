@@ -504,7 +504,10 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
 	
 	Private Sub Init_order_Isaleorderitem()
 		Order = New ArrayList()
+            ' Every row shares the sale order id, so SaleOrderItemID gives paging a fixed row
+            ' sequence.
             Order.Add(New OrderAttribute(vwSaleOrderItemBySaleOrderIDDataAdapter.Attribute.SaleOrderID, True))
+            Order.Add(New OrderAttribute(vwSaleOrderItemBySaleOrderIDDataAdapter.Attribute.SaleOrderItemID, True))
 	End Sub	
 
     Public Shared Function GetAttributeName(attribute As vwSaleOrderItemBySaleOrderIDDataAdapter.Attribute) As String

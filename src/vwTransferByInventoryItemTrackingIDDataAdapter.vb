@@ -105,9 +105,9 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
 
     ''' <summary>
     ''' Builds an ORDER BY clause from OrderAttribute items. Passing False flips each item's
-    ''' direction. With the default order the result is " ORDER BY  TM1.[InventoryItemTrackingID]",
-    ''' and the reverse form ends in " DESC". An empty list gives "". A list set to Nothing throws,
-    ''' and any item that is not an OrderAttribute fails the cast.
+    ''' direction. With the default order the result is " ORDER BY  TM1.[InventoryItemTrackingID],
+    ''' TM1.[TransferID]", and the reverse form puts " DESC" after each. An empty list gives "". A
+    ''' list set to Nothing throws, and any item that is not an OrderAttribute fails the cast.
     ''' </summary>
     Public Overloads Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
         Dim orderString As String = ""
@@ -413,11 +413,13 @@ Public Class vwTransferByInventoryItemTrackingIDDataAdapter
     End Property
 
     ''' <summary>
-    ''' The default order is ascending by InventoryItemTrackingID.
+    ''' The default order is ascending by InventoryItemTrackingID, then by TransferID. Every row
+    ''' shares the tracking id, so TransferID gives paging a fixed row sequence.
     ''' </summary>
     Private Sub Init_order_Itransfer()
         Order = New ArrayList()
         Order.Add(New OrderAttribute(Attribute.InventoryItemTrackingID, True))
+        Order.Add(New OrderAttribute(Attribute.TransferID, True))
     End Sub
 
     Public Shared Function GetAttributeName(ByVal attribute As Attribute) As String

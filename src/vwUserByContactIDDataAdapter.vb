@@ -375,7 +375,9 @@ Public Class vwUserByContactIDDataAdapter
 
     Private Sub Init_order_Xusers()
         Order = New ArrayList()
+        ' Every row shares the contact id, so UserID gives paging a fixed row sequence.
         Order.Add(New OrderAttribute(Attribute.ContactID, True))
+        Order.Add(New OrderAttribute(Attribute.UserID, True))
     End Sub
 
     Public Shared Function GetAttributeName(ByVal attribute As vwUserByContactIDDataAdapter.Attribute) As String
