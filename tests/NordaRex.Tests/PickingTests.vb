@@ -1,4 +1,4 @@
-Public Class J13PickingTests
+Public Class PickingTests
     Inherits TestDatabase
 
     ''' <summary>Adds a row to the table with the given column/value pairs.</summary>

@@ -1,5 +1,5 @@
-''' <summary>J4 Sites and locations.</summary>
-Public Class J04SiteTests
+''' <summary>Sites and locations.</summary>
+Public Class SiteTests
     Inherits TestDatabase
 
     ''' <summary>Saves sites named as given and returns their keys.</summary>

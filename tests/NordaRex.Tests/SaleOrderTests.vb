@@ -1,4 +1,4 @@
-Public Class J11SaleOrderTests
+Public Class SaleOrderTests
     Inherits TestDatabase
 
     ''' <summary>Adds a row to the table with the given column/value pairs.</summary>

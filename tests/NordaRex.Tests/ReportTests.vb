@@ -1,6 +1,6 @@
 Imports Deklarit.Data
 
-Public Class J21ReportTests
+Public Class ReportTests
     Inherits TestDatabase
 
     Private Shared Function Column(ByVal table As DataTable, ByVal name As String) As String()

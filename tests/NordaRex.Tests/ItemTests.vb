@@ -1,7 +1,7 @@
 Imports Deklarit.Data
 
-''' <summary>J3 Items, prices, kits and assemblies.</summary>
-Public Class J03ItemTests
+''' <summary>Items, prices, kits and assemblies.</summary>
+Public Class ItemTests
     Inherits TestDatabase
 
     ''' <summary>A tax (1) and a category (1, "Hardware") for items to name.</summary>

@@ -1,4 +1,4 @@
-Public Class J17ContactTests
+Public Class ContactTests
     Inherits TestDatabase
 
     ''' <summary>One column of every row, joined by commas.</summary>

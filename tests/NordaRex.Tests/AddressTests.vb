@@ -1,4 +1,4 @@
-Public Class J18AddressTests
+Public Class AddressTests
     Inherits TestDatabase
 
     ''' <summary>Adds one row (column name, value pairs) to the dataset's table, saves it through the adapter and returns its key.</summary>

@@ -1,6 +1,6 @@
 Imports Deklarit.Data
 
-Public Class J20AssetTests
+Public Class AssetTests
     Inherits TestDatabase
 
     ''' <summary>No adapter writes the asset tables: a row goes in by a parameterized INSERT through the library's DataStore.</summary>

@@ -1,5 +1,5 @@
-''' <summary>J7 Serial-number tracking.</summary>
-Public Class J07TrackingTests
+''' <summary>Serial-number tracking.</summary>
+Public Class TrackingTests
     Inherits TestDatabase
 
     Private siteID, locationID, inventoryID, lot1, lot2, pallet1, pallet2 As Long

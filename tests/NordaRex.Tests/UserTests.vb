@@ -1,4 +1,4 @@
-Public Class J19UserTests
+Public Class UserTests
     Inherits TestDatabase
 
     Private Function SaveUser(ByVal name As String, ByVal privilegeID As Long, ByVal contactID As Long, ByVal active As Boolean) As Long

@@ -1,4 +1,4 @@
-Public Class J12JobTests
+Public Class JobTests
     Inherits TestDatabase
 
     ''' <summary>Adds a row to the table with the given column/value pairs.</summary>

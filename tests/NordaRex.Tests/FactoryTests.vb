@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports System.Threading
 
-Public Class J22FactoryTests
+Public Class FactoryTests
     Inherits TestDatabase
 
     Private Class CallerConfiguration

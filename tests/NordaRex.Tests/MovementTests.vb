@@ -1,4 +1,4 @@
-Public Class J08MovementTests
+Public Class MovementTests
     Inherits TestDatabase
 
     <Fact>

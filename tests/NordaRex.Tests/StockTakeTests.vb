@@ -1,11 +1,11 @@
-Public Class J09StockTakeTests
+Public Class StockTakeTests
     Inherits TestDatabase
 
     <Fact>
     Public Sub StockTakesAreSavedReadChangedAndDeleted()
-        Dim stock = J08MovementTests.NewStock(Factory)
-        J08MovementTests.Walk(Factory.GetiInventoryStockTakeDataAdapter(), New iInventoryStockTakeDataReader(), Function() New iInventoryStockTakeDataSet(), "InventoryStockTakeID", "InventoryStockTakeUserName", {"U1", "U2", "U3"}, {})
-        J08MovementTests.Walk(Factory.GetiStockTakeLevelDataAdapter(), New iStockTakeLevelDataReader(), Function() New iStockTakeLevelDataSet(), "StockTakeLevelID", "StockTakeLevelCurrent", {4, 6, 7}, {"InventoryID", stock.Inventory})
+        Dim stock = MovementTests.NewStock(Factory)
+        MovementTests.Walk(Factory.GetiInventoryStockTakeDataAdapter(), New iInventoryStockTakeDataReader(), Function() New iInventoryStockTakeDataSet(), "InventoryStockTakeID", "InventoryStockTakeUserName", {"U1", "U2", "U3"}, {})
+        MovementTests.Walk(Factory.GetiStockTakeLevelDataAdapter(), New iStockTakeLevelDataReader(), Function() New iStockTakeLevelDataSet(), "StockTakeLevelID", "StockTakeLevelCurrent", {4, 6, 7}, {"InventoryID", stock.Inventory})
     End Sub
 
     <Fact>
@@ -16,7 +16,7 @@ Public Class J09StockTakeTests
     <Fact>
     Public Sub UpdateOfARowChangedByAnotherThrowsDataChanged()
         Dim adapter = Factory.GetiStockTakeLevelDataAdapter()
-        Dim id = J08MovementTests.Save(adapter, New iStockTakeLevelDataSet(), "InventoryID", J08MovementTests.NewStock(Factory).Inventory, "StockTakeLevelCurrent", 4)
+        Dim id = MovementTests.Save(adapter, New iStockTakeLevelDataSet(), "InventoryID", MovementTests.NewStock(Factory).Inventory, "StockTakeLevelCurrent", 4)
         Dim mine As New iStockTakeLevelDataSet(), theirs As New iStockTakeLevelDataSet()
         adapter.Fill(mine, id)
         adapter.Fill(theirs, id)
@@ -28,7 +28,7 @@ Public Class J09StockTakeTests
 
     <Fact>
     Public Sub InsertNamingAMissingStockLevelThrowsForeignKeyNotFound()
-        Assert.Throws(Of iStockTakeLevelDataAdapter.iInventoryForeignKeyNotFoundException)(Sub() J08MovementTests.Save(Factory.GetiStockTakeLevelDataAdapter(), New iStockTakeLevelDataSet(), "InventoryID", 99L))
+        Assert.Throws(Of iStockTakeLevelDataAdapter.iInventoryForeignKeyNotFoundException)(Sub() MovementTests.Save(Factory.GetiStockTakeLevelDataAdapter(), New iStockTakeLevelDataSet(), "InventoryID", 99L))
     End Sub
 
     <Fact>

@@ -1,5 +1,5 @@
-''' <summary>J5 Lots, pallets and date codes.</summary>
-Public Class J05LotTests
+''' <summary>Lots, pallets and date codes.</summary>
+Public Class LotTests
     Inherits TestDatabase
 
     Private Function SaveLots(ParamArray names As String()) As Long()

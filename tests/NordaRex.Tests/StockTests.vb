@@ -1,5 +1,5 @@
-''' <summary>J6 Stock levels.</summary>
-Public Class J06StockTests
+''' <summary>Stock levels.</summary>
+Public Class StockTests
     Inherits TestDatabase
 
     Private siteID, bayA, bayB, bolt, nut As Long

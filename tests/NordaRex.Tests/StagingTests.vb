@@ -1,4 +1,4 @@
-Public Class J15StagingTests
+Public Class StagingTests
     Inherits TestDatabase
 
     ''' <summary>Saves an item, a site and location, its stock row there and one tracked lot of it; returns the stock and tracking keys.</summary>

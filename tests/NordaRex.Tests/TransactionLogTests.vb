@@ -1,4 +1,4 @@
-Public Class J16TransactionLogTests
+Public Class TransactionLogTests
     Inherits TestDatabase
 
     Private Function SaveType(ByVal no As String) As iTransactionTypeDataSet

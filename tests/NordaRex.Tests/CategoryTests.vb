@@ -1,5 +1,5 @@
-''' <summary>J2 Categories: iCategory, vwCategory, vwCategoryByName.</summary>
-Public Class J02CategoryTests
+''' <summary>Categories: iCategory, vwCategory, vwCategoryByName.</summary>
+Public Class CategoryTests
     Inherits TestDatabase
 
     Private Function SaveCategories(ParamArray names() As String) As iCategoryDataSet

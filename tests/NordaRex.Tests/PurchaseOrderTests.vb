@@ -1,4 +1,4 @@
-Public Class J10PurchaseOrderTests
+Public Class PurchaseOrderTests
     Inherits TestDatabase
 
     <Fact>
@@ -6,12 +6,12 @@ Public Class J10PurchaseOrderTests
         Dim item = SaveItem("W-1")
         Dim supplier = Save(Factory.GetxCompaniesDataAdapter(), New xCompaniesDataSet(), "CompanyName", "Acme")
         Dim employee = Save(Factory.GetxContactsDataAdapter(), New xContactsDataSet(), "ContactLastName", "Smith")
-        J08MovementTests.Walk(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataReader(), Function() New iPurchaseOrderDataSet(), "PurchaseOrderID", "PurchaseOrderNo", {"PO-1", "PO-2", "PO-3"}, {"iSupplierCompanyID", supplier},
+        MovementTests.Walk(Factory.GetiPurchaseOrderDataAdapter(), New iPurchaseOrderDataReader(), Function() New iPurchaseOrderDataSet(), "PurchaseOrderID", "PurchaseOrderNo", {"PO-1", "PO-2", "PO-3"}, {"iSupplierCompanyID", supplier},
             Sub(po1, po2)
                 View(Factory.GetvwPurchaseOrderDataAdapter(), New vwPurchaseOrderDataReader(), Function() New vwPurchaseOrderDataSet(), 2, "PO", False)
                 View(Factory.GetvwPurchaseOrderByPurchaseOrderIDDataAdapter(), New vwPurchaseOrderByPurchaseOrderIDDataReader(), Function() New vwPurchaseOrderByPurchaseOrderIDDataSet(), 1, po2)
                 View(Factory.GetvwPurchaseOrderByPurchaseOrderNoDataAdapter(), New vwPurchaseOrderByPurchaseOrderNoDataReader(), Function() New vwPurchaseOrderByPurchaseOrderNoDataSet(), 1, "PO-2", False)
-                J08MovementTests.Walk(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataReader(), Function() New iPurchaseOrderItemDataSet(), "PurchaseOrderItemID", "PurchaseOrderItemQty", {5, 6, 7}, {"PurchaseOrderID", po1, "ItemID", item},
+                MovementTests.Walk(Factory.GetiPurchaseOrderItemDataAdapter(), New iPurchaseOrderItemDataReader(), Function() New iPurchaseOrderItemDataSet(), "PurchaseOrderItemID", "PurchaseOrderItemQty", {5, 6, 7}, {"PurchaseOrderID", po1, "ItemID", item},
                     Sub(line1, line2)
                         View(Factory.GetvwPurchaseOrderItemDataAdapter(), New vwPurchaseOrderItemDataReader(), Function() New vwPurchaseOrderItemDataSet(), 2, "PO-1", False)
                         View(Factory.GetvwPurchaseOrderItemByItemIDDataAdapter(), New vwPurchaseOrderItemByItemIDDataReader(), Function() New vwPurchaseOrderItemByItemIDDataSet(), 2, item)
@@ -20,12 +20,12 @@ Public Class J10PurchaseOrderTests
                         View(Factory.GetvwPurchaseOrderItemByPurchaseOrderItemIDDataAdapter(), New vwPurchaseOrderItemByPurchaseOrderItemIDDataReader(), Function() New vwPurchaseOrderItemByPurchaseOrderItemIDDataSet(), 1, line2)
                         View(Factory.GetvwGetItemOfPendingPODataAdapter(), New vwGetItemOfPendingPODataReader(), Function() New vwGetItemOfPendingPODataSet(), 2, item)
                     End Sub)
-                J08MovementTests.Walk(Factory.GetiGoodsReceivedDataAdapter(), New iGoodsReceivedDataReader(), Function() New iGoodsReceivedDataSet(), "GoodsReceivedID", "GoodsReceivedNote", {"G1", "G2", "G3"}, {"PurchaseOrderID", po1, "ItemID", item, "iEmployeeContactContactID", employee})
+                MovementTests.Walk(Factory.GetiGoodsReceivedDataAdapter(), New iGoodsReceivedDataReader(), Function() New iGoodsReceivedDataSet(), "GoodsReceivedID", "GoodsReceivedNote", {"G1", "G2", "G3"}, {"PurchaseOrderID", po1, "ItemID", item, "iEmployeeContactContactID", employee})
             End Sub)
-        J08MovementTests.Walk(Factory.GetiInventoryNewPODataAdapter(), New iInventoryNewPODataReader(), Function() New iInventoryNewPODataSet(), "InventoryNewPOID", "InventoryNewPONo", {"NP-1", "NP-2", "NP-3"}, {},
+        MovementTests.Walk(Factory.GetiInventoryNewPODataAdapter(), New iInventoryNewPODataReader(), Function() New iInventoryNewPODataSet(), "InventoryNewPOID", "InventoryNewPONo", {"NP-1", "NP-2", "NP-3"}, {},
             Sub(a, b) View(Factory.GetvwInventoryNewPODataAdapter(), New vwInventoryNewPODataReader(), Function() New vwInventoryNewPODataSet(), 2))
         ' Walk leaves NewPONo at its blank value, the column's name.
-        J08MovementTests.Walk(Factory.GetiInventoryNewPOItemDataAdapter(), New iInventoryNewPOItemDataReader(), Function() New iInventoryNewPOItemDataSet(), "InventoryNewPOItemID", "NewPOItemNo", {"W-1", "W-2", "W-3"}, {},
+        MovementTests.Walk(Factory.GetiInventoryNewPOItemDataAdapter(), New iInventoryNewPOItemDataReader(), Function() New iInventoryNewPOItemDataSet(), "InventoryNewPOItemID", "NewPOItemNo", {"W-1", "W-2", "W-3"}, {},
             Sub(a, b) View(Factory.GetvwInventoryNewPOItemByPONoDataAdapter(), Nothing, Function() New vwInventoryNewPOItemByPONoDataSet(), 2, "NewPONo"))
     End Sub
 
@@ -90,7 +90,7 @@ Public Class J10PurchaseOrderTests
         CallByName(adapter, "FillPage", CallType.Method, New Object() {page}.Concat(args).Concat({1, 1}).ToArray())
         Assert.Equal(all.Tables(0).Rows.Cast(Of DataRow).Skip(1).Select(Function(r) r.ItemArray), page.Tables(0).Rows.Cast(Of DataRow).Select(Function(r) r.ItemArray))
         Assert.Equal(n, CallByName(adapter, "GetRecordCount", CallType.Method, args))
-        If reader IsNot Nothing Then J08MovementTests.SameRows(all.Tables(0), CallByName(reader, "Open", CallType.Method, args))
+        If reader IsNot Nothing Then MovementTests.SameRows(all.Tables(0), CallByName(reader, "Open", CallType.Method, args))
     End Sub
 
 End Class

@@ -1,5 +1,5 @@
-''' <summary>J1 Tax rates: iTax, vwTax, vwTaxGetDatasetByTaxValue.</summary>
-Public Class J01TaxTests
+''' <summary>Tax rates: iTax, vwTax, vwTaxGetDatasetByTaxValue.</summary>
+Public Class TaxTests
     Inherits TestDatabase
 
     Private Function SaveTaxes(ParamArray amounts() As Decimal) As iTaxDataSet

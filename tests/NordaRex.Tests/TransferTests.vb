@@ -1,4 +1,4 @@
-Public Class J14TransferTests
+Public Class TransferTests
     Inherits TestDatabase
 
     ''' <summary>Adds a row to the table with the given column/value pairs.</summary>
