@@ -395,7 +395,7 @@ Public Class iInventoryMoveDataAdapter
             cmdInsert.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@inventoryMoveSiteName", DbType.String, 50))
             cmdInsert.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryMoveLocationName", DbType.String, 50))
         End If
-        cmdInsert.ErrorMask = cmdInsert.ErrorMask Or CType(16, Deklarit.Data.ErrorMask)
+        cmdInsert.ErrorMask = cmdInsert.ErrorMask Or Deklarit.Data.ErrorMask.DupKey
         cmdInsert.SetParameterDateObject(0, Me.rowiInventoryMove("InventoryMoveDate"))
         cmdInsert.SetParameter(1, Me.rowiInventoryMove("InventoryMoveUserName"))
         cmdInsert.SetParameter(2, Me.rowiInventoryMove("InventoryMoveInventoryID"))
@@ -453,7 +453,7 @@ Public Class iInventoryMoveDataAdapter
         If (cmdDelete.IDbCommand.Parameters.Count = 0) Then
             cmdDelete.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryMoveID", DbType.Int64))
         End If
-        cmdDelete.ErrorMask = cmdDelete.ErrorMask Or CType(2, Deklarit.Data.ErrorMask)
+        cmdDelete.ErrorMask = cmdDelete.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKeyError
         cmdDelete.SetParameter(0, Me.rowiInventoryMove("InventoryMoveID"))
         cmdDelete.ExecuteStmt()
 

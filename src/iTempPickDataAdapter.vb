@@ -502,8 +502,8 @@ Public Class iTempPickDataAdapter
 			cmiTempPickInsert10.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@TempBackOrderQty", DbType.Int32))
 			cmiTempPickInsert10.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryItemTrackingID", DbType.Int64))
 		End If
-		cmiTempPickInsert10.ErrorMask = cmiTempPickInsert10.ErrorMask Or CType(2, Deklarit.Data.ErrorMask)
-		cmiTempPickInsert10.ErrorMask = cmiTempPickInsert10.ErrorMask Or CType(16, Deklarit.Data.ErrorMask)
+		cmiTempPickInsert10.ErrorMask = cmiTempPickInsert10.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKeyError
+		cmiTempPickInsert10.ErrorMask = cmiTempPickInsert10.ErrorMask Or Deklarit.Data.ErrorMask.DupKey
 		cmiTempPickInsert10.SetParameter(0, rowiTempPick("TempPickQty"))
 		cmiTempPickInsert10.SetParameter(1, rowiTempPick("TempBackOrderQty"))
 		cmiTempPickInsert10.SetParameter(2, rowiTempPick("InventoryItemTrackingID"))
@@ -545,7 +545,7 @@ Public Class iTempPickDataAdapter
 			cmiTempPickUpdate9.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryItemTrackingID", DbType.Int64))
 			cmiTempPickUpdate9.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@TempPickID", DbType.Int64))
 		End If
-		cmiTempPickUpdate9.ErrorMask = cmiTempPickUpdate9.ErrorMask Or CType(2, Deklarit.Data.ErrorMask)
+		cmiTempPickUpdate9.ErrorMask = cmiTempPickUpdate9.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKeyError
 		cmiTempPickUpdate9.SetParameter(0, rowiTempPick("TempPickQty"))
 		cmiTempPickUpdate9.SetParameter(1, rowiTempPick("TempBackOrderQty"))
 		cmiTempPickUpdate9.SetParameter(2, rowiTempPick("InventoryItemTrackingID"))
@@ -573,7 +573,7 @@ Public Class iTempPickDataAdapter
 		If cmiTempPickDelete11.IDbCommand.Parameters.Count = 0 Then
 			cmiTempPickDelete11.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@TempPickID", DbType.Int64))
 		End If
-		cmiTempPickDelete11.ErrorMask = cmiTempPickDelete11.ErrorMask Or CType(2, Deklarit.Data.ErrorMask)
+		cmiTempPickDelete11.ErrorMask = cmiTempPickDelete11.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKeyError
 		cmiTempPickDelete11.SetParameter(0, rowiTempPick("TempPickID"))
 		cmiTempPickDelete11.ExecuteStmt()
 

@@ -732,8 +732,8 @@ Public Class iTransactionDataAdapter
 			InsCMD.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryItemTrackingID", DbType.Int64))
 		End If
 
-		InsCMD.ErrorMask = InsCMD.ErrorMask Or CType(2, ErrorMask)
-		InsCMD.ErrorMask = InsCMD.ErrorMask Or CType(16, ErrorMask)
+		InsCMD.ErrorMask = InsCMD.ErrorMask Or ErrorMask.ForeignKeyError
+		InsCMD.ErrorMask = InsCMD.ErrorMask Or ErrorMask.DupKey
 
 		' Set parameter values
 		InsCMD.SetParameterDateObject(0, rowiTransaction.Item("iTransactionDate"))
@@ -799,7 +799,7 @@ Public Class iTransactionDataAdapter
 			UpdCMD.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@iTransactionID", DbType.Int64))
 		End If
 
-		UpdCMD.ErrorMask = UpdCMD.ErrorMask Or CType(2, ErrorMask)
+		UpdCMD.ErrorMask = UpdCMD.ErrorMask Or ErrorMask.ForeignKeyError
 
 		UpdCMD.SetParameterDateObject(0, rowiTransaction.Item("iTransactionDate"))
 		UpdCMD.SetParameter(1, rowiTransaction.Item("iTransactionNote"))
@@ -837,7 +837,7 @@ Public Class iTransactionDataAdapter
 			DelCMD.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@iTransactionID", DbType.Int64))
 		End If
 
-		DelCMD.ErrorMask = DelCMD.ErrorMask Or CType(2, ErrorMask)
+		DelCMD.ErrorMask = DelCMD.ErrorMask Or ErrorMask.ForeignKeyError
 		DelCMD.SetParameter(0, rowiTransaction.Item("iTransactionID"))
 		DelCMD.ExecuteStmt()
 
