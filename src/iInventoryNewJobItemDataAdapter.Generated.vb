@@ -602,7 +602,7 @@ Public Class iInventoryNewJobItemDataAdapter
 			cmBC.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@NewJobItemQty", DbType.Int32))
 
 		End If
-		cmBC.ErrorMask = CType(cmBC.ErrorMask Or ErrorMask.ReturnIdentity, ErrorMask)
+		cmBC.ErrorMask = cmBC.ErrorMask Or ErrorMask.ReturnIdentity
 		cmBC.SetParameterDateObject(0, rowiInventoryNewJobItem("InventoryNewJobItemDate"))
 		cmBC.SetParameter(1, rowiInventoryNewJobItem("InventoryNewJobItemUserName"))
 		cmBC.SetParameter(2, rowiInventoryNewJobItem("NewJobNo"))
@@ -668,7 +668,7 @@ Public Class iInventoryNewJobItemDataAdapter
 		If cmBC.IDbCommand.Parameters.Count = 0 Then
 			cmBC.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryNewJobItemID", DbType.Int64))
 		End If
-		cmBC.ErrorMask = CType(cmBC.ErrorMask Or ErrorMask.ReturnAffectedRows, ErrorMask)
+		cmBC.ErrorMask = cmBC.ErrorMask Or ErrorMask.ReturnAffectedRows
 		cmBC.SetParameter(0, rowiInventoryNewJobItem("InventoryNewJobItemID"))
 		cmBC.ExecuteStmt()
 

@@ -534,8 +534,8 @@ Public Class iLocationDataAdapter
       End If
       ' With these mask bits the outcome is read from ForeignKeyError and DupKey, which are
       ' checked below.
-      iLocationCmd.ErrorMask = CType((iLocationCmd.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKey), Deklarit.Data.ErrorMask)
-      iLocationCmd.ErrorMask = CType((iLocationCmd.ErrorMask Or Deklarit.Data.ErrorMask.DuplicateKey), Deklarit.Data.ErrorMask)
+      iLocationCmd.ErrorMask = iLocationCmd.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKey
+      iLocationCmd.ErrorMask = iLocationCmd.ErrorMask Or Deklarit.Data.ErrorMask.DuplicateKey
 
       iLocationCmd.SetParameter(0, rowiLocation.Item("LocationName"))
       iLocationCmd.SetParameter(1, rowiLocation.Item("SiteID"))
@@ -578,7 +578,7 @@ Public Class iLocationDataAdapter
          iLocationCmd.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@SiteID", DbType.Int64))
          iLocationCmd.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@LocationID", DbType.Int64))
       End If
-      iLocationCmd.ErrorMask = CType((iLocationCmd.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKey), Deklarit.Data.ErrorMask)
+      iLocationCmd.ErrorMask = iLocationCmd.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKey
       iLocationCmd.SetParameter(0, rowiLocation.Item("LocationName"))
       iLocationCmd.SetParameter(1, rowiLocation.Item("SiteID"))
       iLocationCmd.SetParameter(2, rowiLocation.Item("LocationID"))
@@ -608,7 +608,7 @@ Public Class iLocationDataAdapter
       Dim iLocationCmd As ReadWriteCommand = connDefault.GetCommand("DELETE FROM [iLocation]  WHERE [LocationID] = @LocationID", False)
 
       If iLocationCmd.IDbCommand.Parameters.Count = 0 Then iLocationCmd.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@LocationID", DbType.Int64))
-      iLocationCmd.ErrorMask = CType((iLocationCmd.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKey), Deklarit.Data.ErrorMask)
+      iLocationCmd.ErrorMask = iLocationCmd.ErrorMask Or Deklarit.Data.ErrorMask.ForeignKey
       iLocationCmd.SetParameter(0, rowiLocation.Item("LocationID"))
       iLocationCmd.ExecuteStmt()
 

@@ -605,7 +605,7 @@ Public Class iUserContactDataAdapter
         If cmdInsert.IDbCommand.Parameters.Count = 0 Then
             cmdInsert.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@UserID", DbType.Int64))
         End If
-        cmdInsert.ErrorMask = CType(cmdInsert.ErrorMask Or ErrorMask.ForeignKeyViolation, ErrorMask)
+        cmdInsert.ErrorMask = cmdInsert.ErrorMask Or ErrorMask.ForeignKeyViolation
         cmdInsert.SetParameter(0, rowiUserContact("UserID"))
         IDSelect = cmdInsert.FetchData()
         ' SCOPE_IDENTITY() returns a numeric value, which the reader yields as Decimal. It covers
@@ -646,7 +646,7 @@ Public Class iUserContactDataAdapter
         If delCmd.IDbCommand.Parameters.Count = 0 Then
             delCmd.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@UserContactID", DbType.Int64))
         End If
-        delCmd.ErrorMask = CType(delCmd.ErrorMask Or ErrorMask.ChildViolation, ErrorMask)
+        delCmd.ErrorMask = delCmd.ErrorMask Or ErrorMask.ChildViolation
         delCmd.SetParameter(0, rowiUserContact("UserContactID"))
         delCmd.ExecuteStmt()
         OniUserContactUpdated(New iUserContactEventArgs(rowiUserContact, StatementType.Delete))
