@@ -73,7 +73,7 @@ Implements IDisposable
             ' always targets this single parameter.
             cmeaDepreciationSelect7.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@DepreciationID", DbType.Int64))
         End If
-        CType(cmeaDepreciationSelect7, Deklarit.Data.ReadWriteCommand).SetParameter(0, depreciationID)
+        cmeaDepreciationSelect7.SetParameter(0, depreciationID)
         eaDepreciationSelect7 = cmeaDepreciationSelect7.ExecuteReader(CType(IIf(Me.daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default), CommandBehavior))
         Return Me.eaDepreciationSelect7
     End Function
@@ -86,7 +86,7 @@ Implements IDisposable
         If cmeaDepreciationSelect7.IDbCommand.Parameters.Count = 0 Then
             cmeaDepreciationSelect7.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@AssetID", DbType.Int64))
         End If
-        CType(cmeaDepreciationSelect7, Deklarit.Data.ReadWriteCommand).SetParameter(0, assetID)
+        cmeaDepreciationSelect7.SetParameter(0, assetID)
         eaDepreciationSelect7 = cmeaDepreciationSelect7.ExecuteReader(CType(IIf(Me.daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default), CommandBehavior))
         Return Me.eaDepreciationSelect7
     End Function
@@ -99,7 +99,7 @@ Implements IDisposable
         If cmeaDepreciationSelect7.IDbCommand.Parameters.Count = 0 Then
             cmeaDepreciationSelect7.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@DepreciationClassID", DbType.Int64))
         End If
-        CType(cmeaDepreciationSelect7, Deklarit.Data.ReadWriteCommand).SetParameter(0, depreciationClassID)
+        cmeaDepreciationSelect7.SetParameter(0, depreciationClassID)
         eaDepreciationSelect7 = cmeaDepreciationSelect7.ExecuteReader(CType(IIf(Me.daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default), CommandBehavior))
         Return Me.eaDepreciationSelect7
     End Function
@@ -115,7 +115,7 @@ Implements IDisposable
         If cmeaDepreciationDelete2.IDbCommand.Parameters.Count = 0 Then
             cmeaDepreciationDelete2.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@DepreciationClassID", DbType.Int64))
         End If
-        CType(cmeaDepreciationDelete2, Deklarit.Data.ReadWriteCommand).SetParameter(0, depreciationClassID)
+        cmeaDepreciationDelete2.SetParameter(0, depreciationClassID)
         nCount = cmeaDepreciationDelete2.ExecuteStmt()
         Return nCount
     End Function
@@ -131,7 +131,7 @@ Implements IDisposable
         If cmeaDepreciationDelete3.IDbCommand.Parameters.Count = 0 Then
             cmeaDepreciationDelete3.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@AssetID", DbType.Int64))
         End If
-        CType(cmeaDepreciationDelete3, Deklarit.Data.ReadWriteCommand).SetParameter(0, assetID)
+        cmeaDepreciationDelete3.SetParameter(0, assetID)
         nCount = cmeaDepreciationDelete3.ExecuteStmt()
         Return nCount
     End Function

@@ -734,7 +734,7 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
         If iAssemblyKitItemSet.iAssemblyKitItem.Count > 0 Then
             ' Points the current row back at the last added row, not the unused empty row left by
             ' the loop.
-            rowiAssemblyKitItem = CType(iAssemblyKitItemSet.iAssemblyKitItem(iAssemblyKitItemSet.iAssemblyKitItem.Count - 1), iAssemblyKitItemDataSet.iAssemblyKitItemRow)
+            rowiAssemblyKitItem = iAssemblyKitItemSet.iAssemblyKitItem(iAssemblyKitItemSet.iAssemblyKitItem.Count - 1)
         End If
 
     End Sub 'LoadDataIassemblykititem
@@ -747,7 +747,7 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
         iAssemblyKitItemSet.iAssemblyKitItem.EndLoadData()
         iAssemblyKitItemSet.EnforceConstraints = enforce
         If iAssemblyKitItemSet.iAssemblyKitItem.Count > 0 Then
-            rowiAssemblyKitItem = CType(iAssemblyKitItemSet.iAssemblyKitItem(iAssemblyKitItemSet.iAssemblyKitItem.Count - 1), iAssemblyKitItemDataSet.iAssemblyKitItemRow)
+            rowiAssemblyKitItem = iAssemblyKitItemSet.iAssemblyKitItem(iAssemblyKitItemSet.iAssemblyKitItem.Count - 1)
         End If
 
     End Sub 'LoadByAssemblyKitItemID
@@ -760,7 +760,7 @@ Public Class iAssemblyKitItemDataAdapter : Implements IDataAdapter, IiAssemblyKi
         iAssemblyKitItemSet.iAssemblyKitItem.EndLoadData()
         iAssemblyKitItemSet.EnforceConstraints = enforce
         If iAssemblyKitItemSet.iAssemblyKitItem.Count > 0 Then
-            rowiAssemblyKitItem = CType(iAssemblyKitItemSet.iAssemblyKitItem(iAssemblyKitItemSet.iAssemblyKitItem.Count - 1), iAssemblyKitItemDataSet.iAssemblyKitItemRow)
+            rowiAssemblyKitItem = iAssemblyKitItemSet.iAssemblyKitItem(iAssemblyKitItemSet.iAssemblyKitItem.Count - 1)
         End If
 
     End Sub 'LoadByItemID

@@ -1174,7 +1174,7 @@ Public Class iInventoryDataAdapter
 	        ' filled row, starts a fresh one and reads the next record into it.
 	        While (RcdFound66 <> 0 AndAlso i <> maxRows)
 	            			
-		        i = CType(i + 1, Int32)
+		        i = i + 1
 		        LoadRowIinventory()
                 CreateNewRowIinventory()			
                 ScanNextIinventory()

@@ -160,7 +160,7 @@ Public Class iInventoryNewItemDataAdapter
       Try
 
         Me.InitializeMembers()
-        connDefault = CType(dsDefault.GetReadWriteConnection(Me.daCurrentTransaction), ReadWriteConnection)
+        connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
         Me.iInventoryNewItemSet = dataSet
         Me.LoadChildIinventorynewitem(0, -1)
         dataSet.AcceptChanges()
@@ -177,7 +177,7 @@ Public Class iInventoryNewItemDataAdapter
 
 
     Me.InitializeMembers()
-    connDefault = CType(dsDefault.GetReadWriteConnection(Me.daCurrentTransaction), ReadWriteConnection)
+    connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
     Me.iInventoryNewItemSet = dataSet
     ' This detached row is never added to the table; it only carries the key into the query
     ' parameter.
@@ -218,7 +218,7 @@ Public Class iInventoryNewItemDataAdapter
   Public Overridable Function FillPage(ByVal dataSet As iInventoryNewItemDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IiInventoryNewItemDataAdapter.FillPage
 
     Me.InitializeMembers()
-    connDefault = CType(dsDefault.GetReadWriteConnection(Me.daCurrentTransaction), ReadWriteConnection)
+    connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
     Me.iInventoryNewItemSet = dataSet
     Try
 
@@ -245,9 +245,9 @@ Public Class iInventoryNewItemDataAdapter
 
   Private Function GetInternalRecordCount() As Integer
 
-    connDefault = CType(dsDefault.GetReadWriteConnection(Me.daCurrentTransaction), ReadWriteConnection)
+    connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
     ' COUNT(*) returns int in SQL Server, which is why the result is read with GetInt32.
-    cmiInventoryNewItemSelect1 = CType(connDefault.GetCommand("SELECT COUNT(*) FROM [iInventoryNewItem] WITH (NOLOCK) ", False), ReadWriteCommand)
+    cmiInventoryNewItemSelect1 = connDefault.GetCommand("SELECT COUNT(*) FROM [iInventoryNewItem] WITH (NOLOCK) ", False)
     iInventoryNewItemSelect1 = cmiInventoryNewItemSelect1.FetchData()
     If iInventoryNewItemSelect1.IsDBNull(0) Then
       recordCount = 0
@@ -282,7 +282,7 @@ Public Class iInventoryNewItemDataAdapter
     Dim typedSet As iInventoryNewItemDataSet = CType(dataSet, iInventoryNewItemDataSet)
     Me.InitializeMembers()
     Me.iInventoryNewItemSet = typedSet
-    connDefault = CType(dsDefault.GetReadWriteConnection(Me.daCurrentTransaction), ReadWriteConnection)
+    connDefault = dsDefault.GetReadWriteConnection(Me.daCurrentTransaction)
     If Not (Me.iInventoryNewItemSet Is Nothing) Then
       Try
 
@@ -380,7 +380,7 @@ Public Class iInventoryNewItemDataAdapter
     Dim cmiInventoryNewItemSelect0 As ReadWriteCommand
     Dim iInventoryNewItemSelect0 As IDataReader
 
-    cmiInventoryNewItemSelect0 = CType(connDefault.GetCommand("SELECT [InventoryNewItemID], [InventoryNewItemDate], [InventoryNewItemUserName], [InventoryNewItemItemNo], [InventoryNewItemAltItemNo], [InventoryNewItemDescription], [InventoryNewItemCostPrice], [InventoryNewItemSalePrice] FROM [iInventoryNewItem] WITH (NOLOCK) WHERE [InventoryNewItemID] = @InventoryNewItemID ", False), ReadWriteCommand)
+    cmiInventoryNewItemSelect0 = connDefault.GetCommand("SELECT [InventoryNewItemID], [InventoryNewItemDate], [InventoryNewItemUserName], [InventoryNewItemItemNo], [InventoryNewItemAltItemNo], [InventoryNewItemDescription], [InventoryNewItemCostPrice], [InventoryNewItemSalePrice] FROM [iInventoryNewItem] WITH (NOLOCK) WHERE [InventoryNewItemID] = @InventoryNewItemID ", False)
     If cmiInventoryNewItemSelect0.IDbCommand.Parameters.Count = 0 Then
       cmiInventoryNewItemSelect0.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryNewItemID", DbType.Int64))
     End If
@@ -417,7 +417,7 @@ Public Class iInventoryNewItemDataAdapter
       ' UPDLOCK keeps an update lock on the row until the transaction opened in Update ends.
       ' Without it, another writer could change the row between this check and the UPDATE or
       ' DELETE that follows.
-      cmiInventoryNewItemSelect3 = CType(connDefault.GetCommand("SELECT [InventoryNewItemID], [InventoryNewItemDate], [InventoryNewItemUserName], [InventoryNewItemItemNo], [InventoryNewItemAltItemNo], [InventoryNewItemDescription], [InventoryNewItemCostPrice], [InventoryNewItemSalePrice] FROM [iInventoryNewItem] WITH (UPDLOCK) WHERE [InventoryNewItemID] = @InventoryNewItemID ", False), ReadWriteCommand)
+      cmiInventoryNewItemSelect3 = connDefault.GetCommand("SELECT [InventoryNewItemID], [InventoryNewItemDate], [InventoryNewItemUserName], [InventoryNewItemItemNo], [InventoryNewItemAltItemNo], [InventoryNewItemDescription], [InventoryNewItemCostPrice], [InventoryNewItemSalePrice] FROM [iInventoryNewItem] WITH (UPDLOCK) WHERE [InventoryNewItemID] = @InventoryNewItemID ", False)
       If cmiInventoryNewItemSelect3.IDbCommand.Parameters.Count = 0 Then
         cmiInventoryNewItemSelect3.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryNewItemID", DbType.Int64))
       End If
@@ -454,7 +454,7 @@ Public Class iInventoryNewItemDataAdapter
     Me.AfterConfirmIinventorynewitem()
     ' The ID column is not inserted; the table assigns it and the trailing SELECT returns it on
     ' the same command.
-    cmiInventoryNewItemInsert = CType(connDefault.GetCommand("INSERT INTO [iInventoryNewItem] ([InventoryNewItemDate], [InventoryNewItemUserName], [InventoryNewItemItemNo], [InventoryNewItemAltItemNo], [InventoryNewItemDescription], [InventoryNewItemCostPrice], [InventoryNewItemSalePrice]) VALUES (@InventoryNewItemDate, @InventoryNewItemUserName, @InventoryNewItemItemNo, @InventoryNewItemAltItemNo, @InventoryNewItemDescription, @InventoryNewItemCostPrice, @InventoryNewItemSalePrice); SELECT SCOPE_IDENTITY()", False), ReadWriteCommand)
+    cmiInventoryNewItemInsert = connDefault.GetCommand("INSERT INTO [iInventoryNewItem] ([InventoryNewItemDate], [InventoryNewItemUserName], [InventoryNewItemItemNo], [InventoryNewItemAltItemNo], [InventoryNewItemDescription], [InventoryNewItemCostPrice], [InventoryNewItemSalePrice]) VALUES (@InventoryNewItemDate, @InventoryNewItemUserName, @InventoryNewItemItemNo, @InventoryNewItemAltItemNo, @InventoryNewItemDescription, @InventoryNewItemCostPrice, @InventoryNewItemSalePrice); SELECT SCOPE_IDENTITY()", False)
     ' Parameters are added only when the command has none. SetParameter fills them by position,
     ' so the order added here must match the indexes below.
     If cmiInventoryNewItemInsert.IDbCommand.Parameters.Count = 0 Then
@@ -493,7 +493,7 @@ Public Class iInventoryNewItemDataAdapter
     Me.AfterConfirmIinventorynewitem()
     ' The WHERE clause matches on the key alone and every column is overwritten. Protection
     ' against lost updates comes only from the UPDLOCK check run just before.
-    cmiInventoryNewItemUpdate = CType(connDefault.GetCommand("UPDATE [iInventoryNewItem] SET [InventoryNewItemDate]=@InventoryNewItemDate, [InventoryNewItemUserName]=@InventoryNewItemUserName, [InventoryNewItemItemNo]=@InventoryNewItemItemNo, [InventoryNewItemAltItemNo]=@InventoryNewItemAltItemNo, [InventoryNewItemDescription]=@InventoryNewItemDescription, [InventoryNewItemCostPrice]=@InventoryNewItemCostPrice, [InventoryNewItemSalePrice]=@InventoryNewItemSalePrice  WHERE [InventoryNewItemID] = @InventoryNewItemID", False), ReadWriteCommand)
+    cmiInventoryNewItemUpdate = connDefault.GetCommand("UPDATE [iInventoryNewItem] SET [InventoryNewItemDate]=@InventoryNewItemDate, [InventoryNewItemUserName]=@InventoryNewItemUserName, [InventoryNewItemItemNo]=@InventoryNewItemItemNo, [InventoryNewItemAltItemNo]=@InventoryNewItemAltItemNo, [InventoryNewItemDescription]=@InventoryNewItemDescription, [InventoryNewItemCostPrice]=@InventoryNewItemCostPrice, [InventoryNewItemSalePrice]=@InventoryNewItemSalePrice  WHERE [InventoryNewItemID] = @InventoryNewItemID", False)
     If cmiInventoryNewItemUpdate.IDbCommand.Parameters.Count = 0 Then
       cmiInventoryNewItemUpdate.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryNewItemDate", DbType.Date))
       cmiInventoryNewItemUpdate.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryNewItemUserName", DbType.String, 50))
@@ -526,7 +526,7 @@ Public Class iInventoryNewItemDataAdapter
     Gx_mode = StatementType.Delete
     Me.CheckOptimisticConcurrencyIinventorynewitem()
     Me.AfterConfirmIinventorynewitem()
-    cmiInventoryNewItemDelete = CType(connDefault.GetCommand("DELETE FROM [iInventoryNewItem]  WHERE [InventoryNewItemID] = @InventoryNewItemID", False), ReadWriteCommand)
+    cmiInventoryNewItemDelete = connDefault.GetCommand("DELETE FROM [iInventoryNewItem]  WHERE [InventoryNewItemID] = @InventoryNewItemID", False)
     If cmiInventoryNewItemDelete.IDbCommand.Parameters.Count = 0 Then
       cmiInventoryNewItemDelete.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryNewItemID", DbType.Int64))
     End If
@@ -566,7 +566,7 @@ Public Class iInventoryNewItemDataAdapter
     Else
       scmdbuf = "SELECT " + m_SelectString123 + " FROM [iInventoryNewItem] TM1 WITH (NOLOCK)" + m_WhereString + " ORDER BY TM1.[InventoryNewItemID] "
     End If
-    cmiInventoryNewItemSelect4 = CType(connDefault.GetCommand(scmdbuf, False), ReadWriteCommand)
+    cmiInventoryNewItemSelect4 = connDefault.GetCommand(scmdbuf, False)
     If cmiInventoryNewItemSelect4.IDbCommand.Parameters.Count = 0 Then
       cmiInventoryNewItemSelect4.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@InventoryNewItemID", DbType.Int64))
     End If
@@ -590,7 +590,7 @@ Public Class iInventoryNewItemDataAdapter
     Else
       scmdbuf = "SELECT " + m_SelectString123 + " FROM [iInventoryNewItem] TM1 WITH (NOLOCK)" + m_WhereString + " ORDER BY TM1.[InventoryNewItemID] "
     End If
-    cmiInventoryNewItemSelect4 = CType(connDefault.GetCommand(scmdbuf, False), ReadWriteCommand)
+    cmiInventoryNewItemSelect4 = connDefault.GetCommand(scmdbuf, False)
     iInventoryNewItemSelect4 = cmiInventoryNewItemSelect4.FetchData()
     Me.RcdFound123 = 0
     ScanLoadIinventorynewitem()

@@ -291,7 +291,7 @@ Public Class iInventoryRemoveDataAdapter
         If iInventoryRemoveSelect1.IsDBNull(0) Then
             recordCount = 0
         Else
-            recordCount = CInt(iInventoryRemoveSelect1.GetInt32(0))
+            recordCount = iInventoryRemoveSelect1.GetInt32(0)
         End If
         iInventoryRemoveSelect1.Close()
         Return recordCount
@@ -354,7 +354,7 @@ Public Class iInventoryRemoveDataAdapter
         If iInventoryRemoveSelect2.IsDBNull(0) Then
             recordCount = 0
         Else
-            recordCount = CInt(iInventoryRemoveSelect2.GetInt32(0))
+            recordCount = iInventoryRemoveSelect2.GetInt32(0)
         End If
         iInventoryRemoveSelect2.Close()
         Return recordCount

@@ -138,7 +138,7 @@ Public Class iItemPriceDataAdapter
         If FillByItemPriceID(dataSet, itemPriceID) Then
             Return dataSet.iItemPrice.Rows.Count - rowsBefore
         Else
-            Throw New iItemPriceNotFoundException(CType(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iItemPrice")), String))
+            Throw New iItemPriceNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iItemPrice")))
         End If
     End Function
 
@@ -151,7 +151,7 @@ Public Class iItemPriceDataAdapter
         ' Once GetFillParameters has been called and its value set, this overload loads the single
         ' record keyed by the first parameter's value instead of the whole table.
         If Not (fillDataParameters Is Nothing OrElse fillDataParameters(0).Value Is Nothing) Then
-            Return Fill(dataSet, CType(Long.Parse(fillDataParameters(0).Value.ToString), Long))
+            Return Fill(dataSet, Long.Parse(fillDataParameters(0).Value.ToString))
         Else
             Try
 
@@ -285,7 +285,7 @@ Public Class iItemPriceDataAdapter
             recordCount = 0
         Else
             ' COUNT(*) returns an int, so GetInt32 matches the column type.
-            recordCount = CType(iItemPriceSelect1.GetInt32(0), Integer)
+            recordCount = iItemPriceSelect1.GetInt32(0)
         End If
 
         iItemPriceSelect1.Close()
@@ -353,7 +353,7 @@ Public Class iItemPriceDataAdapter
         If iItemPriceSelect2.IsDBNull(0) Then
             recordCount = 0
         Else
-            recordCount = CType(iItemPriceSelect2.GetInt32(0), Integer)
+            recordCount = iItemPriceSelect2.GetInt32(0)
         End If
 
         iItemPriceSelect2.Close()
@@ -506,7 +506,7 @@ AddRowIitemprice()
         _FkItemRdr = CmdFkItem.FetchData
         If Not CmdFkItem.HasMoreRows Then
             _FkItemRdr.Close()
-            Throw New iItemForeignKeyNotFoundException(CType(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iItem")), String))
+            Throw New iItemForeignKeyNotFoundException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("inex"), resourceManagerTables.GetString("iItem")))
         End If
         _FkItemRdr.Close()
 
@@ -581,7 +581,7 @@ AddRowIitemprice()
             ' from a changed row.
             If CmdLockIitemprice.Locked Then
                 _pricerdr.Close()
-                Throw New iItemPriceDataLockedException(CType(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("lock"), resourceManagerTables.GetString("iItemPrice")), String))
+                Throw New iItemPriceDataLockedException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("lock"), resourceManagerTables.GetString("iItemPrice")))
             Else
                 Me._Condition = False
                 ' HasMoreRows is tested first so OrElse stops before reading columns from an
@@ -601,7 +601,7 @@ AddRowIitemprice()
                 ' ItemID is compared last. Any mismatch closes the reader before throwing.
                 If Me._Condition OrElse Not m__ItemIDOriginal.Equals(dsDefault.Db.GetInt64(_pricerdr, 11)) Then
                     _pricerdr.Close()
-                    Throw New iItemPriceDataChangedException(CType(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("waschg"), resourceManagerTables.GetString("iItemPrice")), String))
+                    Throw New iItemPriceDataChangedException(String.Format(CultureInfo.InvariantCulture, resourceManager.GetString("waschg"), resourceManagerTables.GetString("iItemPrice")))
                 End If
                 _pricerdr.Close()
             End If

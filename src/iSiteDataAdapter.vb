@@ -155,7 +155,7 @@ Public Class iSiteDataAdapter
 		connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 		iSiteSet = dataSet
 		rowiSite = iSiteSet.iSite.NewiSiteRow()
-		rowiSite.SiteID = CLng(siteID)
+		rowiSite.SiteID = siteID
 		Try
 			LoadBySiteID(0, -1)
 			dataSet.AcceptChanges()
