@@ -872,7 +872,7 @@ Public Class iTransactionDataAdapter
 			Else
 				' The extra DK_PAGENUM column comes after the seven fields, so ordinals 0 to 6
 				' still match.
-				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1).ToString & " AND " & CStr(startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1) & " AND " & CStr(startRow + maxRows)
 			End If
 		Else
 			scmdbuf = "SELECT " & m_SelectString106 & " FROM [iTransaction] TM1 WITH (NOLOCK)" & m_WhereString & " ORDER BY TM1.[iTransactionID] "
@@ -902,7 +902,7 @@ Public Class iTransactionDataAdapter
 			If startRow = 0 Then
 				scmdbuf = "SELECT TOP " & maxRows.ToString() & "  " & m_SelectString106 & "  FROM [iTransaction] TM1 WITH (NOLOCK)" & m_WhereString &  " ORDER BY TM1.[iTransactionID]"
 			Else
-				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1).ToString & " AND " & CStr(startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1) & " AND " & CStr(startRow + maxRows)
 			End If
 		Else
 			scmdbuf = "SELECT " & m_SelectString106 & " FROM [iTransaction] TM1 WITH (NOLOCK)" & m_WhereString & " ORDER BY TM1.[iTransactionID] "
@@ -930,7 +930,7 @@ Public Class iTransactionDataAdapter
 			If startRow = 0 Then
 				scmdbuf = "SELECT TOP " & maxRows.ToString() & "  " & m_SelectString106 & "  FROM [iTransaction] TM1 WITH (NOLOCK)" & m_WhereString &  " ORDER BY TM1.[iTransactionID]"
 			Else
-				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1).ToString & " AND " & CStr(startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1) & " AND " & CStr(startRow + maxRows)
 			End If
 		Else
 			scmdbuf = "SELECT " & m_SelectString106 & " FROM [iTransaction] TM1 WITH (NOLOCK)" & m_WhereString & " ORDER BY TM1.[iTransactionID] "
@@ -958,7 +958,7 @@ Public Class iTransactionDataAdapter
 			If startRow = 0 Then
 				scmdbuf = "SELECT TOP " & maxRows.ToString() & "  " & m_SelectString106 & "  FROM [iTransaction] TM1 WITH (NOLOCK)" & m_WhereString &  " ORDER BY TM1.[iTransactionID]"
 			Else
-				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1).ToString & " AND " & CStr(startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1) & " AND " & CStr(startRow + maxRows)
 			End If
 		Else
 			scmdbuf = "SELECT " & m_SelectString106 & " FROM [iTransaction] TM1 WITH (NOLOCK)" & m_WhereString & " ORDER BY TM1.[iTransactionID] "
@@ -986,7 +986,7 @@ Public Class iTransactionDataAdapter
 			If startRow = 0 Then
 				scmdbuf = "SELECT TOP " & maxRows.ToString() & "  " & m_SelectString106 & "  FROM [iTransaction] TM1 WITH (NOLOCK)" & m_WhereString &  " ORDER BY TM1.[iTransactionID]"
 			Else
-				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1).ToString & " AND " & CStr(startRow + maxRows).ToString
+				scmdbuf = " SELECT * FROM ( SELECT  " & m_SelectString106 & ", ROW_NUMBER() OVER  (  ORDER BY TM1.[iTransactionID] ) AS DK_PAGENUM   FROM [iTransaction] TM1 WITH (NOLOCK) " & m_WhereString & " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " & CStr(startRow + 1) & " AND " & CStr(startRow + maxRows)
 			End If
 		Else
 			scmdbuf = "SELECT " & m_SelectString106 & " FROM [iTransaction] TM1 WITH (NOLOCK)" & m_WhereString & " ORDER BY TM1.[iTransactionID] "
