@@ -402,8 +402,8 @@ fillDataParameters = New DbParameter() {_ItemPriceIDParameter}
                 ' statement of this call and is rethrown.
                 Me.connDefault.BeginTransaction()
 
-                For Each newRow As iItemPriceDataSet.iItemPriceRow In iItemPriceSet.iItemPrice
-                    Me.rowiItemPrice = newRow
+                For Each row As iItemPriceDataSet.iItemPriceRow In iItemPriceSet.iItemPrice
+                    Me.rowiItemPrice = row
                     ' Only rows with pending changes are written; unchanged rows issue no SQL.
                     If Helpers.IsRowChanged(DirectCast(Me.rowiItemPrice, DataRow)) Then
                         ' This must run before the branch below, because it sets Gx_mode,

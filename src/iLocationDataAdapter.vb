@@ -361,8 +361,8 @@ Public Class iLocationDataAdapter
             ' rows already written in this call.
             connDefault.BeginTransaction()
 
-            For Each childRow As iLocationDataSet.iLocationRow In iLocationSet.iLocation
-               rowiLocation = childRow
+            For Each row As iLocationDataSet.iLocationRow In iLocationSet.iLocation
+               rowiLocation = row
 
                ' Unchanged rows are skipped, so they get no statement and no events.
                If Helpers.IsRowChanged(rowiLocation) Then
@@ -383,7 +383,7 @@ Public Class iLocationDataAdapter
 
                End If
 
-            Next childRow
+            Next row
 
             connDefault.Commit()
             ' Row states are cleared and deleted rows removed, so repeating Update does not

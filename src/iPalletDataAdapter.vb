@@ -204,8 +204,8 @@ Public Class iPalletDataAdapter
         ' All inserts, updates and deletes share this transaction. Any exception rolls back
         ' every row written so far.
         connDefault.BeginTransaction()
-        For Each staff As iPalletDataSet.iPalletRow In iPalletSet.iPallet
-          rowiPallet = staff
+        For Each row As iPalletDataSet.iPalletRow In iPalletSet.iPallet
+          rowiPallet = row
           ' Unchanged rows are skipped. Deleted rows go to Delete, added rows to InsertIpallet,
           ' all others to UpdateIpallet.
           If Deklarit.Data.Helpers.IsRowChanged(rowiPallet) Then

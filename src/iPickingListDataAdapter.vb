@@ -511,9 +511,9 @@ Public Class iPickingListDataAdapter
    If Not iPickingListSet Is Nothing Then
      Try
        connDefault.BeginTransaction()
-       Dim recipient As iPickingListDataSet.iPickingListRow
-       For Each recipient In iPickingListSet.iPickingList
-         rowiPickingList = recipient
+       Dim row As iPickingListDataSet.iPickingListRow
+       For Each row In iPickingListSet.iPickingList
+         rowiPickingList = row
 
          ' Unchanged rows are skipped. Every changed row is written in table order inside the
          ' single transaction begun above.

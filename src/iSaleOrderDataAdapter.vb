@@ -352,7 +352,7 @@ Public Class iSaleOrderDataAdapter
         iSaleOrderSet = typedSet
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-        Dim rowView As iSaleOrderDataSet.iSaleOrderRow
+        Dim row As iSaleOrderDataSet.iSaleOrderRow
         If Not (iSaleOrderSet Is Nothing) Then
 
             Try
@@ -361,8 +361,8 @@ Public Class iSaleOrderDataAdapter
                 connDefault.BeginTransaction()
 
 
-                For Each rowView In iSaleOrderSet.iSaleOrder
-                    rowiSaleOrder = rowView
+                For Each row In iSaleOrderSet.iSaleOrder
+                    rowiSaleOrder = row
 
                     ' Unchanged rows are skipped without touching the database.
                     If Helpers.IsRowChanged(rowiSaleOrder) Then

@@ -540,10 +540,10 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 				' ** Begin a Transaction
 				connDefault.BeginTransaction()
 
-				Dim rowParent As iSaleOrderItemDataSet.iSaleOrderItemRow
-				For Each rowParent In iSaleOrderItemSet.iSaleOrderItem
+				Dim row As iSaleOrderItemDataSet.iSaleOrderItemRow
+				For Each row In iSaleOrderItemSet.iSaleOrderItem
 
-					rowiSaleOrderItem = rowParent
+					rowiSaleOrderItem = row
 
 					If Deklarit.Data.Helpers.IsRowChanged(rowiSaleOrderItem) Then
 

@@ -332,8 +332,8 @@ Public Class iTempPickDataAdapter
    If Not (iTempPickSet Is Nothing)
 	   Try
 		  connDefault.BeginTransaction()
-		  For Each iTempPickSetR As iTempPickDataSet.iTempPickRow In iTempPickSet.iTempPick
-			rowiTempPick = iTempPickSetR
+		  For Each row As iTempPickDataSet.iTempPickRow In iTempPickSet.iTempPick
+			rowiTempPick = row
 			' Unchanged rows are skipped and cause no statements or events.
 			If Deklarit.Data.Helpers.IsRowChanged(rowiTempPick)
 			   ' Must run before the branch, because it sets Gx_mode, _Gxremove and the original
@@ -354,7 +354,7 @@ Public Class iTempPickDataAdapter
 				 End If
 			   End If
 			  End If
-			Next iTempPickSetR
+			Next row
 			connDefault.Commit()
 			dataSet.AcceptChanges()
 	   Catch ex as System.Exception
