@@ -66,7 +66,7 @@ Public class iLocationDataReader
 
   		' Inside a transaction the reader runs with default behavior; otherwise the configured
   		' reader behavior applies.
-  		iLocationSelect6 = cmiLocationSelect6.ExecuteReader(iif(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, Directcast(CommandBehavior.Default, System.Data.CommandBehavior)))
+  		iLocationSelect6 = cmiLocationSelect6.ExecuteReader(iif(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default))
 		
 		Return iLocationSelect6
 
@@ -91,7 +91,7 @@ Public class iLocationDataReader
 
 	  cmiLocationSelect6.SetParameter(0, locationID)
 		
-	  iLocationSelect6 = cmiLocationSelect6.ExecuteReader(iif(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, Directcast(CommandBehavior.Default, System.Data.CommandBehavior)))
+	  iLocationSelect6 = cmiLocationSelect6.ExecuteReader(iif(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default))
 		
     Return iLocationSelect6
 
@@ -114,7 +114,7 @@ Public class iLocationDataReader
 
 	  cmiLocationSelect6.SetParameter(0, siteID)
 		
-	  iLocationSelect6 = cmiLocationSelect6.ExecuteReader(iif(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, Directcast(CommandBehavior.Default, System.Data.CommandBehavior)))
+	  iLocationSelect6 = cmiLocationSelect6.ExecuteReader(iif(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default))
 		
   	 Return iLocationSelect6	
 
