@@ -295,7 +295,7 @@ Public Class vwGetItemOfPendingPODataAdapter
       cmiPurchaseOrderItemSelect1.IDbCommand.Parameters.Add(dsDefault.GetDbParameter("@lngItemID", System.Data.DbType.Int64))
     End If
     cmiPurchaseOrderItemSelect1.SetParameter(0, lngItemID)
-    cmiPurchaseOrderItemSelect1.ErrorMask = cmiPurchaseOrderItemSelect1.ErrorMask Or CType(1, Deklarit.Data.ErrorMask)
+    cmiPurchaseOrderItemSelect1.ErrorMask = cmiPurchaseOrderItemSelect1.ErrorMask Or Deklarit.Data.ErrorMask.NotFound
     iPurchaseOrderItemSelect1 = cmiPurchaseOrderItemSelect1.FetchData()
     ' A NULL first column counts as 0.
     If (iPurchaseOrderItemSelect1.IsDBNull(0)) Then
@@ -399,7 +399,7 @@ Public Class vwGetItemOfPendingPODataAdapter
     End If
     ' The item id comes from AV8lngItem, which the calling Fill or FillPage sets just before this.
     cmiPurchaseOrderItemSelect2.SetParameter(0, AV8lngItem)
-    cmiPurchaseOrderItemSelect2.ErrorMask = cmiPurchaseOrderItemSelect2.ErrorMask Or CType(1, Deklarit.Data.ErrorMask)
+    cmiPurchaseOrderItemSelect2.ErrorMask = cmiPurchaseOrderItemSelect2.ErrorMask Or Deklarit.Data.ErrorMask.NotFound
     iPurchaseOrderItemSelect2 = cmiPurchaseOrderItemSelect2.FetchData()
     Dim indexRowsReturned As Integer = 0
     ' The loop stops after maxRows rows or at the end of the reader. With maxRows -1 the count

@@ -99,7 +99,7 @@ Public Class vwGetItemOfPendingPODataReader
     End If
     ' The parameter is added only when the command has none, then given the item id.
     cmiPurchaseOrderItemSelect3.SetParameter(0, lngItemID)
-    cmiPurchaseOrderItemSelect3.ErrorMask = cmiPurchaseOrderItemSelect3.ErrorMask Or CType(1, Deklarit.Data.ErrorMask)
+    cmiPurchaseOrderItemSelect3.ErrorMask = cmiPurchaseOrderItemSelect3.ErrorMask Or Deklarit.Data.ErrorMask.NotFound
     ' Outside a transaction the reader gets Configuration.ReaderCommandBehavior. Inside one it
     ' gets CommandBehavior.Default.
     iPurchaseOrderItemSelect3 = cmiPurchaseOrderItemSelect3.ExecuteReader(CType(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, System.Data.CommandBehavior.Default), System.Data.CommandBehavior))
