@@ -242,8 +242,8 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
         End If
         ' Index 0 holds the kit ID and index 1 holds the item ID. The keyless Fill and
         ' FillPage overloads read them back by these positions.
-        Me.fillDataParameters(0).Value = CType(longAssemblyKitID, Int64)
-        Me.fillDataParameters(1).Value = CType(longItemID, Int64)
+        Me.fillDataParameters(0).Value = longAssemblyKitID
+        Me.fillDataParameters(1).Value = longItemID
     End Sub
 
 #End Region

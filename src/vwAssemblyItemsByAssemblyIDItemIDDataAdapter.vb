@@ -471,8 +471,8 @@ Public Class vwAssemblyItemsByAssemblyIDItemIDDataAdapter
   Private Sub Initialize()
     resourceManager = Deklarit.Utils.ResourceManager.Instance
     resourceManagerTables = New System.Resources.ResourceManager("Tables", System.Reflection.Assembly.GetExecutingAssembly())
-    AV8longAss = CLng(0)
-    AV9longIte = CLng(0)
+    AV8longAss = 0
+    AV9longIte = 0
     scmdbuf = ""
     m_WhereString = ""
     m_RecordCount = 0

@@ -185,7 +185,7 @@ Public Class vwCategoryDataAdapter
 
         Initialize()
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        vwCategorySet = CType(dataSet, vwCategoryDataSet)
+        vwCategorySet = dataSet
         rowiCategory = vwCategorySet.iCategory.NewiCategoryRow
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
@@ -204,7 +204,7 @@ Public Class vwCategoryDataAdapter
 
         Initialize()
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        vwCategorySet = CType(dataSet, vwCategoryDataSet)
+        vwCategorySet = dataSet
         rowiCategory = vwCategorySet.iCategory.NewiCategoryRow
         orderString = GetOrderString(Order, True)
         reverseOrderString = GetOrderString(Order, False)
