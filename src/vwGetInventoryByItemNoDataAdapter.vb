@@ -78,7 +78,6 @@ Public Class vwGetInventoryByItemNoDataAdapter
         Dim OrderAttribute As OrderAttribute
         Dim sSQLString As String = ""
         Dim sSeparator As String = ""
-        Dim ascd As String
         If (ListOrder.Count > 0) Then
             sSeparator = " ORDER BY "
         End If
