@@ -366,11 +366,11 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
         If Not (vwAssemblyKitItemByAssemblyKitIDItemIDSet Is Nothing) Then
             Return Fill(vwAssemblyKitItemByAssemblyKitIDItemIDSet)
         Else
-            Dim genericDataSet As vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
-            genericDataSet = New vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
-            Fill(genericDataSet)
-            dataSet.Merge(genericDataSet)
-            Return genericDataSet.iAssemblyKitItem.Rows.Count
+            Dim typedDataSet As vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
+            typedDataSet = New vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
+            Fill(typedDataSet)
+            dataSet.Merge(typedDataSet)
+            Return typedDataSet.iAssemblyKitItem.Rows.Count
         End If
 
     End Function
@@ -383,10 +383,10 @@ Public Class vwAssemblyKitItemByAssemblyKitIDItemIDDataAdapter
         If Not (vwAssemblyKitItemByAssemblyKitIDItemIDSet Is Nothing) Then
             Return FillPage(vwAssemblyKitItemByAssemblyKitIDItemIDSet, startRow, maxRows)
         Else
-            Dim genericDataSet As vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
-            genericDataSet = New vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
-            Me.FillPage(genericDataSet, startRow, maxRows)
-            dataSet.Merge(genericDataSet)
+            Dim typedDataSet As vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
+            typedDataSet = New vwAssemblyKitItemByAssemblyKitIDItemIDDataSet
+            Me.FillPage(typedDataSet, startRow, maxRows)
+            dataSet.Merge(typedDataSet)
             Return 0
         End If
 

@@ -424,17 +424,17 @@ Public Class vwAddressTypeByNameDataAdapter
         Me.cmxAddressTypesSelect2.SetParameter(0, AV8strName)
         Me.cmxAddressTypesSelect2.ErrorMask = Me.cmxAddressTypesSelect2.ErrorMask Or ErrorMask.ColumnIsNull
         Me.xAddressTypesSelect2 = Me.cmxAddressTypesSelect2.FetchData()
-        Dim maxRowsReached As Integer = 0
+        Dim rowsRead As Integer = 0
         ' A maxRows of -1 never equals the counter, so Fill reads every row. A maxRows of 0 stops
         ' before the first row.
-        While Me.cmxAddressTypesSelect2.HasMoreRows AndAlso maxRowsReached <> maxRows
+        While Me.cmxAddressTypesSelect2.HasMoreRows AndAlso rowsRead <> maxRows
             m_AddressTypeID = Me.dsDefault.Db.GetInt64(Me.xAddressTypesSelect2, 0, m__AddressTypeIDIsNull)
             m_AddressTypeName = Me.dsDefault.Db.GetString(Me.xAddressTypesSelect2, 1, m__AddressTypeNameIsNull)
             rowxAddressTypes = vwAddressTypeByNameSet.xAddressTypes.NewxAddressTypesRow()
             ' A null ID is stored as DBNull.
             rowxAddressTypes.Item("AddressTypeID") = IIf(m__AddressTypeIDIsNull, Convert.DBNull, m_AddressTypeID)
             AddRowXaddresstypes()
-            maxRowsReached += 1
+            rowsRead += 1
             ' HasMoreRows is refreshed from Read after each row, which ends the loop at the last
             ' row.
             Me.cmxAddressTypesSelect2.HasMoreRows = Me.xAddressTypesSelect2.Read
