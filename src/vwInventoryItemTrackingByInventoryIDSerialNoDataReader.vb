@@ -96,7 +96,7 @@ Public Class vwInventoryItemTrackingByInventoryIDSerialNoDataReader
 		End If
 		cmiInventoryItemTrackingSelect3.SetParameter(0, longInventoryID)
 		cmiInventoryItemTrackingSelect3.SetParameter(1, strSerialNumber)
-		cmiInventoryItemTrackingSelect3.ErrorMask = cmiInventoryItemTrackingSelect3.ErrorMask Or CType(1, ErrorMask)
+		cmiInventoryItemTrackingSelect3.ErrorMask = cmiInventoryItemTrackingSelect3.ErrorMask Or ErrorMask.NotFound
 		' Inside a transaction, CommandBehavior.Default is used instead of the configured
 		' reader behavior.
 		iInventoryItemTrackingSelect3 = cmiInventoryItemTrackingSelect3.ExecuteReader(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default))

@@ -281,7 +281,7 @@ Public Class vwLotByLotNameDataAdapter
             End If
 
             cmiLotSelect1.SetParameter(0, strLotName)
-            cmiLotSelect1.ErrorMask = cmiLotSelect1.ErrorMask Or CType(1, ErrorMask)
+            cmiLotSelect1.ErrorMask = cmiLotSelect1.ErrorMask Or ErrorMask.NotFound
 
 
 iLotSelect1 = cmiLotSelect1.FetchData()
@@ -403,7 +403,7 @@ Return m_RecordCount
 
            ' Uses the lot name copied in Fill or FillPage.
            cmiLotSelect2.SetParameter(0, AV8strLotN)
-           cmiLotSelect2.ErrorMask = cmiLotSelect2.ErrorMask Or CType(1, ErrorMask)
+           cmiLotSelect2.ErrorMask = cmiLotSelect2.ErrorMask Or ErrorMask.NotFound
 
 
 iLotSelect2 = cmiLotSelect2.FetchData

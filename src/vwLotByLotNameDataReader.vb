@@ -113,7 +113,7 @@ Public Class vwLotByLotNameDataReader
                     End If
 
                     cmiLotSelect3.SetParameter(0, strLotName)
-                    cmiLotSelect3.ErrorMask = cmiLotSelect3.ErrorMask Or CType(1, ErrorMask)
+                    cmiLotSelect3.ErrorMask = cmiLotSelect3.ErrorMask Or ErrorMask.NotFound
                     iLotSelect3 = cmiLotSelect3.ExecuteReader(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default))
 
                     Return iLotSelect3

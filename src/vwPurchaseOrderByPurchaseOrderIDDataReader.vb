@@ -93,7 +93,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataReader
 
         cmiPurchaseOrderSelect3.SetParameter(0, longPurchaseOrderID)
 
-        cmiPurchaseOrderSelect3.ErrorMask = cmiPurchaseOrderSelect3.ErrorMask Or CType(1, ErrorMask)
+        cmiPurchaseOrderSelect3.ErrorMask = cmiPurchaseOrderSelect3.ErrorMask Or ErrorMask.NotFound
 
         ' Configuration.ReaderCommandBehavior is used only when there is no transaction.
         iPurchaseOrderSelect3 = cmiPurchaseOrderSelect3.ExecuteReader( _

@@ -340,7 +340,7 @@ Public Class vwReportInventoryReceiveDataAdapter
         Me.cmiInventoryReceiveSelect1.SetParameterDateObject(2, dToDate)
 
         ' EXECUTE query
-        cmiInventoryReceiveSelect1.ErrorMask = cmiInventoryReceiveSelect1.ErrorMask Or CType(1, ErrorMask)
+        cmiInventoryReceiveSelect1.ErrorMask = cmiInventoryReceiveSelect1.ErrorMask Or ErrorMask.NotFound
         Me.iInventoryReceiveSelect1 = cmiInventoryReceiveSelect1.FetchData()
 
         ' fetch results
@@ -558,7 +558,7 @@ Public Class vwReportInventoryReceiveDataAdapter
         Me.cmiInventoryReceiveSelect2.SetParameterDateObject(2, Me.AV10dToDat)
 
         ' EXECUTE query
-        cmiInventoryReceiveSelect2.ErrorMask = cmiInventoryReceiveSelect2.ErrorMask Or CType(1, ErrorMask)
+        cmiInventoryReceiveSelect2.ErrorMask = cmiInventoryReceiveSelect2.ErrorMask Or ErrorMask.NotFound
         Me.iInventoryReceiveSelect2 = cmiInventoryReceiveSelect2.FetchData()
 
         ' fetch results

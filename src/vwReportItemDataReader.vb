@@ -128,7 +128,7 @@ Public Class vwReportItemDataReader
         cmiItemPriceSelect3.SetParameter(4, lV12strDes)
         cmiItemPriceSelect3.SetParameter(5, lV13strCat)
         cmiItemPriceSelect3.SetParameter(6, blnInactive)
-        cmiItemPriceSelect3.ErrorMask = cmiItemPriceSelect3.ErrorMask Or CType(1, ErrorMask)
+        cmiItemPriceSelect3.ErrorMask = cmiItemPriceSelect3.ErrorMask Or ErrorMask.NotFound
         ' Inside a transaction, Default is used, so closing the reader does not close the
         ' connection the transaction depends on.
         iItemPriceSelect3 = cmiItemPriceSelect3.ExecuteReader(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default))
