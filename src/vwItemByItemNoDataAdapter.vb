@@ -418,11 +418,11 @@ Public Class vwItemByItemNoDataAdapter
 					sWhereSep = " AND "
 				End If
 				
-				Dim petCount As Integer = GetInternalRecordCount(AV8strItem, AV9blnInac)
+				Dim totalRecords As Integer = GetInternalRecordCount(AV8strItem, AV9blnInac)
 				' Rows left for this page. For example, 25 matches with startRow 20 and maxRows 10
 				' gives 5, and 15 matches gives 0, so no query runs and the dataset is left
 				' unchanged.
-				m_TopRowCount = IIf(petCount >= startRow + maxRows, maxRows, IIf(petCount >= startRow, petCount - startRow, 0))
+				m_TopRowCount = IIf(totalRecords >= startRow + maxRows, maxRows, IIf(totalRecords >= startRow, totalRecords - startRow, 0))
 				If m_TopRowCount = 0 Then
 					Return
 				End If

@@ -392,12 +392,12 @@ Public Class vwMobileAssetDataAdapter
                 Else
                     sWhereSep =" AND "
                 End If
-                Dim maxSequentialNumber As Integer
-                maxSequentialNumber = GetInternalRecordCount(AV8strAsse)
+                Dim totalRecords As Integer
+                totalRecords = GetInternalRecordCount(AV8strAsse)
                 ' Rows left for this page, clamped at zero. With 45 matches, startRow 40 and
                 ' maxRows 10, this gives 5. With 30 matches and startRow 40, it gives 0. The value
                 ' is only used to skip the query below, and the TOP clause still uses maxRows.
-                m_TopRowCount = CInt(IIf( maxSequentialNumber >= startRow + maxRows, maxRows, IIf(maxSequentialNumber >= startRow, maxSequentialNumber - startRow, 0)))
+                m_TopRowCount = CInt(IIf( totalRecords >= startRow + maxRows, maxRows, IIf(totalRecords >= startRow, totalRecords - startRow, 0)))
                 ' When the page starts at or beyond the last match, no select is sent and the
                 ' dataset is left unchanged.
                 If m_TopRowCount = 0 Then Exit Sub 

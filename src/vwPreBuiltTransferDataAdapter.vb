@@ -274,9 +274,9 @@ Public Class vwPreBuiltTransferDataAdapter
 				Else
 					sWhereSep = " AND "
 				End If
-				Dim test_top As Integer
-				test_top = GetInternalRecordCount()
-				m_TopRowCount = IIf(test_top >= startRow + maxRows, maxRows, IIf(test_top >= startRow, test_top - startRow, 0))
+				Dim totalRecords As Integer
+				totalRecords = GetInternalRecordCount()
+				m_TopRowCount = IIf(totalRecords >= startRow + maxRows, maxRows, IIf(totalRecords >= startRow, totalRecords - startRow, 0))
 				If m_TopRowCount = 0 Then
 					Exit Sub
 				End If

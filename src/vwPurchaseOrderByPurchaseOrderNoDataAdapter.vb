@@ -357,11 +357,11 @@ Public Class vwPurchaseOrderByPurchaseOrderNoDataAdapter
                 Else
                     sWhereSep = " AND "
                 End If
-                Dim ActualRemainingRowCount As Integer
-                ActualRemainingRowCount = GetInternalRecordCount(AV8strPurc, AV9blnIsCl)
+                Dim totalRecords As Integer
+                totalRecords = GetInternalRecordCount(AV8strPurc, AV9blnIsCl)
                 ' Rows left for this page. For example, 25 matches with startRow 20 and maxRows 10
                 ' gives 5, and 15 matches with startRow 20 gives 0.
-                m_TopRowCount = CType(IIf((ActualRemainingRowCount >= (startRow + maxRows)), maxRows, IIf((ActualRemainingRowCount >= startRow), ActualRemainingRowCount - startRow, 0)), Integer)
+                m_TopRowCount = CType(IIf((totalRecords >= (startRow + maxRows)), maxRows, IIf((totalRecords >= startRow), totalRecords - startRow, 0)), Integer)
                 If (m_TopRowCount = 0) Then
                     ' Nothing is loaded past the end. The caller's Finally still runs Cleanup.
                     Exit Sub

@@ -355,7 +355,7 @@ Public Class vwReasonDataAdapter
     End Function
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
         Dim irow As Integer
-        Dim sWhereCount As Integer
+        Dim totalRecords As Integer
 
         ' The LIKE term is always appended, so the WHERE clause is never empty. Filter text,
         ' if set, comes directly before it.
@@ -378,11 +378,11 @@ Public Class vwReasonDataAdapter
                     Me.sWhereSep = " AND "
                 End If
                 ' The total count decides whether the requested page has any rows at all.
-                sWhereCount = GetInternalRecordCount(AV8strReas)
+                totalRecords = GetInternalRecordCount(AV8strReas)
                 ' Rows left on the page. For example, with startRow 20 and maxRows 10: a count
                 ' of 35 gives 10, a count of 25 gives 5, and a count of 15 gives 0. In the
                 ' last case nothing is queried and the set is left unchanged.
-                Me.m_TopRowCount = IIf(sWhereCount >= (startRow + maxRows), maxRows, IIf(sWhereCount >= startRow, sWhereCount - startRow, 0))
+                Me.m_TopRowCount = IIf(totalRecords >= (startRow + maxRows), maxRows, IIf(totalRecords >= startRow, totalRecords - startRow, 0))
                 If m_TopRowCount = 0 Then
                     Exit Sub
                 End If

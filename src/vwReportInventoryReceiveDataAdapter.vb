@@ -482,15 +482,15 @@ Public Class vwReportInventoryReceiveDataAdapter
                 Me.sWhereSep = " AND "
             End If
             ' verify current start row
-            Dim countShift As Integer
+            Dim totalRecords As Integer
             ' Runs a separate COUNT query with the same contact and date values so that the page
             ' size can be clipped to the rows that really exist after startRow.
-            countShift = Me.GetInternalRecordCount(Me.AV8strCont, Me.AV9dFromDa, Me.AV10dToDat)
+            totalRecords = Me.GetInternalRecordCount(Me.AV8strCont, Me.AV9dFromDa, Me.AV10dToDat)
             ' Worked example with startRow 20 and maxRows 10: a count of 50 gives 10 rows, a count
             ' of 25 gives 5 (rows 21 to 25), and a count of 15 gives 0. IIf evaluates both
             ' branches, which is harmless here because both are plain integer arithmetic.
-            Me.m_TopRowCount = CInt(IIf(countShift >= (startRow + maxRows), maxRows, _
-                                        IIf(countShift >= startRow, countShift - startRow, 0)))
+            Me.m_TopRowCount = CInt(IIf(totalRecords >= (startRow + maxRows), maxRows, _
+                                        IIf(totalRecords >= startRow, totalRecords - startRow, 0)))
 
             ' When no rows lie past startRow, the method returns before any query is built, so the
             ' dataset gets no rows. The caller's Finally still runs Cleanup.
