@@ -418,7 +418,7 @@ Imports System.Reflection
 		''' past the first page needs a non-empty Order.
 		''' </summary>
 		Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
-			Dim iReader As Integer
+			Dim readRows As Integer
 
             ' Filter conditions
             m_WhereString = " WHERE " + filterString + "  (TM1.[JobID] = @longJobID) AND (TM1.[JobItemQty] > 0)"
@@ -450,11 +450,11 @@ Imports System.Reflection
 			cmiJobItemSelect2.SetParameter(0, AV8longJob)
 			cmiJobItemSelect2.ErrorMask = cmiJobItemSelect2.ErrorMask Or ErrorMask.FetchMask
 			Me.iJobItemSelect2 = cmiJobItemSelect2.FetchData
-			iReader = 0
+			readRows = 0
 
 			' Stops once maxRows rows are read. With a negative maxRows the counter never matches,
 			' so every row is read.
-			Do While (cmiJobItemSelect2.HasMoreRows AndAlso iReader <> (maxRows))
+			Do While (cmiJobItemSelect2.HasMoreRows AndAlso readRows <> (maxRows))
 
 				' The ordinals 0 to 6 follow the column order of each SELECT above, and every
 				' query form must keep that order. ItemID is read but is not copied into the row.
@@ -477,7 +477,7 @@ Imports System.Reflection
 				rowiJobItem.Item("ItemDescription") = IIf(m__ItemDescriptionIsNull, System.Convert.DBNull, CType(m_ItemDescription, Object))
 				rowiJobItem.Item("JobItemQty") = IIf(m__JobItemQtyIsNull, System.Convert.DBNull, CType(m_JobItemQty, Object))
 				Call AddRowIjobitem()
-				iReader += 1
+				readRows += 1
 				cmiJobItemSelect2.HasMoreRows = iJobItemSelect2.Read
 
 			Loop

@@ -249,7 +249,7 @@ Public Class vwLotDataAdapter
 		End Function
 
         Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
-            Dim fieldCounter As Integer
+            Dim readRows As Integer
 			
 			m_WhereString = "" & filterString & "  "
 			
@@ -283,8 +283,8 @@ Public Class vwLotDataAdapter
 			cmiLotSelect2 = connDefault.GetCommand(scmdbuf, False)
 			cmiLotSelect2.ErrorMask = cmiLotSelect2.ErrorMask Or ErrorMask.RecordNotFound
 			iLotSelect2 = cmiLotSelect2.FetchData
-			fieldCounter = 0
-			Do While cmiLotSelect2.HasMoreRows AndAlso Not fieldCounter = maxRows
+			readRows = 0
+			Do While cmiLotSelect2.HasMoreRows AndAlso Not readRows = maxRows
 				m_LotID = dsDefault.Db.GetInt64(iLotSelect2, 0, m__LotIDIsNull)
 				m_LotDescription = dsDefault.Db.GetString(iLotSelect2, 1, m__LotDescriptionIsNull)
 
@@ -292,7 +292,7 @@ Public Class vwLotDataAdapter
 				rowiLot("LotID") = IIf(m__LotIDIsNull, Convert.DBNull, m_LotID)
 				rowiLot("LotDescription") = IIf(m__LotDescriptionIsNull, Convert.DBNull, m_LotDescription)
 				AddRowIlot()
-				fieldCounter = fieldCounter + 1
+				readRows = readRows + 1
 				cmiLotSelect2.HasMoreRows = iLotSelect2.Read
 			Loop
 			iLotSelect2.Close()

@@ -249,7 +249,7 @@ Public Class vwPalletDataAdapter
 		End Function
 
         Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
-            Dim fieldCounter As Integer
+            Dim readRows As Integer
 			
 			m_WhereString = "" & filterString & "  "
 			
@@ -283,8 +283,8 @@ Public Class vwPalletDataAdapter
 			cmiPalletSelect2 = connDefault.GetCommand(scmdbuf, False)
 			cmiPalletSelect2.ErrorMask = cmiPalletSelect2.ErrorMask Or ErrorMask.RecordNotFound
 			iPalletSelect2 = cmiPalletSelect2.FetchData
-			fieldCounter = 0
-			Do While cmiPalletSelect2.HasMoreRows AndAlso Not fieldCounter = maxRows
+			readRows = 0
+			Do While cmiPalletSelect2.HasMoreRows AndAlso Not readRows = maxRows
 				m_PalletID = dsDefault.Db.GetInt64(iPalletSelect2, 0, m__PalletIDIsNull)
 				m_PalletDescription = dsDefault.Db.GetString(iPalletSelect2, 1, m__PalletDescriptionIsNull)
 
@@ -292,7 +292,7 @@ Public Class vwPalletDataAdapter
 				rowiPallet("PalletID") = IIf(m__PalletIDIsNull, Convert.DBNull, m_PalletID)
 				rowiPallet("PalletDescription") = IIf(m__PalletDescriptionIsNull, Convert.DBNull, m_PalletDescription)
 				AddRowIpallet()
-				fieldCounter = fieldCounter + 1
+				readRows = readRows + 1
 				cmiPalletSelect2.HasMoreRows = iPalletSelect2.Read
 			Loop
 			iPalletSelect2.Close()

@@ -249,7 +249,7 @@ Public Class vwPrivilegesDataAdapter
 		End Function
 
         Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
-            Dim fieldCounter As Integer
+            Dim readRows As Integer
 			
 			m_WhereString = "" & filterString & "  "
 			
@@ -283,8 +283,8 @@ Public Class vwPrivilegesDataAdapter
 			cmxPrivilegesSelect2 = connDefault.GetCommand(scmdbuf, False)
 			cmxPrivilegesSelect2.ErrorMask = cmxPrivilegesSelect2.ErrorMask Or ErrorMask.RecordNotFound
 			xPrivilegesSelect2 = cmxPrivilegesSelect2.FetchData
-			fieldCounter = 0
-			Do While cmxPrivilegesSelect2.HasMoreRows AndAlso Not fieldCounter = maxRows
+			readRows = 0
+			Do While cmxPrivilegesSelect2.HasMoreRows AndAlso Not readRows = maxRows
 				m_PrivilegeID = dsDefault.Db.GetInt64(xPrivilegesSelect2, 0, m__PrivilegeIDIsNull)
 				m_PrivilegeDescription = dsDefault.Db.GetString(xPrivilegesSelect2, 1, m__PrivilegeDescriptionIsNull)
 
@@ -292,7 +292,7 @@ Public Class vwPrivilegesDataAdapter
 				rowxPrivileges("PrivilegeID") = IIf(m__PrivilegeIDIsNull, Convert.DBNull, m_PrivilegeID)
 				rowxPrivileges("PrivilegeDescription") = IIf(m__PrivilegeDescriptionIsNull, Convert.DBNull, m_PrivilegeDescription)
 				AddRowXprivileges()
-				fieldCounter = fieldCounter + 1
+				readRows = readRows + 1
 				cmxPrivilegesSelect2.HasMoreRows = xPrivilegesSelect2.Read
 			Loop
 			xPrivilegesSelect2.Close()

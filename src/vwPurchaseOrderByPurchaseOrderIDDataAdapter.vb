@@ -457,10 +457,10 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
         cmiPurchaseOrderSelect2.ErrorMask = cmiPurchaseOrderSelect2.ErrorMask Or ErrorMask.ReturnNullOnNoRowsAffected
 
         iPurchaseOrderSelect2 = cmiPurchaseOrderSelect2.FetchData()
-        Dim PageSize As Integer = 0
-        ' With maxRows -1, PageSize never matches, so all rows load; otherwise the loop stops
+        Dim readRows As Integer = 0
+        ' With maxRows -1, readRows never matches, so all rows load; otherwise the loop stops
         ' after maxRows rows.
-        While cmiPurchaseOrderSelect2.HasMoreRows AndAlso (PageSize <> maxRows)
+        While cmiPurchaseOrderSelect2.HasMoreRows AndAlso (readRows <> maxRows)
             ' Column ordinals 0 to 13 follow the SELECT list, which follows the Attribute
             ' enum; reordering one means reordering all three.
             Me.m_PurchaseOrderID = Me.dsDefault.Db.GetInt64(iPurchaseOrderSelect2, 0, Me.m__PurchaseOrderIDIsNull)
@@ -497,7 +497,7 @@ Public Class vwPurchaseOrderByPurchaseOrderIDDataAdapter
             Me.rowiPurchaseOrder("PurchaseOrderNote") = IIf(Me.m__PurchaseOrderNoteIsNull, DBNull.Value, CType(Me.m_PurchaseOrderNote, Object))
             Me.rowiPurchaseOrder("PurchaseOrderIsClosed") = IIf(Me.m__PurchaseOrderIsClosedIsNull, DBNull.Value, CType(Me.m_PurchaseOrderIsClosed, Object))
             Me.AddRowiPurchaseOrder()
-            PageSize = PageSize + 1
+            readRows = readRows + 1
             ' HasMoreRows becomes False after the last row, which ends the loop.
             cmiPurchaseOrderSelect2.HasMoreRows = iPurchaseOrderSelect2.Read()
         End While
