@@ -237,9 +237,9 @@ Public Class vwJobItemByJobItemIDDataAdapter
 
     Private Overloads Function GetInternalRecordCount(ByVal longJobItemID As Int64) As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim dkCountFromClause As String
-        dkCountFromClause = " WHERE " + filterString + "  [JobItemID] = @longJobItemID"
-        scmdbuf = "SELECT COUNT(*) FROM [iJobItem] TM1" & dkCountFromClause & "  "
+        Dim whereString As String
+        whereString = " WHERE " + filterString + "  [JobItemID] = @longJobItemID"
+        scmdbuf = "SELECT COUNT(*) FROM [iJobItem] TM1" & whereString & "  "
         cmiJobItemSelect1 = connDefault.GetCommand(scmdbuf, False)
         'DK_NOUPDATE_START
         If cmiJobItemSelect1.IDbCommand.Parameters.Count = 0 Then

@@ -225,13 +225,13 @@ Public Class vwPurchaseOrderDataReader
     Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
         Dim ordAttr As OrderAttribute
         Dim ordString As String
-        Dim GroupString As String
+        Dim separator As String
         'Loop through all orderAttributes
         ordString = ""
-        GroupString = ""
+        separator = ""
         ' ListOrder must not be Nothing. An empty list yields "", so no ORDER BY clause is added.
         If (ListOrder.Count > 0) Then
-            GroupString = " ORDER BY "
+            separator = " ORDER BY "
         End If
         For Each ordAttr In ListOrder
             ' An attribute whose direction matches AscendingOrder gets no suffix, and the others
@@ -239,15 +239,15 @@ Public Class vwPurchaseOrderDataReader
             ' ascending, DatePlaced descending] with True gives " ORDER BY  TM1.[PurchaseOrderNo],
             ' TM1.[PurchaseOrderDatePlaced] DESC".
             If (ordAttr.OrderAttributeAscending = AscendingOrder) Then
-                ordString = ordString & GroupString & " " & _
+                ordString = ordString & separator & " " & _
                  ordAttr.OrderAttributeString
             Else
-                ordString = ordString & GroupString & " " & _
+                ordString = ordString & separator & " " & _
                     ordAttr.OrderAttributeString & " DESC"
             End If
             ' Only the first attribute is preceded by ORDER BY, and each later one is preceded by
             ' a comma.
-            GroupString = ", "
+            separator = ", "
         Next
         Return ordString
     End Function
