@@ -241,7 +241,7 @@ Public Class vwInventoryByInventoryIDDataAdapter
         If fillDataParameters Is Nothing Then
             GetFillParameters()
         End If
-        fillDataParameters(0).Value = CLng(longInventoryID)
+        fillDataParameters(0).Value = longInventoryID
     End Sub
 
 

@@ -363,7 +363,7 @@ longLocationID)
         cmiInventorySelect1.SetParameter(0, longItemID)
         cmiInventorySelect1.SetParameter(1, longSiteID)
         cmiInventorySelect1.SetParameter(2, longLocationID)
-        cmiInventorySelect1.ErrorMask = CType((cmiInventorySelect1.ErrorMask Or ErrorMask.DataNotFound), ErrorMask)
+        cmiInventorySelect1.ErrorMask = cmiInventorySelect1.ErrorMask Or ErrorMask.DataNotFound
 
 
         iInventorySelect1 = cmiInventorySelect1.FetchData()
@@ -483,7 +483,7 @@ longLocationID)
         cmiInventorySelect2.SetParameter(0, AV8longIte)
         cmiInventorySelect2.SetParameter(1, AV9longSit)
         cmiInventorySelect2.SetParameter(2, AV10longLo)
-        cmiInventorySelect2.ErrorMask = CType((cmiInventorySelect2.ErrorMask Or ErrorMask.DataNotFound), ErrorMask)
+        cmiInventorySelect2.ErrorMask = cmiInventorySelect2.ErrorMask Or ErrorMask.DataNotFound
 
 
         iInventorySelect2 = cmiInventorySelect2.FetchData()

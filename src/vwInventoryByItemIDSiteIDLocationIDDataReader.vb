@@ -156,7 +156,7 @@ ByVal longItemID As Long, _
         cmiInventorySelect3.SetParameter(1, longSiteID)
         cmiInventorySelect3.SetParameter(2, longLocationID)
         ' ORs DataNotFound into the existing mask, keeping any flags already set.
-        cmiInventorySelect3.ErrorMask = CType((cmiInventorySelect3.ErrorMask Or ErrorMask.DataNotFound), ErrorMask)
+        cmiInventorySelect3.ErrorMask = cmiInventorySelect3.ErrorMask Or ErrorMask.DataNotFound
 
 
         ' Inside a transaction CommandBehavior.Default is always used, whatever

@@ -392,7 +392,7 @@ Imports System.Reflection
 		''' </summary>
 		Public Overridable Overloads Function Fill(ByVal dataSet As vwJobItemByJobIDDataSet) As Integer Implements IvwJobItemByJobIDDataAdapter.Fill
 			If (Not Me.fillDataParameters Is Nothing) Then
-                Return Me.Fill(dataSet, Int64.Parse(CType(Me.fillDataParameters(0).Value.ToString, String)))
+                Return Me.Fill(dataSet, Int64.Parse(Me.fillDataParameters(0).Value.ToString))
             Else
                 Throw New ArgumentException
             End If
@@ -402,7 +402,7 @@ Imports System.Reflection
 
 		Public Overridable Overloads Function FillPage(ByVal dataSet As vwJobItemByJobIDDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwJobItemByJobIDDataAdapter.FillPage
 			If (Not Me.fillDataParameters Is Nothing) Then
-                Me.FillPage(dataSet, Int64.Parse(CType(Me.fillDataParameters(0).Value.ToString, String)), startRow, maxRows)
+                Me.FillPage(dataSet, Int64.Parse(Me.fillDataParameters(0).Value.ToString), startRow, maxRows)
             Else
                 Throw New ArgumentException
             End If

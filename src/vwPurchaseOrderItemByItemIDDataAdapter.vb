@@ -454,7 +454,7 @@ Public Class vwPurchaseOrderItemByItemIDDataAdapter
                 ' empty when a page past the first is requested. Row numbers start at 1:
                 ' startRow 20 and maxRows 10 give BETWEEN 21 AND 30. startRow + maxRows must
                 ' fit in an Integer, or the addition overflows.
-                Me.scmdbuf = " SELECT * FROM ( SELECT  TM1.[PurchaseOrderItemID], TM1.[PurchaseOrderID], T3.[PurchaseOrderNo], T2.[ItemNo], T2.[ItemAltNo], TM1.[PurchaseOrderItemQty], TM1.[ItemID], ROW_NUMBER() OVER  ( " + orderString + " ) AS DK_PAGENUM   FROM (([iPurchaseOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iPurchaseOrder] T3 ON T3.[PurchaseOrderID] = TM1.[PurchaseOrderID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + CStr(startRow + 1).ToString() + " AND " + CStr((startRow + maxRows)).ToString()
+                Me.scmdbuf = " SELECT * FROM ( SELECT  TM1.[PurchaseOrderItemID], TM1.[PurchaseOrderID], T3.[PurchaseOrderNo], T2.[ItemNo], T2.[ItemAltNo], TM1.[PurchaseOrderItemQty], TM1.[ItemID], ROW_NUMBER() OVER  ( " + orderString + " ) AS DK_PAGENUM   FROM (([iPurchaseOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iPurchaseOrder] T3 ON T3.[PurchaseOrderID] = TM1.[PurchaseOrderID]) " + m_WhereString + " ) AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + CStr(startRow + 1) + " AND " + CStr((startRow + maxRows))
 
             End If
         Else

@@ -286,7 +286,7 @@ Public Class vwReportItemDataAdapter
 		If (iItemPriceSelect1.IsDBNull(0)) Then
 			m_RecordCount = 0
 		Else
-			m_RecordCount = CInt(iItemPriceSelect1.GetInt32(0))
+			m_RecordCount = iItemPriceSelect1.GetInt32(0)
 		End If
 		iItemPriceSelect1.Close()
 		Return m_RecordCount
@@ -322,7 +322,7 @@ Public Class vwReportItemDataAdapter
 	''' </summary>
 	Public Overridable Function Fill(ByVal dataSet As vwReportItemDataSet) As Integer Implements IvwReportItemDataAdapter.Fill
 		If (Not fillDataParameters Is Nothing) Then
-			Return Fill(dataSet, CType(fillDataParameters(0).Value.ToString, String), CType(fillDataParameters(1).Value.ToString, String), CType(fillDataParameters(2).Value.ToString, String), CType(fillDataParameters(3).Value.ToString, String), CType(fillDataParameters(4).Value.ToString, String), CType(fillDataParameters(5).Value.ToString, String), Boolean.Parse(fillDataParameters(6).Value.ToString))
+			Return Fill(dataSet, fillDataParameters(0).Value.ToString, fillDataParameters(1).Value.ToString, fillDataParameters(2).Value.ToString, fillDataParameters(3).Value.ToString, fillDataParameters(4).Value.ToString, fillDataParameters(5).Value.ToString, Boolean.Parse(fillDataParameters(6).Value.ToString))
 		Else
 			Throw New ArgumentException()
 		End If
@@ -334,7 +334,7 @@ Public Class vwReportItemDataAdapter
 	''' </summary>
        Public Overridable Function FillPage(ByVal dataSet As vwReportItemDataSet, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IvwReportItemDataAdapter.FillPage
            If (Not fillDataParameters Is Nothing) Then
-               FillPage(dataSet, CType(fillDataParameters(0).Value.ToString, String), CType(fillDataParameters(1).Value.ToString, String), CType(fillDataParameters(2).Value.ToString, String), CType(fillDataParameters(3).Value.ToString, String), CType(fillDataParameters(4).Value.ToString, String), CType(fillDataParameters(5).Value.ToString, String), Boolean.Parse(fillDataParameters(6).Value.ToString), startRow, maxRows)
+               FillPage(dataSet, fillDataParameters(0).Value.ToString, fillDataParameters(1).Value.ToString, fillDataParameters(2).Value.ToString, fillDataParameters(3).Value.ToString, fillDataParameters(4).Value.ToString, fillDataParameters(5).Value.ToString, Boolean.Parse(fillDataParameters(6).Value.ToString), startRow, maxRows)
            Else
                Throw New ArgumentException()
            End If
