@@ -298,13 +298,9 @@ Public Class vwInventoryNewPODataAdapter
     
     Private Function GetInternalRecordCount() As Int32
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        Dim countStar As String
-        
-        
-        countStar = ""
         
         ' The count uses the same filter as the select, so it covers only the matching rows.
-        scmdbuf = "SELECT COUNT(*) FROM [iInventoryNewPO] TM1" & filterString & countStar & "  "
+        scmdbuf = "SELECT COUNT(*) FROM [iInventoryNewPO] TM1" & filterString & "  "
         
         
         cmiInventoryNewPOSelect1 = connDefault.GetCommand( _

@@ -119,7 +119,6 @@ Public Class vwLotByLotNameDataAdapter
     Dim orderAttribute As OrderAttribute
     Dim orderList As String = ""
     Dim sep As String = ""
-    Dim i As Integer
 
     If (ListOrder.Count > 0) Then
       sep = " ORDER BY "

@@ -160,7 +160,6 @@ End Sub
     Dim orderAttribute As OrderAttribute
     Dim orderList As String = ""
     Dim sep As String = ""
-    Dim i As Integer
 
     If (ListOrder.Count > 0) Then
       sep = " ORDER BY "

@@ -246,9 +246,8 @@ Public Class vwPreBuiltTransferDataAdapter
 
     Private Function GetInternalRecordCount() As Integer
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-		Dim str As String = ""
 		scmdbuf = _
-			"SELECT COUNT(*) FROM ([iPreBuiltTransfer] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & filterString & str & "  "
+			"SELECT COUNT(*) FROM ([iPreBuiltTransfer] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & filterString & "  "
 
 		cmiPreBuiltTransferSelect1 = connDefault.GetCommand(scmdbuf, False)
         cmiPreBuiltTransferSelect1.ErrorMask = cmiPreBuiltTransferSelect1.ErrorMask Or ErrorMask.SetNullOnError
