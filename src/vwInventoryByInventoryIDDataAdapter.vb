@@ -229,10 +229,10 @@ Public Class vwInventoryByInventoryIDDataAdapter
     Public Overridable Function GetFillParameters() As System.Data.IDataParameter() Implements System.Data.IDataAdapter.GetFillParameters
         If fillDataParameters Is Nothing Then
             Dim factory As Common.DbProviderFactory = Common.DbProviderFactories.GetFactory("System.Data.SqlClient")
-            Dim name As Common.DbParameter = factory.CreateParameter()
-            name.ParameterName = "longInventoryID"
-            name.DbType = DbType.Int64
-            fillDataParameters = New System.Data.Common.DbParameter() {name}
+            Dim paramlongInventoryID As Common.DbParameter = factory.CreateParameter()
+            paramlongInventoryID.ParameterName = "longInventoryID"
+            paramlongInventoryID.DbType = DbType.Int64
+            fillDataParameters = New System.Data.Common.DbParameter() {paramlongInventoryID}
         End If
         Return fillDataParameters
     End Function

@@ -223,11 +223,11 @@ Public Class vwItemPriceByItemIDDataAdapter
 
     Public Overridable Function FillSchema(ByVal dataSet As DataSet, ByVal schemaType As SchemaType) As System.Data.DataTable() Implements System.Data.IDataAdapter.FillSchema
 
-        Dim outDataSet(dataSet.Tables.Count - 1) As DataTable
+        Dim dataTables(dataSet.Tables.Count - 1) As DataTable
 
-        dataSet.Tables.CopyTo(outDataSet, 0)
+        dataSet.Tables.CopyTo(dataTables, 0)
 
-        Return outDataSet
+        Return dataTables
 
     End Function
 

@@ -184,10 +184,10 @@ Public Class vwReasonDataAdapter
         ' match the parameter the select commands declare.
         If fillDataParameters Is Nothing Then
             Dim factory As System.Data.Common.DbProviderFactory = System.Data.Common.DbProviderFactories.GetFactory("System.Data.SqlClient")
-            Dim AV8strRea1 As System.Data.Common.DbParameter = factory.CreateParameter
-            AV8strRea1.ParameterName = "strReasonDescription"
-            AV8strRea1.DbType = DbType.AnsiString
-            fillDataParameters = New System.Data.Common.DbParameter() {AV8strRea1}
+            Dim paramstrReasonDescription As System.Data.Common.DbParameter = factory.CreateParameter
+            paramstrReasonDescription.ParameterName = "strReasonDescription"
+            paramstrReasonDescription.DbType = DbType.AnsiString
+            fillDataParameters = New System.Data.Common.DbParameter() {paramstrReasonDescription}
         End If
         Return fillDataParameters
     End Function
