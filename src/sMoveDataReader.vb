@@ -144,7 +144,7 @@ Public Class sMoveDataReader
         cmeaAssetSelect3.SetParameter(4, lV11strDep)
         cmeaAssetSelect3.SetParameter(5, lV12strCat)
         cmeaAssetSelect3.SetParameter(6, lV14strAss)
-        cmeaAssetSelect3.ErrorMask = cmeaAssetSelect3.ErrorMask Or 1
+        cmeaAssetSelect3.ErrorMask = cmeaAssetSelect3.ErrorMask Or ErrorMask.NotFound
         ' Outside a transaction the configured reader behaviour applies. Inside one,
         ' CommandBehavior.Default is used.
         eaAssetSelect3 = cmeaAssetSelect3.ExecuteReader(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default))

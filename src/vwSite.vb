@@ -306,7 +306,7 @@ Public Class vwSiteDataAdapter
 
         cmiSiteSelect1.SetParameter(0, lV8strSite)
 
-        cmiSiteSelect1.ErrorMask = cmiSiteSelect1.ErrorMask Or CType(1, ErrorMask)
+        cmiSiteSelect1.ErrorMask = cmiSiteSelect1.ErrorMask Or ErrorMask.NotFound
 
         iSiteSelect1 = cmiSiteSelect1.FetchData()
 
@@ -453,7 +453,7 @@ Public Class vwSiteDataAdapter
         cmiSiteSelect2.SetParameter(0, lV8strSite)
 
 
-        cmiSiteSelect2.ErrorMask = cmiSiteSelect2.ErrorMask Or CType(1, ErrorMask)
+        cmiSiteSelect2.ErrorMask = cmiSiteSelect2.ErrorMask Or ErrorMask.NotFound
 
         iSiteSelect2 = cmiSiteSelect2.FetchData()
 
@@ -674,7 +674,7 @@ Public Class vwSiteDataReader
         lV8strSite = StringUtil.PadRight(StringUtil.RTrim(strSiteName), 250, "%")
         cmiSiteSelect3.SetParameter(0, lV8strSite)
 
-        cmiSiteSelect3.ErrorMask = cmiSiteSelect3.ErrorMask Or CType(1, ErrorMask)
+        cmiSiteSelect3.ErrorMask = cmiSiteSelect3.ErrorMask Or ErrorMask.NotFound
         ' The configured reader behavior is used only when no transaction is set. Inside a
         ' transaction, Default is passed.
         iSiteSelect3 = cmiSiteSelect3.ExecuteReader(CType(CInt(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default)), CommandBehavior))

@@ -70,7 +70,7 @@ Public Class vwTransferDataReader
 		scmdbuf = "SELECT TM1.[TransferID], T5.[InventoryItemTrackingSelect], T2.[InventoryID], T5.[ItemID], T6.[ItemNo], TM1.[InventoryItemTrackingID], T2.[SerialNumber], T2.[PalletID], T4.[PalletDescription], T2.[LotID], T3.[LotDescription], T2.[DateCode], TM1.[TransferQty] FROM ((((([iTransfer] TM1 INNER JOIN [iInventoryItemTracking] T2 ON T2.[InventoryItemTrackingID] = TM1.[InventoryItemTrackingID]) LEFT JOIN [iLot] T3 ON T3.[LotID] = T2.[LotID]) LEFT JOIN [iPallet] T4 ON T4.[PalletID] = T2.[PalletID]) INNER JOIN [iInventory] T5 ON T5.[InventoryID] = T2.[InventoryID]) INNER JOIN [iItem] T6 ON T6.[ItemID] = T5.[ItemID])" & m_WhereString & " " & (orderString) & "  "
 		cmiTransferSelect3 = connDefault.GetCommand(scmdbuf, False)
 
-		cmiTransferSelect3.ErrorMask = cmiTransferSelect3.ErrorMask Or 1
+		cmiTransferSelect3.ErrorMask = cmiTransferSelect3.ErrorMask Or ErrorMask.NotFound
 		iTransferSelect3 = cmiTransferSelect3.ExecuteReader(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default))
 		Return iTransferSelect3
 	End Function
