@@ -557,7 +557,7 @@ Public Class vwSiteBySiteIDDataAdapter
         ' thread's named slot.
         resourceManager = Deklarit.Utils.ResourceManager.Instance
         resourceManagerTables = New System.Resources.ResourceManager("Tables", System.Reflection.Assembly.GetExecutingAssembly)
-        AV8longSit = CType(0, Int64)
+        AV8longSit = 0
         scmdbuf = ""
         m_WhereString = ""
         m_RecordCount = 0
@@ -568,7 +568,7 @@ Public Class vwSiteBySiteIDDataAdapter
         m__SiteNameIsNull = False
         m_SiteName = ""
         m__SiteIDIsNull = False
-        m_SiteID = CType(0, Int64)
+        m_SiteID = 0
 
         If Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot Then
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)

@@ -448,19 +448,19 @@ Public Class vwUserByContactIDDataAdapter
         resourceManager = Deklarit.Utils.ResourceManager.Instance
         resourceManagerTables = New ResourceManager("Tables", Assembly.GetExecutingAssembly())
 
-        AV8longCon = CType(0, Int64)
+        AV8longCon = 0
         scmdbuf = ""
         m_WhereString = ""
         m_RecordCount = 0
         sWhereSep = ""
         m__UserIDIsNull = False
-        m_UserID = CType(0, Int64)
+        m_UserID = 0
 
         m__UserNameIsNull = False
-        m_UserName = CType("", String)
+        m_UserName = ""
 
         m__ContactIDIsNull = False
-        m_ContactID = CType(0, Int64)
+        m_ContactID = 0
         If (Me.Transaction Is Nothing OrElse Me.daTransactionFromSlot) Then
             Me.Transaction = CType(System.Threading.Thread.GetData(System.Threading.Thread.GetNamedDataSlot(DeklaritTransaction.TransactionSlotName)), IDbTransaction)
             Me.daTransactionFromSlot = True
