@@ -332,7 +332,7 @@ Public Class sDisposeDataAdapter
         ' transaction, which GetReadWriteConnection uses on the next line.
         Initialize()
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        sDisposeSet = CType(dataSet, NordaRex.sDisposeDataSet)
+        sDisposeSet = dataSet
         SetFillParameters(strLocationName, strSiteName, strConditionDescription, strSerialNo, strDepartmentName, strCategoryDescription, strAssetNo, boolIsDisposed)
 
 
@@ -362,7 +362,7 @@ Public Class sDisposeDataAdapter
     Public Overridable Overloads Function FillPage(ByVal dataSet As sDisposeDataSet, ByVal strLocationName As String, ByVal strSiteName As String, ByVal strConditionDescription As String, ByVal strSerialNo As String, ByVal strDepartmentName As String, ByVal strCategoryDescription As String, ByVal strAssetNo As String, ByVal boolIsDisposed As Boolean, ByVal startRow As Integer, ByVal maxRows As Integer) As Integer Implements IsDisposeDataAdapter.FillPage
         Initialize()
         connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
-        sDisposeSet = CType(dataSet, sDisposeDataSet)
+        sDisposeSet = dataSet
         SetFillParameters(strLocationName, strSiteName, strConditionDescription, strSerialNo, strDepartmentName, strCategoryDescription, strAssetNo, boolIsDisposed)
 
         ' Transfer parameters to variables
