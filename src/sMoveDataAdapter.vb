@@ -569,16 +569,16 @@ Public Class sMoveDataAdapter
             roweaAsset = sMoveSet.eaAsset.NeweaAssetRow
             ' A set null flag stores DBNull.Value, otherwise the read value is stored. IIf
             ' evaluates both branches, which is harmless here since both are plain fields.
-            roweaAsset.Item("AssetID") = CType(IIf(m__AssetIDIsNull, DBNull.Value, m_AssetID), Object)
-            roweaAsset.Item("AssetNo") = CType(IIf(m__AssetNoIsNull, DBNull.Value, m_AssetNo), Object)
-            roweaAsset.Item("AssetTypeDescription") = CType(IIf(m__AssetTypeDescriptionIsNull, DBNull.Value, m_AssetTypeDescription), Object)
-            roweaAsset.Item("SiteDescription") = CType(IIf(m__SiteDescriptionIsNull, DBNull.Value, m_SiteDescription), Object)
-            roweaAsset.Item("LocationDescription") = CType(IIf(m__LocationDescriptionIsNull, DBNull.Value, m_LocationDescription), Object)
-            roweaAsset.Item("ConditionDescription") = CType(IIf(m__ConditionDescriptionIsNull, DBNull.Value, m_ConditionDescription), Object)
-            roweaAsset.Item("DepartmentName") = CType(IIf(m__DepartmentNameIsNull, DBNull.Value, m_DepartmentName), Object)
-            roweaAsset.Item("AssetCategoryDescription") = CType(IIf(m__AssetCategoryDescriptionIsNull, DBNull.Value, m_AssetCategoryDescription), Object)
-            roweaAsset.Item("AssetIsDisposed") = CType(IIf(m__AssetIsDisposedIsNull, DBNull.Value, m_AssetIsDisposed), Object)
-            roweaAsset.Item("AssetIsCheckedOut") = CType(IIf(m__AssetIsCheckedOutIsNull, DBNull.Value, m_AssetIsCheckedOut), Object)
+            roweaAsset.Item("AssetID") = IIf(m__AssetIDIsNull, DBNull.Value, m_AssetID)
+            roweaAsset.Item("AssetNo") = IIf(m__AssetNoIsNull, DBNull.Value, m_AssetNo)
+            roweaAsset.Item("AssetTypeDescription") = IIf(m__AssetTypeDescriptionIsNull, DBNull.Value, m_AssetTypeDescription)
+            roweaAsset.Item("SiteDescription") = IIf(m__SiteDescriptionIsNull, DBNull.Value, m_SiteDescription)
+            roweaAsset.Item("LocationDescription") = IIf(m__LocationDescriptionIsNull, DBNull.Value, m_LocationDescription)
+            roweaAsset.Item("ConditionDescription") = IIf(m__ConditionDescriptionIsNull, DBNull.Value, m_ConditionDescription)
+            roweaAsset.Item("DepartmentName") = IIf(m__DepartmentNameIsNull, DBNull.Value, m_DepartmentName)
+            roweaAsset.Item("AssetCategoryDescription") = IIf(m__AssetCategoryDescriptionIsNull, DBNull.Value, m_AssetCategoryDescription)
+            roweaAsset.Item("AssetIsDisposed") = IIf(m__AssetIsDisposedIsNull, DBNull.Value, m_AssetIsDisposed)
+            roweaAsset.Item("AssetIsCheckedOut") = IIf(m__AssetIsCheckedOutIsNull, DBNull.Value, m_AssetIsCheckedOut)
             AddRowEaasset()
             rowIndex = rowIndex + 1
             ' HasMoreRows must be refreshed from Read, or the loop would process the same row
