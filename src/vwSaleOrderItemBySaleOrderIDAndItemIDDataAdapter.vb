@@ -419,13 +419,13 @@ Public Class vwSaleOrderItemBySaleOrderIDAndItemIDDataAdapter
       rowiSaleOrderItem = vwSaleOrderItemBySaleOrderIDAndItemIDSet.iSaleOrderItem.NewiSaleOrderItemRow
       ' IIf evaluates both branches. This is harmless here because neither branch has side
       ' effects. A null flag stores DBNull instead of the default value.
-      rowiSaleOrderItem("SaleOrderItemID") = IIf(m__SaleOrderItemIDIsNull, CType(System.Convert.DBNull, Object), CType(m_SaleOrderItemID, Object))
-      rowiSaleOrderItem("SaleOrderID") = IIf(m__SaleOrderIDIsNull, CType(System.Convert.DBNull, Object), CType(m_SaleOrderID, Object))
-      rowiSaleOrderItem("ItemID") = IIf(m__ItemIDIsNull, CType(System.Convert.DBNull, Object), CType(m_ItemID, Object))
-      rowiSaleOrderItem("ItemNo") = IIf(m__ItemNoIsNull, CType(System.Convert.DBNull, Object), CType(m_ItemNo, Object))
-      rowiSaleOrderItem("ItemDescription") = IIf(m__ItemDescriptionIsNull, CType(System.Convert.DBNull, Object), CType(m_ItemDescription, Object))
-      rowiSaleOrderItem("SaleOrderItemQty") = IIf(m__SaleOrderItemQtyIsNull, CType(System.Convert.DBNull, Object), CType(m_SaleOrderItemQty, Object))
-      rowiSaleOrderItem("SaleOrderItemPickedQty") = IIf(m__SaleOrderItemPickedQtyIsNull, CType(System.Convert.DBNull, Object), CType(m_SaleOrderItemPickedQty, Object))
+      rowiSaleOrderItem("SaleOrderItemID") = IIf(m__SaleOrderItemIDIsNull, System.Convert.DBNull, CType(m_SaleOrderItemID, Object))
+      rowiSaleOrderItem("SaleOrderID") = IIf(m__SaleOrderIDIsNull, System.Convert.DBNull, CType(m_SaleOrderID, Object))
+      rowiSaleOrderItem("ItemID") = IIf(m__ItemIDIsNull, System.Convert.DBNull, CType(m_ItemID, Object))
+      rowiSaleOrderItem("ItemNo") = IIf(m__ItemNoIsNull, System.Convert.DBNull, CType(m_ItemNo, Object))
+      rowiSaleOrderItem("ItemDescription") = IIf(m__ItemDescriptionIsNull, System.Convert.DBNull, CType(m_ItemDescription, Object))
+      rowiSaleOrderItem("SaleOrderItemQty") = IIf(m__SaleOrderItemQtyIsNull, System.Convert.DBNull, CType(m_SaleOrderItemQty, Object))
+      rowiSaleOrderItem("SaleOrderItemPickedQty") = IIf(m__SaleOrderItemPickedQtyIsNull, System.Convert.DBNull, CType(m_SaleOrderItemPickedQty, Object))
       AddRowIsaleorderitem()
 
       thisRow = thisRow + 1

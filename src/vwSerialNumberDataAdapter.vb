@@ -294,8 +294,8 @@ Public Class vwSerialNumberDataAdapter
 			m_SerialNumber = dsDefault.Db.GetString(iInventoryItemTrackingSelect2, 2, m__SerialNumberIsNull)
 
 			rowiInventoryItemTracking = vwSerialNumberSet.iInventoryItemTracking.NewiInventoryItemTrackingRow()
-			rowiInventoryItemTracking("InventoryID") = IIf(m__InventoryIDIsNull = True, CType(System.Convert.DBNull, Object), CType(m_InventoryID, Object))
-			rowiInventoryItemTracking("SerialNumber") = IIf(m__SerialNumberIsNull = True, CType(System.Convert.DBNull, Object), CType(m_SerialNumber, Object))
+			rowiInventoryItemTracking("InventoryID") = IIf(m__InventoryIDIsNull = True, System.Convert.DBNull, CType(m_InventoryID, Object))
+			rowiInventoryItemTracking("SerialNumber") = IIf(m__SerialNumberIsNull = True, System.Convert.DBNull, CType(m_SerialNumber, Object))
 			AddRowIinventoryitemtracking()
 			nRows = nRows + 1
 			cmiInventoryItemTrackingSelect2.HasMoreRows = iInventoryItemTrackingSelect2.Read()

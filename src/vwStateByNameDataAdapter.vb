@@ -562,7 +562,7 @@ End If
                             rowxStates = vwStateByNameSet.xStates.NewxStatesRow()
 
         ' A null StateID is stored as DBNull, not as 0.
-        rowxStates.Item("StateID") = IIf((m__StateIDIsNull), CType(Convert.DBNULL,Object), m_StateID)
+        rowxStates.Item("StateID") = IIf((m__StateIDIsNull), Convert.DBNULL, m_StateID)
 
         AddRowXstates()
 
