@@ -146,7 +146,7 @@ Public Class vwSaleOrderDataReader
         cmiSaleOrderSelect3.SetParameter(0, lV9strSale)
         cmiSaleOrderSelect3.SetParameter(1, blnInactive)
 
-        cmiSaleOrderSelect3.ErrorMask = CType(cmiSaleOrderSelect3.ErrorMask Or Deklarit.Data.ErrorMask.NoRowsAffected, Deklarit.Data.ErrorMask)
+        cmiSaleOrderSelect3.ErrorMask = cmiSaleOrderSelect3.ErrorMask Or Deklarit.Data.ErrorMask.NoRowsAffected
         ' Inside a transaction the reader uses CommandBehavior.Default instead of the
         ' configured reader behavior.
         iSaleOrderSelect3 = cmiSaleOrderSelect3.ExecuteReader(CType(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, CommandBehavior.Default), CommandBehavior))

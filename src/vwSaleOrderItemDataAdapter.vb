@@ -278,7 +278,7 @@ Public Class vwSaleOrderItemDataAdapter
     scmdbuf = "SELECT COUNT(*) " & _
 "FROM ([iSaleOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & filterString & FromString & "  "
     cmiSaleOrderItemSelect1 = connDefault.GetCommand(scmdbuf, False)
-    cmiSaleOrderItemSelect1.ErrorMask = CType((cmiSaleOrderItemSelect1.ErrorMask Or ErrorMask.ErrIfNoRowFound), Deklarit.Data.ErrorMask)
+    cmiSaleOrderItemSelect1.ErrorMask = cmiSaleOrderItemSelect1.ErrorMask Or ErrorMask.ErrIfNoRowFound
     iSaleOrderItemSelect1 = cmiSaleOrderItemSelect1.FetchData
     ' A NULL count becomes 0.
     If iSaleOrderItemSelect1.IsDBNull(0) Then
@@ -341,7 +341,7 @@ Public Class vwSaleOrderItemDataAdapter
 "FROM ([iSaleOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & m_WhereString + "" + orderString + " "
     End If
     cmiSaleOrderItemSelect2 = connDefault.GetCommand(scmdbuf, False)
-    cmiSaleOrderItemSelect2.ErrorMask = CType((cmiSaleOrderItemSelect2.ErrorMask Or ErrorMask.ErrIfNoRowFound), Deklarit.Data.ErrorMask)
+    cmiSaleOrderItemSelect2.ErrorMask = cmiSaleOrderItemSelect2.ErrorMask Or ErrorMask.ErrIfNoRowFound
     iSaleOrderItemSelect2 = cmiSaleOrderItemSelect2.FetchData
     iLoop = 0
 

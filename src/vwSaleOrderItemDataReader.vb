@@ -78,7 +78,7 @@ Public Class vwSaleOrderItemDataReader
         scmdbuf = "SELECT TM1.[SaleOrderItemID], TM1.[SaleOrderID], TM1.[ItemID], T2.[ItemNo], T2.[ItemDescription], TM1.[SaleOrderItemPrice], TM1.[SaleOrderItemQty], TM1.[SaleOrderItemPickedQty] " & _
 "FROM ([iSaleOrderItem] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID])" & m_WhereString & " " + orderString + "  "
         cmiSaleOrderItemSelect3 = connDefault.GetCommand(scmdbuf, False)
-        cmiSaleOrderItemSelect3.ErrorMask = CType((cmiSaleOrderItemSelect3.ErrorMask Or ErrorMask.ErrIfNoRowFound), Deklarit.Data.ErrorMask)
+        cmiSaleOrderItemSelect3.ErrorMask = cmiSaleOrderItemSelect3.ErrorMask Or ErrorMask.ErrIfNoRowFound
         ' Outside a transaction the configured behavior is used. Inside one, Default leaves the
         ' transaction's connection open when the reader closes.
         iSaleOrderItemSelect3 = cmiSaleOrderItemSelect3.ExecuteReader(CType(IIf(daCurrentTransaction Is Nothing, Configuration.ReaderCommandBehavior, Data.CommandBehavior.Default), Data.CommandBehavior))
