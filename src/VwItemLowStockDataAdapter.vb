@@ -566,7 +566,7 @@ Implements IvwItemLowStockDataAdapter
 							orderString + " ) AS DK_PAGENUM  " + _
 							" FROM (([iInventory] TM1 INNER JOIN [iItem] T2 ON T2.[ItemID] = TM1.[ItemID]) INNER JOIN [iCategory] T3 ON T3.[CategoryID] = T2.[CategoryID]) " + _
 							m_WhereString + " " + _
-							") AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + CInt((startRow + 1)).ToString() + " AND " + CInt((startRow + maxRows)).ToString()
+							") AS DK_PAGE WHERE DK_PAGENUM BETWEEN " + (startRow + 1).ToString() + " AND " + (startRow + maxRows).ToString()
 			End If
 		Else
 			scmdbuf = "SELECT TM1.[InventoryID], TM1.[ItemID], T2.[ItemSupplierCompanyName], T2.[ItemNo], T2.[ItemDescription], T2.[ItemSupplierPartNo], T2.[iSupplierCompanyID], TM1.[InventoryInStockQty], TM1.[InventoryMinStockQty], TM1.[InventoryMaxStockQty], TM1.[InventoryPackedQty], TM1.[InventoryReorderStockQty], T2.[ItemType], T2.[ItemIsInactive], T2.[CategoryID], T3.[CategoryDescription]" + _
