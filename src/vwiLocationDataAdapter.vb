@@ -352,7 +352,7 @@ Public Class vwiLocationDataAdapter
 		' The Filter text is placed directly in front of the fixed conditions. When Filter was
 		' never set it is Nothing, and the & operator treats it as an empty string.
 		m_WhereString = " WHERE " & Me.filterString & "  (TM1.[iLocationDescription] like '%' + @striLocationDescription + '%') AND (TM1.[iLocationIsInactive] = 0)"
-		Dim iErr As Integer
+		Dim rowCount As Integer
 
 		If maxRows >= 0 Then
 			If orderString = "" Then orderString = " ORDER BY TM1.[iLocationID]"
@@ -371,12 +371,12 @@ Public Class vwiLocationDataAdapter
 
 				' The count is fetched first, so a page past the end returns without running
 				' the data query.
-				iErr = GetInternalRecordCount(AV8striLoc)
+				rowCount = GetInternalRecordCount(AV8striLoc)
 
 				' Rows available on this page. With 25 matches, startRow 20 and maxRows 10: 25
 				' < 30 and 25 >= 20, so the result is 5. With startRow 30 it is 0 and the
 				' method returns early; the caller's Finally still runs Cleanup.
-				m_TopRowCount = CInt(IIf(iErr >= startRow + maxRows, maxRows, IIf(iErr >= startRow, iErr - startRow, 0)))
+				m_TopRowCount = CInt(IIf(rowCount >= startRow + maxRows, maxRows, IIf(rowCount >= startRow, rowCount - startRow, 0)))
 				If m_TopRowCount = 0 Then Return
 
 				' Excludes the first startRow ids through a NOT IN TOP startRow subquery,
@@ -397,10 +397,10 @@ Public Class vwiLocationDataAdapter
 		cmiLocationSelect2.ErrorMask = cmiLocationSelect2.ErrorMask Or ErrorMask.NoDataException
 		iLocationSelect2 = cmiLocationSelect2.FetchData()
 
-		iErr = 0
+		rowCount = 0
 		' With maxRows -1 the counter never equals it, so every fetched row is read. And
 		' evaluates both sides, which is harmless here.
-		While cmiLocationSelect2.HasMoreRows And (iErr <> maxRows)
+		While cmiLocationSelect2.HasMoreRows And (rowCount <> maxRows)
 			m_iLocationID = dsDefault.Db.GetInt64(iLocationSelect2, 0, m__iLocationIDIsNull)
 			m_iLocationDescription = dsDefault.Db.GetString(iLocationSelect2, 1, m__iLocationDescriptionIsNull)
 			m_iLocationIsInactive = dsDefault.Db.GetBoolean(iLocationSelect2, 2, m__iLocationIsInactiveIsNull)
@@ -412,7 +412,7 @@ Public Class vwiLocationDataAdapter
 				= IIf(m__iLocationDescriptionIsNull, System.Convert.DBNull, m_iLocationDescription)
 
 			AddRowIlocation()
-			iErr += 1
+			rowCount += 1
 			' Advancing the reader updates HasMoreRows, which ends the loop when no rows
 			' remain.
 			cmiLocationSelect2.HasMoreRows = iLocationSelect2.Read()
