@@ -107,19 +107,19 @@ Public Class vwSaleOrderBySaleOrderNoDataAdapter
 	''' </summary>
 	Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
 		Dim d_Order As String = ""
-		Dim sWhereSep As String = ""
+		Dim sOrderSep As String = ""
 		Dim Attrib As vwSaleOrderBySaleOrderNoDataAdapter.OrderAttribute
 
 		If (ListOrder.Count > 0) Then
-			sWhereSep = " ORDER BY "
+			sOrderSep = " ORDER BY "
 		End If
 		For Each Attrib In ListOrder
 			If (Attrib.OrderAttributeAscending = AscendingOrder) Then
-				d_Order = d_Order & sWhereSep & " " & Attrib.OrderAttributeString
+				d_Order = d_Order & sOrderSep & " " & Attrib.OrderAttributeString
 			Else
-				d_Order = d_Order & sWhereSep & " " & Attrib.OrderAttributeString & " DESC"
+				d_Order = d_Order & sOrderSep & " " & Attrib.OrderAttributeString & " DESC"
 			End If
-			sWhereSep = ", "
+			sOrderSep = ", "
 		Next
 		Return d_Order
 	End Function
@@ -685,19 +685,19 @@ Public Class vwSaleOrderBySaleOrderNoDataReader
 
 	Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
 		Dim d_Order As String = ""
-		Dim sWhereSep As String = ""
+		Dim sOrderSep As String = ""
 		Dim Attrib As vwSaleOrderBySaleOrderNoDataReader.OrderAttribute
 
 		If (ListOrder.Count > 0) Then
-			sWhereSep = " ORDER BY "
+			sOrderSep = " ORDER BY "
 		End If
 		For Each Attrib In ListOrder
 			If (Attrib.OrderAttributeAscending = AscendingOrder) Then
-				d_Order = d_Order & sWhereSep & " " & Attrib.OrderAttributeString
+				d_Order = d_Order & sOrderSep & " " & Attrib.OrderAttributeString
 			Else
-				d_Order = d_Order & sWhereSep & " " & Attrib.OrderAttributeString & " DESC"
+				d_Order = d_Order & sOrderSep & " " & Attrib.OrderAttributeString & " DESC"
 			End If
-			sWhereSep = ", "
+			sOrderSep = ", "
 		Next
 		Return d_Order
 	End Function
