@@ -174,19 +174,19 @@ Private sCleanupOrder As String
 	
 		Dim OrderAttr As OrderAttribute
 		Dim OrderString As String
-		Dim Ampersand As String
+		Dim Separator As String
 		OrderString = ""
-		Ampersand = ""
+		Separator = ""
 		If ListOrder.Count > 0 Then
-			Ampersand = " ORDER BY "
+			Separator = " ORDER BY "
 		End If
 		For Each OrderAttr In ListOrder
 			If OrderAttr.OrderAttributeAscending = AscendingOrder Then
-				OrderString = OrderString & Ampersand & " " & OrderAttr.OrderAttributeString
+				OrderString = OrderString & Separator & " " & OrderAttr.OrderAttributeString
 			Else
-				OrderString = OrderString & Ampersand & " " & OrderAttr.OrderAttributeString & " DESC"
+				OrderString = OrderString & Separator & " " & OrderAttr.OrderAttributeString & " DESC"
 			End If
-			Ampersand = ", "
+			Separator = ", "
 		Next OrderAttr
 		Return OrderString
 	End Function
@@ -898,19 +898,19 @@ Dim lV9strSeri As String
 	Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
 		Dim OrderAttr As OrderAttribute
 		Dim OrderString As String
-		Dim Ampersand As String
+		Dim Separator As String
 		OrderString = ""
-		Ampersand = ""
+		Separator = ""
 		If ListOrder.Count > 0 Then
-			Ampersand = " ORDER BY "
+			Separator = " ORDER BY "
 		End If
 		For Each OrderAttr In ListOrder
 			If OrderAttr.OrderAttributeAscending = AscendingOrder Then
-				OrderString = OrderString & Ampersand & " " & OrderAttr.OrderAttributeString
+				OrderString = OrderString & Separator & " " & OrderAttr.OrderAttributeString
 			Else
-				OrderString = OrderString & Ampersand & " " & OrderAttr.OrderAttributeString & " DESC"
+				OrderString = OrderString & Separator & " " & OrderAttr.OrderAttributeString & " DESC"
 			End If
-			Ampersand = ", "
+			Separator = ", "
 		Next OrderAttr
 		Return OrderString
 	End Function
