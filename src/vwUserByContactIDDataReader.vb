@@ -115,18 +115,18 @@ Public Class vwUserByContactIDDataReader
 
     Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
         Dim strOrder As String = ""
-        Dim strTotalOrder As String = ""
+        Dim strOrderSep As String = ""
 
         If (ListOrder.Count > 0) Then
-            strTotalOrder = " ORDER BY "
+            strOrderSep = " ORDER BY "
         End If
         For Each orderAtt As OrderAttribute In ListOrder
             If orderAtt.OrderAttributeAscending = AscendingOrder Then
-                strOrder = strOrder & strTotalOrder & " " & orderAtt.OrderAttributeString
+                strOrder = strOrder & strOrderSep & " " & orderAtt.OrderAttributeString
             Else
-                strOrder = strOrder & strTotalOrder & " " & orderAtt.OrderAttributeString & " DESC"
+                strOrder = strOrder & strOrderSep & " " & orderAtt.OrderAttributeString & " DESC"
             End If
-            strTotalOrder = ", "
+            strOrderSep = ", "
         Next
 
         Return strOrder
