@@ -106,19 +106,19 @@ Public Class vwiLocationDataAdapter
 	Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
 		Dim itemOrder As OrderAttribute
 		Dim resultString As String = ""
-		Dim connectString As String = ""
+		Dim orderSep As String = ""
 		If ListOrder.Count > 0 Then
-			connectString = " ORDER BY "
+			orderSep = " ORDER BY "
 		End If
 		For Each itemOrder In ListOrder
 			If itemOrder.OrderAttributeAscending = AscendingOrder Then
-				resultString = resultString & connectString & " " & itemOrder.OrderAttributeString
+				resultString = resultString & orderSep & " " & itemOrder.OrderAttributeString
 			Else
-				resultString = resultString & connectString & " " & itemOrder.OrderAttributeString & " DESC"
+				resultString = resultString & orderSep & " " & itemOrder.OrderAttributeString & " DESC"
 			End If
 			' After the first item the prefix becomes a comma, so " ORDER BY " appears only
 			' once.
-			connectString = ", "
+			orderSep = ", "
 		Next
 		Return resultString
 	End Function

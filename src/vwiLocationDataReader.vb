@@ -137,17 +137,17 @@ Public Class vwiLocationDataReader
 	Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
 		Dim itemOrder As OrderAttribute
 		Dim resultString As String = ""
-		Dim connectString As String = ""
+		Dim orderSep As String = ""
 		If ListOrder.Count > 0 Then
-			connectString = " ORDER BY "
+			orderSep = " ORDER BY "
 		End If
 		For Each itemOrder In ListOrder
 			If itemOrder.OrderAttributeAscending = AscendingOrder Then
-				resultString = resultString & connectString & " " & itemOrder.OrderAttributeString
+				resultString = resultString & orderSep & " " & itemOrder.OrderAttributeString
 			Else
-				resultString = resultString & connectString & " " & itemOrder.OrderAttributeString & " DESC"
+				resultString = resultString & orderSep & " " & itemOrder.OrderAttributeString & " DESC"
 			End If
-			connectString = ", "
+			orderSep = ", "
 		Next
 		Return resultString
 	End Function
