@@ -106,13 +106,13 @@ Public Class sMoveDataAdapter
         Dim s As String
         Dim NextOrderAttribute As OrderAttribute
         Dim strBegin As String
-        Dim fgMultiColumn As Boolean
+        Dim fgHasOrder As Boolean
 
         s = ""
         strBegin = ""
-        fgMultiColumn = ListOrder.Count > 0
+        fgHasOrder = ListOrder.Count > 0
 
-        If fgMultiColumn Then strBegin = " ORDER BY "
+        If fgHasOrder Then strBegin = " ORDER BY "
 
         For Each NextOrderAttribute In ListOrder
             If NextOrderAttribute.OrderAttributeAscending = AscendingOrder Then

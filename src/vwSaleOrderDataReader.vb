@@ -199,9 +199,9 @@ Public Class vwSaleOrderDataReader
     Public Shared Function GetOrderString(ByVal ListOrder As ArrayList, ByVal AscendingOrder As Boolean) As String
         Dim A As String = ""
         Dim Separator As String = ""
-        Dim firstTime As Boolean = ListOrder.Count > 0
+        Dim hasOrder As Boolean = ListOrder.Count > 0
 
-        If firstTime Then
+        If hasOrder Then
             Separator = " ORDER BY "
         End If
 
