@@ -707,10 +707,7 @@ Implements IvwItemLowStockDataAdapter
 	Private Sub Init_order_Iinventory()
 		' The default order is supplier company name, descending.
 		Order = New ArrayList
-		Dim asc As OrderAttribute
-
-		asc = New OrderAttribute(Attribute.ItemSupplierCompanyName, False)
-		Order.Add(asc)
+		Order.Add(New OrderAttribute(Attribute.ItemSupplierCompanyName, False))
 
 	End Sub
 
