@@ -161,8 +161,8 @@ Public Overloads Function GetFillParameters() As System.Data.IDataParameter() im
 ' Built lazily and cached; the fill parameters are always an empty array.
 if fillDataParameters is nothing then
 Dim factory As Data.Common.DbProviderFactory = System.Data.Common.DbProviderFactories.GetFactory("System.Data.SqlClient")
-Dim commands() As Data.Common.DbParameter = {}
-fillDataParameters = commands
+Dim parameters() As Data.Common.DbParameter = {}
+fillDataParameters = parameters
 end if 
 return fillDataParameters
 End Function
