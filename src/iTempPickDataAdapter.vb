@@ -719,12 +719,12 @@ Public Class iTempPickDataAdapter
 	''' counter, so every row is read. The last fresh row is never added to the table.
 	''' </summary>
 	Private Sub LoadDataItemppick(ByVal maxRows As Integer)
-		Dim row as Integer = 0
+		Dim readRows as Integer = 0
 
 		If Not RcdFound108 = 0 Then
 			ScanLoadItemppick()
-			While Not (RcdFound108 = 0) AndAlso Not (row = maxRows)
-			  row = row + 1
+			While Not (RcdFound108 = 0) AndAlso Not (readRows = maxRows)
+			  readRows = readRows + 1
 			  LoadRowItemppick()
 		  	  CreateNewRowItemppick()
  				
@@ -734,7 +734,7 @@ Public Class iTempPickDataAdapter
 
 		' The final ScanNext leaves RcdFound108 at 0. This restores 1 when anything was loaded,
 		' because FillByTempPickID returns the flag.
-		If row > 0 Then
+		If readRows > 0 Then
 			RcdFound108 = 1
 		End If
 

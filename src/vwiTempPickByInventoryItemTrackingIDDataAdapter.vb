@@ -224,8 +224,8 @@ Public Class vwiTempPickByInventoryItemTrackingIDDataAdapter
         Get
             ' A new empty collection is returned on every read, so mappings added through it are
             ' not kept.
-            Dim ds As New DataTableMappingCollection
-            Return ds
+            Dim mappings As New DataTableMappingCollection
+            Return mappings
         End Get
 
     End Property
