@@ -409,7 +409,7 @@ Public Class vwInventoryItemTrackingDataAdapter
 
 
         Dim sWhere As String = " WHERE " &
-                              filterString & "  (T6.[ItemNo] like '%' + @strItemNo + '%') AND (TM1.[SerialNumber] like '%' + @strSerialNumber + '%') AND (T3.[PalletDescription] like '%' + @strPallet + '%') AND (T2.[LotDescription] like '%' + @strLot + '%') AND (TM1.[DateCode] like '%' + @strDateCode + '%') AND (TM1.[Quantity] > 0 or TM1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)"
+                              filterString & "  (T6.[ItemNo] like '%' + @strItemNo + '%') AND (TM1.[SerialNumber] like '%' + @strSerialNumber + '%') AND (COALESCE(T3.[PalletDescription], '') like '%' + @strPallet + '%') AND (COALESCE(T2.[LotDescription], '') like '%' + @strLot + '%') AND (TM1.[DateCode] like '%' + @strDateCode + '%') AND (TM1.[Quantity] > 0 or TM1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)"
 
 
         scmdbuf = "SELECT COUNT(*) FROM ((((([iInventoryItemTracking] TM1 LEFT JOIN [iLot] T2 ON T2.[LotID] = TM1.[LotID]) LEFT JOIN [iPallet] T3 ON T3.[PalletID] = TM1.[PalletID]) INNER JOIN [iInventory] T4 ON T4.[InventoryID] = TM1.[InventoryID]) INNER JOIN [iLocation] T5 ON T5.[LocationID] = T4.[LocationID]) INNER JOIN [iItem] T6 ON T6.[ItemID] = T4.[ItemID])" & sWhere & "  "
@@ -498,7 +498,7 @@ Public Class vwInventoryItemTrackingDataAdapter
     Public Sub executePrivate(ByVal startRow As Integer, ByVal maxRows As Integer)
 
         m_WhereString = " WHERE " &
-                 filterString & "  (T6.[ItemNo] like '%' + @strItemNo + '%') AND (TM1.[SerialNumber] like '%' + @strSerialNumber + '%') AND (T3.[PalletDescription] like '%' + @strPallet + '%') AND (T2.[LotDescription] like '%' + @strLot + '%') AND (TM1.[DateCode] like '%' + @strDateCode + '%') AND (TM1.[Quantity] > 0 or TM1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)"
+                 filterString & "  (T6.[ItemNo] like '%' + @strItemNo + '%') AND (TM1.[SerialNumber] like '%' + @strSerialNumber + '%') AND (COALESCE(T3.[PalletDescription], '') like '%' + @strPallet + '%') AND (COALESCE(T2.[LotDescription], '') like '%' + @strLot + '%') AND (TM1.[DateCode] like '%' + @strDateCode + '%') AND (TM1.[Quantity] > 0 or TM1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)"
         If maxRows >= 0 Then
             If startRow = 0 Then
                 scmdbuf = "SELECT TOP " & maxRows.ToString() &

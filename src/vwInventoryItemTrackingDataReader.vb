@@ -112,12 +112,11 @@ Implements IDisposable
       m_Closed = False
       connDefault = dsDefault.GetReadWriteConnection(daCurrentTransaction)
 
-      ' Pallet and lot come from LEFT JOINs, so rows without one have a NULL description.
-      ' LIKE against NULL is never true, so those rows are left out even when the pallet or
-      ' lot text is blank.
+      ' Pallet and lot come from LEFT JOINs, so rows without one have a NULL description,
+      ' read as blank so that a blank pallet or lot text still finds them.
       m_WhereString = " WHERE " _
       + filterString _
-      + "  (T6.[ItemNo] like '%' + @strItemNo + '%') AND (TM1.[SerialNumber] like '%' + @strSerialNumber + '%') AND (T3.[PalletDescription] like '%' + @strPallet + '%') AND (T2.[LotDescription] like '%' + @strLot + '%') AND (TM1.[DateCode] like '%' + @strDateCode + '%') AND (TM1.[Quantity] > 0 or TM1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)"
+      + "  (T6.[ItemNo] like '%' + @strItemNo + '%') AND (TM1.[SerialNumber] like '%' + @strSerialNumber + '%') AND (COALESCE(T3.[PalletDescription], '') like '%' + @strPallet + '%') AND (COALESCE(T2.[LotDescription], '') like '%' + @strLot + '%') AND (TM1.[DateCode] like '%' + @strDateCode + '%') AND (TM1.[Quantity] > 0 or TM1.[CheckOutQuantity] > 0) AND (T5.[SiteID] = @longSiteID) AND (T4.[LocationID] = @longLocationID)"
 
       scmdbuf = "SELECT T4.[InventoryItemTrackingSelect], TM1.[InventoryItemTrackingID], TM1.[InventoryID], T4.[ItemID], T6.[ItemNo], TM1.[SerialNumber], TM1.[PalletID], T3.[PalletDescription], TM1.[LotID], T2.[LotDescription], TM1.[DateCode], TM1.[Quantity], TM1.[CheckOutQuantity], T5.[SiteID], T4.[LocationID] FROM ((((([iInventoryItemTracking] TM1 LEFT JOIN [iLot] T2 ON T2.[LotID] = TM1.[LotID]) LEFT JOIN [iPallet] T3 ON T3.[PalletID] = TM1.[PalletID]) INNER JOIN [iInventory] T4 ON T4.[InventoryID] = TM1.[InventoryID]) INNER JOIN [iLocation] T5 ON T5.[LocationID] = T4.[LocationID]) INNER JOIN [iItem] T6 ON T6.[ItemID] = T4.[ItemID])" & m_WhereString & " " & orderString & "  "
 

@@ -297,6 +297,21 @@ Public Class TrackingTests
     End Sub
 
     <Fact>
+    Public Sub ABlankPalletAndLotSearchFindsStockWithNeither()
+        SaveDependencies()
+        Dim tracking As New iInventoryItemTrackingDataSet
+        Dim r = NewTracking(tracking, "SN-009", "2024-03", 1, 0, 0)
+        Factory.GetiInventoryItemTrackingDataAdapter().Update(tracking)
+        Dim vw = Factory.GetvwInventoryItemTrackingDataAdapter()
+        Dim vwSet As New vwInventoryItemTrackingDataSet
+        vw.Fill(vwSet, "PUMP", "", "", "", "", siteID, locationID)
+        Assert.Equal({r.InventoryItemTrackingID}, IDs(vwSet.iInventoryItemTracking))
+        Assert.Equal(1, vw.GetRecordCount("", "", "", "", "", siteID, locationID))
+        Assert.Equal(0, vw.GetRecordCount("", "", "PAL", "", "", siteID, locationID))
+        Assert.Single(ReadAll(New vwInventoryItemTrackingDataReader().Open("", "SN", "", "", "", siteID, locationID)))
+    End Sub
+
+    <Fact>
     Public Sub AFilteredViewCountsOnlyTheRowsItFills()
         SaveDependencies()
         Dim tracking As New iInventoryItemTrackingDataSet
