@@ -50,7 +50,7 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 
 #Region " Declare global work variables "
 
-	Private m_SaleOrderItemTotalPrice As Integer
+	Private m_SaleOrderItemTotalPrice As Decimal
 
 #End Region
 	Private scmdbuf As String
@@ -640,9 +640,7 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 #Region " Load Comp methods & functions "
 
 	Private Sub LoadIsaleorderitem()
-		' Quantity times price is stored in an Integer, so the decimal product is rounded to even:
-		' 3 × 2.50 = 7.50 becomes 8, and 1 × 2.50 becomes 2. A product outside the Int32 range
-		' throws OverflowException.
+		' Quantity times price stays Decimal, so 3 × 2.50 gives 7.50.
 		m_SaleOrderItemTotalPrice = rowiSaleOrderItem.SaleOrderItemQty * rowiSaleOrderItem.SaleOrderItemPrice
 	End Sub
 #End Region
@@ -650,7 +648,7 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 #Region " OnLoadActions methods & functions "
 
 	Private Sub OnLoadActionsIsaleorderitem()
-		' Same Integer rounding as LoadIsaleorderitem.
+		' Same total as LoadIsaleorderitem.
 		m_SaleOrderItemTotalPrice = rowiSaleOrderItem.SaleOrderItemQty * rowiSaleOrderItem.SaleOrderItemPrice
 	End Sub
 
@@ -981,8 +979,7 @@ Public Class iSaleOrderItemDataAdapter : Implements System.Data.IDataAdapter, Ii
 	''' <remarks>Calculating extended Table queries before Deleting iSaleOrderItem record.</remarks>
 	Private Sub OnDeleteControlsIsaleorderitem()
 
-		' Same Integer rounding as LoadIsaleorderitem, computed from the copy of the original
-		' values.
+		' Same total as LoadIsaleorderitem, computed from the copy of the original values.
 		m_SaleOrderItemTotalPrice = rowiSaleOrderItem.SaleOrderItemQty * rowiSaleOrderItem.SaleOrderItemPrice
 
 	End Sub

@@ -30,7 +30,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
 	Private m_RecordCount As Integer
     Private m_SaleOrderItemQty As Integer
     Private m_SaleOrderItemPickedQty As Integer
-    Private m_SaleOrderItemTotalPrice As Integer
+    Private m_SaleOrderItemTotalPrice As Decimal
 
 
    
@@ -452,7 +452,7 @@ Public Class vwSaleOrderItemBySaleOrderIDDataAdapter
             m_ItemNo = dsDefault.Db.GetString(iSaleOrderItemSelect2, 3, m__ItemNoIsNull)
             m_ItemAltNo = dsDefault.Db.GetString(iSaleOrderItemSelect2, 4, m__ItemAltNoIsNull)
             m_ItemDescription = dsDefault.Db.GetString(iSaleOrderItemSelect2, 5, m__ItemDescriptionIsNull)
-            m_SaleOrderItemTotalPrice = CInt(m_SaleOrderItemQty * m_SaleOrderItemPrice)
+            m_SaleOrderItemTotalPrice = m_SaleOrderItemQty * m_SaleOrderItemPrice
 
 
 				rowiSaleOrderItem = vwSaleOrderItemBySaleOrderIDSet.iSaleOrderItem.NewiSaleOrderItemRow()

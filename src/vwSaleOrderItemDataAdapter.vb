@@ -41,7 +41,7 @@ Public Class vwSaleOrderItemDataAdapter
     Private m_TopRowCount As Integer
     Private m_SaleOrderItemQty As Integer
     Private m_SaleOrderItemPickedQty As Integer
-    Private m_SaleOrderItemTotalPrice As Integer
+    Private m_SaleOrderItemTotalPrice As Decimal
     Private m_SaleOrderItemID As Int64
     Private m_SaleOrderID As Int64
     Private m_ItemID As Int64
@@ -358,10 +358,8 @@ Public Class vwSaleOrderItemDataAdapter
       m_ItemNo = dsDefault.Db.GetString(iSaleOrderItemSelect2, 3, m__ItemNoIsNull)
       m_ItemDescription = dsDefault.Db.GetString(iSaleOrderItemSelect2, 4, m__ItemDescriptionIsNull)
 
-      ' Converting Decimal to Integer rounds to the nearest whole number, with halves going to the
-      ' even value. Qty 3 at 2.50 gives 8, qty 1 at 2.50 gives 2. A product outside the Integer
-      ' range throws OverflowException.
-      m_SaleOrderItemTotalPrice = CType((CType(m_SaleOrderItemQty, Decimal) * m_SaleOrderItemPrice), Integer)
+      ' The total stays Decimal, so qty 3 at 2.50 gives 7.50.
+      m_SaleOrderItemTotalPrice = CType(m_SaleOrderItemQty, Decimal) * m_SaleOrderItemPrice
       rowiSaleOrderItem = vwSaleOrderItemSet.iSaleOrderItem.NewiSaleOrderItemRow
       ' assign values
       rowiSaleOrderItem.Item("SaleOrderItemID") = IIf(m__SaleOrderItemIDIsNull, DBNull.Value, m_SaleOrderItemID)

@@ -60,7 +60,7 @@ Public Class vwSaleOrderItemDataSet
             Me.Columns.Add(Me.columnSaleOrderItemQty)
             Me.columnSaleOrderItemPickedQty = New System.Data.DataColumn("SaleOrderItemPickedQty", GetType(Integer))
             Me.Columns.Add(Me.columnSaleOrderItemPickedQty)
-            Me.columnSaleOrderItemTotalPrice = New System.Data.DataColumn("SaleOrderItemTotalPrice", GetType(Integer))
+            Me.columnSaleOrderItemTotalPrice = New System.Data.DataColumn("SaleOrderItemTotalPrice", GetType(Decimal))
             Me.Columns.Add(Me.columnSaleOrderItemTotalPrice)
         End Sub
 
@@ -117,11 +117,11 @@ Public Class vwSaleOrderItemDataSet
             Me.tableiSaleOrderItem = CType(Me.Table, iSaleOrderItemDataTable)
         End Sub
 
-        Public Property SaleOrderItemTotalPrice() As Integer
+        Public Property SaleOrderItemTotalPrice() As Decimal
             Get
-                Return CType(Me(Me.tableiSaleOrderItem.SaleOrderItemTotalPriceColumn), Integer)
+                Return CType(Me(Me.tableiSaleOrderItem.SaleOrderItemTotalPriceColumn), Decimal)
             End Get
-            Set(value As Integer)
+            Set(value As Decimal)
                 Me(Me.tableiSaleOrderItem.SaleOrderItemTotalPriceColumn) = value
             End Set
         End Property

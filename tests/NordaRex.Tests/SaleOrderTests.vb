@@ -126,6 +126,7 @@ Public Class SaleOrderTests
         Dim vids As New vwSaleOrderItemDataSet
         vwItems.Fill(vids)
         Assert.Equal(3, vids.iSaleOrderItem.Count)
+        Assert.Equal(7.5D, vids.iSaleOrderItem(0).SaleOrderItemTotalPrice)
         vids = New vwSaleOrderItemDataSet
         vwItems.FillPage(vids, 1, 2)
         Assert.Equal(2, vids.iSaleOrderItem.Count)
@@ -136,6 +137,7 @@ Public Class SaleOrderTests
         Dim vbo As New vwSaleOrderItemBySaleOrderIDDataSet
         vwByOrder.Fill(vbo, id1)
         Assert.Equal(2, vbo.iSaleOrderItem.Count)
+        Assert.Equal(7.5D, vbo.iSaleOrderItem(0).SaleOrderItemTotalPrice)
         vbo = New vwSaleOrderItemBySaleOrderIDDataSet
         vwByOrder.FillPage(vbo, id1, 1, 1)
         Assert.Equal("B2", CStr(vbo.iSaleOrderItem(0)("ItemNo")))
